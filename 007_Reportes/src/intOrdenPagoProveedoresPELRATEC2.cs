@@ -1,0 +1,244 @@
+using System.Drawing;
+using System;
+using System.ComponentModel;
+using CrystalDecisions.Shared;
+using CrystalDecisions.ReportSource;
+using CrystalDecisions.CrystalReports.Engine;
+namespace Reportes
+{
+	/// <summary>
+	/// Strongly typed wrapper over its own embedded layout; its section names and positions match
+	/// the first payment order layout, so a change to either .rpt needs checking against its
+	/// wrapper.
+	/// </summary>
+	public class intOrdenPagoProveedoresPELRATEC2 : CrystalDecisions.CrystalReports.Engine.ReportClass
+	{
+		public intOrdenPagoProveedoresPELRATEC2()
+		{
+		}
+		public override string ResourceName
+		{
+			get
+			{
+				return "intOrdenPagoProveedoresPELRATEC2.rpt";
+			}
+			// The setter ignores its value, so the report always loads its own embedded layout.
+			set
+			{
+				// Do nothing
+			}
+		}
+		
+		public override bool NewGenerator
+		{
+			get
+			{
+				return true;
+			}
+			set
+			{
+				// Do nothing
+			}
+		}
+		
+		/// <summary>
+		/// Must match the manifest name of the embedded .rpt file, namespace plus file name, or the
+		/// report cannot be loaded.
+		/// </summary>
+		public override string FullResourceName
+		{
+			get
+			{
+				return "Reportes.intOrdenPagoProveedoresPELRATEC2.rpt";
+			}
+			set
+			{
+				// Do nothing
+			}
+		}
+		
+		/// <summary>
+		/// Sections are looked up by position, indexes 0 to 10, so reordering or adding sections in
+		/// the layout silently moves what each property returns.
+		/// </summary>
+		[Browsable(false)]
+		[DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
+		public CrystalDecisions.CrystalReports.Engine.Section Section1
+		{
+			get
+			{
+				return ((CrystalDecisions.CrystalReports.Engine.ReportDocument)(this)).ReportDefinition.Sections[0];
+			}
+		}
+		
+		[Browsable(false)]
+		[DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
+		public CrystalDecisions.CrystalReports.Engine.Section Section2
+		{
+			get
+			{
+				return ((CrystalDecisions.CrystalReports.Engine.ReportDocument)(this)).ReportDefinition.Sections[1];
+			}
+		}
+		
+		/// <summary>
+		/// Property numbers do not match positions: Section6 is index 2, Section17 index 3,
+		/// Section8 index 4, Section3 index 5.
+		/// </summary>
+		[Browsable(false)]
+		[DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
+		public CrystalDecisions.CrystalReports.Engine.Section Section6
+		{
+			get
+			{
+				return ((CrystalDecisions.CrystalReports.Engine.ReportDocument)(this)).ReportDefinition.Sections[2];
+			}
+		}
+		
+		[Browsable(false)]
+		[DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
+		public CrystalDecisions.CrystalReports.Engine.Section Section17
+		{
+			get
+			{
+				return ((CrystalDecisions.CrystalReports.Engine.ReportDocument)(this)).ReportDefinition.Sections[3];
+			}
+		}
+		
+		[Browsable(false)]
+		[DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
+		public CrystalDecisions.CrystalReports.Engine.Section Section8
+		{
+			get
+			{
+				return ((CrystalDecisions.CrystalReports.Engine.ReportDocument)(this)).ReportDefinition.Sections[4];
+			}
+		}
+		
+		[Browsable(false)]
+		[DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
+		public CrystalDecisions.CrystalReports.Engine.Section Section3
+		{
+			get
+			{
+				return ((CrystalDecisions.CrystalReports.Engine.ReportDocument)(this)).ReportDefinition.Sections[5];
+			}
+		}
+		
+		/// <summary>
+		/// Section9 is index 6, Section18 index 7, Section7 index 8, Section4 index 9 and Section5
+		/// index 10.
+		/// </summary>
+		[Browsable(false)]
+		[DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
+		public CrystalDecisions.CrystalReports.Engine.Section Section9
+		{
+			get
+			{
+				return ((CrystalDecisions.CrystalReports.Engine.ReportDocument)(this)).ReportDefinition.Sections[6];
+			}
+		}
+		
+		[Browsable(false)]
+		[DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
+		public CrystalDecisions.CrystalReports.Engine.Section Section18
+		{
+			get
+			{
+				return ((CrystalDecisions.CrystalReports.Engine.ReportDocument)(this)).ReportDefinition.Sections[7];
+			}
+		}
+		
+		[Browsable(false)]
+		[DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
+		public CrystalDecisions.CrystalReports.Engine.Section Section7
+		{
+			get
+			{
+				return ((CrystalDecisions.CrystalReports.Engine.ReportDocument)(this)).ReportDefinition.Sections[8];
+			}
+		}
+		
+		[Browsable(false)]
+		[DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
+		public CrystalDecisions.CrystalReports.Engine.Section Section4
+		{
+			get
+			{
+				return ((CrystalDecisions.CrystalReports.Engine.ReportDocument)(this)).ReportDefinition.Sections[9];
+			}
+		}
+		
+		[Browsable(false)]
+		[DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
+		public CrystalDecisions.CrystalReports.Engine.Section Section5
+		{
+			get
+			{
+				return ((CrystalDecisions.CrystalReports.Engine.ReportDocument)(this)).ReportDefinition.Sections[10];
+			}
+		}
+	}
+	/// <summary>
+	/// Component the report server uses to create and cache instances of this report.
+	/// </summary>
+	[ToolboxBitmapAttribute(typeof(CrystalDecisions.Shared.ExportOptions), "report.bmp")]
+	public class CachedintOrdenPagoProveedoresPELRATEC2 : Component, ICachedReport
+	{
+		public CachedintOrdenPagoProveedoresPELRATEC2()
+		{
+		}
+		
+		public virtual bool IsCacheable
+		{
+			get
+			{
+				return true;
+			}
+			set
+			{
+			}
+		}
+		
+		public virtual bool ShareDBLogonInfo
+		{
+			get
+			{
+				// Each cached copy keeps its own database logon instead of sharing one.
+				return false;
+			}
+			set
+			{
+			}
+		}
+		
+		public virtual System.TimeSpan CacheTimeOut
+		{
+			get
+			{
+				return CachedReportConstants.DEFAULT_TIMEOUT;
+			}
+			set
+			{
+			}
+		}
+		
+		public virtual CrystalDecisions.CrystalReports.Engine.ReportDocument CreateReport()
+		{
+			intOrdenPagoProveedoresPELRATEC2 rpt = new intOrdenPagoProveedoresPELRATEC2();
+			// Passes the component's site to the new report so it sees the same container
+			// services.
+			rpt.Site = this.Site;
+			return rpt;
+		}
+		
+		/// <summary>
+		/// A null key leaves the cache to build its default key from the request.
+		/// </summary>
+		public virtual string GetCustomizedCacheKey(CrystalDecisions.Shared.RequestContext request)
+		{
+			string key = null;
+			return key;
+		}
+	}
+}

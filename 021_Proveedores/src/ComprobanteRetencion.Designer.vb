@@ -1,0 +1,57 @@
+Partial Class ComprobanteRetencion
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TxtMoneda14 As TxtMoneda.TxtMoneda
+    Friend WithEvents FlatCheckBox3 As vbWindowsUI.FlatCheckBox
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents TextBox5 As System.Windows.Forms.TextBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents Label38 As System.Windows.Forms.Label
+    Friend WithEvents TextBox17 As System.Windows.Forms.TextBox
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents dgPagoRetenNc As System.Windows.Forms.DataGrid
+    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents Button4 As System.Windows.Forms.Button
+    Friend WithEvents Button5 As System.Windows.Forms.Button
+    Friend WithEvents Button6 As System.Windows.Forms.Button
+    Friend WithEvents Button7 As System.Windows.Forms.Button
+    Friend WithEvents Button8 As System.Windows.Forms.Button
+    Friend WithEvents Button9 As System.Windows.Forms.Button
+    Friend WithEvents Button10 As System.Windows.Forms.Button
+    Friend WithEvents Button11 As System.Windows.Forms.Button
+    Friend WithEvents Label42 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents Fecha1 As Fecha.Fecha
+    Friend WithEvents Fecha2 As Fecha.Fecha
+    Friend WithEvents Volcar1 As System.Windows.Forms.PictureBox
+    Friend WithEvents TextBox11 As System.Windows.Forms.TextBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents TxtMoneda27 As TxtMoneda.TxtMoneda
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents TxtMoneda17 As TxtMoneda.TxtMoneda
+    Friend WithEvents TxtMoneda18 As TxtMoneda.TxtMoneda
+    Friend WithEvents TxtMoneda19 As TxtMoneda.TxtMoneda
+    Friend WithEvents TxtMoneda20 As TxtMoneda.TxtMoneda
+    Friend WithEvents TxtMoneda21 As TxtMoneda.TxtMoneda
+    Friend WithEvents TxtMoneda28 As TxtMoneda.TxtMoneda
+    Friend WithEvents TxtMoneda29 As TxtMoneda.TxtMoneda
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents TxtMoneda30 As TxtMoneda.TxtMoneda
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents TxtMoneda31 As TxtMoneda.TxtMoneda
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents TextBox6 As System.Windows.Forms.TextBox
+    Friend WithEvents Label43 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents TxtMoneda6 As TxtMoneda.TxtMoneda
+    Friend WithEvents TxtMoneda7 As TxtMoneda.TxtMoneda
+End Class

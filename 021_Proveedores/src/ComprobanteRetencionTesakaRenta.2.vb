@@ -1,0 +1,3 @@
+Partial Public Class ComprobanteRetencionTesakaRenta
+    Inherits System.Windows.Forms.Form
+End Class

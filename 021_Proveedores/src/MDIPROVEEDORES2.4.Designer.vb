@@ -1,0 +1,4 @@
+Partial Class MDIPROVEEDORES2
+    Inherits MetroFramework.Forms.MetroForm
+
+End Class

@@ -1,0 +1,97 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class MDIPROVEEDORES2
+    Inherits MetroFramework.Forms.MetroForm
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents MenuLateral As MenuStrip
+    Friend WithEvents ArchivosMenuItem As ToolStripMenuItem
+    Friend WithEvents MovimientosMenuItem As ToolStripMenuItem
+    Friend WithEvents ProcesosMenuItem As ToolStripMenuItem
+    Friend WithEvents InformesMenuItem As ToolStripMenuItem
+    Friend WithEvents ConfiguracionMenuItem As ToolStripMenuItem
+    Friend WithEvents Elrivo As System.Windows.Forms.NotifyIcon
+    Friend WithEvents ProveedoresToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents TablasToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents BancosToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents GeografíaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ConceptosDeNotasDeCréditoToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents IvaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ResponsableToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ResponsableDeOrdenCompraToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents LugarDeOrigenDeOrdenDeCompraToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents TipoDeComprobanteToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents TipoDeFormaDePagoToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents TipoDeTarjetaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents TipoDeRetenciónToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents TipoDeGastosToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents MonedasToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CotizaciónDeMonedasToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents PaísToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents DepartamentoToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CiudadToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ZonaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SucursalToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents FacturasAPagarToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents OrdenDePagoToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents PlanillaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents PagosToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents AplicarPagosEnAvanceToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents PagosAutomáticosToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents RetenciónToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CargaDePlanillaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ConsultaDePlanillaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents PagoDePlanillaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents RangoDeComprobanteToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ListadosToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents FacturasToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents RetenciónToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents OrdenDePagoToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents PagosToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents ChequesToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ExtractoDeCuentasToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CotizaciónDeMonedasToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents ProveedoresToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents ResumenPorFechaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ResumenDeIvaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ControlDeFormaDePagoToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ResumenPorTipoDeGastoToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ResumenDeGastosPorCajaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents APagarPorFechaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents AntiguedadDeSaldosToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents PendientesDePagoToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents FacturasACréditoDeProveedoresToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents PorFechaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents PorProveedorToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents PorChequeToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents PendientesDePagoToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents ResumenPorFechaToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents PorFormaDePagoToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents NotaDeCréditoToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents AcumuladoDeComprasYPagosToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents AnticiposPendientesDeAplicaciónToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents DiferenciaDeCambioToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents RendiciónDePagosToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents PorFechaToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents PorProveedorToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents ResumenPorProveedorToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ConfiguracionToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents MadreToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents MódulosToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CambiarDeEmpresaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SalirToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SistemaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ProveedoresToolStripMenuItem2 As ToolStripMenuItem
+    Friend WithEvents SucursalTimbradoToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CajaTimbradoToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents MetroLabel1 As MetroFramework.Controls.MetroLabel
+    Friend WithEvents MetroLink1 As MetroFramework.Controls.MetroLink
+    Friend WithEvents MetroLink2 As MetroFramework.Controls.MetroLink
+    Friend WithEvents MetroLink4 As MetroFramework.Controls.MetroLink
+    Friend WithEvents PagosPorOrdenToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents RetencionToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents RetenciónTesakaToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents GeneracionMasivaTesakaTXTToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents GenerarMasivaDeRetencionesToolStripMenuItem As ToolStripMenuItem
+End Class

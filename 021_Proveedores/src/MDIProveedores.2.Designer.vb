@@ -1,0 +1,49 @@
+Partial Class MDIProveedores
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents LugarDeOrigenDeOrdenDeCompraToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TipoDeComprobanteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TipoDeFormaDePagoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TipoDeTarjetaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TipoDeRetenciónToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TipoDeGastosToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MonedasToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CotizaciónDeMonedasToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FacturasAPagarToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OrdenDePagoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PlanillaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PagosToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AplicarPagosEnAvanceToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PagosAutomaticosToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents RetencionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RetencionToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GeneracionMasivaTesakaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ListadosToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents FacturasToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RetencionToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents OrdenDePagoToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PagosToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ChequesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ExtractoDeCuentasToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CotizaciónDeMonedasToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ProveedoresToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ResumenPorFechaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ResumenIVAToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ControlDeFormaDePagoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ResumenPorTipoDeGastoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ResumenDeGastosPorCajaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents APagarPorFechaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AntiguedadDeSaldosToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PendienteDePagoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PorFechaToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PorProveedorToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class

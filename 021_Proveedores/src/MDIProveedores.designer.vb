@@ -1,0 +1,54 @@
+Partial Class MDIProveedores
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Timer2 As System.Windows.Forms.Timer
+    Friend WithEvents Elrivo As System.Windows.Forms.NotifyIcon
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents tlpMenu As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents lblVersion As MetroFormCustomControls.CustomControl1
+    Friend WithEvents lblUsuario As MetroFormCustomControls.CustomControl1
+    Friend WithEvents lblDatosSucursal As MetroFormCustomControls.CustomControl1
+    Friend WithEvents lblEmpresa As MetroFormCustomControls.CustomControl1
+    Friend WithEvents msMenuPrincipal As System.Windows.Forms.MenuStrip
+    Friend WithEvents PréstamoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ConfiguraciónToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SistemaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MódulosToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SalirToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ArchivosToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TablasToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GeografíaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PaísToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DepartamentoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CiudadToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ZonaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SucursalToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MovimientosToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ProcesosToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RangoDeComprobantesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents InformesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents VentanaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AyudaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ElriVoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContenidoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AcercaDeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MadreToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CambiarDeEmpresaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ProveedoresToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SucursalTimbradoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CajaTimbradoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ProveedoresToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BancosToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ConceptosDeNotasDeCréditoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents IVAToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ResponsableToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ResponsableDeOrdenCompraToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class

@@ -1,0 +1,4 @@
+Partial Class OrdenCompraProveedores
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,61 @@
+Partial Class Planilla_Hasta_14122021_SIN_RET10
+	Inherits System.Windows.Forms.Form
+
+	Friend WithEvents TextBox3 As System.Windows.Forms.TextBox
+	Friend WithEvents Label4 As System.Windows.Forms.Label
+	Friend WithEvents Label5 As System.Windows.Forms.Label
+	Friend WithEvents TextBox6 As System.Windows.Forms.TextBox
+	Friend WithEvents Label6 As System.Windows.Forms.Label
+	Friend WithEvents Label7 As System.Windows.Forms.Label
+	Friend WithEvents Label20 As System.Windows.Forms.Label
+	Friend WithEvents Label21 As System.Windows.Forms.Label
+	Friend WithEvents txtFocus As System.Windows.Forms.TextBox
+	Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+	Friend WithEvents Volcar2 As System.Windows.Forms.PictureBox
+	Friend WithEvents Borrar2 As System.Windows.Forms.PictureBox
+	Friend WithEvents dgDetalle As System.Windows.Forms.DataGrid
+	Friend WithEvents TopLeftColor As LaMarvin.Windows.Forms.ColorPicker
+    Friend WithEvents BottomRightColor As LaMarvin.Windows.Forms.ColorPicker
+    Friend WithEvents TxtMoneda1 As TxtMoneda.TxtMoneda
+    Friend WithEvents TxtMoneda2 As TxtMoneda.TxtMoneda
+    Friend WithEvents TxtMoneda12 As TxtMoneda.TxtMoneda
+
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents cmdEliminar As System.Windows.Forms.Button
+    Friend WithEvents cmdNuevo As System.Windows.Forms.Button
+    Friend WithEvents cmdPrimero As System.Windows.Forms.Button
+    Friend WithEvents cmdBuscar As System.Windows.Forms.Button
+    Friend WithEvents cmdCancelar As System.Windows.Forms.Button
+    Friend WithEvents cmdGrabar As System.Windows.Forms.Button
+    Friend WithEvents cmdUltimo As System.Windows.Forms.Button
+    Friend WithEvents cmdSiguiente As System.Windows.Forms.Button
+    Friend WithEvents cmdAnterior As System.Windows.Forms.Button
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents TextBox17 As System.Windows.Forms.TextBox
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+    Friend WithEvents cmdModificar As System.Windows.Forms.Button
+    Friend WithEvents Textbox4 As System.Windows.Forms.Label
+    Friend WithEvents Linea5 As System.Windows.Forms.Label
+    Friend WithEvents Linea3 As System.Windows.Forms.Label
+    Friend WithEvents Linea4 As System.Windows.Forms.Label
+    Friend WithEvents Linea6 As System.Windows.Forms.Label
+    Friend WithEvents Linea1 As System.Windows.Forms.Label
+    Friend WithEvents Linea2 As System.Windows.Forms.Label
+    Friend WithEvents WinPopup1 As WinPopup.WinPopup
+    Friend WithEvents Fecha2 As Fecha.Fecha
+    Friend WithEvents chkRetencion As vbWindowsUI.FlatCheckBox
+    Friend WithEvents TxtMoneda8 As TxtMoneda.TxtMoneda
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents TxtMoneda9 As TxtMoneda.TxtMoneda
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents Fecha1 As Fecha.Fecha
+    Friend WithEvents TxtMoneda3 As TxtMoneda.TxtMoneda
+    Friend WithEvents TxtMoneda4 As TxtMoneda.TxtMoneda
+    Friend WithEvents TextBox9 As System.Windows.Forms.TextBox
+    Friend WithEvents TxtMoneda5 As TxtMoneda.TxtMoneda
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+End Class

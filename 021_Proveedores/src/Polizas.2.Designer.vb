@@ -1,0 +1,1530 @@
+Partial Public Class Polizas
+    Inherits System.Windows.Forms.Form
+
+    'NOTA: el Diseñador de Windows Forms requiere el siguiente procedimiento
+    'Se puede modificar usando el Diseñador de Windows Forms.  
+    'No lo modifique con el editor de código.
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Polizas))
+        Me.TopLeftColor = New LaMarvin.Windows.Forms.ColorPicker
+        Me.BottomRightColor = New LaMarvin.Windows.Forms.ColorPicker
+        Me.TextBox17 = New System.Windows.Forms.TextBox
+        Me.Label9 = New System.Windows.Forms.Label
+        Me.Label1 = New System.Windows.Forms.Label
+        Me.Fecha2 = New Fecha.Fecha
+        Me.Fecha1 = New Fecha.Fecha
+        Me.TextBox6 = New System.Windows.Forms.TextBox
+        Me.TextBox3 = New System.Windows.Forms.TextBox
+        Me.TextBox2 = New System.Windows.Forms.TextBox
+        Me.TextBox5 = New System.Windows.Forms.TextBox
+        Me.Label15 = New System.Windows.Forms.Label
+        Me.Label11 = New System.Windows.Forms.Label
+        Me.Label10 = New System.Windows.Forms.Label
+        Me.Label7 = New System.Windows.Forms.Label
+        Me.Label6 = New System.Windows.Forms.Label
+        Me.Label3 = New System.Windows.Forms.Label
+        Me.Label2 = New System.Windows.Forms.Label
+        Me.Label5 = New System.Windows.Forms.Label
+        Me.cmd_generar = New System.Windows.Forms.Button
+        Me.GroupBox2 = New System.Windows.Forms.GroupBox
+        Me.RadioButton2 = New System.Windows.Forms.RadioButton
+        Me.RadioButton1 = New System.Windows.Forms.RadioButton
+        Me.TextBox11 = New System.Windows.Forms.TextBox
+        Me.Panel1 = New System.Windows.Forms.Panel
+        Me.TxtMoneda16 = New TxtMoneda.TxtMoneda(Me.components)
+        Me.NumericUpDown1 = New System.Windows.Forms.NumericUpDown
+        Me.TxtMoneda14 = New TxtMoneda.TxtMoneda(Me.components)
+        Me.TxtMoneda13 = New TxtMoneda.TxtMoneda(Me.components)
+        Me.Label27 = New System.Windows.Forms.Label
+        Me.Label26 = New System.Windows.Forms.Label
+        Me.Label25 = New System.Windows.Forms.Label
+        Me.TextBox25 = New System.Windows.Forms.TextBox
+        Me.Label24 = New System.Windows.Forms.Label
+        Me.TextBox22 = New System.Windows.Forms.TextBox
+        Me.Label23 = New System.Windows.Forms.Label
+        Me.Label22 = New System.Windows.Forms.Label
+        Me.DgCuotas = New System.Windows.Forms.DataGrid
+        Me.textfocus2 = New System.Windows.Forms.TextBox
+        Me.Linea1 = New System.Windows.Forms.Label
+        Me.Linea3 = New System.Windows.Forms.Label
+        Me.Linea5 = New System.Windows.Forms.Label
+        Me.Linea2 = New System.Windows.Forms.Label
+        Me.Linea4 = New System.Windows.Forms.Label
+        Me.Linea6 = New System.Windows.Forms.Label
+        Me.Tool = New System.Windows.Forms.ToolTip(Me.components)
+        Me.Label4 = New System.Windows.Forms.Label
+        Me.Fecha3 = New Fecha.Fecha
+        Me.Label8 = New System.Windows.Forms.Label
+        Me.Label13 = New System.Windows.Forms.Label
+        Me.Label17 = New System.Windows.Forms.Label
+        Me.TextBox8 = New System.Windows.Forms.TextBox
+        Me.Label14 = New System.Windows.Forms.Label
+        Me.Label16 = New System.Windows.Forms.Label
+        Me.TextBox9 = New System.Windows.Forms.TextBox
+        Me.Label18 = New System.Windows.Forms.Label
+        Me.Label19 = New System.Windows.Forms.Label
+        Me.TxtMoneda1 = New TxtMoneda.TxtMoneda(Me.components)
+        Me.CheckBox1 = New System.Windows.Forms.CheckBox
+        Me.GroupBox1 = New System.Windows.Forms.GroupBox
+        Me.TxtMoneda11 = New TxtMoneda.TxtMoneda(Me.components)
+        Me.TxtMoneda12 = New TxtMoneda.TxtMoneda(Me.components)
+        Me.TextBox7 = New System.Windows.Forms.TextBox
+        Me.Label35 = New System.Windows.Forms.Label
+        Me.Label36 = New System.Windows.Forms.Label
+        Me.Label37 = New System.Windows.Forms.Label
+        Me.Label33 = New System.Windows.Forms.Label
+        Me.TxtMoneda10 = New TxtMoneda.TxtMoneda(Me.components)
+        Me.TxtMoneda9 = New TxtMoneda.TxtMoneda(Me.components)
+        Me.Label32 = New System.Windows.Forms.Label
+        Me.TxtMoneda8 = New TxtMoneda.TxtMoneda(Me.components)
+        Me.Label31 = New System.Windows.Forms.Label
+        Me.TxtMoneda7 = New TxtMoneda.TxtMoneda(Me.components)
+        Me.TxtMoneda6 = New TxtMoneda.TxtMoneda(Me.components)
+        Me.Label29 = New System.Windows.Forms.Label
+        Me.TxtMoneda5 = New TxtMoneda.TxtMoneda(Me.components)
+        Me.Label28 = New System.Windows.Forms.Label
+        Me.TxtMoneda4 = New TxtMoneda.TxtMoneda(Me.components)
+        Me.Label21 = New System.Windows.Forms.Label
+        Me.TxtMoneda3 = New TxtMoneda.TxtMoneda(Me.components)
+        Me.TxtMoneda2 = New TxtMoneda.TxtMoneda(Me.components)
+        Me.Label12 = New System.Windows.Forms.Label
+        Me.Label20 = New System.Windows.Forms.Label
+        Me.Label30 = New System.Windows.Forms.Label
+        Me.Label34 = New System.Windows.Forms.Label
+        Me.TextBox1 = New System.Windows.Forms.TextBox
+        Me.WinPopup1 = New WinPopup.WinPopup
+        Me.TextBox4 = New System.Windows.Forms.TextBox
+        Me.GroupBox5 = New System.Windows.Forms.GroupBox
+        Me.rbCotizacion1Venta = New System.Windows.Forms.RadioButton
+        Me.rbCotizacion1Compra = New System.Windows.Forms.RadioButton
+        Me.GroupBox6 = New System.Windows.Forms.GroupBox
+        Me.rbCotizacion2Venta = New System.Windows.Forms.RadioButton
+        Me.rbCotizacion2Compra = New System.Windows.Forms.RadioButton
+        Me.Label38 = New System.Windows.Forms.Label
+        Me.Label39 = New System.Windows.Forms.Label
+        Me.TextBox10 = New System.Windows.Forms.TextBox
+        Me.TextBox12 = New System.Windows.Forms.TextBox
+        Me.GroupBox3 = New System.Windows.Forms.GroupBox
+        Me.RadioButton5 = New System.Windows.Forms.RadioButton
+        Me.RadioButton3 = New System.Windows.Forms.RadioButton
+        Me.RadioButton4 = New System.Windows.Forms.RadioButton
+        Me.TextBox13 = New System.Windows.Forms.TextBox
+        Me.Label40 = New System.Windows.Forms.Label
+        Me.Panel2 = New System.Windows.Forms.Panel
+        Me.cmdEliminar = New System.Windows.Forms.Button
+        Me.cmdNuevo = New System.Windows.Forms.Button
+        Me.cmdPrimero = New System.Windows.Forms.Button
+        Me.cmdBuscar = New System.Windows.Forms.Button
+        Me.cmdCancelar = New System.Windows.Forms.Button
+        Me.cmdGrabar = New System.Windows.Forms.Button
+        Me.cmdModificar = New System.Windows.Forms.Button
+        Me.cmdUltimo = New System.Windows.Forms.Button
+        Me.cmdSiguiente = New System.Windows.Forms.Button
+        Me.cmdAnterior = New System.Windows.Forms.Button
+        Me.GroupBox2.SuspendLayout()
+        Me.Panel1.SuspendLayout()
+        CType(Me.NumericUpDown1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.DgCuotas, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.GroupBox1.SuspendLayout()
+        Me.GroupBox5.SuspendLayout()
+        Me.GroupBox6.SuspendLayout()
+        Me.GroupBox3.SuspendLayout()
+        Me.Panel2.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'TopLeftColor
+        '
+        Me.TopLeftColor.Color = System.Drawing.SystemColors.Control
+        Me.TopLeftColor.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold)
+        Me.TopLeftColor.ForeColor = System.Drawing.Color.Cyan
+        Me.TopLeftColor.Location = New System.Drawing.Point(0, 0)
+        Me.TopLeftColor.Name = "TopLeftColor"
+        Me.TopLeftColor.Size = New System.Drawing.Size(12, 12)
+        Me.TopLeftColor.TabIndex = 3
+        Me.TopLeftColor.Text = "ColorPicker1"
+        Me.TopLeftColor.TextDisplayed = False
+        '
+        'BottomRightColor
+        '
+        Me.BottomRightColor.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.BottomRightColor.Color = System.Drawing.SystemColors.Control
+        Me.BottomRightColor.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold)
+        Me.BottomRightColor.Location = New System.Drawing.Point(776, 552)
+        Me.BottomRightColor.Name = "BottomRightColor"
+        Me.BottomRightColor.Size = New System.Drawing.Size(12, 12)
+        Me.BottomRightColor.TabIndex = 4
+        Me.BottomRightColor.Text = "ColorPicker1"
+        Me.BottomRightColor.TextDisplayed = False
+        '
+        'TextBox17
+        '
+        Me.TextBox17.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox17.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox17.Location = New System.Drawing.Point(128, 16)
+        Me.TextBox17.MaxLength = 5
+        Me.TextBox17.Name = "TextBox17"
+        Me.TextBox17.ReadOnly = True
+        Me.TextBox17.Size = New System.Drawing.Size(104, 20)
+        Me.TextBox17.TabIndex = 17
+        Me.TextBox17.Text = "TEXTBOX17"
+        '
+        'Label9
+        '
+        Me.Label9.BackColor = System.Drawing.Color.Transparent
+        Me.Label9.Location = New System.Drawing.Point(240, 16)
+        Me.Label9.Name = "Label9"
+        Me.Label9.Size = New System.Drawing.Size(464, 20)
+        Me.Label9.TabIndex = 19
+        Me.Label9.Text = "Label9"
+        '
+        'Label1
+        '
+        Me.Label1.BackColor = System.Drawing.Color.Transparent
+        Me.Label1.Location = New System.Drawing.Point(-32, 16)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(152, 20)
+        Me.Label1.TabIndex = 18
+        Me.Label1.Text = "Sucursal"
+        Me.Label1.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Fecha2
+        '
+        Me.Fecha2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Fecha2.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.Fecha2.FechaDate = New Date(1900, 1, 1, 0, 0, 0, 0)
+        Me.Fecha2.Location = New System.Drawing.Point(128, 216)
+        Me.Fecha2.MaxLength = 10
+        Me.Fecha2.Name = "Fecha2"
+        Me.Fecha2.Size = New System.Drawing.Size(100, 20)
+        Me.Fecha2.TabIndex = 597
+        Me.Fecha2.Text = "Fecha2"
+        '
+        'Fecha1
+        '
+        Me.Fecha1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Fecha1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.Fecha1.FechaDate = New Date(1900, 1, 1, 0, 0, 0, 0)
+        Me.Fecha1.Location = New System.Drawing.Point(128, 168)
+        Me.Fecha1.MaxLength = 10
+        Me.Fecha1.Name = "Fecha1"
+        Me.Fecha1.Size = New System.Drawing.Size(100, 20)
+        Me.Fecha1.TabIndex = 595
+        Me.Fecha1.Text = "Fecha1"
+        '
+        'TextBox6
+        '
+        Me.TextBox6.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox6.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox6.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TextBox6.ForeColor = System.Drawing.Color.IndianRed
+        Me.TextBox6.Location = New System.Drawing.Point(128, 136)
+        Me.TextBox6.Name = "TextBox6"
+        Me.TextBox6.Size = New System.Drawing.Size(144, 26)
+        Me.TextBox6.TabIndex = 586
+        Me.TextBox6.Text = "TEXTBOX6"
+        '
+        'TextBox3
+        '
+        Me.TextBox3.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox3.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox3.Location = New System.Drawing.Point(128, 112)
+        Me.TextBox3.MaxLength = 5
+        Me.TextBox3.Name = "TextBox3"
+        Me.TextBox3.Size = New System.Drawing.Size(104, 20)
+        Me.TextBox3.TabIndex = 585
+        Me.TextBox3.Text = "TEXTBOX3"
+        '
+        'TextBox2
+        '
+        Me.TextBox2.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox2.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox2.Location = New System.Drawing.Point(128, 40)
+        Me.TextBox2.MaxLength = 30
+        Me.TextBox2.Name = "TextBox2"
+        Me.TextBox2.Size = New System.Drawing.Size(104, 20)
+        Me.TextBox2.TabIndex = 584
+        Me.TextBox2.Text = "TEXTBOX2"
+        '
+        'TextBox5
+        '
+        Me.TextBox5.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox5.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox5.Location = New System.Drawing.Point(128, 192)
+        Me.TextBox5.MaxLength = 5
+        Me.TextBox5.Name = "TextBox5"
+        Me.TextBox5.Size = New System.Drawing.Size(104, 20)
+        Me.TextBox5.TabIndex = 588
+        Me.TextBox5.Text = "TEXTBOX5"
+        '
+        'Label15
+        '
+        Me.Label15.BackColor = System.Drawing.Color.Transparent
+        Me.Label15.Location = New System.Drawing.Point(-32, 216)
+        Me.Label15.Name = "Label15"
+        Me.Label15.Size = New System.Drawing.Size(152, 20)
+        Me.Label15.TabIndex = 596
+        Me.Label15.Text = "Vigencia Desde "
+        Me.Label15.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label11
+        '
+        Me.Label11.BackColor = System.Drawing.Color.Transparent
+        Me.Label11.Location = New System.Drawing.Point(240, 112)
+        Me.Label11.Name = "Label11"
+        Me.Label11.Size = New System.Drawing.Size(464, 20)
+        Me.Label11.TabIndex = 594
+        Me.Label11.Text = "Label11"
+        '
+        'Label10
+        '
+        Me.Label10.BackColor = System.Drawing.Color.Transparent
+        Me.Label10.Location = New System.Drawing.Point(240, 40)
+        Me.Label10.Name = "Label10"
+        Me.Label10.Size = New System.Drawing.Size(464, 20)
+        Me.Label10.TabIndex = 593
+        Me.Label10.Text = "Label10"
+        '
+        'Label7
+        '
+        Me.Label7.BackColor = System.Drawing.Color.Transparent
+        Me.Label7.Location = New System.Drawing.Point(-32, 168)
+        Me.Label7.Name = "Label7"
+        Me.Label7.Size = New System.Drawing.Size(152, 20)
+        Me.Label7.TabIndex = 592
+        Me.Label7.Text = "Fecha Emisión *"
+        Me.Label7.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label6
+        '
+        Me.Label6.BackColor = System.Drawing.Color.Transparent
+        Me.Label6.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label6.Location = New System.Drawing.Point(-32, 136)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Size = New System.Drawing.Size(152, 20)
+        Me.Label6.TabIndex = 591
+        Me.Label6.Text = "Numero"
+        Me.Label6.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label3
+        '
+        Me.Label3.BackColor = System.Drawing.Color.Transparent
+        Me.Label3.Location = New System.Drawing.Point(-32, 112)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(152, 20)
+        Me.Label3.TabIndex = 589
+        Me.Label3.Text = "Tipo Comprobante*"
+        Me.Label3.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label2
+        '
+        Me.Label2.BackColor = System.Drawing.Color.Transparent
+        Me.Label2.Location = New System.Drawing.Point(-32, 40)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(152, 20)
+        Me.Label2.TabIndex = 587
+        Me.Label2.Text = "Tipo Sección*"
+        Me.Label2.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label5
+        '
+        Me.Label5.BackColor = System.Drawing.Color.Transparent
+        Me.Label5.Location = New System.Drawing.Point(-32, 192)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Size = New System.Drawing.Size(152, 20)
+        Me.Label5.TabIndex = 590
+        Me.Label5.Text = "Responsable*"
+        Me.Label5.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'cmd_generar
+        '
+        Me.cmd_generar.BackColor = System.Drawing.Color.Transparent
+        Me.cmd_generar.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.cmd_generar.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.cmd_generar.Font = New System.Drawing.Font("Microsoft Sans Serif", 7.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmd_generar.ForeColor = System.Drawing.Color.Green
+        Me.cmd_generar.Image = CType(resources.GetObject("cmd_generar.Image"), System.Drawing.Image)
+        Me.cmd_generar.Location = New System.Drawing.Point(568, 136)
+        Me.cmd_generar.Name = "cmd_generar"
+        Me.cmd_generar.Size = New System.Drawing.Size(48, 48)
+        Me.cmd_generar.TabIndex = 616
+        Me.cmd_generar.TextAlign = System.Drawing.ContentAlignment.BottomLeft
+        Me.Tool.SetToolTip(Me.cmd_generar, "Generar ")
+        Me.cmd_generar.UseVisualStyleBackColor = False
+        '
+        'GroupBox2
+        '
+        Me.GroupBox2.BackColor = System.Drawing.Color.Transparent
+        Me.GroupBox2.Controls.Add(Me.RadioButton2)
+        Me.GroupBox2.Controls.Add(Me.RadioButton1)
+        Me.GroupBox2.Controls.Add(Me.TextBox11)
+        Me.GroupBox2.Location = New System.Drawing.Point(16, 288)
+        Me.GroupBox2.Name = "GroupBox2"
+        Me.GroupBox2.Size = New System.Drawing.Size(336, 48)
+        Me.GroupBox2.TabIndex = 599
+        Me.GroupBox2.TabStop = False
+        Me.GroupBox2.Text = "Modalidad de Pago"
+        '
+        'RadioButton2
+        '
+        Me.RadioButton2.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.RadioButton2.Location = New System.Drawing.Point(168, 16)
+        Me.RadioButton2.Name = "RadioButton2"
+        Me.RadioButton2.Size = New System.Drawing.Size(144, 24)
+        Me.RadioButton2.TabIndex = 1
+        Me.RadioButton2.Text = "RadioButton2"
+        '
+        'RadioButton1
+        '
+        Me.RadioButton1.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.RadioButton1.Location = New System.Drawing.Point(8, 16)
+        Me.RadioButton1.Name = "RadioButton1"
+        Me.RadioButton1.Size = New System.Drawing.Size(144, 24)
+        Me.RadioButton1.TabIndex = 0
+        Me.RadioButton1.Text = "RadioButton1"
+        '
+        'TextBox11
+        '
+        Me.TextBox11.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox11.Location = New System.Drawing.Point(168, 16)
+        Me.TextBox11.Name = "TextBox11"
+        Me.TextBox11.Size = New System.Drawing.Size(88, 20)
+        Me.TextBox11.TabIndex = 512
+        Me.TextBox11.Text = "TextBox11"
+        '
+        'Panel1
+        '
+        Me.Panel1.BackColor = System.Drawing.Color.Transparent
+        Me.Panel1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.Panel1.Controls.Add(Me.TxtMoneda16)
+        Me.Panel1.Controls.Add(Me.NumericUpDown1)
+        Me.Panel1.Controls.Add(Me.TxtMoneda14)
+        Me.Panel1.Controls.Add(Me.TxtMoneda13)
+        Me.Panel1.Controls.Add(Me.Label27)
+        Me.Panel1.Controls.Add(Me.Label26)
+        Me.Panel1.Controls.Add(Me.Label25)
+        Me.Panel1.Controls.Add(Me.TextBox25)
+        Me.Panel1.Controls.Add(Me.Label24)
+        Me.Panel1.Controls.Add(Me.TextBox22)
+        Me.Panel1.Controls.Add(Me.Label23)
+        Me.Panel1.Controls.Add(Me.Label22)
+        Me.Panel1.Controls.Add(Me.DgCuotas)
+        Me.Panel1.Controls.Add(Me.textfocus2)
+        Me.Panel1.Controls.Add(Me.Linea1)
+        Me.Panel1.Controls.Add(Me.Linea3)
+        Me.Panel1.Controls.Add(Me.Linea5)
+        Me.Panel1.Controls.Add(Me.Linea2)
+        Me.Panel1.Controls.Add(Me.Linea4)
+        Me.Panel1.Controls.Add(Me.Linea6)
+        Me.Panel1.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Panel1.Location = New System.Drawing.Point(16, 344)
+        Me.Panel1.Name = "Panel1"
+        Me.Panel1.Size = New System.Drawing.Size(336, 208)
+        Me.Panel1.TabIndex = 600
+        '
+        'TxtMoneda16
+        '
+        Me.TxtMoneda16.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.TxtMoneda16.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TxtMoneda16.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TxtMoneda16.Location = New System.Drawing.Point(8, 80)
+        Me.TxtMoneda16.Name = "TxtMoneda16"
+        Me.TxtMoneda16.ReadOnly = True
+        Me.TxtMoneda16.Size = New System.Drawing.Size(105, 20)
+        Me.TxtMoneda16.TabIndex = 2
+        Me.TxtMoneda16.Text = "TXTMONEDA16"
+        Me.TxtMoneda16.TxtMonedaBase = "0"
+        Me.TxtMoneda16.TxtMonedaDecimales = Nothing
+        '
+        'NumericUpDown1
+        '
+        Me.NumericUpDown1.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.NumericUpDown1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.NumericUpDown1.Location = New System.Drawing.Point(119, 8)
+        Me.NumericUpDown1.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
+        Me.NumericUpDown1.Name = "NumericUpDown1"
+        Me.NumericUpDown1.Size = New System.Drawing.Size(40, 20)
+        Me.NumericUpDown1.TabIndex = 0
+        Me.NumericUpDown1.Value = New Decimal(New Integer() {1, 0, 0, 0})
+        '
+        'TxtMoneda14
+        '
+        Me.TxtMoneda14.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.TxtMoneda14.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TxtMoneda14.Location = New System.Drawing.Point(112, 176)
+        Me.TxtMoneda14.Name = "TxtMoneda14"
+        Me.TxtMoneda14.ReadOnly = True
+        Me.TxtMoneda14.Size = New System.Drawing.Size(120, 20)
+        Me.TxtMoneda14.TabIndex = 44
+        Me.TxtMoneda14.Text = "TxtMoneda14"
+        Me.TxtMoneda14.TxtMonedaBase = "0"
+        Me.TxtMoneda14.TxtMonedaDecimales = Nothing
+        '
+        'TxtMoneda13
+        '
+        Me.TxtMoneda13.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.TxtMoneda13.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TxtMoneda13.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TxtMoneda13.Location = New System.Drawing.Point(113, 80)
+        Me.TxtMoneda13.Name = "TxtMoneda13"
+        Me.TxtMoneda13.Size = New System.Drawing.Size(120, 20)
+        Me.TxtMoneda13.TabIndex = 3
+        Me.TxtMoneda13.Text = "TXTMONEDA13"
+        Me.TxtMoneda13.TxtMonedaBase = "0"
+        Me.TxtMoneda13.TxtMonedaDecimales = Nothing
+        '
+        'Label27
+        '
+        Me.Label27.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.Label27.Location = New System.Drawing.Point(16, 176)
+        Me.Label27.Name = "Label27"
+        Me.Label27.Size = New System.Drawing.Size(88, 23)
+        Me.Label27.TabIndex = 12
+        Me.Label27.Text = "total"
+        Me.Label27.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label26
+        '
+        Me.Label26.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.Label26.Location = New System.Drawing.Point(231, 56)
+        Me.Label26.Name = "Label26"
+        Me.Label26.Size = New System.Drawing.Size(100, 23)
+        Me.Label26.TabIndex = 11
+        Me.Label26.Text = "vencimiento"
+        '
+        'Label25
+        '
+        Me.Label25.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.Label25.Location = New System.Drawing.Point(111, 56)
+        Me.Label25.Name = "Label25"
+        Me.Label25.Size = New System.Drawing.Size(120, 23)
+        Me.Label25.TabIndex = 2
+        Me.Label25.Text = "importe"
+        '
+        'TextBox25
+        '
+        Me.TextBox25.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.TextBox25.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox25.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox25.Location = New System.Drawing.Point(233, 80)
+        Me.TextBox25.Name = "TextBox25"
+        Me.TextBox25.Size = New System.Drawing.Size(96, 20)
+        Me.TextBox25.TabIndex = 4
+        Me.TextBox25.Text = "TEXTBOX25"
+        '
+        'Label24
+        '
+        Me.Label24.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.Label24.Location = New System.Drawing.Point(8, 56)
+        Me.Label24.Name = "Label24"
+        Me.Label24.Size = New System.Drawing.Size(56, 23)
+        Me.Label24.TabIndex = 6
+        Me.Label24.Text = "cuota"
+        '
+        'TextBox22
+        '
+        Me.TextBox22.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.TextBox22.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox22.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox22.Location = New System.Drawing.Point(119, 32)
+        Me.TextBox22.MaxLength = 10
+        Me.TextBox22.Name = "TextBox22"
+        Me.TextBox22.Size = New System.Drawing.Size(100, 20)
+        Me.TextBox22.TabIndex = 1
+        Me.TextBox22.Text = "TEXTBOX22"
+        '
+        'Label23
+        '
+        Me.Label23.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.Label23.Location = New System.Drawing.Point(15, 32)
+        Me.Label23.Name = "Label23"
+        Me.Label23.Size = New System.Drawing.Size(96, 23)
+        Me.Label23.TabIndex = 12
+        Me.Label23.Text = "Primer Vcto."
+        Me.Label23.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label22
+        '
+        Me.Label22.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.Label22.Location = New System.Drawing.Point(7, 8)
+        Me.Label22.Name = "Label22"
+        Me.Label22.Size = New System.Drawing.Size(104, 23)
+        Me.Label22.TabIndex = 11
+        Me.Label22.Text = "Nro.Cuotas"
+        Me.Label22.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'DgCuotas
+        '
+        Me.DgCuotas.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.DgCuotas.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.DgCuotas.DataMember = ""
+        Me.DgCuotas.FlatMode = True
+        Me.DgCuotas.HeaderForeColor = System.Drawing.SystemColors.ControlText
+        Me.DgCuotas.Location = New System.Drawing.Point(7, 80)
+        Me.DgCuotas.Name = "DgCuotas"
+        Me.DgCuotas.Size = New System.Drawing.Size(324, 88)
+        Me.DgCuotas.TabIndex = 32
+        '
+        'textfocus2
+        '
+        Me.textfocus2.Location = New System.Drawing.Point(224, 144)
+        Me.textfocus2.Name = "textfocus2"
+        Me.textfocus2.Size = New System.Drawing.Size(88, 20)
+        Me.textfocus2.TabIndex = 508
+        Me.textfocus2.Text = "TextFocus2"
+        '
+        'Linea1
+        '
+        Me.Linea1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Linea1.BackColor = System.Drawing.Color.SpringGreen
+        Me.Linea1.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Linea1.Location = New System.Drawing.Point(32, 88)
+        Me.Linea1.Name = "Linea1"
+        Me.Linea1.Size = New System.Drawing.Size(8, 42)
+        Me.Linea1.TabIndex = 496
+        Me.Linea1.Visible = False
+        '
+        'Linea3
+        '
+        Me.Linea3.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Linea3.BackColor = System.Drawing.Color.SpringGreen
+        Me.Linea3.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Linea3.Location = New System.Drawing.Point(32, 104)
+        Me.Linea3.Name = "Linea3"
+        Me.Linea3.Size = New System.Drawing.Size(8, 19)
+        Me.Linea3.TabIndex = 499
+        Me.Linea3.Visible = False
+        '
+        'Linea5
+        '
+        Me.Linea5.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Linea5.BackColor = System.Drawing.Color.SpringGreen
+        Me.Linea5.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Linea5.Location = New System.Drawing.Point(40, 96)
+        Me.Linea5.Name = "Linea5"
+        Me.Linea5.Size = New System.Drawing.Size(8, 32)
+        Me.Linea5.TabIndex = 500
+        Me.Linea5.Visible = False
+        '
+        'Linea2
+        '
+        Me.Linea2.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Linea2.BackColor = System.Drawing.Color.SpringGreen
+        Me.Linea2.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Linea2.Location = New System.Drawing.Point(39, 112)
+        Me.Linea2.Name = "Linea2"
+        Me.Linea2.Size = New System.Drawing.Size(40, 3)
+        Me.Linea2.TabIndex = 501
+        Me.Linea2.Visible = False
+        '
+        'Linea4
+        '
+        Me.Linea4.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Linea4.BackColor = System.Drawing.Color.SpringGreen
+        Me.Linea4.Cursor = System.Windows.Forms.Cursors.SizeNWSE
+        Me.Linea4.Location = New System.Drawing.Point(32, 112)
+        Me.Linea4.Name = "Linea4"
+        Me.Linea4.Size = New System.Drawing.Size(15, 3)
+        Me.Linea4.TabIndex = 498
+        '
+        'Linea6
+        '
+        Me.Linea6.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Linea6.BackColor = System.Drawing.Color.SpringGreen
+        Me.Linea6.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Linea6.Location = New System.Drawing.Point(31, 88)
+        Me.Linea6.Name = "Linea6"
+        Me.Linea6.Size = New System.Drawing.Size(32, 3)
+        Me.Linea6.TabIndex = 497
+        Me.Linea6.Visible = False
+        '
+        'Label4
+        '
+        Me.Label4.BackColor = System.Drawing.Color.Transparent
+        Me.Label4.Location = New System.Drawing.Point(304, 216)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(152, 20)
+        Me.Label4.TabIndex = 598
+        Me.Label4.Text = "Vigencia Hasta"
+        Me.Label4.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Fecha3
+        '
+        Me.Fecha3.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Fecha3.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.Fecha3.FechaDate = New Date(1900, 1, 1, 0, 0, 0, 0)
+        Me.Fecha3.Location = New System.Drawing.Point(464, 216)
+        Me.Fecha3.MaxLength = 10
+        Me.Fecha3.Name = "Fecha3"
+        Me.Fecha3.Size = New System.Drawing.Size(100, 20)
+        Me.Fecha3.TabIndex = 599
+        Me.Fecha3.Text = "Fecha3"
+        '
+        'Label8
+        '
+        Me.Label8.BackColor = System.Drawing.Color.Transparent
+        Me.Label8.Location = New System.Drawing.Point(-32, 16)
+        Me.Label8.Name = "Label8"
+        Me.Label8.Size = New System.Drawing.Size(152, 20)
+        Me.Label8.TabIndex = 600
+        Me.Label8.Text = "Monto Asegurado"
+        Me.Label8.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label13
+        '
+        Me.Label13.BackColor = System.Drawing.Color.Transparent
+        Me.Label13.Location = New System.Drawing.Point(600, 216)
+        Me.Label13.Name = "Label13"
+        Me.Label13.Size = New System.Drawing.Size(152, 20)
+        Me.Label13.TabIndex = 602
+        Me.Label13.Text = " Poliza Activa"
+        Me.Label13.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label17
+        '
+        Me.Label17.BackColor = System.Drawing.Color.Transparent
+        Me.Label17.Location = New System.Drawing.Point(240, 192)
+        Me.Label17.Name = "Label17"
+        Me.Label17.Size = New System.Drawing.Size(296, 20)
+        Me.Label17.TabIndex = 603
+        Me.Label17.Text = "Label17"
+        '
+        'TextBox8
+        '
+        Me.TextBox8.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox8.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox8.Location = New System.Drawing.Point(128, 64)
+        Me.TextBox8.MaxLength = 5
+        Me.TextBox8.Name = "TextBox8"
+        Me.TextBox8.Size = New System.Drawing.Size(104, 20)
+        Me.TextBox8.TabIndex = 604
+        Me.TextBox8.Text = "TEXTBOX8"
+        '
+        'Label14
+        '
+        Me.Label14.BackColor = System.Drawing.Color.Transparent
+        Me.Label14.Location = New System.Drawing.Point(-32, 64)
+        Me.Label14.Name = "Label14"
+        Me.Label14.Size = New System.Drawing.Size(152, 20)
+        Me.Label14.TabIndex = 605
+        Me.Label14.Text = "Proveedor*"
+        Me.Label14.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label16
+        '
+        Me.Label16.BackColor = System.Drawing.Color.Transparent
+        Me.Label16.Location = New System.Drawing.Point(240, 64)
+        Me.Label16.Name = "Label16"
+        Me.Label16.Size = New System.Drawing.Size(464, 20)
+        Me.Label16.TabIndex = 606
+        Me.Label16.Text = "Label16"
+        '
+        'TextBox9
+        '
+        Me.TextBox9.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox9.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox9.Location = New System.Drawing.Point(128, 88)
+        Me.TextBox9.MaxLength = 5
+        Me.TextBox9.Name = "TextBox9"
+        Me.TextBox9.Size = New System.Drawing.Size(104, 20)
+        Me.TextBox9.TabIndex = 607
+        Me.TextBox9.Text = "TEXTBOX9"
+        '
+        'Label18
+        '
+        Me.Label18.BackColor = System.Drawing.Color.Transparent
+        Me.Label18.Location = New System.Drawing.Point(-32, 88)
+        Me.Label18.Name = "Label18"
+        Me.Label18.Size = New System.Drawing.Size(152, 20)
+        Me.Label18.TabIndex = 608
+        Me.Label18.Text = "Cliente*"
+        Me.Label18.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label19
+        '
+        Me.Label19.BackColor = System.Drawing.Color.Transparent
+        Me.Label19.Location = New System.Drawing.Point(240, 88)
+        Me.Label19.Name = "Label19"
+        Me.Label19.Size = New System.Drawing.Size(464, 20)
+        Me.Label19.TabIndex = 609
+        Me.Label19.Text = "Label19"
+        '
+        'TxtMoneda1
+        '
+        Me.TxtMoneda1.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.TxtMoneda1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TxtMoneda1.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TxtMoneda1.Location = New System.Drawing.Point(128, 16)
+        Me.TxtMoneda1.Name = "TxtMoneda1"
+        Me.TxtMoneda1.Size = New System.Drawing.Size(208, 20)
+        Me.TxtMoneda1.TabIndex = 610
+        Me.TxtMoneda1.Text = "TXTMONEDA1"
+        Me.TxtMoneda1.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.TxtMoneda1.TxtMonedaBase = "0"
+        Me.TxtMoneda1.TxtMonedaDecimales = Nothing
+        '
+        'CheckBox1
+        '
+        Me.CheckBox1.BackColor = System.Drawing.Color.Transparent
+        Me.CheckBox1.Location = New System.Drawing.Point(760, 216)
+        Me.CheckBox1.Name = "CheckBox1"
+        Me.CheckBox1.Size = New System.Drawing.Size(16, 24)
+        Me.CheckBox1.TabIndex = 609
+        Me.CheckBox1.UseVisualStyleBackColor = False
+        '
+        'GroupBox1
+        '
+        Me.GroupBox1.BackColor = System.Drawing.Color.Transparent
+        Me.GroupBox1.Controls.Add(Me.TxtMoneda11)
+        Me.GroupBox1.Controls.Add(Me.TxtMoneda12)
+        Me.GroupBox1.Controls.Add(Me.TextBox7)
+        Me.GroupBox1.Controls.Add(Me.Label35)
+        Me.GroupBox1.Controls.Add(Me.Label36)
+        Me.GroupBox1.Controls.Add(Me.Label37)
+        Me.GroupBox1.Controls.Add(Me.Label33)
+        Me.GroupBox1.Controls.Add(Me.TxtMoneda10)
+        Me.GroupBox1.Controls.Add(Me.TxtMoneda9)
+        Me.GroupBox1.Controls.Add(Me.Label32)
+        Me.GroupBox1.Controls.Add(Me.TxtMoneda8)
+        Me.GroupBox1.Controls.Add(Me.Label31)
+        Me.GroupBox1.Controls.Add(Me.TxtMoneda7)
+        Me.GroupBox1.Controls.Add(Me.TxtMoneda6)
+        Me.GroupBox1.Controls.Add(Me.Label29)
+        Me.GroupBox1.Controls.Add(Me.TxtMoneda5)
+        Me.GroupBox1.Controls.Add(Me.Label28)
+        Me.GroupBox1.Controls.Add(Me.TxtMoneda4)
+        Me.GroupBox1.Controls.Add(Me.Label21)
+        Me.GroupBox1.Controls.Add(Me.TxtMoneda3)
+        Me.GroupBox1.Controls.Add(Me.TxtMoneda2)
+        Me.GroupBox1.Controls.Add(Me.Label12)
+        Me.GroupBox1.Controls.Add(Me.Label8)
+        Me.GroupBox1.Controls.Add(Me.TxtMoneda1)
+        Me.GroupBox1.Controls.Add(Me.Label20)
+        Me.GroupBox1.Controls.Add(Me.Label30)
+        Me.GroupBox1.Location = New System.Drawing.Point(360, 288)
+        Me.GroupBox1.Name = "GroupBox1"
+        Me.GroupBox1.Size = New System.Drawing.Size(424, 264)
+        Me.GroupBox1.TabIndex = 611
+        Me.GroupBox1.TabStop = False
+        '
+        'TxtMoneda11
+        '
+        Me.TxtMoneda11.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TxtMoneda11.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TxtMoneda11.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtMoneda11.Location = New System.Drawing.Point(128, 64)
+        Me.TxtMoneda11.Name = "TxtMoneda11"
+        Me.TxtMoneda11.Size = New System.Drawing.Size(208, 20)
+        Me.TxtMoneda11.TabIndex = 630
+        Me.TxtMoneda11.Text = "TXTMONEDA11"
+        Me.TxtMoneda11.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.TxtMoneda11.TxtMonedaBase = "0"
+        Me.TxtMoneda11.TxtMonedaDecimales = Nothing
+        '
+        'TxtMoneda12
+        '
+        Me.TxtMoneda12.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TxtMoneda12.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtMoneda12.Location = New System.Drawing.Point(128, 64)
+        Me.TxtMoneda12.Name = "TxtMoneda12"
+        Me.TxtMoneda12.Size = New System.Drawing.Size(104, 20)
+        Me.TxtMoneda12.TabIndex = 634
+        Me.TxtMoneda12.Text = "TxtMoneda12"
+        Me.TxtMoneda12.TxtMonedaBase = "0"
+        Me.TxtMoneda12.TxtMonedaDecimales = Nothing
+        '
+        'TextBox7
+        '
+        Me.TextBox7.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox7.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox7.Location = New System.Drawing.Point(128, 40)
+        Me.TextBox7.MaxLength = 5
+        Me.TextBox7.Name = "TextBox7"
+        Me.TextBox7.Size = New System.Drawing.Size(104, 20)
+        Me.TextBox7.TabIndex = 629
+        Me.TextBox7.Text = "TEXTBOX7"
+        '
+        'Label35
+        '
+        Me.Label35.BackColor = System.Drawing.Color.Transparent
+        Me.Label35.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label35.Location = New System.Drawing.Point(24, 64)
+        Me.Label35.Name = "Label35"
+        Me.Label35.Size = New System.Drawing.Size(96, 20)
+        Me.Label35.TabIndex = 633
+        Me.Label35.Text = "Cotizacion1"
+        Me.Label35.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'Label36
+        '
+        Me.Label36.BackColor = System.Drawing.Color.Transparent
+        Me.Label36.Location = New System.Drawing.Point(32, 40)
+        Me.Label36.Name = "Label36"
+        Me.Label36.Size = New System.Drawing.Size(88, 20)
+        Me.Label36.TabIndex = 631
+        Me.Label36.Text = "Moneda"
+        Me.Label36.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'Label37
+        '
+        Me.Label37.BackColor = System.Drawing.Color.Transparent
+        Me.Label37.Location = New System.Drawing.Point(240, 40)
+        Me.Label37.Name = "Label37"
+        Me.Label37.Size = New System.Drawing.Size(168, 20)
+        Me.Label37.TabIndex = 632
+        Me.Label37.Text = "Label37"
+        '
+        'Label33
+        '
+        Me.Label33.BackColor = System.Drawing.Color.Transparent
+        Me.Label33.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label33.Location = New System.Drawing.Point(24, 224)
+        Me.Label33.Name = "Label33"
+        Me.Label33.Size = New System.Drawing.Size(184, 20)
+        Me.Label33.TabIndex = 628
+        Me.Label33.Text = "Costo Total del Seguro"
+        Me.Label33.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'TxtMoneda10
+        '
+        Me.TxtMoneda10.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TxtMoneda10.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TxtMoneda10.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtMoneda10.Location = New System.Drawing.Point(224, 216)
+        Me.TxtMoneda10.Name = "TxtMoneda10"
+        Me.TxtMoneda10.ReadOnly = True
+        Me.TxtMoneda10.Size = New System.Drawing.Size(184, 26)
+        Me.TxtMoneda10.TabIndex = 627
+        Me.TxtMoneda10.Text = "TXTMONEDA10"
+        Me.TxtMoneda10.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.TxtMoneda10.TxtMonedaBase = "0"
+        Me.TxtMoneda10.TxtMonedaDecimales = Nothing
+        '
+        'TxtMoneda9
+        '
+        Me.TxtMoneda9.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.TxtMoneda9.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TxtMoneda9.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TxtMoneda9.Location = New System.Drawing.Point(112, 200)
+        Me.TxtMoneda9.Name = "TxtMoneda9"
+        Me.TxtMoneda9.ReadOnly = True
+        Me.TxtMoneda9.Size = New System.Drawing.Size(88, 20)
+        Me.TxtMoneda9.TabIndex = 626
+        Me.TxtMoneda9.Text = "TXTMONEDA9"
+        Me.TxtMoneda9.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.TxtMoneda9.TxtMonedaBase = "0"
+        Me.TxtMoneda9.TxtMonedaDecimales = Nothing
+        '
+        'Label32
+        '
+        Me.Label32.BackColor = System.Drawing.Color.Transparent
+        Me.Label32.Location = New System.Drawing.Point(40, 200)
+        Me.Label32.Name = "Label32"
+        Me.Label32.Size = New System.Drawing.Size(64, 20)
+        Me.Label32.TabIndex = 625
+        Me.Label32.Text = "Premio"
+        Me.Label32.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'TxtMoneda8
+        '
+        Me.TxtMoneda8.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.TxtMoneda8.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TxtMoneda8.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TxtMoneda8.Location = New System.Drawing.Point(112, 176)
+        Me.TxtMoneda8.Name = "TxtMoneda8"
+        Me.TxtMoneda8.Size = New System.Drawing.Size(88, 20)
+        Me.TxtMoneda8.TabIndex = 624
+        Me.TxtMoneda8.Text = "TXTMONEDA8"
+        Me.TxtMoneda8.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.TxtMoneda8.TxtMonedaBase = "0"
+        Me.TxtMoneda8.TxtMonedaDecimales = Nothing
+        '
+        'Label31
+        '
+        Me.Label31.BackColor = System.Drawing.Color.Transparent
+        Me.Label31.Location = New System.Drawing.Point(-48, 176)
+        Me.Label31.Name = "Label31"
+        Me.Label31.Size = New System.Drawing.Size(152, 20)
+        Me.Label31.TabIndex = 623
+        Me.Label31.Text = "Iva s/ Prima"
+        Me.Label31.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'TxtMoneda7
+        '
+        Me.TxtMoneda7.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.TxtMoneda7.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TxtMoneda7.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TxtMoneda7.Location = New System.Drawing.Point(320, 152)
+        Me.TxtMoneda7.Name = "TxtMoneda7"
+        Me.TxtMoneda7.ReadOnly = True
+        Me.TxtMoneda7.Size = New System.Drawing.Size(88, 20)
+        Me.TxtMoneda7.TabIndex = 622
+        Me.TxtMoneda7.Text = "TXTMONEDA7"
+        Me.TxtMoneda7.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.TxtMoneda7.TxtMonedaBase = "0"
+        Me.TxtMoneda7.TxtMonedaDecimales = Nothing
+        '
+        'TxtMoneda6
+        '
+        Me.TxtMoneda6.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.TxtMoneda6.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TxtMoneda6.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TxtMoneda6.Location = New System.Drawing.Point(112, 152)
+        Me.TxtMoneda6.Name = "TxtMoneda6"
+        Me.TxtMoneda6.ReadOnly = True
+        Me.TxtMoneda6.Size = New System.Drawing.Size(88, 20)
+        Me.TxtMoneda6.TabIndex = 620
+        Me.TxtMoneda6.Text = "TXTMONEDA6"
+        Me.TxtMoneda6.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.TxtMoneda6.TxtMonedaBase = "0"
+        Me.TxtMoneda6.TxtMonedaDecimales = Nothing
+        '
+        'Label29
+        '
+        Me.Label29.BackColor = System.Drawing.Color.Transparent
+        Me.Label29.Location = New System.Drawing.Point(-48, 152)
+        Me.Label29.Name = "Label29"
+        Me.Label29.Size = New System.Drawing.Size(152, 20)
+        Me.Label29.TabIndex = 619
+        Me.Label29.Text = "Prima"
+        Me.Label29.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'TxtMoneda5
+        '
+        Me.TxtMoneda5.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.TxtMoneda5.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TxtMoneda5.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TxtMoneda5.Location = New System.Drawing.Point(320, 128)
+        Me.TxtMoneda5.Name = "TxtMoneda5"
+        Me.TxtMoneda5.Size = New System.Drawing.Size(88, 20)
+        Me.TxtMoneda5.TabIndex = 618
+        Me.TxtMoneda5.Text = "TXTMONEDA5"
+        Me.TxtMoneda5.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.TxtMoneda5.TxtMonedaBase = "0"
+        Me.TxtMoneda5.TxtMonedaDecimales = Nothing
+        '
+        'Label28
+        '
+        Me.Label28.BackColor = System.Drawing.Color.Transparent
+        Me.Label28.Location = New System.Drawing.Point(224, 128)
+        Me.Label28.Name = "Label28"
+        Me.Label28.Size = New System.Drawing.Size(88, 20)
+        Me.Label28.TabIndex = 617
+        Me.Label28.Text = "Iva s / Interes"
+        Me.Label28.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'TxtMoneda4
+        '
+        Me.TxtMoneda4.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.TxtMoneda4.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TxtMoneda4.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TxtMoneda4.Location = New System.Drawing.Point(112, 128)
+        Me.TxtMoneda4.Name = "TxtMoneda4"
+        Me.TxtMoneda4.Size = New System.Drawing.Size(88, 20)
+        Me.TxtMoneda4.TabIndex = 616
+        Me.TxtMoneda4.Text = "TXTMONEDA4"
+        Me.TxtMoneda4.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.TxtMoneda4.TxtMonedaBase = "0"
+        Me.TxtMoneda4.TxtMonedaDecimales = Nothing
+        '
+        'Label21
+        '
+        Me.Label21.BackColor = System.Drawing.Color.Transparent
+        Me.Label21.Location = New System.Drawing.Point(-48, 128)
+        Me.Label21.Name = "Label21"
+        Me.Label21.Size = New System.Drawing.Size(152, 20)
+        Me.Label21.TabIndex = 615
+        Me.Label21.Text = "Recargos Adm"
+        Me.Label21.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'TxtMoneda3
+        '
+        Me.TxtMoneda3.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.TxtMoneda3.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TxtMoneda3.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TxtMoneda3.Location = New System.Drawing.Point(320, 104)
+        Me.TxtMoneda3.Name = "TxtMoneda3"
+        Me.TxtMoneda3.Size = New System.Drawing.Size(88, 20)
+        Me.TxtMoneda3.TabIndex = 614
+        Me.TxtMoneda3.Text = "TXTMONEDA3"
+        Me.TxtMoneda3.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.TxtMoneda3.TxtMonedaBase = "0"
+        Me.TxtMoneda3.TxtMonedaDecimales = Nothing
+        '
+        'TxtMoneda2
+        '
+        Me.TxtMoneda2.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.TxtMoneda2.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TxtMoneda2.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TxtMoneda2.Location = New System.Drawing.Point(112, 104)
+        Me.TxtMoneda2.Name = "TxtMoneda2"
+        Me.TxtMoneda2.Size = New System.Drawing.Size(88, 20)
+        Me.TxtMoneda2.TabIndex = 612
+        Me.TxtMoneda2.Text = "TXTMONEDA2"
+        Me.TxtMoneda2.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.TxtMoneda2.TxtMonedaBase = "0"
+        Me.TxtMoneda2.TxtMonedaDecimales = Nothing
+        '
+        'Label12
+        '
+        Me.Label12.BackColor = System.Drawing.Color.Transparent
+        Me.Label12.Location = New System.Drawing.Point(-8, 104)
+        Me.Label12.Name = "Label12"
+        Me.Label12.Size = New System.Drawing.Size(112, 20)
+        Me.Label12.TabIndex = 611
+        Me.Label12.Text = "Prima  Tarifa "
+        Me.Label12.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label20
+        '
+        Me.Label20.BackColor = System.Drawing.Color.Transparent
+        Me.Label20.Location = New System.Drawing.Point(160, 104)
+        Me.Label20.Name = "Label20"
+        Me.Label20.Size = New System.Drawing.Size(152, 20)
+        Me.Label20.TabIndex = 613
+        Me.Label20.Text = "Int por Finan"
+        Me.Label20.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label30
+        '
+        Me.Label30.BackColor = System.Drawing.Color.Transparent
+        Me.Label30.Location = New System.Drawing.Point(192, 152)
+        Me.Label30.Name = "Label30"
+        Me.Label30.Size = New System.Drawing.Size(120, 20)
+        Me.Label30.TabIndex = 621
+        Me.Label30.Text = "Costo Finan"
+        Me.Label30.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label34
+        '
+        Me.Label34.BackColor = System.Drawing.Color.Transparent
+        Me.Label34.Location = New System.Drawing.Point(-32, 240)
+        Me.Label34.Name = "Label34"
+        Me.Label34.Size = New System.Drawing.Size(152, 20)
+        Me.Label34.TabIndex = 612
+        Me.Label34.Text = "Bienes Asegurado"
+        Me.Label34.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'TextBox1
+        '
+        Me.TextBox1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox1.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox1.Location = New System.Drawing.Point(128, 240)
+        Me.TextBox1.MaxLength = 1000
+        Me.TextBox1.Multiline = True
+        Me.TextBox1.Name = "TextBox1"
+        Me.TextBox1.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
+        Me.TextBox1.Size = New System.Drawing.Size(656, 40)
+        Me.TextBox1.TabIndex = 613
+        Me.TextBox1.Text = "TEXTBOX1"
+        '
+        'WinPopup1
+        '
+        Me.WinPopup1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.WinPopup1.BackColor = System.Drawing.SystemColors.ActiveCaption
+        Me.WinPopup1.ImeMode = System.Windows.Forms.ImeMode.NoControl
+        Me.WinPopup1.Location = New System.Drawing.Point(552, 456)
+        Me.WinPopup1.Name = "WinPopup1"
+        Me.WinPopup1.Size = New System.Drawing.Size(230, 100)
+        Me.WinPopup1.TabIndex = 614
+        Me.WinPopup1.Visible = False
+        Me.WinPopup1.WinPopupAutoHide = False
+        Me.WinPopup1.WinPopupAutoShow = False
+        Me.WinPopup1.WinPopupGosth = False
+        Me.WinPopup1.WinPopupGosthSpeed = 25
+        '
+        'TextBox4
+        '
+        Me.TextBox4.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox4.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox4.Location = New System.Drawing.Point(400, 248)
+        Me.TextBox4.MaxLength = 5
+        Me.TextBox4.Name = "TextBox4"
+        Me.TextBox4.Size = New System.Drawing.Size(104, 20)
+        Me.TextBox4.TabIndex = 615
+        Me.TextBox4.Text = "TEXTBOX4"
+        '
+        'GroupBox5
+        '
+        Me.GroupBox5.BackColor = System.Drawing.Color.Transparent
+        Me.GroupBox5.Controls.Add(Me.rbCotizacion1Venta)
+        Me.GroupBox5.Controls.Add(Me.rbCotizacion1Compra)
+        Me.GroupBox5.Location = New System.Drawing.Point(560, 352)
+        Me.GroupBox5.Name = "GroupBox5"
+        Me.GroupBox5.Size = New System.Drawing.Size(160, 30)
+        Me.GroupBox5.TabIndex = 617
+        Me.GroupBox5.TabStop = False
+        '
+        'rbCotizacion1Venta
+        '
+        Me.rbCotizacion1Venta.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.rbCotizacion1Venta.Location = New System.Drawing.Point(88, 7)
+        Me.rbCotizacion1Venta.Name = "rbCotizacion1Venta"
+        Me.rbCotizacion1Venta.Size = New System.Drawing.Size(88, 24)
+        Me.rbCotizacion1Venta.TabIndex = 16
+        Me.rbCotizacion1Venta.Text = "Venta"
+        '
+        'rbCotizacion1Compra
+        '
+        Me.rbCotizacion1Compra.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.rbCotizacion1Compra.Location = New System.Drawing.Point(6, 6)
+        Me.rbCotizacion1Compra.Name = "rbCotizacion1Compra"
+        Me.rbCotizacion1Compra.Size = New System.Drawing.Size(106, 24)
+        Me.rbCotizacion1Compra.TabIndex = 15
+        Me.rbCotizacion1Compra.Text = "Compra"
+        '
+        'GroupBox6
+        '
+        Me.GroupBox6.BackColor = System.Drawing.Color.Transparent
+        Me.GroupBox6.Controls.Add(Me.rbCotizacion2Venta)
+        Me.GroupBox6.Controls.Add(Me.rbCotizacion2Compra)
+        Me.GroupBox6.Location = New System.Drawing.Point(560, 376)
+        Me.GroupBox6.Name = "GroupBox6"
+        Me.GroupBox6.Size = New System.Drawing.Size(160, 30)
+        Me.GroupBox6.TabIndex = 618
+        Me.GroupBox6.TabStop = False
+        '
+        'rbCotizacion2Venta
+        '
+        Me.rbCotizacion2Venta.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.rbCotizacion2Venta.Location = New System.Drawing.Point(88, 5)
+        Me.rbCotizacion2Venta.Name = "rbCotizacion2Venta"
+        Me.rbCotizacion2Venta.Size = New System.Drawing.Size(80, 25)
+        Me.rbCotizacion2Venta.TabIndex = 19
+        Me.rbCotizacion2Venta.Text = "Venta"
+        '
+        'rbCotizacion2Compra
+        '
+        Me.rbCotizacion2Compra.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.rbCotizacion2Compra.Location = New System.Drawing.Point(6, 5)
+        Me.rbCotizacion2Compra.Name = "rbCotizacion2Compra"
+        Me.rbCotizacion2Compra.Size = New System.Drawing.Size(98, 24)
+        Me.rbCotizacion2Compra.TabIndex = 18
+        Me.rbCotizacion2Compra.Text = "Compra"
+        '
+        'Label38
+        '
+        Me.Label38.BackColor = System.Drawing.Color.Transparent
+        Me.Label38.Location = New System.Drawing.Point(296, 136)
+        Me.Label38.Name = "Label38"
+        Me.Label38.Size = New System.Drawing.Size(152, 20)
+        Me.Label38.TabIndex = 619
+        Me.Label38.Text = "Factura Compra Nro"
+        Me.Label38.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label39
+        '
+        Me.Label39.BackColor = System.Drawing.Color.Transparent
+        Me.Label39.Location = New System.Drawing.Point(296, 160)
+        Me.Label39.Name = "Label39"
+        Me.Label39.Size = New System.Drawing.Size(152, 20)
+        Me.Label39.TabIndex = 620
+        Me.Label39.Text = "Factura Venta Nro"
+        Me.Label39.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'TextBox10
+        '
+        Me.TextBox10.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox10.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox10.Location = New System.Drawing.Point(456, 136)
+        Me.TextBox10.MaxLength = 5
+        Me.TextBox10.Name = "TextBox10"
+        Me.TextBox10.ReadOnly = True
+        Me.TextBox10.Size = New System.Drawing.Size(104, 20)
+        Me.TextBox10.TabIndex = 621
+        Me.TextBox10.Text = "TEXTBOX10"
+        '
+        'TextBox12
+        '
+        Me.TextBox12.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox12.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox12.Location = New System.Drawing.Point(456, 160)
+        Me.TextBox12.MaxLength = 5
+        Me.TextBox12.Name = "TextBox12"
+        Me.TextBox12.ReadOnly = True
+        Me.TextBox12.Size = New System.Drawing.Size(104, 20)
+        Me.TextBox12.TabIndex = 622
+        Me.TextBox12.Text = "TEXTBOX12"
+        '
+        'GroupBox3
+        '
+        Me.GroupBox3.BackColor = System.Drawing.Color.Transparent
+        Me.GroupBox3.Controls.Add(Me.RadioButton5)
+        Me.GroupBox3.Controls.Add(Me.RadioButton3)
+        Me.GroupBox3.Controls.Add(Me.RadioButton4)
+        Me.GroupBox3.Controls.Add(Me.TextBox13)
+        Me.GroupBox3.Controls.Add(Me.Label40)
+        Me.GroupBox3.Location = New System.Drawing.Point(360, 288)
+        Me.GroupBox3.Name = "GroupBox3"
+        Me.GroupBox3.Size = New System.Drawing.Size(288, 64)
+        Me.GroupBox3.TabIndex = 623
+        Me.GroupBox3.TabStop = False
+        Me.GroupBox3.Text = "Situacion Poliza"
+        '
+        'RadioButton5
+        '
+        Me.RadioButton5.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.RadioButton5.Location = New System.Drawing.Point(200, 16)
+        Me.RadioButton5.Name = "RadioButton5"
+        Me.RadioButton5.Size = New System.Drawing.Size(96, 24)
+        Me.RadioButton5.TabIndex = 625
+        Me.RadioButton5.Text = "RadioButton5"
+        '
+        'RadioButton3
+        '
+        Me.RadioButton3.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.RadioButton3.Location = New System.Drawing.Point(104, 16)
+        Me.RadioButton3.Name = "RadioButton3"
+        Me.RadioButton3.Size = New System.Drawing.Size(96, 24)
+        Me.RadioButton3.TabIndex = 1
+        Me.RadioButton3.Text = "RadioButton3"
+        '
+        'RadioButton4
+        '
+        Me.RadioButton4.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.RadioButton4.Location = New System.Drawing.Point(8, 16)
+        Me.RadioButton4.Name = "RadioButton4"
+        Me.RadioButton4.Size = New System.Drawing.Size(96, 24)
+        Me.RadioButton4.TabIndex = 0
+        Me.RadioButton4.Text = "RadioButton4"
+        '
+        'TextBox13
+        '
+        Me.TextBox13.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox13.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox13.Location = New System.Drawing.Point(96, 40)
+        Me.TextBox13.MaxLength = 30
+        Me.TextBox13.Name = "TextBox13"
+        Me.TextBox13.Size = New System.Drawing.Size(176, 20)
+        Me.TextBox13.TabIndex = 624
+        Me.TextBox13.Text = "TEXTBOX13"
+        '
+        'Label40
+        '
+        Me.Label40.BackColor = System.Drawing.Color.Transparent
+        Me.Label40.Location = New System.Drawing.Point(8, 40)
+        Me.Label40.Name = "Label40"
+        Me.Label40.Size = New System.Drawing.Size(80, 20)
+        Me.Label40.TabIndex = 624
+        Me.Label40.Text = "Poliza Nro"
+        Me.Label40.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Panel2
+        '
+        Me.Panel2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Panel2.BackColor = System.Drawing.Color.Transparent
+        Me.Panel2.Controls.Add(Me.cmdEliminar)
+        Me.Panel2.Controls.Add(Me.cmdNuevo)
+        Me.Panel2.Controls.Add(Me.cmdPrimero)
+        Me.Panel2.Controls.Add(Me.cmdBuscar)
+        Me.Panel2.Controls.Add(Me.cmdCancelar)
+        Me.Panel2.Controls.Add(Me.cmdGrabar)
+        Me.Panel2.Controls.Add(Me.cmdModificar)
+        Me.Panel2.Controls.Add(Me.cmdUltimo)
+        Me.Panel2.Controls.Add(Me.cmdSiguiente)
+        Me.Panel2.Controls.Add(Me.cmdAnterior)
+        Me.Panel2.Location = New System.Drawing.Point(704, 8)
+        Me.Panel2.Name = "Panel2"
+        Me.Panel2.Size = New System.Drawing.Size(72, 171)
+        Me.Panel2.TabIndex = 624
+        '
+        'cmdEliminar
+        '
+        Me.cmdEliminar.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cmdEliminar.BackColor = System.Drawing.Color.Transparent
+        Me.cmdEliminar.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.cmdEliminar.Font = New System.Drawing.Font("Microsoft Sans Serif", 14.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdEliminar.Image = CType(resources.GetObject("cmdEliminar.Image"), System.Drawing.Image)
+        Me.cmdEliminar.Location = New System.Drawing.Point(3, 132)
+        Me.cmdEliminar.Name = "cmdEliminar"
+        Me.cmdEliminar.Size = New System.Drawing.Size(35, 35)
+        Me.cmdEliminar.TabIndex = 8
+        Me.cmdEliminar.UseVisualStyleBackColor = False
+        '
+        'cmdNuevo
+        '
+        Me.cmdNuevo.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cmdNuevo.BackColor = System.Drawing.Color.Transparent
+        Me.cmdNuevo.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.cmdNuevo.Font = New System.Drawing.Font("Microsoft Sans Serif", 14.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdNuevo.Image = CType(resources.GetObject("cmdNuevo.Image"), System.Drawing.Image)
+        Me.cmdNuevo.Location = New System.Drawing.Point(3, 4)
+        Me.cmdNuevo.Name = "cmdNuevo"
+        Me.cmdNuevo.Size = New System.Drawing.Size(35, 35)
+        Me.cmdNuevo.TabIndex = 0
+        Me.cmdNuevo.UseVisualStyleBackColor = False
+        '
+        'cmdPrimero
+        '
+        Me.cmdPrimero.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cmdPrimero.BackColor = System.Drawing.Color.Transparent
+        Me.cmdPrimero.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.cmdPrimero.Location = New System.Drawing.Point(35, 4)
+        Me.cmdPrimero.Name = "cmdPrimero"
+        Me.cmdPrimero.Size = New System.Drawing.Size(35, 35)
+        Me.cmdPrimero.TabIndex = 1
+        Me.cmdPrimero.Text = "<<"
+        Me.cmdPrimero.UseVisualStyleBackColor = False
+        '
+        'cmdBuscar
+        '
+        Me.cmdBuscar.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cmdBuscar.BackColor = System.Drawing.Color.Transparent
+        Me.cmdBuscar.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.cmdBuscar.Font = New System.Drawing.Font("Microsoft Sans Serif", 14.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdBuscar.Image = CType(resources.GetObject("cmdBuscar.Image"), System.Drawing.Image)
+        Me.cmdBuscar.Location = New System.Drawing.Point(35, 132)
+        Me.cmdBuscar.Name = "cmdBuscar"
+        Me.cmdBuscar.Size = New System.Drawing.Size(35, 35)
+        Me.cmdBuscar.TabIndex = 9
+        Me.cmdBuscar.UseVisualStyleBackColor = False
+        '
+        'cmdCancelar
+        '
+        Me.cmdCancelar.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cmdCancelar.BackColor = System.Drawing.Color.Transparent
+        Me.cmdCancelar.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.cmdCancelar.Font = New System.Drawing.Font("Microsoft Sans Serif", 14.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdCancelar.Image = CType(resources.GetObject("cmdCancelar.Image"), System.Drawing.Image)
+        Me.cmdCancelar.Location = New System.Drawing.Point(3, 100)
+        Me.cmdCancelar.Name = "cmdCancelar"
+        Me.cmdCancelar.Size = New System.Drawing.Size(35, 35)
+        Me.cmdCancelar.TabIndex = 6
+        Me.cmdCancelar.UseVisualStyleBackColor = False
+        '
+        'cmdGrabar
+        '
+        Me.cmdGrabar.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cmdGrabar.BackColor = System.Drawing.Color.Transparent
+        Me.cmdGrabar.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.cmdGrabar.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdGrabar.Image = CType(resources.GetObject("cmdGrabar.Image"), System.Drawing.Image)
+        Me.cmdGrabar.Location = New System.Drawing.Point(3, 68)
+        Me.cmdGrabar.Name = "cmdGrabar"
+        Me.cmdGrabar.Size = New System.Drawing.Size(35, 35)
+        Me.cmdGrabar.TabIndex = 4
+        Me.cmdGrabar.Tag = ""
+        Me.cmdGrabar.UseVisualStyleBackColor = False
+        '
+        'cmdModificar
+        '
+        Me.cmdModificar.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cmdModificar.BackColor = System.Drawing.Color.Transparent
+        Me.cmdModificar.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.cmdModificar.Font = New System.Drawing.Font("Microsoft Sans Serif", 14.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdModificar.Image = CType(resources.GetObject("cmdModificar.Image"), System.Drawing.Image)
+        Me.cmdModificar.Location = New System.Drawing.Point(3, 36)
+        Me.cmdModificar.Name = "cmdModificar"
+        Me.cmdModificar.Size = New System.Drawing.Size(35, 35)
+        Me.cmdModificar.TabIndex = 2
+        Me.cmdModificar.UseVisualStyleBackColor = False
+        '
+        'cmdUltimo
+        '
+        Me.cmdUltimo.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cmdUltimo.BackColor = System.Drawing.Color.Transparent
+        Me.cmdUltimo.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.cmdUltimo.Location = New System.Drawing.Point(35, 100)
+        Me.cmdUltimo.Name = "cmdUltimo"
+        Me.cmdUltimo.Size = New System.Drawing.Size(35, 35)
+        Me.cmdUltimo.TabIndex = 7
+        Me.cmdUltimo.Text = ">>"
+        Me.cmdUltimo.UseVisualStyleBackColor = False
+        '
+        'cmdSiguiente
+        '
+        Me.cmdSiguiente.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cmdSiguiente.BackColor = System.Drawing.Color.Transparent
+        Me.cmdSiguiente.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.cmdSiguiente.Location = New System.Drawing.Point(35, 68)
+        Me.cmdSiguiente.Name = "cmdSiguiente"
+        Me.cmdSiguiente.Size = New System.Drawing.Size(35, 35)
+        Me.cmdSiguiente.TabIndex = 5
+        Me.cmdSiguiente.Text = ">"
+        Me.cmdSiguiente.UseVisualStyleBackColor = False
+        '
+        'cmdAnterior
+        '
+        Me.cmdAnterior.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cmdAnterior.BackColor = System.Drawing.Color.Transparent
+        Me.cmdAnterior.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.cmdAnterior.Location = New System.Drawing.Point(35, 36)
+        Me.cmdAnterior.Name = "cmdAnterior"
+        Me.cmdAnterior.Size = New System.Drawing.Size(35, 35)
+        Me.cmdAnterior.TabIndex = 3
+        Me.cmdAnterior.Text = "<"
+        Me.cmdAnterior.UseVisualStyleBackColor = False
+        '
+        'Polizas
+        '
+        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
+        Me.ClientSize = New System.Drawing.Size(792, 566)
+        Me.Controls.Add(Me.Panel2)
+        Me.Controls.Add(Me.TextBox12)
+        Me.Controls.Add(Me.TextBox10)
+        Me.Controls.Add(Me.TextBox1)
+        Me.Controls.Add(Me.TextBox9)
+        Me.Controls.Add(Me.TextBox8)
+        Me.Controls.Add(Me.Fecha1)
+        Me.Controls.Add(Me.TextBox6)
+        Me.Controls.Add(Me.TextBox3)
+        Me.Controls.Add(Me.TextBox2)
+        Me.Controls.Add(Me.TextBox5)
+        Me.Controls.Add(Me.TextBox17)
+        Me.Controls.Add(Me.Fecha2)
+        Me.Controls.Add(Me.Fecha3)
+        Me.Controls.Add(Me.TextBox4)
+        Me.Controls.Add(Me.Label39)
+        Me.Controls.Add(Me.Label38)
+        Me.Controls.Add(Me.GroupBox1)
+        Me.Controls.Add(Me.GroupBox5)
+        Me.Controls.Add(Me.GroupBox6)
+        Me.Controls.Add(Me.cmd_generar)
+        Me.Controls.Add(Me.Label34)
+        Me.Controls.Add(Me.Label18)
+        Me.Controls.Add(Me.Label14)
+        Me.Controls.Add(Me.Panel1)
+        Me.Controls.Add(Me.GroupBox2)
+        Me.Controls.Add(Me.Label11)
+        Me.Controls.Add(Me.Label10)
+        Me.Controls.Add(Me.Label7)
+        Me.Controls.Add(Me.Label6)
+        Me.Controls.Add(Me.Label3)
+        Me.Controls.Add(Me.Label2)
+        Me.Controls.Add(Me.Label5)
+        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.BottomRightColor)
+        Me.Controls.Add(Me.TopLeftColor)
+        Me.Controls.Add(Me.Label15)
+        Me.Controls.Add(Me.Label4)
+        Me.Controls.Add(Me.Label16)
+        Me.Controls.Add(Me.Label13)
+        Me.Controls.Add(Me.CheckBox1)
+        Me.Controls.Add(Me.Label19)
+        Me.Controls.Add(Me.Label17)
+        Me.Controls.Add(Me.Label9)
+        Me.Controls.Add(Me.GroupBox3)
+        Me.Controls.Add(Me.WinPopup1)
+        Me.Name = "Polizas"
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "Polizas"
+        Me.GroupBox2.ResumeLayout(False)
+        Me.GroupBox2.PerformLayout()
+        Me.Panel1.ResumeLayout(False)
+        Me.Panel1.PerformLayout()
+        CType(Me.NumericUpDown1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.DgCuotas, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.GroupBox1.ResumeLayout(False)
+        Me.GroupBox1.PerformLayout()
+        Me.GroupBox5.ResumeLayout(False)
+        Me.GroupBox6.ResumeLayout(False)
+        Me.GroupBox3.ResumeLayout(False)
+        Me.GroupBox3.PerformLayout()
+        Me.Panel2.ResumeLayout(False)
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+
+End Class

@@ -1,0 +1,53 @@
+Partial Class RaltetixOrdenPago
+    Inherits MetroFramework.Forms.MetroForm
+
+    Friend WithEvents Label20 As MetroFormCustomControls.CustomControl1
+    Friend WithEvents TextBox6 As System.Windows.Forms.TextBox
+    Friend WithEvents Label66 As MetroFormCustomControls.CustomControl1
+    Friend WithEvents Label59 As MetroFormCustomControls.CustomControl1
+    Friend WithEvents TxtMoneda25 As TxtMoneda.TxtMoneda
+    Friend WithEvents TxtMoneda26 As TxtMoneda.TxtMoneda
+    Friend WithEvents GroupBox5 As System.Windows.Forms.GroupBox
+    Friend WithEvents cot2venta As System.Windows.Forms.RadioButton
+    Friend WithEvents cot2compra As System.Windows.Forms.RadioButton
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents cot1venta As System.Windows.Forms.RadioButton
+    Friend WithEvents cot1compra As System.Windows.Forms.RadioButton
+    Friend WithEvents Label15 As MetroFormCustomControls.CustomControl1
+    Friend WithEvents Label6 As MetroFormCustomControls.CustomControl1
+    Friend WithEvents TxtMoneda1 As TxtMoneda.TxtMoneda
+    Friend WithEvents TxtMoneda3 As TxtMoneda.TxtMoneda
+    Friend WithEvents Label12 As MetroFormCustomControls.CustomControl1
+    Friend WithEvents Fecha2 As Fecha.Fecha
+    Friend WithEvents Label18 As MetroFormCustomControls.CustomControl1
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents TopLeftColor As LaMarvin.Windows.Forms.ColorPicker
+    Friend WithEvents TextBox12 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents cmdDebitos As MetroFormCustomControls.CustomButton
+    Friend WithEvents cmdFormaPago As MetroFormCustomControls.CustomButton
+    Friend WithEvents Label13 As MetroFormCustomControls.CustomControl1
+    Friend WithEvents dgformas As System.Windows.Forms.DataGrid
+    Friend WithEvents TextBox14 As System.Windows.Forms.TextBox
+    Friend WithEvents Label61 As MetroFormCustomControls.CustomControl1
+    Friend WithEvents TextBox7 As System.Windows.Forms.TextBox
+    Friend WithEvents Label63 As MetroFormCustomControls.CustomControl1
+    Friend WithEvents TextBox13 As System.Windows.Forms.TextBox
+    Friend WithEvents Linea4 As MetroFormCustomControls.CustomControl1
+    Friend WithEvents Linea2 As MetroFormCustomControls.CustomControl1
+    Friend WithEvents Linea1 As MetroFormCustomControls.CustomControl1
+    Friend WithEvents Linea6 As MetroFormCustomControls.CustomControl1
+    Friend WithEvents Linea5 As MetroFormCustomControls.CustomControl1
+    Friend WithEvents Linea3 As MetroFormCustomControls.CustomControl1
+    Friend WithEvents cmdGrabar2 As MetroFormCustomControls.CustomButton
+    Friend WithEvents Label51 As MetroFormCustomControls.CustomControl1
+    Friend WithEvents TextBox51 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox25 As System.Windows.Forms.TextBox
+    Friend WithEvents Label52 As MetroFormCustomControls.CustomControl1
+    Friend WithEvents TxtMoneda4 As TxtMoneda.TxtMoneda
+    Friend WithEvents TextBox50 As System.Windows.Forms.TextBox
+    Friend WithEvents Label22 As MetroFormCustomControls.CustomControl1
+    Friend WithEvents TxtMoneda8 As TxtMoneda.TxtMoneda
+    Friend WithEvents lblDiferencia As MetroFormCustomControls.CustomControl1
+    Friend WithEvents TxtMoneda7 As TxtMoneda.TxtMoneda
+End Class

@@ -1,0 +1,525 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class RangoDocumentosPendientes
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+    Friend WithEvents CheckBox2 As System.Windows.Forms.CheckBox
+    Friend WithEvents Fecha2 As Fecha.Fecha
+    Friend WithEvents Fecha1 As Fecha.Fecha
+    Friend WithEvents cmdLimpiar As System.Windows.Forms.Button
+    Friend WithEvents cmdMostrar As System.Windows.Forms.Button
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents Tool As System.Windows.Forms.ToolTip
+    Friend WithEvents TextBox10 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox11 As System.Windows.Forms.TextBox
+    Friend WithEvents TxtMoneda1 As TxtMoneda.TxtMoneda
+    Friend WithEvents TextBox13 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox12 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox7 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox4 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox3 As System.Windows.Forms.TextBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents CheckedListBox1 As System.Windows.Forms.CheckedListBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents BottomRightColor As LaMarvin.Windows.Forms.ColorPicker
+    Friend WithEvents TopLeftColor As LaMarvin.Windows.Forms.ColorPicker
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Me.CheckBox2 = New System.Windows.Forms.CheckBox()
+        Me.Fecha2 = New Fecha.Fecha()
+        Me.Fecha1 = New Fecha.Fecha()
+        Me.cmdLimpiar = New System.Windows.Forms.Button()
+        Me.cmdMostrar = New System.Windows.Forms.Button()
+        Me.Label19 = New System.Windows.Forms.Label()
+        Me.Label24 = New System.Windows.Forms.Label()
+        Me.Label25 = New System.Windows.Forms.Label()
+        Me.Label26 = New System.Windows.Forms.Label()
+        Me.Tool = New System.Windows.Forms.ToolTip(Me.components)
+        Me.TextBox10 = New System.Windows.Forms.TextBox()
+        Me.TextBox11 = New System.Windows.Forms.TextBox()
+        Me.TxtMoneda1 = New TxtMoneda.TxtMoneda(Me.components)
+        Me.TextBox13 = New System.Windows.Forms.TextBox()
+        Me.TextBox12 = New System.Windows.Forms.TextBox()
+        Me.TextBox7 = New System.Windows.Forms.TextBox()
+        Me.TextBox4 = New System.Windows.Forms.TextBox()
+        Me.TextBox3 = New System.Windows.Forms.TextBox()
+        Me.Label12 = New System.Windows.Forms.Label()
+        Me.Label22 = New System.Windows.Forms.Label()
+        Me.Label23 = New System.Windows.Forms.Label()
+        Me.Label20 = New System.Windows.Forms.Label()
+        Me.Label21 = New System.Windows.Forms.Label()
+        Me.Label11 = New System.Windows.Forms.Label()
+        Me.Label15 = New System.Windows.Forms.Label()
+        Me.CheckedListBox1 = New System.Windows.Forms.CheckedListBox()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.BottomRightColor = New LaMarvin.Windows.Forms.ColorPicker()
+        Me.TopLeftColor = New LaMarvin.Windows.Forms.ColorPicker()
+        Me.Label8 = New System.Windows.Forms.Label()
+        Me.Label7 = New System.Windows.Forms.Label()
+        Me.Label4 = New System.Windows.Forms.Label()
+        Me.Label3 = New System.Windows.Forms.Label()
+        Me.SuspendLayout()
+        '
+        'CheckBox2
+        '
+        Me.CheckBox2.BackColor = System.Drawing.Color.Transparent
+        Me.CheckBox2.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.CheckBox2.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.CheckBox2.Location = New System.Drawing.Point(464, 80)
+        Me.CheckBox2.Name = "CheckBox2"
+        Me.CheckBox2.Size = New System.Drawing.Size(264, 16)
+        Me.CheckBox2.TabIndex = 328
+        Me.CheckBox2.Text = "Una página por Proveedor"
+        Me.CheckBox2.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Fecha2
+        '
+        Me.Fecha2.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.Fecha2.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.Fecha2.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.Fecha2.FechaDate = New Date(1900, 1, 1, 0, 0, 0, 0)
+        Me.Fecha2.Location = New System.Drawing.Point(184, 136)
+        Me.Fecha2.MaxLength = 10
+        Me.Fecha2.Name = "Fecha2"
+        Me.Fecha2.Size = New System.Drawing.Size(88, 20)
+        Me.Fecha2.TabIndex = 305
+        Me.Fecha2.Text = "FECHA2"
+        '
+        'Fecha1
+        '
+        Me.Fecha1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.Fecha1.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.Fecha1.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.Fecha1.FechaDate = New Date(1900, 1, 1, 0, 0, 0, 0)
+        Me.Fecha1.Location = New System.Drawing.Point(184, 112)
+        Me.Fecha1.MaxLength = 10
+        Me.Fecha1.Name = "Fecha1"
+        Me.Fecha1.Size = New System.Drawing.Size(88, 20)
+        Me.Fecha1.TabIndex = 304
+        Me.Fecha1.Text = "FECHA1"
+        '
+        'cmdLimpiar
+        '
+        Me.cmdLimpiar.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cmdLimpiar.BackColor = System.Drawing.Color.Transparent
+        Me.cmdLimpiar.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.cmdLimpiar.ForeColor = System.Drawing.Color.SteelBlue
+        Me.cmdLimpiar.Location = New System.Drawing.Point(640, 42)
+        Me.cmdLimpiar.Name = "cmdLimpiar"
+        Me.cmdLimpiar.Size = New System.Drawing.Size(88, 24)
+        Me.cmdLimpiar.TabIndex = 296
+        Me.cmdLimpiar.Text = "&Limpiar"
+        '
+        'cmdMostrar
+        '
+        Me.cmdMostrar.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cmdMostrar.BackColor = System.Drawing.Color.Transparent
+        Me.cmdMostrar.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.cmdMostrar.ForeColor = System.Drawing.Color.SteelBlue
+        Me.cmdMostrar.Location = New System.Drawing.Point(640, 16)
+        Me.cmdMostrar.Name = "cmdMostrar"
+        Me.cmdMostrar.Size = New System.Drawing.Size(88, 24)
+        Me.cmdMostrar.TabIndex = 295
+        Me.cmdMostrar.Text = "&Mostrar"
+        '
+        'Label19
+        '
+        Me.Label19.BackColor = System.Drawing.Color.Transparent
+        Me.Label19.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label19.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Label19.Location = New System.Drawing.Point(288, 88)
+        Me.Label19.Name = "Label19"
+        Me.Label19.Size = New System.Drawing.Size(448, 20)
+        Me.Label19.TabIndex = 327
+        Me.Label19.Text = "Label19"
+        Me.Label19.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label24
+        '
+        Me.Label24.BackColor = System.Drawing.Color.Transparent
+        Me.Label24.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label24.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Label24.Location = New System.Drawing.Point(288, 64)
+        Me.Label24.Name = "Label24"
+        Me.Label24.Size = New System.Drawing.Size(448, 20)
+        Me.Label24.TabIndex = 326
+        Me.Label24.Text = "Label24"
+        Me.Label24.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label25
+        '
+        Me.Label25.BackColor = System.Drawing.Color.Transparent
+        Me.Label25.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label25.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Label25.Location = New System.Drawing.Point(0, 88)
+        Me.Label25.Name = "Label25"
+        Me.Label25.Size = New System.Drawing.Size(176, 20)
+        Me.Label25.TabIndex = 325
+        Me.Label25.Text = "Hasta Comprobante"
+        Me.Label25.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label26
+        '
+        Me.Label26.BackColor = System.Drawing.Color.Transparent
+        Me.Label26.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label26.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Label26.Location = New System.Drawing.Point(0, 64)
+        Me.Label26.Name = "Label26"
+        Me.Label26.Size = New System.Drawing.Size(176, 20)
+        Me.Label26.TabIndex = 324
+        Me.Label26.Text = "Desde Comprobante"
+        Me.Label26.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'TextBox10
+        '
+        Me.TextBox10.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox10.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox10.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.TextBox10.Location = New System.Drawing.Point(184, 88)
+        Me.TextBox10.MaxLength = 5
+        Me.TextBox10.Name = "TextBox10"
+        Me.TextBox10.Size = New System.Drawing.Size(88, 20)
+        Me.TextBox10.TabIndex = 303
+        Me.TextBox10.Text = "TEXTBOX10"
+        '
+        'TextBox11
+        '
+        Me.TextBox11.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox11.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox11.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.TextBox11.Location = New System.Drawing.Point(184, 64)
+        Me.TextBox11.MaxLength = 5
+        Me.TextBox11.Name = "TextBox11"
+        Me.TextBox11.Size = New System.Drawing.Size(88, 20)
+        Me.TextBox11.TabIndex = 302
+        Me.TextBox11.Text = "TEXTBOX11"
+        '
+        'TxtMoneda1
+        '
+        Me.TxtMoneda1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TxtMoneda1.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TxtMoneda1.Location = New System.Drawing.Point(184, 232)
+        Me.TxtMoneda1.Name = "TxtMoneda1"
+        Me.TxtMoneda1.Size = New System.Drawing.Size(88, 20)
+        Me.TxtMoneda1.TabIndex = 309
+        Me.TxtMoneda1.Text = "TXTMONEDA1"
+        Me.TxtMoneda1.TxtMonedaBase = "0"
+        Me.TxtMoneda1.TxtMonedaDecimales = Nothing
+        '
+        'TextBox13
+        '
+        Me.TextBox13.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox13.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox13.Location = New System.Drawing.Point(184, 184)
+        Me.TextBox13.MaxLength = 5
+        Me.TextBox13.Name = "TextBox13"
+        Me.TextBox13.Size = New System.Drawing.Size(88, 20)
+        Me.TextBox13.TabIndex = 307
+        Me.TextBox13.Text = "TEXTBOX13"
+        '
+        'TextBox12
+        '
+        Me.TextBox12.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox12.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox12.Location = New System.Drawing.Point(184, 160)
+        Me.TextBox12.MaxLength = 5
+        Me.TextBox12.Name = "TextBox12"
+        Me.TextBox12.Size = New System.Drawing.Size(88, 20)
+        Me.TextBox12.TabIndex = 306
+        Me.TextBox12.Text = "TEXTBOX12"
+        '
+        'TextBox7
+        '
+        Me.TextBox7.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox7.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox7.Location = New System.Drawing.Point(184, 208)
+        Me.TextBox7.MaxLength = 5
+        Me.TextBox7.Name = "TextBox7"
+        Me.TextBox7.Size = New System.Drawing.Size(88, 20)
+        Me.TextBox7.TabIndex = 308
+        Me.TextBox7.Text = "TEXTBOX7"
+        '
+        'TextBox4
+        '
+        Me.TextBox4.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox4.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox4.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.TextBox4.Location = New System.Drawing.Point(184, 40)
+        Me.TextBox4.MaxLength = 30
+        Me.TextBox4.Name = "TextBox4"
+        Me.TextBox4.Size = New System.Drawing.Size(140, 20)
+        Me.TextBox4.TabIndex = 301
+        Me.TextBox4.Text = "TEXTBOX4"
+        '
+        'TextBox3
+        '
+        Me.TextBox3.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox3.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox3.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.TextBox3.Location = New System.Drawing.Point(184, 16)
+        Me.TextBox3.MaxLength = 30
+        Me.TextBox3.Name = "TextBox3"
+        Me.TextBox3.Size = New System.Drawing.Size(140, 20)
+        Me.TextBox3.TabIndex = 300
+        Me.TextBox3.Text = "TEXTBOX3"
+        '
+        'Label12
+        '
+        Me.Label12.BackColor = System.Drawing.Color.Transparent
+        Me.Label12.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.Label12.Location = New System.Drawing.Point(0, 232)
+        Me.Label12.Name = "Label12"
+        Me.Label12.Size = New System.Drawing.Size(176, 20)
+        Me.Label12.TabIndex = 323
+        Me.Label12.Text = "Cotizacion"
+        Me.Label12.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label22
+        '
+        Me.Label22.BackColor = System.Drawing.Color.Transparent
+        Me.Label22.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.Label22.Location = New System.Drawing.Point(0, 184)
+        Me.Label22.Name = "Label22"
+        Me.Label22.Size = New System.Drawing.Size(176, 20)
+        Me.Label22.TabIndex = 322
+        Me.Label22.Text = "Hasta Moneda"
+        Me.Label22.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label23
+        '
+        Me.Label23.BackColor = System.Drawing.Color.Transparent
+        Me.Label23.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.Label23.Location = New System.Drawing.Point(288, 184)
+        Me.Label23.Name = "Label23"
+        Me.Label23.Size = New System.Drawing.Size(448, 20)
+        Me.Label23.TabIndex = 321
+        Me.Label23.Text = "Label23"
+        '
+        'Label20
+        '
+        Me.Label20.BackColor = System.Drawing.Color.Transparent
+        Me.Label20.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.Label20.Location = New System.Drawing.Point(0, 160)
+        Me.Label20.Name = "Label20"
+        Me.Label20.Size = New System.Drawing.Size(176, 20)
+        Me.Label20.TabIndex = 320
+        Me.Label20.Text = "Desde Moneda"
+        Me.Label20.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label21
+        '
+        Me.Label21.BackColor = System.Drawing.Color.Transparent
+        Me.Label21.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.Label21.Location = New System.Drawing.Point(288, 160)
+        Me.Label21.Name = "Label21"
+        Me.Label21.Size = New System.Drawing.Size(448, 20)
+        Me.Label21.TabIndex = 319
+        Me.Label21.Text = "Label21"
+        '
+        'Label11
+        '
+        Me.Label11.BackColor = System.Drawing.Color.Transparent
+        Me.Label11.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.Label11.Location = New System.Drawing.Point(0, 208)
+        Me.Label11.Name = "Label11"
+        Me.Label11.Size = New System.Drawing.Size(176, 20)
+        Me.Label11.TabIndex = 318
+        Me.Label11.Text = "Moneda"
+        Me.Label11.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label15
+        '
+        Me.Label15.BackColor = System.Drawing.Color.Transparent
+        Me.Label15.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.Label15.Location = New System.Drawing.Point(288, 208)
+        Me.Label15.Name = "Label15"
+        Me.Label15.Size = New System.Drawing.Size(448, 20)
+        Me.Label15.TabIndex = 317
+        Me.Label15.Text = "Label15"
+        '
+        'CheckedListBox1
+        '
+        Me.CheckedListBox1.BackColor = System.Drawing.Color.LightGray
+        Me.CheckedListBox1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.CheckedListBox1.CheckOnClick = True
+        Me.CheckedListBox1.Items.AddRange(New Object() {"Emision", "Vencimiento"})
+        Me.CheckedListBox1.Location = New System.Drawing.Point(280, 112)
+        Me.CheckedListBox1.Name = "CheckedListBox1"
+        Me.CheckedListBox1.Size = New System.Drawing.Size(128, 47)
+        Me.CheckedListBox1.TabIndex = 310
+        Me.CheckedListBox1.TabStop = False
+        '
+        'Label2
+        '
+        Me.Label2.BackColor = System.Drawing.Color.Transparent
+        Me.Label2.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label2.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Label2.Location = New System.Drawing.Point(0, 136)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(176, 20)
+        Me.Label2.TabIndex = 316
+        Me.Label2.Text = "Hasta Fecha"
+        Me.Label2.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label1
+        '
+        Me.Label1.BackColor = System.Drawing.Color.Transparent
+        Me.Label1.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label1.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Label1.Location = New System.Drawing.Point(0, 112)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(176, 20)
+        Me.Label1.TabIndex = 315
+        Me.Label1.Text = "Desde Fecha"
+        Me.Label1.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'BottomRightColor
+        '
+        Me.BottomRightColor.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.BottomRightColor.Color = System.Drawing.SystemColors.Control
+        Me.BottomRightColor.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
+        Me.BottomRightColor.Location = New System.Drawing.Point(733, 275)
+        Me.BottomRightColor.Name = "BottomRightColor"
+        Me.BottomRightColor.Size = New System.Drawing.Size(12, 12)
+        Me.BottomRightColor.TabIndex = 298
+        Me.BottomRightColor.Text = "ColorPicker1"
+        Me.BottomRightColor.TextDisplayed = False
+        '
+        'TopLeftColor
+        '
+        Me.TopLeftColor.Color = System.Drawing.SystemColors.Control
+        Me.TopLeftColor.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
+        Me.TopLeftColor.ForeColor = System.Drawing.Color.Cyan
+        Me.TopLeftColor.Location = New System.Drawing.Point(0, 0)
+        Me.TopLeftColor.Name = "TopLeftColor"
+        Me.TopLeftColor.Size = New System.Drawing.Size(12, 12)
+        Me.TopLeftColor.TabIndex = 299
+        Me.TopLeftColor.Text = "ColorPicker1"
+        Me.TopLeftColor.TextDisplayed = False
+        '
+        'Label8
+        '
+        Me.Label8.BackColor = System.Drawing.Color.Transparent
+        Me.Label8.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label8.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Label8.Location = New System.Drawing.Point(336, 40)
+        Me.Label8.Name = "Label8"
+        Me.Label8.Size = New System.Drawing.Size(448, 20)
+        Me.Label8.TabIndex = 314
+        Me.Label8.Text = "Label8"
+        Me.Label8.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label7
+        '
+        Me.Label7.BackColor = System.Drawing.Color.Transparent
+        Me.Label7.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label7.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Label7.Location = New System.Drawing.Point(336, 16)
+        Me.Label7.Name = "Label7"
+        Me.Label7.Size = New System.Drawing.Size(448, 20)
+        Me.Label7.TabIndex = 313
+        Me.Label7.Text = "Label7"
+        Me.Label7.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label4
+        '
+        Me.Label4.BackColor = System.Drawing.Color.Transparent
+        Me.Label4.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label4.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Label4.Location = New System.Drawing.Point(0, 40)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(176, 20)
+        Me.Label4.TabIndex = 312
+        Me.Label4.Text = "Hasta Proveedor"
+        Me.Label4.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label3
+        '
+        Me.Label3.BackColor = System.Drawing.Color.Transparent
+        Me.Label3.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label3.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Label3.Location = New System.Drawing.Point(0, 16)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(176, 20)
+        Me.Label3.TabIndex = 311
+        Me.Label3.Text = "Desde Proveedor"
+        Me.Label3.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'RangoDocumentosPendientes
+        '
+        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
+        Me.ClientSize = New System.Drawing.Size(744, 286)
+        Me.Controls.Add(Me.CheckBox2)
+        Me.Controls.Add(Me.Fecha2)
+        Me.Controls.Add(Me.Fecha1)
+        Me.Controls.Add(Me.cmdLimpiar)
+        Me.Controls.Add(Me.cmdMostrar)
+        Me.Controls.Add(Me.Label19)
+        Me.Controls.Add(Me.Label24)
+        Me.Controls.Add(Me.Label25)
+        Me.Controls.Add(Me.Label26)
+        Me.Controls.Add(Me.TextBox10)
+        Me.Controls.Add(Me.TextBox11)
+        Me.Controls.Add(Me.TxtMoneda1)
+        Me.Controls.Add(Me.TextBox13)
+        Me.Controls.Add(Me.TextBox12)
+        Me.Controls.Add(Me.TextBox7)
+        Me.Controls.Add(Me.TextBox4)
+        Me.Controls.Add(Me.TextBox3)
+        Me.Controls.Add(Me.Label12)
+        Me.Controls.Add(Me.Label22)
+        Me.Controls.Add(Me.Label23)
+        Me.Controls.Add(Me.Label20)
+        Me.Controls.Add(Me.Label21)
+        Me.Controls.Add(Me.Label11)
+        Me.Controls.Add(Me.Label15)
+        Me.Controls.Add(Me.CheckedListBox1)
+        Me.Controls.Add(Me.Label2)
+        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.BottomRightColor)
+        Me.Controls.Add(Me.TopLeftColor)
+        Me.Controls.Add(Me.Label8)
+        Me.Controls.Add(Me.Label7)
+        Me.Controls.Add(Me.Label4)
+        Me.Controls.Add(Me.Label3)
+        Me.KeyPreview = True
+        Me.Name = "RangoDocumentosPendientes"
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "Documentos Pendientes de Pago"
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class
