@@ -325,6 +325,13 @@ Partial Public Class Funcion
 
     End Function
 
+    ''' <summary>
+    ''' Validar_Tabla without the company: the highest nombre_campo where campo_buscado equals the value.
+    ''' </summary>
+    Public Function Validar_Tabla(ByVal nombre_campo As String, ByVal nombre_tabla As String, ByVal campo_buscado As String, ByVal variable_ingresada As String) As Long
+        Return Validar_Tabla_Sin_Empresa(nombre_campo, nombre_tabla, campo_buscado, variable_ingresada)
+    End Function
+
     Public Function Validar_Tabla_Sin_Empresa(ByVal nombre_campo As String, ByVal nombre_tabla As String, ByVal campo_buscado As String, ByVal variable_ingresada As String) As Long
 
         ser = New BD.ABD

@@ -1,0 +1,18 @@
+Imports Xunit
+
+Public Class CadenasTests
+
+    <Fact>
+    Public Sub Reemplazar_cambia_la_coma_decimal_por_punto()
+        Assert.Equal("1250.75", Global.Funcion.Cadenas.Reemplazar("1250,75", ",", "."))
+        Assert.Equal("", Global.Funcion.Cadenas.Reemplazar(Nothing, ",", "."))
+    End Sub
+
+    <Fact>
+    Public Sub CountOccurrences_cuenta_las_comas()
+        Assert.Equal(0, Global.Funcion.Cadenas.CountOccurrences("1.250", ","))
+        Assert.Equal(2, Global.Funcion.Cadenas.CountOccurrences("1,2,3", ","))
+        Assert.Equal(0, Global.Funcion.Cadenas.CountOccurrences("", ","))
+    End Sub
+
+End Class
