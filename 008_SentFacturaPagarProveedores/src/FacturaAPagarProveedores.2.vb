@@ -5,14 +5,6 @@ Imports System.Data.SqlTypes
 Imports SentAuditoria
 Partial Public Class FacturaAPagarProveedores
 
-    Dim sentFuncion As Funcion.Funcion
-    Dim auditoria As SentAuditoria.Auditoria
-    Dim dtTarjeta As DataTable
-    Dim dtNotaCredito As DataTable
-    Dim dtRetencion As DataTable
-    Dim dtAcumulado As DataTable
-    Dim dtDatosCompra As DataTable
-
     Public Function DsRecorrerTarjeta(ByVal CodigoCompra As Long) As DataTable
 
         Dim conec As ABD = New ABD

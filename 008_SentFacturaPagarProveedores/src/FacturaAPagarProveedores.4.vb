@@ -1018,18 +1018,6 @@ Partial Public Class FacturaAPagarProveedores
     End Function
 
     ''' <summary>
-    ''' This sets the value when the command already has a parameter with this name, and adds the
-    ''' parameter otherwise. Loops can then reuse one command without adding the same name twice.
-    ''' </summary>
-    Private Shared Sub AsignarParametro(ByVal comando As SqlCommand, ByVal nombre As String, ByVal valor As Object)
-        If comando.Parameters.Contains(nombre) Then
-            comando.Parameters(nombre).Value = valor
-        Else
-            comando.Parameters.AddWithValue(nombre, valor)
-        End If
-    End Sub
-
-    ''' <summary>
     ''' This turns the "NULL" sentinel into DBNull.Value. Every other value, including an empty
     ''' string, passes through unchanged.
     ''' </summary>

@@ -10,12 +10,9 @@ Partial Public Class FacturaAPagarProveedores
     Private dr As SqlDataReader
     Private da As SqlDataAdapter
     Private cnn As SqlConnection
-    Private ser As BD.ABD
     Private ds As DataSet
     Private myTrans As SqlTransaction
     Private dtDetalle As DataTable
-    Private dtFormaPago As DataTable
-    Private dtCheque As DataTable
 
 #Region "Metodo de Recorrer Codigo"
     Public Function DsRecorrerCodigo(ByVal codigo_empresa As Long) As DataSet
