@@ -2,6 +2,14 @@ Imports System.Data.SqlClient
 Imports BD
 Imports SentAuditoria
 
+''' <summary>
+''' Data access for withholding vouchers (PAGORETENCION), their purchase detail rows
+''' (PAGORETENFACTURA) and their credit-note links (PAGORETENNC). Each write method opens its own
+''' connection and works under a named ReadCommitted transaction. Inside its Try it shows any error
+''' in a message box and returns 0 or False. The connection, transaction and lookup tables are held
+''' in fields, so one instance serves one call at a time. A caller keeping a returned table sees it
+''' refilled by the next call of the same method.
+''' </summary>
 Public Class RentencionNuevo
 
 #Region "Variables "
