@@ -2,28 +2,10 @@ Imports System.Data.SqlClient
 ''' <summary>
 ''' Data access for withholding receipts. cnn, cmd, myTrans, sql and the DataTables are instance
 ''' fields that every method overwrites, so one instance serves one call at a time.
+''' This piece holds the voucher logic that SentRetencionNuevo also carries (Insertar by timbrado,
+''' Anular, DatosCompra, ModificarNro, ModificarTimbrado); Retencion.vb holds the withholdings by type.
 ''' </summary>
-Public Class Retencion
-    Dim sql As String
-    Dim CodCompra As String
-    Dim ser As New BD.ABD
-    Dim sentFuncion As New Funcion.Funcion
-    Dim auditoria As New SentAuditoria.Auditoria
-    'Parametros
-    Dim cmd As SqlCommand
-    Dim ds As DataSet
-    Dim dr, dr1 As SqlDataReader
-    Dim da As SqlDataAdapter
-    Dim cnn, cnn1 As SqlConnection
-    Dim myTrans As SqlTransaction
-    Dim CodRetencion As Long
-    Dim CodAfectada As Long
-    Dim J As Integer
-
-    'Seteo de Moneda y Cotizaciones
-    Dim IMPFACTURA, IMPFACTURA1, SMONTO, SIMPORTE, SVALORIVA, SBASE, MCSTR As String
-    Dim MC, C1, C2 As Integer
-
+Partial Public Class Retencion
     ' Datagrid
     Dim dtCodigo As New DataTable("CODIGO")
     Dim dtDescripcion As New DataTable("DESCRIPCION")
@@ -773,6 +755,20 @@ Public Class Retencion
         da.Fill(ds)
         ser.Cerrar(cnn)
         Return ds
+    End Function
+
+    ''' <summary>
+    ''' Voids a voucher: ESTADO 1, its amounts zeroed, its purchase rows and the payment rows of the
+    ''' purchases that generated it removed. This piece carries the voucher logic of SentRetencionNuevo,
+    ''' and RentencionNuevo holds this method, so the call goes there.
+    ''' </summary>
+    Public Function AnularRetencion(ByVal codRetencion As Long, ByVal codSucursal As Long, ByVal codComprobante As Long, _
+    ByVal codProveedor As String, ByVal numero As String, ByVal fechaMovimiento As String, ByVal fechaProceso As String, _
+    ByVal codmoneda As Long, ByVal cotizacion1 As String, ByVal cotizacion2 As String, ByVal importe As String, _
+    ByVal codUsuario As Long, ByVal codEmpresa As Long) As Boolean
+        Dim sentRetencionNuevo As New SentRetencionNuevo.RentencionNuevo
+        Return sentRetencionNuevo.AnularRetencion(codRetencion, codSucursal, codComprobante, codProveedor, numero, _
+            fechaMovimiento, fechaProceso, codmoneda, cotizacion1, cotizacion2, importe, codUsuario, codEmpresa)
     End Function
 
     Public Function DatosCompra(ByVal codCompra As Long, ByVal codCuota As Long) As DataTable
