@@ -550,6 +550,31 @@ Public Class ordenpagoCOPIA
         Return dtDetalle
     End Function
 
+    ''' <summary>
+    ''' The purchases of an order (its ORDENPAGODETALLE lines) for frmCargarOrdenPago to choose
+    ''' from: CodCompra, Numero, FechaCompra, Total (the line's amount), NroCuota and Seleccionar
+    ''' (0, the unmarked checkbox). Nothing when the query fails.
+    ''' </summary>
+    Public Function GetComprasPorOrdenPago(ByVal NROORDEN As Long) As DataTable
+        Dim dt As New DataTable("COMPRAS")
+        cnn = ser.Abrir()
+        sql = "SELECT OD.CODCOMPRA AS CodCompra, RTRIM(C.NUMCOMPRA) AS Numero, C.FECHACOMPRA AS FechaCompra, " & vbCrLf & _
+              "ISNULL(OD.IMPORTE, 0) AS Total, OD.NROCUOTA AS NroCuota, 0 AS Seleccionar " & vbCrLf & _
+              "FROM ORDENPAGODETALLE OD INNER JOIN COMPRAS C ON C.CODCOMPRA = OD.CODCOMPRA " & vbCrLf & _
+              "WHERE OD.NROORDEN = @NROORDEN ORDER BY C.FECHACOMPRA, OD.CODCOMPRA, OD.NROCUOTA"
+        Try
+            cmd = New SqlCommand(sql, cnn)
+            cmd.Parameters.AddWithValue("@NROORDEN", NROORDEN)
+            da = New SqlDataAdapter(cmd)
+            da.Fill(dt)
+            Return dt
+        Catch ex As Exception
+            Return Nothing
+        Finally
+            ser.Cerrar(cnn)
+        End Try
+    End Function
+
 
 
 #Region "FUNCIONES PARA AUDITORIA"

@@ -144,6 +144,31 @@ Public Class Proveedor
         End Try
     End Function
 
+    ''' <summary>
+    ''' The quick entry (ProveedorRapido): code, names, DNI, RUC, address, phones and timbrado,
+    ''' saved through Insertar with no zone, accounts or identification type.
+    ''' </summary>
+    Public Function InsertarRapido(ByVal numproveedor As String, ByVal apellido As String, ByVal nombre As String,
+                                   ByVal dni As String, ByVal ruc As String, ByVal direccion As String,
+                                   ByVal telefono As String, ByVal celular As String,
+                                   ByVal codUsuario As Long, ByVal codEmpresa As Long, ByVal timbrado As String, ByVal validez As String) As Boolean
+        Return Insertar(numproveedor, apellido, nombre, dni, ruc, direccion, 0, telefono, celular, "", "", "", "", "",
+                        timbrado, validez, 0, "", codUsuario, codEmpresa, "", 0, "")
+    End Function
+
+    ''' <summary>
+    ''' The simple entry (ProveedorSimple): code, business name (APELLIDO), RUC, address, phone,
+    ''' timbrado and its validity, the supplier account and the second account (CODPLANCTAANTICIPO),
+    ''' saved through Insertar.
+    ''' </summary>
+    Public Function InsertarSimple(ByVal numproveedor As String, ByVal razonSocial As String, ByVal ruc As String,
+                                   ByVal direccion As String, ByVal telefono As String, ByVal timbrado As String,
+                                   ByVal validez As Date, ByVal codcuenta As Object, ByVal codcuenta2 As Object, ByVal exento As Integer,
+                                   ByVal codUsuario As Long, ByVal codEmpresa As Long) As Boolean
+        Return Insertar(numproveedor, razonSocial, "", "", ruc, direccion, 0, telefono, "", "", "", "", CStr(Val(codcuenta)), "",
+                        timbrado, validez.ToString("dd/MM/yyyy"), CByte(exento), "", codUsuario, codEmpresa, CStr(Val(codcuenta2)), 0, "")
+    End Function
+
 #End Region
 
 #Region "Modificar"
@@ -277,6 +302,127 @@ Public Class Proveedor
         Finally
             ser.Cerrar(sqlc)
         End Try
+    End Function
+
+#End Region
+
+#Region "Cuentas bancarias"
+
+    ' A supplier's bank accounts (CUENTABANCARIAPROVEEDOR), kept by ProveedorCuenta. The callers
+    ' give no user, so these writes have no audit entry.
+
+    Public Function InsertarDetCuenta(ByVal codBanco As Object, ByVal codProveedor As Object, ByVal numCuenta As String,
+                                      ByVal codMoneda As Object, ByVal porDefecto As Integer, ByVal codEmpresa As Long) As Boolean
+        sql = "INSERT INTO CUENTABANCARIAPROVEEDOR(CODBANCO, CODPROVEEDOR, NUMCUENTA, CODMONEDA, PORDEFECTO, CODEMPRESA) " &
+              "VALUES(@CODBANCO, @CODPROVEEDOR, @NUMCUENTA, @CODMONEDA, @PORDEFECTO, @CODEMPRESA)"
+        cmd.Parameters.AddWithValue("@CODBANCO", Val(codBanco))
+        cmd.Parameters.AddWithValue("@CODPROVEEDOR", Val(codProveedor))
+        cmd.Parameters.AddWithValue("@NUMCUENTA", If(numCuenta, "").Trim)
+        cmd.Parameters.AddWithValue("@CODMONEDA", Val(codMoneda))
+        cmd.Parameters.AddWithValue("@PORDEFECTO", porDefecto)
+        cmd.Parameters.AddWithValue("@CODEMPRESA", codEmpresa)
+        Return EjecutarDetCuenta("InsertarDetCuenta")
+    End Function
+
+    ''' <summary>The account found by its former bank, supplier and number takes the new values.</summary>
+    Public Function ModificarDetCuenta(ByVal codBanco As Object, ByVal codProveedor As Object, ByVal numCuenta As String,
+                                       ByVal codMoneda As Object, ByVal porDefecto As Integer, ByVal codEmpresa As Long,
+                                       ByVal codBancoAnterior As Long, ByVal codProveedorAnterior As Object, ByVal numCuentaAnterior As String) As Boolean
+        sql = "UPDATE CUENTABANCARIAPROVEEDOR SET CODBANCO = @CODBANCO, CODPROVEEDOR = @CODPROVEEDOR, NUMCUENTA = @NUMCUENTA, " &
+              "CODMONEDA = @CODMONEDA, PORDEFECTO = @PORDEFECTO " &
+              "WHERE CODBANCO = @CODBANCOANT AND CODPROVEEDOR = @CODPROVEEDORANT AND NUMCUENTA = @NUMCUENTAANT AND CODEMPRESA = @CODEMPRESA"
+        cmd.Parameters.AddWithValue("@CODBANCO", Val(codBanco))
+        cmd.Parameters.AddWithValue("@CODPROVEEDOR", Val(codProveedor))
+        cmd.Parameters.AddWithValue("@NUMCUENTA", If(numCuenta, "").Trim)
+        cmd.Parameters.AddWithValue("@CODMONEDA", Val(codMoneda))
+        cmd.Parameters.AddWithValue("@PORDEFECTO", porDefecto)
+        cmd.Parameters.AddWithValue("@CODBANCOANT", codBancoAnterior)
+        cmd.Parameters.AddWithValue("@CODPROVEEDORANT", Val(codProveedorAnterior))
+        cmd.Parameters.AddWithValue("@NUMCUENTAANT", If(numCuentaAnterior, "").Trim)
+        cmd.Parameters.AddWithValue("@CODEMPRESA", codEmpresa)
+        Return EjecutarDetCuenta("ModificarDetCuenta")
+    End Function
+
+    Public Function EliminarDetCuenta(ByVal codBanco As Object, ByVal codProveedor As Object, ByVal numCuenta As String, ByVal codEmpresa As Long) As Boolean
+        sql = "DELETE FROM CUENTABANCARIAPROVEEDOR " &
+              "WHERE CODBANCO = @CODBANCO AND CODPROVEEDOR = @CODPROVEEDOR AND NUMCUENTA = @NUMCUENTA AND CODEMPRESA = @CODEMPRESA"
+        cmd.Parameters.AddWithValue("@CODBANCO", Val(codBanco))
+        cmd.Parameters.AddWithValue("@CODPROVEEDOR", Val(codProveedor))
+        cmd.Parameters.AddWithValue("@NUMCUENTA", If(numCuenta, "").Trim)
+        cmd.Parameters.AddWithValue("@CODEMPRESA", codEmpresa)
+        Return EjecutarDetCuenta("EliminarDetCuenta")
+    End Function
+
+    ''' <summary>Runs the statement in sql with cmd's parameters in a transaction of that name; True when one row changed.</summary>
+    Private Function EjecutarDetCuenta(ByVal transaccion As String) As Boolean
+        Try
+            ser.Abrir(sqlc)
+            myTrans = sqlc.BeginTransaction(IsolationLevel.ReadCommitted, transaccion)
+            cmd.Connection = sqlc
+            cmd.Transaction = myTrans
+            cmd.CommandText = sql
+            If cmd.ExecuteNonQuery() <> 1 Then
+                myTrans.Rollback(transaccion)
+                Return False
+            End If
+            myTrans.Commit()
+            Return True
+        Catch ex As Exception
+            Try
+                If myTrans IsNot Nothing AndAlso myTrans.Connection IsNot Nothing Then myTrans.Rollback(transaccion)
+            Catch
+            End Try
+            Return False
+        Finally
+            cmd.Parameters.Clear()
+            ser.Cerrar(sqlc)
+        End Try
+    End Function
+
+    ''' <summary>The supplier's number and name (DESPROVEEDOR) for ProveedorCuenta's header.</summary>
+    Public Function DsRecorrerDescripcionCuenta(ByVal codProveedor As Object) As DataTable
+        Dim dt As New DataTable("DESCRIPCION")
+        ser.Abrir(sqlc)
+        sql = "SELECT CODPROVEEDOR, RTRIM(NUMPROVEEDOR) AS NUMPROVEEDOR, RTRIM(NOMBRE) + ' ' + RTRIM(APELLIDO) AS DESPROVEEDOR " &
+              "FROM PROVEEDOR WHERE CODPROVEEDOR = @CODPROVEEDOR"
+        Try
+            cmd.Connection = sqlc
+            cmd.CommandText = sql
+            cmd.Parameters.AddWithValue("@CODPROVEEDOR", Val(codProveedor))
+            da = New SqlDataAdapter(cmd)
+            da.Fill(dt)
+        Finally
+            cmd.Parameters.Clear()
+            ser.Cerrar(sqlc)
+        End Try
+        Return dt
+    End Function
+
+    ''' <summary>
+    ''' The supplier's accounts for ProveedorCuenta's grid, in its column order: bank code and
+    ''' name, account, currency code and name, and the default flag as "SI"/"NO". The table is
+    ''' named "Resultado", the grid style's MappingName.
+    ''' </summary>
+    Public Function CargarProveedorCuentaBancaria(ByVal codProveedor As Object, ByVal codEmpresa As Long) As DataTable
+        Dim dt As New DataTable("Resultado")
+        ser.Abrir(sqlc)
+        sql = "SELECT CB.CODBANCO, RTRIM(B.DESBANCO) AS DESBANCO, RTRIM(CB.NUMCUENTA) AS NUMCUENTA, CB.CODMONEDA, " &
+              "RTRIM(M.DESMONEDA) AS DESMONEDA, CASE WHEN CB.PORDEFECTO = 1 THEN 'SI' ELSE 'NO' END AS PORDEFECTO " &
+              "FROM CUENTABANCARIAPROVEEDOR CB LEFT OUTER JOIN BANCO B ON B.CODBANCO = CB.CODBANCO " &
+              "LEFT OUTER JOIN MONEDA M ON M.CODMONEDA = CB.CODMONEDA " &
+              "WHERE CB.CODPROVEEDOR = @CODPROVEEDOR AND CB.CODEMPRESA = @CODEMPRESA ORDER BY B.DESBANCO, CB.NUMCUENTA"
+        Try
+            cmd.Connection = sqlc
+            cmd.CommandText = sql
+            cmd.Parameters.AddWithValue("@CODPROVEEDOR", Val(codProveedor))
+            cmd.Parameters.AddWithValue("@CODEMPRESA", codEmpresa)
+            da = New SqlDataAdapter(cmd)
+            da.Fill(dt)
+        Finally
+            cmd.Parameters.Clear()
+            ser.Cerrar(sqlc)
+        End Try
+        Return dt
     End Function
 
 #End Region
