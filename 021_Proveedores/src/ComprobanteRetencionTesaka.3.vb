@@ -3,8 +3,6 @@ Partial Public Class ComprobanteRetencionTesaka
     Inherits System.Windows.Forms.Form
 
 #Region " Constantes y Variables Privadas "
-    Private sentFuncion As Funcion.Funcion
-    Private sentRetencion As SentRetencionNuevo.RentencionNuevo
 
 #End Region
 

@@ -1,8 +1,6 @@
 Partial Public Class ComprobanteRetencionTesaka
     Inherits System.Windows.Forms.Form
 
-    Private sentFuncion As Funcion.Funcion
-    Private sentRetencion As SentRetencionNuevo.RentencionNuevo
 
     Public Sub CargarDetalle()
         dtCompras.Rows.Clear()

@@ -9,9 +9,6 @@ Partial Public Class ComprobanteRetencionTesaka
     Dim decimales As Integer
     Dim candecimales As Integer
     'Variables del Form
-    Dim sentFuncion As Funcion.Funcion
-    Dim sentRetencion As SentRetencionNuevo.RentencionNuevo
-    Dim sentCompra As SentFacturaPagarProveedores.FacturaAPagarProveedores
     ''' <summary>
     ''' Decimal keeps money amounts exact in base ten, so sums of withheld amounts avoid binary
     ''' rounding such as 0.1 + 0.2 giving 0.30000000000000004.

@@ -5,17 +5,11 @@ Partial Public Class PlanillaFormaPagoFinal
 
 #Region " Declaraciones "
 
-    Private CodComprobanteRet As Long, NumComprobanteRet,
-    DesComprobanteRet, CodigoRet, NumeroRet,
-    FechaRet As String
+    Private CodComprobanteRet As Long
 
-    Private cotizacion1 As TxtMoneda.TxtMoneda,
-    cotizacion2 As TxtMoneda.TxtMoneda,
-    TxtImporteFormaPago As TxtMoneda.TxtMoneda,
-    TxtImporteIngresado As TxtMoneda.TxtMoneda
+    Private cotizacion1 As TxtMoneda.TxtMoneda
 
-    Private importeIngresado As Decimal, canDecimalesRedondeoFormaPago As Integer,
-    lineaPago As Integer, diferencia As Decimal, vuelto As Decimal
+    Private importeIngresado As Decimal
 
 #End Region
 

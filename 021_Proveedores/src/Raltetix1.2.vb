@@ -1,6 +1,6 @@
 Imports CrystalDecisions.Shared
 Imports System.Data.SqlClient
-Partial Public Class Raltetix1
+Partial Public Class Raltetix
     Inherits System.Windows.Forms.Form
 
     ''' <summary>

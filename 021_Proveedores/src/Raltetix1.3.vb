@@ -7,14 +7,14 @@ Imports CrystalDecisions.ReportSource
 Imports CrystalDecisions.Shared
 
 
-Partial Public Class Raltetix1
+Partial Public Class Raltetix
     Inherits System.Windows.Forms.Form
 
 #Region " Windows Form Designer generated code "
 
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Raltetix1))
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Raltetix))
         Me.BottomRightColor = New LaMarvin.Windows.Forms.ColorPicker
         Me.PanelDebitos = New System.Windows.Forms.Panel
         Me.CmdCargar2 = New cmdCargar.cmdCargar(Me.components)

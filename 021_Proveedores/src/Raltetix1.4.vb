@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Xml
 Imports CrystalDecisions.CrystalReports.Engine
 Imports CrystalDecisions.ReportSource
-Partial Public Class Raltetix1
+Partial Public Class Raltetix
     Inherits System.Windows.Forms.Form
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         ' Update and repaint

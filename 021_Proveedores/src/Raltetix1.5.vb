@@ -1,6 +1,6 @@
 Imports System.Data.SqlClient
 Imports Funcion.Funcion
-Partial Public Class Raltetix1
+Partial Public Class Raltetix
     Inherits System.Windows.Forms.Form
 
 

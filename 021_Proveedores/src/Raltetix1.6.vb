@@ -1,5 +1,5 @@
 Imports System.Data.SqlClient
-Partial Public Class Raltetix1
+Partial Public Class Raltetix
     Inherits System.Windows.Forms.Form
 
     Private Sub CargarFacturaAfectada()

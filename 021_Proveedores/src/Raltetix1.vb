@@ -1,4 +1,4 @@
-Partial Public Class Raltetix1
+Partial Public Class Raltetix
     Inherits System.Windows.Forms.Form
 
     Private sentFuncion As Funcion.Funcion

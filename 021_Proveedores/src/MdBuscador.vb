@@ -13,12 +13,6 @@ Public Module MdBuscador
     Public Campo4_clave As String = "0"
 
     ''' <summary>
-    ''' The company code the search adds to its filter (the callers' filters end in
-    ''' "CODEMPRESA = "). The program sets it once the user has entered a company.
-    ''' </summary>
-    Public Codigo_empresa_tablas As Long
-
-    ''' <summary>
     ''' Lists the rows of nombre_tabla (code, number, description and up to four more columns,
     ''' through Funcion.CargarBuscadorGrilla) and leaves the chosen one in the Campo* fields. The
     ''' 17th and 18th arguments (a fifth column and its title) and the 19th are accepted for the
@@ -41,9 +35,9 @@ Public Module MdBuscador
         Campo3_clave = "0"
         Campo4_clave = "0"
 
-        Dim datos As New Funcion
+        Dim datos As New Global.Funcion.Funcion
         Dim dt As DataTable = datos.CargarBuscadorGrilla(nombre_tabla, nombre_campo_codigo, nombre_campo_numcodigo, nombre_campo_descripcion, _
-                                                           CStr(Codigo_empresa_tablas), 0, If(sentencia_where, ""), If(group_by, ""), If(having, ""), If(orden_by, ""), _
+                                                           CStr(EmpCodigo), 0, If(sentencia_where, ""), If(group_by, ""), If(having, ""), If(orden_by, ""), _
                                                            If(opCampo1, ""), If(opCampo2, ""), If(opCampo3, ""), If(opCampo4, ""))
         If dt Is Nothing Then Exit Sub
 
