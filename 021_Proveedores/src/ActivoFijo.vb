@@ -54,6 +54,10 @@ Partial Public Class ActivoFijo
     Dim ann As New Funcion.Sistema
 
     Dim CargarDatos As Boolean = True
+    Dim ds As DataSet
+    Dim DsMover As DataSet
+    Dim codmoneda As String
+    Dim temp_Cuenta As String
 
     Public Sub New()
         MyBase.New()

@@ -200,11 +200,11 @@ Partial Public Class NotaCredito
         ' CargarDatos is a one-shot flag. The record set for the current company is reloaded only
         ' while the flag is set, and the flag is cleared afterwards so later calls skip the
         ' reload.
-        If NotaCredito.CargarDatos Then
+        If Me.CargarDatos Then
             dsRecorrer.Clear()
             dsRecorrer = sentNotaCredito.DsRecorrerCodigo(Principal.EmpCodigo)
             AsignarDataBinds(dsRecorrer)
-            NotaCredito.CargarDatos = False
+            Me.CargarDatos = False
         End If
     End Sub
 #End Region
@@ -312,7 +312,7 @@ Partial Public Class NotaCredito
         Me.TxtMoneda8.DataBindings.Clear()
         Me.TxtMoneda9.DataBindings.Clear()
 
-        NotaCredito.CargarFormaPago = 3
+        Me.CargarFormaPago = 3
 
         EstadoFactura = 0
         EstadoSaldo = 0
