@@ -342,7 +342,7 @@ Partial Public Class ComprobanteRetenTotal
                 TxtMoneda14.Text = tot1
 
                 ' TextoSQL is applied only when the text holds no comma.
-                If Funcion.Cadenas.CountOccurrences(TxtMoneda14.Text, ",") = 0 Then
+                If Global.Funcion.Cadenas.CountOccurrences(TxtMoneda14.Text, ",") = 0 Then
                     TxtMoneda14.TextoSQL(TxtMoneda14.Text)
                 End If
 
