@@ -1,7 +1,7 @@
 Imports Funcion.Funcion
 Imports System.Data.SqlClient
 
-Partial Public Class DebitosProveedoresFIFY
+Partial Public Class DebitosProveedores
     Inherits System.Windows.Forms.Form
 
 

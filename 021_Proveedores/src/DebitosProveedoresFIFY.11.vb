@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 Imports CrystalDecisions.CrystalReports.Engine
 Imports TxtMon
 Imports TextConta
-Partial Public Class DebitosProveedoresFIFY
+Partial Public Class DebitosProveedores
     Inherits System.Windows.Forms.Form
 
 

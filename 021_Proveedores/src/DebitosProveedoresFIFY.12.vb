@@ -2,7 +2,7 @@ Imports System.Data
 Imports System.Data.SqlClient
 
 
-Partial Public Class DebitosProveedoresFIFY
+Partial Public Class DebitosProveedores
     Inherits System.Windows.Forms.Form
 
     Private Sub TextBox13_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox13.KeyPress
@@ -88,6 +88,7 @@ Partial Public Class DebitosProveedoresFIFY
     End Sub
 
     Private Sub LinkLabel2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LinkLabel2.Click
+#If PANTALLA_ComprasFormaPagoCONRETENCION Then
 
         If TxtMoneda7.Text = "" Then
             TxtMoneda6.Focus()
@@ -138,6 +139,7 @@ Partial Public Class DebitosProveedoresFIFY
                 Me.cmdNuevo.Focus()
             End If
         End If
+#End If
     End Sub
 
     Private Sub MakeTableFormaPago()
@@ -365,6 +367,7 @@ Partial Public Class DebitosProveedoresFIFY
 
 
     Private Sub LinkLabel1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LinkLabel1.Click
+#If PANTALLA_ComprasTipoGasto Then
 
         Dim tasaComprasTipoGasto As New ComprasTipoGasto
         tasaComprasTipoGasto.canDecimales = candecimales
@@ -405,6 +408,7 @@ Partial Public Class DebitosProveedoresFIFY
             Me.cmdNuevo.Focus()
         End If
 
+#End If
     End Sub
 
     Private Sub TextBox7_KeyDown1(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox7.KeyDown

@@ -1,6 +1,6 @@
 Imports Funcion.Funcion
 
-Partial Public Class DebitosProveedoresFIFY
+Partial Public Class DebitosProveedores
     Inherits System.Windows.Forms.Form
 
 

@@ -1,10 +1,10 @@
-Partial Public Class DebitosProveedoresFIFY
+Partial Public Class DebitosProveedores
     Inherits System.Windows.Forms.Form
 #Region " Código generado por el Diseñador de Windows Forms "
 
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
-        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(DebitosProveedoresFIFY))
+        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(DebitosProveedores))
         Me.TextBox2 = New System.Windows.Forms.TextBox
         Me.TextBox3 = New System.Windows.Forms.TextBox
         Me.TextBox5 = New System.Windows.Forms.TextBox

@@ -3,7 +3,7 @@ Imports System
 Imports CrystalDecisions.CrystalReports.Engine
 Imports CrystalDecisions.ReportSource
 Imports CrystalDecisions.[Shared]
-Partial Public Class DebitosProveedoresFIFY
+Partial Public Class DebitosProveedores
 
     Inherits System.Windows.Forms.Form
 

@@ -1,6 +1,6 @@
 Imports System.Data.SqlClient
 
-Partial Public Class DebitosProveedoresFIFY
+Partial Public Class DebitosProveedores
     Inherits System.Windows.Forms.Form
 
     ''' <summary>

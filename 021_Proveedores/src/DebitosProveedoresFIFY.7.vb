@@ -5,7 +5,7 @@ Imports Funcion.ICAO
 
 
 
-Partial Public Class DebitosProveedoresFIFY
+Partial Public Class DebitosProveedores
     Inherits System.Windows.Forms.Form
 
 #Region " Windows Form Designer generated code "

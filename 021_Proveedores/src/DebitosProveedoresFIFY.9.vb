@@ -4,7 +4,7 @@ Imports TextConta.My.Resources
 Imports CrystalDecisions.CrystalReports.Engine
 Imports CrystalDecisions.Shared
 Imports System.Math
-Partial Public Class DebitosProveedoresFIFY
+Partial Public Class DebitosProveedores
     Inherits System.Windows.Forms.Form
 
     Private Sub TxtMoneda8_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtMoneda8.KeyPress

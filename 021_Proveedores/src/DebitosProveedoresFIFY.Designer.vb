@@ -1,4 +1,4 @@
-Partial Class DebitosProveedoresFIFY
+Partial Class DebitosProveedores
     Inherits System.Windows.Forms.Form
 
     Friend WithEvents TextBox7 As System.Windows.Forms.TextBox

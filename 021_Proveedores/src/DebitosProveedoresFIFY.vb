@@ -1,6 +1,6 @@
 Imports System.ComponentModel
 
-Partial Public Class DebitosProveedoresFIFY
+Partial Public Class DebitosProveedores
     Inherits System.Windows.Forms.Form
 
 #Region " Windows Form Designer generated code "
@@ -163,7 +163,7 @@ Partial Public Class DebitosProveedoresFIFY
     ''' </summary>
     Private sentFuncion As New Funcion.Funcion()
     Private sentfuncion2 As New Funcion.Cadenas
-    Private sentDebitosProveedores As New SentFacturaAPagar.FacturaAPagar
+    Private sentDebitosProveedores As New SentFacturaPagarProveedores.FacturaAPagarProveedores
     ''' <summary>
     ''' Declared without As, so the field is typed Object and every member call on it is late-bound.
     ''' This compiles only with Option Strict Off.

@@ -1,6 +1,6 @@
 Imports Proveedores.Funcion
 
-Partial Public Class DebitosProveedoresFIFY
+Partial Public Class DebitosProveedores
     Inherits System.Windows.Forms.Form
 
 #Region " Talrivo_Rutinas_Armadas "
