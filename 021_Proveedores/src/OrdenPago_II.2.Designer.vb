@@ -1,4 +1,4 @@
-Partial Class OrdenPago_II
+Partial Class OrdenPago
     Inherits System.Windows.Forms.Form
 
     'NOTA: el Diseñador de Windows Forms necesita el siguiente procedimiento
@@ -7,7 +7,7 @@ Partial Class OrdenPago_II
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
-        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(OrdenPago_II))
+        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(OrdenPago))
         Me.WinPopup1 = New WinPopup.WinPopup()
         Me.Fecha2 = New Fecha.Fecha()
         Me.TextBox10 = New System.Windows.Forms.TextBox()

@@ -5,7 +5,7 @@ Imports CrystalDecisions.Shared
 Imports System.Drawing.Printing
 
 
-Partial Public Class OrdenPago_II
+Partial Public Class OrdenPago
     Inherits System.Windows.Forms.Form
 
 #Region " Windows Form Designer generated code "

@@ -1,4 +1,4 @@
-Partial Public Class OrdenPago_II
+Partial Public Class OrdenPago
     Inherits System.Windows.Forms.Form
 
     Public Sub Buscar()

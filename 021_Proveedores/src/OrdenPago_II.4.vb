@@ -4,7 +4,7 @@ Imports BD.Datos
 Imports CrystalDecisions.CrystalReports.Engine
 Imports CrystalDecisions.Shared
 
-Partial Public Class OrdenPago_II
+Partial Public Class OrdenPago
     Inherits System.Windows.Forms.Form
     Private Sub TextBox17_Validated(sender As Object, e As System.EventArgs) Handles TextBox17.Validated
         Dim A As New Label

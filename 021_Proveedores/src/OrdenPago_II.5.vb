@@ -1,4 +1,4 @@
-Partial Public Class OrdenPago_II
+Partial Public Class OrdenPago
     Inherits System.Windows.Forms.Form
 
     Private Sub rbCotizacion1Compra_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbCotizacion1Compra.CheckedChanged

@@ -1,4 +1,4 @@
-Partial Class OrdenPago_II
+Partial Class OrdenPago
     Inherits System.Windows.Forms.Form
 
     Friend WithEvents TextBox18 As System.Windows.Forms.TextBox

@@ -1,6 +1,6 @@
 Imports System.Data.SqlClient
 
-Partial Public Class OrdenPago_II
+Partial Public Class OrdenPago
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
