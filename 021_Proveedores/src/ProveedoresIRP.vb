@@ -7,6 +7,8 @@ Public Class ProveedoresIRP
     Dim canDecimales As Int32
 
     Dim informes As New SentInformes.Informes
+    Dim Ver As VerInformes
+    Dim reporte As Reportes.InfAnualSet
     Dim Tipo As Integer = 0
 
     Dim dt As DataTable
@@ -205,7 +207,7 @@ Public Class ProveedoresIRP
         End Try
         Path += "\DsBalance.xsd"
         ' The period is passed as FechaCadena here, while cargarDatos uses Text.
-        reporte.SetDataSource(informe.InfProveedoresIRP(Path, dt, Me.Fecha1.FechaCadena, Me.Fecha2.FechaCadena, EmpCodigo))
+        reporte.SetDataSource(informes.InfProveedoresIRP(Path, dt, Me.Fecha1.FechaCadena, Me.Fecha2.FechaCadena, EmpCodigo))
         Ver.MyCrystalReportViewer1.DisplayGroupTree = False
         Ver.MyCrystalReportViewer1.ReportSource = reporte
         Ver.WindowState = System.Windows.Forms.FormWindowState.Maximized
