@@ -1,7 +1,7 @@
 ' The pieces of Raltetix_hasta_29112021_EB_bkp (a dated copy of the screen Raltetix) that no other
 ' piece held: its constructor, the cash box of a payment line, and the methods it calls as Raltetix has them.
 
-' The methods Raltetix_hasta_29112021_EB_bkp calls that no piece of it held, as Raltetix (the form it was cloned from) has them.
+Imports System.Data.SqlClient
 Partial Public Class Raltetix_hasta_29112021_EB_bkp
     Inherits System.Windows.Forms.Form
 
