@@ -1130,6 +1130,9 @@ Partial Class DebitosPlanilla
         MyBase.Dispose(disposing)
     End Sub
 
+    ''' <summary>Which buttons the screen removes (0 keeps them), as Agenda has it; the menu sets it.</summary>
+    Public CondicionNuevo As Long = 0
+
     ' The designer's declarations of what InitializeComponent creates, which no piece held.
     Private components As System.ComponentModel.IContainer
     Friend WithEvents Fecha1 As Fecha.Fecha

@@ -1,6 +1,7 @@
 Partial Public Class MDIPROVEEDORES2
     Inherits MetroFramework.Forms.MetroForm
 
+#If PANTALLA_RangoFacturasTipoGastoCaja Then
     ''' <summary>
     ''' Each report handler in this class follows one order: set ModuloCodigo, run the entry check,
     ''' open the form, then run the report permission check on that form.
@@ -23,7 +24,9 @@ Partial Public Class MDIPROVEEDORES2
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
         End If
     End Sub
+#End If
 
+#If PANTALLA_RangoFacturasAPagar Then
     Private Sub APagarPorFechaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles APagarPorFechaToolStripMenuItem.Click
         Dim frm As New RangoFacturasAPagar
         ModuloCodigo = "Facturas a Pagar por Fecha"
@@ -37,7 +40,9 @@ Partial Public Class MDIPROVEEDORES2
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
         End If
     End Sub
+#End If
 
+#If PANTALLA_RangoAntiguedadSaldoProveedor Then
     Private Sub AntiguedadDeSaldosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AntiguedadDeSaldosToolStripMenuItem.Click
         Dim frm As New RangoAntiguedadSaldoProveedor
         ModuloCodigo = "RangoAntiguedadSaldoProveedor"
@@ -51,7 +56,9 @@ Partial Public Class MDIPROVEEDORES2
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
         End If
     End Sub
+#End If
 
+#If PANTALLA_RangoDocumentosPendientes Then
     Private Sub PendientesDePagoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PendientesDePagoToolStripMenuItem.Click
         Dim frm As New RangoDocumentosPendientes
         ModuloCodigo = "Facturas Pendientes de Pago"
@@ -65,7 +72,9 @@ Partial Public Class MDIPROVEEDORES2
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
         End If
     End Sub
+#End If
 
+#If PANTALLA_RangoFacturaCreditoProveedor Then
     Private Sub FacturasACréditoDeProveedoresToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles FacturasACréditoDeProveedoresToolStripMenuItem.Click
         Dim frm As New RangoFacturaCreditoProveedor
         ModuloCodigo = "RangoFacturaCreditoProveedor"
@@ -79,7 +88,9 @@ Partial Public Class MDIPROVEEDORES2
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
         End If
     End Sub
+#End If
 
+#If PANTALLA_RangoRetenciones Then
     Private Sub PorFechaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PorFechaToolStripMenuItem.Click
         Dim frm As New RangoRetenciones
         ' Level 1 users skip both checks. ModuloCodigo is not assigned on that path, so it keeps
@@ -101,6 +112,7 @@ Partial Public Class MDIPROVEEDORES2
             Me.AbreForm(frm)
         End If
     End Sub
+#End If
 
     Private Sub PorProveedorToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PorProveedorToolStripMenuItem.Click
         Dim frm As New ORDENPAGOPORFECHA
@@ -116,6 +128,7 @@ Partial Public Class MDIPROVEEDORES2
         End If
     End Sub
 
+#If PANTALLA_RangoOrdenPagosCheque Then
     Private Sub PorChequeToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PorChequeToolStripMenuItem.Click
         Dim frm As New RangoOrdenPagosCheque
         ModuloCodigo = "Orden de Pago por Cheque"
@@ -129,7 +142,9 @@ Partial Public Class MDIPROVEEDORES2
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
         End If
     End Sub
+#End If
 
+#If PANTALLA_RangoOrdenPagoPendientes Then
     Private Sub PendientesDePagoToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles PendientesDePagoToolStripMenuItem1.Click
         Dim frm As New RangoOrdenPagoPendientes
         ModuloCodigo = "Orden de Pago Pendiente"
@@ -143,7 +158,9 @@ Partial Public Class MDIPROVEEDORES2
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
         End If
     End Sub
+#End If
 
+#If PANTALLA_RangoPagoFecha Then
     Private Sub ResumenPorFechaToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles ResumenPorFechaToolStripMenuItem1.Click
         Dim frm As New RangoPagoFecha
         ModuloCodigo = "Resumen de Pagos por Fecha"
@@ -157,7 +174,9 @@ Partial Public Class MDIPROVEEDORES2
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
         End If
     End Sub
+#End If
 
+#If PANTALLA_RangoPagosRealizados Then
     Private Sub PorFormaDePagoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PorFormaDePagoToolStripMenuItem.Click
         Dim frm As New RangoPagosRealizados
         ModuloCodigo = "Pagos por Forma de Pago"
@@ -171,7 +190,9 @@ Partial Public Class MDIPROVEEDORES2
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
         End If
     End Sub
+#End If
 
+#If PANTALLA_RangoNotaCredito Then
     Private Sub NotaDeCréditoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles NotaDeCréditoToolStripMenuItem.Click
         Dim frm As New RangoNotaCredito
         ModuloCodigo = "Pagos con Nota de Crédito"
@@ -185,7 +206,9 @@ Partial Public Class MDIPROVEEDORES2
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
         End If
     End Sub
+#End If
 
+#If PANTALLA_RangoAcumuladosCompPagos Then
     Private Sub AcumuladoDeComprasYPagosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AcumuladoDeComprasYPagosToolStripMenuItem.Click
         Dim frm As New RangoAcumuladosCompPagos
         ModuloCodigo = "Acumulado de Compras y Pagos"
@@ -199,7 +222,9 @@ Partial Public Class MDIPROVEEDORES2
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
         End If
     End Sub
+#End If
 
+#If PANTALLA_RangoPagoAdelantadoNoAplicados Then
     Private Sub AnticiposPendientesDeAplicaciónToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AnticiposPendientesDeAplicaciónToolStripMenuItem.Click
         Dim frm As New RangoPagoAdelantadoNoAplicados
         ModuloCodigo = "Anticipos pendientes de Aplicación"
@@ -213,7 +238,9 @@ Partial Public Class MDIPROVEEDORES2
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
         End If
     End Sub
+#End If
 
+#If PANTALLA_RangoCobroClienteDifCam Then
     Private Sub DiferenciaDeCambioToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DiferenciaDeCambioToolStripMenuItem.Click
         Dim frm As New RangoCobroClienteDifCam
         ModuloCodigo = "Pagos con Diferencia de Cambio"
@@ -227,7 +254,9 @@ Partial Public Class MDIPROVEEDORES2
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
         End If
     End Sub
+#End If
 
+#If PANTALLA_RangoRendicionPagos Then
     Private Sub RendiciónDePagosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RendiciónDePagosToolStripMenuItem.Click
         Dim frm As New RangoRendicionPagos
         ' The permission checks for this item use the module name given here, not the form's class
@@ -243,7 +272,9 @@ Partial Public Class MDIPROVEEDORES2
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
         End If
     End Sub
+#End If
 
+#If PANTALLA_RangoChequeEmitidoProv Then
     Private Sub PorFechaToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles PorFechaToolStripMenuItem1.Click
         Dim frm As New RangoChequeEmitidoProv
         ModuloCodigo = "Listado de Cheques Emitidos"
@@ -257,7 +288,9 @@ Partial Public Class MDIPROVEEDORES2
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
         End If
     End Sub
+#End If
 
+#If PANTALLA_RangoExtractoCuentasProveedor Then
     Private Sub PorProveedorToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles PorProveedorToolStripMenuItem1.Click
         Dim frm As New RangoExtractoCuentasProveedor
         ModuloCodigo = "RangoExtractoCuentasProveedor"
@@ -271,7 +304,9 @@ Partial Public Class MDIPROVEEDORES2
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
         End If
     End Sub
+#End If
 
+#If PANTALLA_ResumenSaldoProveedores Then
     Private Sub ResumenPorProveedorToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ResumenPorProveedorToolStripMenuItem.Click
         Dim frm As New ResumenSaldoProveedores
         ModuloCodigo = "ResumenSaldoProveedores"
@@ -285,6 +320,7 @@ Partial Public Class MDIPROVEEDORES2
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
         End If
     End Sub
+#End If
 
     ''' <summary>
     ''' Without a Handles clause this runs only when attached with AddHandler or called directly.
@@ -297,6 +333,7 @@ Partial Public Class MDIPROVEEDORES2
     End Sub
 
 
+#If PANTALLA_Configuracion Then
     Private Sub SistemaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SistemaToolStripMenuItem.Click
         Dim frm As New Configuracion
         ModuloCodigo = "Configuracion"
@@ -309,7 +346,9 @@ Partial Public Class MDIPROVEEDORES2
         ' check follows.
         frm.ShowDialog()
     End Sub
+#End If
 
+#If PANTALLA_ProveedoresConfig Then
     Private Sub ProveedoresToolStripMenuItem2_Click(sender As Object, e As EventArgs) Handles ProveedoresToolStripMenuItem2.Click
         Dim frm As New ProveedoresConfig
         ModuloCodigo = "Configuración Proveedores"
@@ -322,6 +361,7 @@ Partial Public Class MDIPROVEEDORES2
         ' leaves the configuration window.
         frm.ShowDialog()
     End Sub
+#End If
 
     ''' <summary>
     ''' Asks for the branch number, keeps it in SucursalTimbrado and writes it to ElriVo.xml.

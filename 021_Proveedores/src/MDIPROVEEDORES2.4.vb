@@ -46,10 +46,12 @@ Partial Public Class MDIPROVEEDORES2
     End Sub
 
 
+#If PANTALLA_Madre Then
     Private Sub MadreToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MadreToolStripMenuItem.Click
         Dim oForm As New Madre
         AbreForm(oForm)
     End Sub
+#End If
 
 
     Private Sub MódulosToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MódulosToolStripMenuItem.Click
@@ -119,6 +121,7 @@ Partial Public Class MDIPROVEEDORES2
         End If
     End Sub
 
+#If PANTALLA_frmGeneraRetencionTesaka Then
     Private Sub GeneracionMasivaTesakaTXTToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GeneracionMasivaTesakaTXTToolStripMenuItem.Click
         Dim ofrmGeneraRetencionTesaka As New frmGeneraRetencionTesaka
         Principal.ModuloCodigo = "Retencion"
@@ -128,5 +131,6 @@ Partial Public Class MDIPROVEEDORES2
             AbreForm(ofrmGeneraRetencionTesaka)
         End If
     End Sub
+#End If
 
 End Class

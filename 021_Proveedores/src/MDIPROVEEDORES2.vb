@@ -40,6 +40,7 @@ Partial Public Class MDIPROVEEDORES2
         Me.MetroLabel1.Text = "Elrivo - Proveedores - Versión: " & CDate(System.IO.File.GetLastWriteTime(Application.ExecutablePath))
     End Sub
 
+#If PANTALLA_Proveedor Then
     ''' <summary>
     ''' Every menu handler follows the same order: set ModuloCodigo, check menu access, open the
     ''' form, then apply button permissions to it.
@@ -66,8 +67,10 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
+#End If
 
 #Region "MENU ARCHIVOS"
+#If PANTALLA_Banco Then
     ''' <summary>
     ''' Uses the same steps as the suppliers handler, for the banks screen.
     ''' </summary>
@@ -83,6 +86,8 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
+#End If
+#If PANTALLA_Pais Then
     Private Sub PaísToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PaísToolStripMenuItem.Click
         Dim Op As New Pais
         ModuloCodigo = "Pais"
@@ -95,6 +100,8 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
+#End If
+#If PANTALLA_Departamento Then
     Private Sub DepartamentoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DepartamentoToolStripMenuItem.Click
         Dim Op As New Departamento
         ModuloCodigo = "Departamento"
@@ -107,6 +114,8 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
+#End If
+#If PANTALLA_Ciudad Then
     Private Sub CiudadToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CiudadToolStripMenuItem.Click
         Dim Op As New Ciudad
         ModuloCodigo = "Ciudad"
@@ -119,6 +128,8 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
+#End If
+#If PANTALLA_Zona Then
     Private Sub ZonaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZonaToolStripMenuItem.Click
         Dim Op As New Zona
         ModuloCodigo = "Zona"
@@ -131,6 +142,8 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
+#End If
+#If PANTALLA_Sucursal Then
     Private Sub SucursalToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SucursalToolStripMenuItem.Click
         Dim Op As New Sucursal
         ModuloCodigo = "Sucursal"
@@ -143,7 +156,9 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
+#End If
 
+#If PANTALLA_Concepto Then
     Private Sub ConceptosDeNotasDeCréditoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ConceptosDeNotasDeCréditoToolStripMenuItem.Click
         Dim Op As New Concepto
         ' This module key contains spaces, unlike the one-word keys used by the other screens.
@@ -159,6 +174,8 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
+#End If
+#If PANTALLA_Iva Then
     Private Sub IvaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IvaToolStripMenuItem.Click
         Dim Op As New Iva
         ModuloCodigo  = "Iva"
@@ -171,7 +188,9 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
+#End If
 
+#If PANTALLA_Responsable Then
     Private Sub ResponsableToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResponsableToolStripMenuItem.Click
         Dim Op As New Responsable
         ModuloCodigo  = "Responsable"
@@ -184,6 +203,7 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
+#End If
 
 #End Region
 End Class

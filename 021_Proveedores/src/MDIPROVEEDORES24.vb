@@ -55,6 +55,7 @@ Partial Public Class MDIPROVEEDORES2
         End If
     End Sub
 
+#If PANTALLA_RaltetixPlanilla Then
     Private Sub PagoDePlanillaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PagoDePlanillaToolStripMenuItem.Click
         ' This button is created here and never placed on a form. It fills the cmdModificar slot
         ' of the permission call, so whatever that call sets on it has no visible effect.
@@ -78,6 +79,7 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
+#End If
 
     Private Sub PagosToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PagosToolStripMenuItem.Click
         Dim PASalir As New Raltetix
@@ -103,6 +105,7 @@ Partial Public Class MDIPROVEEDORES2
 
     End Sub
 
+#If PANTALLA_AplicacionPagoAvance Then
     Private Sub AplicarPagosEnAvanceToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AplicarPagosEnAvanceToolStripMenuItem.Click
         Dim Salirf As New AplicacionPagoAvance
 
@@ -122,7 +125,9 @@ Partial Public Class MDIPROVEEDORES2
             Salirf.ShowDialog()
         End If
     End Sub
+#End If
 
+#If PANTALLA_PagoAutomaticoProveedor Then
     Private Sub PagosAutomáticosToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PagosAutomáticosToolStripMenuItem.Click
         Dim Salirf As New PagoAutomaticoProveedor
 
@@ -142,6 +147,7 @@ Partial Public Class MDIPROVEEDORES2
             Salirf.ShowDialog()
         End If
     End Sub
+#End If
 
     Private Sub RetenciónToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RetenciónToolStripMenuItem.Click
         Dim Salirf As New ComprobanteRetencion
@@ -168,6 +174,7 @@ Partial Public Class MDIPROVEEDORES2
 
     End Sub
 
+#If PANTALLA_RangodeComprobantes Then
     Private Sub RangoDeComprobanteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RangoDeComprobanteToolStripMenuItem.Click
         Dim Salirf As New RangodeComprobantes
 
@@ -188,7 +195,9 @@ Partial Public Class MDIPROVEEDORES2
 
         End If
     End Sub
+#End If
 
+#If PANTALLA_RangoMonedaCotizacion Then
     Private Sub CotizaciónDeMonedasToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CotizaciónDeMonedasToolStripMenuItem1.Click
         Dim Salir As New RangoMonedaCotizacion
 
@@ -207,7 +216,9 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
+#End If
 
+#If PANTALLA_RangoProveedores Then
     Private Sub ProveedoresToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ProveedoresToolStripMenuItem1.Click
         Dim Salir As New RangoProveedores
 
@@ -226,7 +237,9 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
+#End If
 
+#If PANTALLA_RangoResumenFacturas Then
     Private Sub ResumenPorFechaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResumenPorFechaToolStripMenuItem.Click
         Dim Salir As New RangoResumenFacturas
 
@@ -245,7 +258,9 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
+#End If
 
+#If PANTALLA_RangoResumenIVA Then
     Private Sub ResumenDeIvaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResumenDeIvaToolStripMenuItem.Click
         Dim Salir As New RangoResumenIVA
 
@@ -264,7 +279,9 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
+#End If
 
+#If PANTALLA_RangoFacturasTipoGasto Then
     Private Sub ResumenPorTipoDeGastoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResumenPorTipoDeGastoToolStripMenuItem.Click
         Dim Salir As New RangoFacturasTipoGasto
 
@@ -284,7 +301,9 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
+#End If
 
+#If PANTALLA_ControlCargaComprasFormaPago Then
     Private Sub ControlDeFormaDePagoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ControlDeFormaDePagoToolStripMenuItem.Click
         Dim Salir As New ControlCargaComprasFormaPago
 
@@ -303,5 +322,6 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
+#End If
 
 End Class

@@ -51,6 +51,7 @@ Partial Public Class MDIProveedores
         End If
     End Sub
 
+#If PANTALLA_PagoAutomaticoProveedor Then
     Private Sub PagosAutomaticosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PagosAutomaticosToolStripMenuItem.Click
         Dim PagosAutomaticosProveedor As New PagoAutomaticoProveedor
         ModuloCodigo = "PagoAutomaticoProveedor"
@@ -63,7 +64,9 @@ Partial Public Class MDIProveedores
             PagosAutomaticosProveedor.ShowDialog()
         End If
     End Sub
+#End If
 
+#If PANTALLA_Banco Then
     Private Sub BancosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles BancosToolStripMenuItem.Click
         Dim Bancos As New Banco
         ModuloCodigo = "Banco"
@@ -81,7 +84,9 @@ Partial Public Class MDIProveedores
             End If
         End If
     End Sub
+#End If
 
+#If PANTALLA_AplicacionPagoAvance Then
     Private Sub AplicarPagosEnAvanceToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AplicarPagosEnAvanceToolStripMenuItem.Click
         Dim AplicarPagosEnAvance As New AplicacionPagoAvance
         ModuloCodigo = "AplicacionPagoAvance"
@@ -96,7 +101,9 @@ Partial Public Class MDIProveedores
             AplicarPagosEnAvance.ShowDialog()
         End If
     End Sub
+#End If
 
+#If PANTALLA_RangoFacturasAPagar Then
     Private Sub APagarPorFechaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles APagarPorFechaToolStripMenuItem.Click
         Dim APAgarXFecha As New RangoFacturasAPagar
         ModuloCodigo = "Facturas a Pagar por Fecha"
@@ -111,7 +118,9 @@ Partial Public Class MDIProveedores
             End If
         End If
     End Sub
+#End If
 
+#If PANTALLA_RangoDocumentosPendientes Then
     Private Sub PendienteDePagoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PendienteDePagoToolStripMenuItem.Click
         Dim PendienteDePago As New RangoDocumentosPendientes
         ModuloCodigo = "Facturas Pendientes de Pago"
@@ -124,7 +133,9 @@ Partial Public Class MDIProveedores
             End If
         End If
     End Sub
+#End If
 
+#If PANTALLA_RangoPagoFecha Then
     Private Sub ResumenPorFechaToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles ResumenPorFechaToolStripMenuItem1.Click
         Dim RXFecha As New RangoPagoFecha
         ModuloCodigo = "Resumen de Pagos por Fecha"
@@ -137,7 +148,9 @@ Partial Public Class MDIProveedores
             End If
         End If
     End Sub
+#End If
 
+#If PANTALLA_RangoPagosRealizados Then
     Private Sub PorFormaDePagoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PorFormaDePagoToolStripMenuItem.Click
         Dim PagosXFormas As New RangoPagosRealizados
         ModuloCodigo = "Pagos por Forma de Pago"
@@ -150,7 +163,9 @@ Partial Public Class MDIProveedores
             End If
         End If
     End Sub
+#End If
 
+#If PANTALLA_RangoChequeEmitidoProv Then
     Private Sub PorFechaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PorFechaToolStripMenuItem.Click
         Dim ListadoDeChequesEmitidosPorFecha As New RangoChequeEmitidoProv
         ModuloCodigo = "Listado de Cheques Emitidos"
@@ -163,7 +178,9 @@ Partial Public Class MDIProveedores
             End If
         End If
     End Sub
+#End If
 
+#If PANTALLA_RangoExtractoCuentasProveedor Then
     Private Sub PorProveedorToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles PorProveedorToolStripMenuItem1.Click
         Dim PorProveedor As New RangoExtractoCuentasProveedor
         ModuloCodigo = "RangoExtractoCuentasProveedor"
@@ -176,7 +193,9 @@ Partial Public Class MDIProveedores
             End If
         End If
     End Sub
+#End If
 
+#If PANTALLA_RangoProveedores Then
     Private Sub ProveedoresToolStripMenuItem2_Click(sender As Object, e As EventArgs) Handles ProveedoresToolStripMenuItem2.Click
         Dim Proveedor As New RangoProveedores
         ModuloCodigo = "RangoProveedores"
@@ -189,6 +208,7 @@ Partial Public Class MDIProveedores
             End If
         End If
     End Sub
+#End If
 
     Private Sub OrdenDePagoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles OrdenDePagoToolStripMenuItem.Click
         Dim OrdenesPago As New OrdenPago
@@ -205,6 +225,7 @@ Partial Public Class MDIProveedores
         End If
     End Sub
 
+#If PANTALLA_Cotizacion Then
     Private Sub CotizaciónDeMonedasToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles CotizaciónDeMonedasToolStripMenuItem1.Click
         Dim Cotizacioncitas As New Cotizacion
         ' Button1 and Button2 are new buttons that are never added to any form. They fill the new
@@ -226,7 +247,9 @@ Partial Public Class MDIProveedores
 
         End If
     End Sub
+#End If
 
+#If PANTALLA_ResumenSaldoProveedores Then
     Private Sub ResumenPorProveedorToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ResumenPorProveedorToolStripMenuItem.Click
         Dim ResumenSalProv As New ResumenSaldoProveedores
         ModuloCodigo = "ResumenSaldoProveedores"
@@ -239,6 +262,8 @@ Partial Public Class MDIProveedores
             End If
         End If
     End Sub
+#End If
+#If PANTALLA_RangoMovimientosRegistradosProveedor Then
     Private Sub MenuItem59_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim RangoMovRegistradosProv As New RangoMovimientosRegistradosProveedor
         ModuloCodigo = "RangoMovimientosRegistradosProveedor"
@@ -251,6 +276,7 @@ Partial Public Class MDIProveedores
             End If
         End If
     End Sub
+#End If
 
     Private Sub PorProveedorToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PorProveedorToolStripMenuItem.Click
         Dim XPROVEEDORPORFECHA As New ORDENPAGOPORFECHA
@@ -265,6 +291,7 @@ Partial Public Class MDIProveedores
         End If
     End Sub
 
+#If PANTALLA_RangoAntiguedadSaldoProveedor Then
     Private Sub AntiguedadDeSaldosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AntiguedadDeSaldosToolStripMenuItem.Click
         Dim AntiguedadSaldoProv As New RangoAntiguedadSaldoProveedor
         ModuloCodigo = "RangoAntiguedadSaldoProveedor"
@@ -277,6 +304,7 @@ Partial Public Class MDIProveedores
             End If
         End If
     End Sub
+#End If
 
     Private Sub RetencionToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RetencionToolStripMenuItem.Click
         Dim Retenciones As New ComprobanteRetencion

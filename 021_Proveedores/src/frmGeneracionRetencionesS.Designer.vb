@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class frmGeneracionRetencionesS
+Partial Class frmGeneracionRetenciones
     Inherits System.Windows.Forms.Form
 
     'Form invalida a Dispose para limpiar una lista de componentes.

@@ -6,7 +6,7 @@ Imports System.Reflection
 ''' Lists a supplier's open purchases and instalments in a date range with 30% of their VAT, and
 ''' issues a numbered withholding voucher for each ticked row.
 ''' </summary>
-Public Class frmGeneracionRetencionesS
+Public Class frmGeneracionRetenciones
     Inherits System.Windows.Forms.Form
 
     Dim decimales As Integer
