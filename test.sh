@@ -4,6 +4,7 @@
 set -uo pipefail
 cd "$(dirname "$0")"
 dotnet build Proveedores.sln -nologo -v q -clp:ErrorsOnly || exit 1
+dotnet build stubs/SqlServer -c Release -nologo -v q -clp:ErrorsOnly || exit 1
 runner="$(dotnet nuget locals global-packages --list | sed 's/^global-packages: //')xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 export MONO_IOMAP=all LANG=es_PY.UTF-8
 log=$(mktemp)
