@@ -1,0 +1,23 @@
+Imports Xunit
+
+<Collection("BaseDeDatos")>
+Public Class ConceptoTests
+
+    <Fact>
+    Public Sub Un_concepto_se_inserta_modifica_lee_y_borra()
+        Dim concepto As New SentConcepto.Concepto
+        Dim codigo As Integer = concepto.Insertar(0, 1, "1", "PRU", "CONCEPTO DE PRUEBA")
+        Dim fila As DataRow = concepto.DsRecorrerDescripcion(codigo, 1).Tables(0).Rows(0)
+        Assert.Equal("PRU", fila("NUMCONCEPTO"))
+        Assert.Equal("CONCEPTO DE PRUEBA", fila("DESCONCEPTO"))
+
+        Assert.True(concepto.Modificar(1, codigo, 1, "PRU2", "CONCEPTO CAMBIADO"))
+        fila = concepto.DsRecorrerDescripcion(codigo, 1).Tables(0).Rows(0)
+        Assert.Equal("PRU2", fila("NUMCONCEPTO"))
+        Assert.Equal("CONCEPTO CAMBIADO", fila("DESCONCEPTO"))
+
+        Assert.True(concepto.Eliminar(CStr(codigo), "PRU2", "CONCEPTO CAMBIADO", 1, 1))
+        Assert.Equal(0, concepto.DsRecorrerDescripcion(codigo, 1).Tables(0).Rows.Count)
+    End Sub
+
+End Class
