@@ -86,6 +86,13 @@ sealed class Sesion : IDisposable
 
     public SqliteConnection Conexion => bd;
 
+    /// <summary>A pooled connection handed to a new user: its transaction and cursors go.</summary>
+    public void Reiniciar()
+    {
+        if (Transaccion != null) Revertir(null);
+        cursores.Clear();
+    }
+
     public void Dispose() => bd.Dispose();
 
     /// <summary>Runs a batch; pars are sp_executesql's parameters (name, type, value).</summary>

@@ -22,9 +22,10 @@ sealed class Conexion(TcpClient cliente, Func<Sesion> abrir)
     {
         try
         {
-            while (Leer(out var tipo, out var datos))
+            while (Leer(out var tipo, out var estado, out var datos))
             {
                 var w = new Escritor();
+                if ((estado & 0x08) != 0) sesion?.Reiniciar();
                 switch (tipo)
                 {
                     case 0x12: Prelogin(w); break;
@@ -49,16 +50,17 @@ sealed class Conexion(TcpClient cliente, Func<Sesion> abrir)
         }
     }
 
-    bool Leer(out byte tipo, out byte[] datos)
+    bool Leer(out byte tipo, out byte estado, out byte[] datos)
     {
         var m = new MemoryStream();
         var h = new byte[8];
-        tipo = 0;
+        tipo = estado = 0;
         datos = null;
         do
         {
             if (!Completo(h)) return false;
             tipo = h[0];
+            estado |= h[1];
             var cuerpo = new byte[(h[2] << 8 | h[3]) - 8];
             if (!Completo(cuerpo)) return false;
             m.Write(cuerpo);
@@ -141,7 +143,7 @@ sealed class Conexion(TcpClient cliente, Func<Sesion> abrir)
         }
     }
 
-    void Rpc(byte[] d, Escritor w)
+    void Rpc(byte[] d, Escritor w) => Ejecutar(w, true, s =>
     {
         var r = new Lector(d, Encabezados(d));
         int largo = r.U16();
@@ -155,7 +157,6 @@ sealed class Conexion(TcpClient cliente, Func<Sesion> abrir)
             var (t, v) = r.Valor();
             pars.Add((nombre, t, v, estado));
         }
-        Ejecutar(w, true, s =>
         {
             if (!proc.Equals("sp_executesql", StringComparison.OrdinalIgnoreCase))
                 throw new ErrorSql(2812, $"No se encontró el procedimiento almacenado '{proc}'.");
@@ -177,8 +178,8 @@ sealed class Conexion(TcpClient cliente, Func<Sesion> abrir)
                     w.Tipo(pars[i].Tipo);
                     w.Valor(pars[i].Tipo, sesion.Variable(pars[i].Nombre));
                 }
-        });
-    }
+        }
+    });
 
     void Transaccion(byte[] d, Escritor w)
     {
@@ -287,6 +288,10 @@ sealed class Conexion(TcpClient cliente, Func<Sesion> abrir)
                     var m = new MemoryStream();
                     for (int trozo; (trozo = BitConverter.ToInt32(Bytes(4))) > 0;) m.Write(Bytes(trozo));
                     return (t, cod.GetString(m.ToArray()));
+                case 0x63 or 0x23:
+                    Pos += 4 + 5;
+                    int lt = BitConverter.ToInt32(Bytes(4));
+                    return (T.Cad(-1), lt < 0 ? null : (tipo == 0x63 ? Encoding.Unicode : Encoding.Latin1).GetString(Bytes(lt)));
                 case 0x26 or 0x68 or 0x6D or 0x6E or 0x6F or 0x24:
                     int tam = B(), largo = B();
                     var b = Bytes(largo);
