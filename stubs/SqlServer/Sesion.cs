@@ -264,6 +264,8 @@ sealed class Sesion : IDisposable
         if (m.Success) return new ErrorSql(int.Parse(m.Groups[1].Value), m.Groups[2].Value);
         if ((m = Regex.Match(e.Message, @"no such table: (?:\w+\.)?(\S+)'")).Success)
             return new ErrorSql(208, $"El nombre de objeto '{m.Groups[1].Value}' no es válido.");
+        if ((m = Regex.Match(e.Message, @"no such column: (?:\w+\.)?([^']+)'")).Success)
+            return new ErrorSql(207, $"El nombre de columna '{m.Groups[1].Value}' no es válido.");
         if ((m = Regex.Match(e.Message, @"NOT NULL constraint failed: (\w+)\.(\w+)")).Success)
             return new ErrorSql(515, $"No se puede insertar el valor NULL en la columna '{m.Groups[2].Value}', tabla '{m.Groups[1].Value}'. La columna no admite valores NULL. Error de INSERT.");
         if (e.Message.Contains("UNIQUE constraint failed"))

@@ -143,6 +143,7 @@ sealed class Conexion(TcpClient cliente, Func<Sesion> abrir)
         }
     }
 
+    /// <summary>An RPC: sp_executesql with the statement, the declaration of the parameters and their values.</summary>
     void Rpc(byte[] d, Escritor w) => Ejecutar(w, true, s =>
     {
         var r = new Lector(d, Encabezados(d));
@@ -157,28 +158,26 @@ sealed class Conexion(TcpClient cliente, Func<Sesion> abrir)
             var (t, v) = r.Valor();
             pars.Add((nombre, t, v, estado));
         }
-        {
-            if (!proc.Equals("sp_executesql", StringComparison.OrdinalIgnoreCase))
-                throw new ErrorSql(2812, $"No se encontró el procedimiento almacenado '{proc}'.");
-            if (pars.Skip(2).FirstOrDefault(p => (p.Estado & 2) != 0) is { Nombre: not null } falta)
-                throw new ErrorSql(8178, $"La consulta parametrizada espera el parámetro '{falta.Nombre}', que no se ha proporcionado.");
-            sesion.Lote((string)pars[0].Valor, pars.Skip(2).Select(p => (p.Nombre, p.Tipo, p.Valor)), s);
-            // Output parameters (the client's "set @out = @@trancount") go back as RETURNVALUE tokens.
-            w.B(0x79);
-            w.I32(0);
-            for (int i = 2; i < pars.Count; i++)
-                if ((pars[i].Estado & 1) != 0)
-                {
-                    w.B(0xAC);
-                    w.U16(i);
-                    w.Bytes(Cadena(pars[i].Nombre));
-                    w.B(1);
-                    w.I32(0);
-                    w.U16(0);
-                    w.Tipo(pars[i].Tipo);
-                    w.Valor(pars[i].Tipo, sesion.Variable(pars[i].Nombre));
-                }
-        }
+        if (!proc.Equals("sp_executesql", StringComparison.OrdinalIgnoreCase))
+            throw new ErrorSql(2812, $"No se encontró el procedimiento almacenado '{proc}'.");
+        if (pars.Skip(2).FirstOrDefault(p => (p.Estado & 2) != 0) is { Nombre: not null } falta)
+            throw new ErrorSql(8178, $"La consulta parametrizada espera el parámetro '{falta.Nombre}', que no se ha proporcionado.");
+        sesion.Lote((string)pars[0].Valor, pars.Skip(2).Select(p => (p.Nombre, p.Tipo, p.Valor)), s);
+        // RETURNSTATUS, then the output parameters (the client's own "set @out = @@trancount") as RETURNVALUE.
+        w.B(0x79);
+        w.I32(0);
+        for (int i = 2; i < pars.Count; i++)
+            if ((pars[i].Estado & 1) != 0)
+            {
+                w.B(0xAC);
+                w.U16(i);
+                w.Bytes(Cadena(pars[i].Nombre));
+                w.B(1);
+                w.I32(0);
+                w.U16(0);
+                w.Tipo(pars[i].Tipo);
+                w.Valor(pars[i].Tipo, sesion.Variable(pars[i].Nombre));
+            }
     });
 
     void Transaccion(byte[] d, Escritor w)

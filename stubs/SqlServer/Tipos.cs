@@ -241,7 +241,7 @@ static class Fn
         {
             'T' => FormatoFecha(Fecha(v), estilo),
             'D' when v is not string => Decimal(v).ToString("F" + de[1..], Inv),
-            'F' when v is double d => d.ToString(Math.Abs(d) >= 1e6 || (d != 0 && Math.Abs(d) < 1e-4) ? "0.#####e+000" : "0.######", Inv),
+            'F' when v is double d => d.ToString(Math.Abs(d) >= 1e6 || (d != 0 && Math.Abs(d) < 1e-4) ? "0.#####e+000" : "G6", Inv),
             _ => v is double d2 ? d2.ToString("R", Inv) : Convert.ToString(v, Inv),
         };
         return Cad(s, n, fijo);
