@@ -36,7 +36,14 @@ Partial Public MustInherit Class RangoInforme
         pnlFechas.Visible = fechas
         pnlProveedores.Visible = proveedores
         pnlMonedas.Visible = monedas
+        usaFechas = fechas
+        usaProveedores = proveedores
+        usaMonedas = monedas
     End Sub
+
+    Private usaFechas As Boolean = True
+    Private usaProveedores As Boolean = True
+    Private usaMonedas As Boolean = True
 
     Public Sub Configuraciones()
         Dim Carpeta As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
@@ -124,15 +131,15 @@ Partial Public MustInherit Class RangoInforme
     End Sub
 
     ''' <summary>
-    ''' The ranges entered, as " AND ..." conditions on the columns given (Nothing: that range is not
-    ''' filtered), their values as parameters of the command. An empty end leaves its side open; the
+    ''' The ranges entered on the screen, as " AND ..." conditions on the columns given (Nothing: that
+    ''' range is not filtered), their values as parameters of the command. An empty end leaves its side open; the
     ''' "to" date takes in the whole day; codes compare as validacion_rango_informe compares them.
     ''' </summary>
     Protected Function Condiciones(ByVal cmd As SqlCommand, ByVal columnaFecha As String,
                                    Optional ByVal columnaProveedor As String = "P.NUMPROVEEDOR",
                                    Optional ByVal columnaMoneda As String = "M.NUMMONEDA") As String
         Dim texto As String = ""
-        If columnaFecha IsNot Nothing Then
+        If usaFechas And columnaFecha IsNot Nothing Then
             If Fecha1.FechaCadena <> "" Then
                 texto &= " AND " & columnaFecha & " >= @fechadesde"
                 Parametro(cmd, "@fechadesde", Fecha1.FechaDate)
@@ -142,8 +149,8 @@ Partial Public MustInherit Class RangoInforme
                 Parametro(cmd, "@fechahasta", Fecha2.FechaDate.AddDays(1))
             End If
         End If
-        texto &= Codigos(cmd, columnaProveedor, TextBox1, TextBox2, "proveedor")
-        texto &= Codigos(cmd, columnaMoneda, TextBox3, TextBox4, "moneda")
+        If usaProveedores Then texto &= Codigos(cmd, columnaProveedor, TextBox1, TextBox2, "proveedor")
+        If usaMonedas Then texto &= Codigos(cmd, columnaMoneda, TextBox3, TextBox4, "moneda")
         Return texto
     End Function
 

@@ -33,8 +33,12 @@ Public Class ABD
         Return cnn
     End Function
 
-    ''' <summary>Opens a new connection into the variable passed.</summary>
+    ''' <summary>
+    ''' Opens a new connection into the variable passed; one that is already open is kept, so a
+    ''' transaction begun on it goes on.
+    ''' </summary>
     Public Sub Abrir(ByRef cnn As SqlConnection)
+        If cnn IsNot Nothing AndAlso cnn.State = ConnectionState.Open Then Exit Sub
         cnn = Abrir()
     End Sub
 
