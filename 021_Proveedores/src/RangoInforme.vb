@@ -39,6 +39,8 @@ Partial Public MustInherit Class RangoInforme
         usaFechas = fechas
         usaProveedores = proveedores
         usaMonedas = monedas
+        ClientSize = New Size(ClientSize.Width, If(fechas, pnlFechas.Height, 0) + If(proveedores, pnlProveedores.Height, 0) +
+                              If(monedas, pnlMonedas.Height, 0) + pnlBotones.Height)
     End Sub
 
     Private usaFechas As Boolean = True
