@@ -51,7 +51,6 @@ Partial Public Class AplicacionPagoAvance
 
     Public Sub Configuraciones()
         Dim file As New System.IO.FileInfo(System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) + "\ElriVo.xml")
-        If Not file.Exists Then Exit Sub
         Dim xmldoc As New XmlDocument
         xmldoc.Load(file.FullName)
         For Each node As XmlNode In xmldoc.Item("configuration").Item("Usuario")
