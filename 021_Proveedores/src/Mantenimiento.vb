@@ -290,7 +290,7 @@ Public Class Mantenimiento
     End Sub
 
     ''' <summary>The rows of a table (code and description) in a list; conVacio adds an empty choice first (no value).</summary>
-    Protected Shared Sub Lista(ByVal combo As ComboBox, ByVal tablaLista As TablaSimple, Optional ByVal conVacio As Boolean = False)
+    Friend Shared Sub Lista(ByVal combo As ComboBox, ByVal tablaLista As TablaSimple, Optional ByVal conVacio As Boolean = False)
         Dim dt As DataTable = tablaLista.DsRecorrerCodigo(EmpCodigo)
         If conVacio Then
             Dim vacio As DataRow = dt.NewRow
@@ -329,6 +329,22 @@ Public Class Mantenimiento
         End If
     End Sub
 
+    ''' <summary>A number as SQL reads it ("1234.5"), for the data classes that take numbers as text.</summary>
+    Protected Shared Function TextoSQL(ByVal numero As NumericUpDown) As String
+        Return numero.Value.ToString(Globalization.CultureInfo.InvariantCulture)
+    End Function
+
+    ''' <summary>Shows the number and description of the row a data class read; Nothing (the fields emptied) when it read none.</summary>
+    Protected Function MostrarFila(ByVal dt As DataTable, ByVal numero As String, ByVal descripcion As String) As DataRow
+        If dt.Rows.Count = 0 Then
+            Limpiar()
+            Return Nothing
+        End If
+        txtNumero.Text = dt.Rows(0)(numero).ToString.Trim
+        txtDescripcion.Text = dt.Rows(0)(descripcion).ToString.Trim
+        Return dt.Rows(0)
+    End Function
+
     Private Function Valores() As Object()
         Return campos.Select(Function(c) Valor(c.Value)).ToArray
     End Function
@@ -342,15 +358,10 @@ Public Class Mantenimiento
 
     ''' <summary>Shows the row of the key.</summary>
     Protected Overridable Sub Mostrar(ByVal clave As Long)
-        Dim dt As DataTable = Tabla.DsRecorrerDescripcion(clave, EmpCodigo)
-        If dt.Rows.Count = 0 Then
-            Limpiar()
-            Exit Sub
-        End If
-        txtNumero.Text = dt.Rows(0)("NUMERO").ToString
-        txtDescripcion.Text = dt.Rows(0)("DESCRIPCION").ToString
+        Dim fila As DataRow = MostrarFila(Tabla.DsRecorrerDescripcion(clave, EmpCodigo), "NUMERO", "DESCRIPCION")
+        If fila Is Nothing Then Exit Sub
         For Each c As KeyValuePair(Of String, Control) In campos
-            Poner(c.Value, dt.Rows(0)(c.Key))
+            Poner(c.Value, fila(c.Key))
         Next
     End Sub
 
