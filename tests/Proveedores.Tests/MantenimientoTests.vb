@@ -61,4 +61,169 @@ Public Class MantenimientoTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A row through the screen: Nuevo with the number and an empty description (refused), then
+    ''' saved with one (the row lands, comprobar sees it), its description changed, and deleted.
+    ''' consulta reads the description of the row first.
+    ''' </summary>
+    Private Sub AltaCambioYBaja(ByVal frm As Mantenimiento, ByVal numero As String, ByVal consulta As String, Optional ByVal llenar As Action = Nothing, Optional ByVal comprobar As Action(Of DataRow) = Nothing)
+        frm.Show()
+        Clic(frm.cmdNuevo)
+        frm.txtNumero.Text = numero
+        If llenar IsNot Nothing Then llenar()
+        Assert.Equal({"No ha indicado la descripción"}, Clic(frm.cmdGrabar))
+        Assert.Empty(Filas(consulta))
+
+        frm.txtDescripcion.Text = "ALTA " & numero
+        Assert.Equal({"Registro grabado"}, Clic(frm.cmdGrabar))
+        Assert.Equal("ALTA " & numero, Filas(consulta)(0)(0).ToString.Trim)
+        If comprobar IsNot Nothing Then comprobar(Filas(consulta)(0))
+
+        Clic(frm.cmdModificar)
+        frm.txtDescripcion.Text = "CAMBIO " & numero
+        Assert.Equal({"Registro grabado"}, Clic(frm.cmdGrabar))
+        Assert.Equal("CAMBIO " & numero, Filas(consulta)(0)(0).ToString.Trim)
+
+        Assert.Equal("Registro Eliminado...", Clic(frm.cmdEliminar, DialogResult.Yes).Last)
+        Assert.Empty(Filas(consulta))
+    End Sub
+
+    <Fact>
+    Public Sub Concepto_por_SentConcepto()
+        Using frm As New Concepto
+            AltaCambioYBaja(frm, "BON", "SELECT DESCONCEPTO FROM PAGONCCONCEPTO WHERE NUMCONCEPTO = 'BON' AND CODEMPRESA = 1")
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OrdenCompraOrigen_por_SentOrdenCompraOrigen()
+        Using frm As New OrdenCompraOrigen
+            AltaCambioYBaja(frm, "DEP", "SELECT DESCRIPCION FROM ORDENCOMPRAORIGEN WHERE NUMORIGEN = 'DEP' AND CODEMPRESA = 1")
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ResponsableOrdenCompra_por_SentOrdenCompraResponsable()
+        Using frm As New ResponsableOrdenCompra
+            AltaCambioYBaja(frm, "JPE", "SELECT DESCRIPCION FROM ORDENCOMPRARESPONSABLE WHERE NUMRESPONSABLE = 'JPE' AND CODEMPRESA = 1")
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Responsable_por_SentResponsableGasto()
+        Using frm As New Responsable
+            AltaCambioYBaja(frm, "MGO", "SELECT DESRESPONSABLERECEPCION FROM RESPONSABLERECEPCION WHERE NUMRESPONSABLERECEPCION = 'MGO' AND CODEMPRESA = 1")
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TipoRetencion_por_SentTipoRetencion()
+        Using frm As New TipoRetencion
+            AltaCambioYBaja(frm, "IVA100", "SELECT DESTIPORETEN, PORCENTAJE, BASEMINIMA FROM TIPORETENCION WHERE NUMTIPORETEN = 'IVA100' AND CODEMPRESA = 1",
+                            Sub()
+                                frm.nudPorcentaje.Value = 100
+                                frm.nudBaseMinima.Value = 1500000.5D
+                            End Sub,
+                            Sub(fila)
+                                Assert.Equal(100D, CDec(fila("PORCENTAJE")))
+                                Assert.Equal(1500000.5D, CDec(fila("BASEMINIMA")))
+                            End Sub)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TipoPago_por_SentTipoPago()
+        Using frm As New TipoPago
+            AltaCambioYBaja(frm, "GIRO", "SELECT DESTIPOPAGO, TIPOEFECTIVO FROM TIPOPAGO WHERE NUMTIPOPAGO = 'GIRO' AND CODEMPRESA = 1",
+                            Sub() frm.chkEfectivo.Checked = True,
+                            Sub(fila) Assert.Equal(1, CInt(fila("TIPOEFECTIVO"))))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Cotizacion_por_SentCotizacionSET()
+        Const consulta As String = "SELECT FACTORCOBRO, FACTORVENTA FROM COTIZACIONSET WHERE CODMONEDA = 2 AND FECHAMOVIMIENTO = '20250315'"
+        Using frm As New Cotizacion
+            frm.Show()
+            Clic(frm.cmdUltimo)
+            Assert.Equal("DL", frm.txtNumero.Text)
+            Clic(frm.cmdNuevo)
+            frm.nudCompra.Value = 7400
+            frm.nudVenta.Value = 7450.5D
+            Assert.Equal({"No ha indicado la fecha"}, Clic(frm.cmdGrabar))
+
+            frm.txtFecha.Text = "15/03/2025"
+            Assert.Equal({"Registro grabado"}, Clic(frm.cmdGrabar))
+            Assert.Equal(7400D, CDec(Filas(consulta)(0)("FACTORCOBRO")))
+            Assert.Equal(7450.5D, CDec(Filas(consulta)(0)("FACTORVENTA")))
+            Assert.Equal(2, CType(frm.dgCotizaciones.DataSource, DataTable).Rows.Count)
+
+            Clic(frm.cmdModificar)
+            frm.txtFecha.Text = "15/03/2025"
+            frm.nudCompra.Value = 7410
+            frm.nudVenta.Value = 7460
+            Assert.Equal({"Registro grabado"}, Clic(frm.cmdGrabar))
+            Assert.Equal(7460D, CDec(Filas(consulta)(0)("FACTORVENTA")))
+
+            frm.txtFecha.Text = "15/03/2025"
+            Assert.Equal("Registro Eliminado...", Clic(frm.cmdEliminar, DialogResult.Yes).Last)
+            Assert.Empty(Filas(consulta))
+            Assert.Single(Filas("SELECT * FROM COTIZACIONSET WHERE CODMONEDA = 2"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ProveedoresConfig_por_SentProveedoresConfig()
+        Const consulta As String = "SELECT PORCENTAJERETEN, IMPORTEMINRETEN FROM PROVEEDORESCONFIG WHERE CODMONEDA = 2 AND CODEMPRESA = 1"
+        Using frm As New ProveedoresConfig
+            frm.Show()
+            Clic(frm.cmdNuevo)
+            frm.nudPorcentaje.Value = 30
+            Assert.Equal({"No ha indicado la moneda"}, Clic(frm.cmdGrabar))
+
+            frm.cboMoneda.SelectedValue = 2
+            frm.nudImporteMinimo.Value = 1250.5D
+            Assert.Equal({"Registro grabado"}, Clic(frm.cmdGrabar))
+            Assert.Equal(30D, CDec(Filas(consulta)(0)("PORCENTAJERETEN")))
+            Assert.Equal(1250.5D, CDec(Filas(consulta)(0)("IMPORTEMINRETEN")))
+
+            Clic(frm.cmdModificar)
+            frm.nudPorcentaje.Value = 70.25D
+            Assert.Equal({"Registro grabado"}, Clic(frm.cmdGrabar))
+            Assert.Equal(70.25D, CDec(Filas(consulta)(0)("PORCENTAJERETEN")))
+
+            Assert.Equal("Registro Eliminado...", Clic(frm.cmdEliminar, DialogResult.Yes).Last)
+            Assert.Empty(Filas(consulta))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RangodeComprobantes_por_SentRangoComprobanteDetalle()
+        Const consulta As String = "SELECT RANGO2, ULTIMO, NROTIMBRADO, IMPRESORA FROM DETPC WHERE IP = '127.0.0.1' AND CODSUCURSAL = 1 AND CODEMPRESA = 1 AND CODCOMPROBANTE = 4"
+        Using frm As New RangodeComprobantes
+            frm.Show()
+            Clic(frm.cmdNuevo)
+            frm.nudHasta.Value = 500
+            Assert.Equal({"No ha indicado el comprobante"}, Clic(frm.cmdGrabar))
+
+            frm.cboComprobante.SelectedValue = 4
+            frm.nudDesde.Value = 1
+            frm.txtTimbrado.Text = "12345678"
+            frm.txtInicioValidez.Text = "01/01/2025"
+            frm.txtValidez.Text = "31/12/2025"
+            frm.txtImpresora.Text = "EPSON"
+            Assert.Equal({"Registro grabado"}, Clic(frm.cmdGrabar))
+            Assert.Equal("12345678", Filas(consulta)(0)("NROTIMBRADO"))
+            Assert.Equal(500D, CDec(Filas(consulta)(0)("RANGO2")))
+
+            Clic(frm.cmdModificar)
+            frm.nudUltimo.Value = 10
+            Assert.Equal({"Registro grabado"}, Clic(frm.cmdGrabar))
+            Assert.Equal(10, CInt(Filas(consulta)(0)("ULTIMO")))
+
+            Assert.Equal("Registro Eliminado...", Clic(frm.cmdEliminar, DialogResult.Yes).Last)
+            Assert.Empty(Filas(consulta))
+        End Using
+    End Sub
+
 End Class
