@@ -2,7 +2,6 @@ Imports MetroFramework
 Partial Public Class MDIPROVEEDORES2
     Inherits MetroFramework.Forms.MetroForm
 
-#If PANTALLA_ResponsableOrdenCompra Then
     ''' <summary>
     ''' Every menu handler follows the same pattern. It sets ModuloCodigo, asks Entrar_OpciondeMenu
     ''' whether the user may enter, and only then shows the form and applies button permissions. The
@@ -29,9 +28,7 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
-#End If
 
-#If PANTALLA_OrdenCompraOrigen Then
     Private Sub LugarDeOrigenDeOrdenDeCompraToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles LugarDeOrigenDeOrdenDeCompraToolStripMenuItem.Click
         Dim frm As New OrdenCompraOrigen()
         ModuloCodigo = "Lugar Emision Orden de Compra"
@@ -44,9 +41,7 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
-#End If
 
-#If PANTALLA_TipoComprobante Then
     Private Sub TipoDeComprobanteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TipoDeComprobanteToolStripMenuItem.Click
         Dim frm As New TipoComprobante
         ModuloCodigo = "Tipos de Comprobante"
@@ -59,9 +54,7 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
-#End If
 
-#If PANTALLA_TipoPago Then
     Private Sub TipoDeFormaDePagoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TipoDeFormaDePagoToolStripMenuItem.Click
         Dim frm As New TipoPago
         ModuloCodigo = "TipoPago"
@@ -74,9 +67,7 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
-#End If
 
-#If PANTALLA_tipotarjeta Then
     Private Sub TipoDeTarjetaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TipoDeTarjetaToolStripMenuItem.Click
         Dim frm As New tipotarjeta
         ModuloCodigo = "TipoTarjeta"
@@ -89,9 +80,7 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
-#End If
 
-#If PANTALLA_TipoRetencion Then
     Private Sub TipoDeRetenciónToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TipoDeRetenciónToolStripMenuItem.Click
         Dim frm As New TipoRetencion
         ModuloCodigo = "TipoRetencion"
@@ -104,9 +93,7 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
-#End If
 
-#If PANTALLA_TipoGasto Then
     Private Sub TipoDeGastosToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TipoDeGastosToolStripMenuItem.Click
         Dim frm As New TipoGasto
         ModuloCodigo = "TipoGasto"
@@ -119,9 +106,7 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
-#End If
 
-#If PANTALLA_Monedas Then
     Private Sub MonedasToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MonedasToolStripMenuItem.Click
         Dim frm As New Monedas
         ModuloCodigo = "Monedas"
@@ -134,9 +119,7 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
-#End If
 
-#If PANTALLA_Cotizacion Then
     Private Sub CotizaciónDeMonedasToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CotizaciónDeMonedasToolStripMenuItem.Click
         Dim frm As New Cotizacion
         ' These two buttons belong to no form. They fill the new and modify slots of the
@@ -154,7 +137,6 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
-#End If
 
 #If PANTALLA_DebitosProveedores Then
     Private Sub FacturasAPagarToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FacturasAPagarToolStripMenuItem.Click

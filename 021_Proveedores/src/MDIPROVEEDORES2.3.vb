@@ -26,7 +26,6 @@ Partial Public Class MDIPROVEEDORES2
     End Sub
 #End If
 
-#If PANTALLA_RangoFacturasAPagar Then
     Private Sub APagarPorFechaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles APagarPorFechaToolStripMenuItem.Click
         Dim frm As New RangoFacturasAPagar
         ModuloCodigo = "Facturas a Pagar por Fecha"
@@ -40,9 +39,7 @@ Partial Public Class MDIPROVEEDORES2
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
         End If
     End Sub
-#End If
 
-#If PANTALLA_RangoAntiguedadSaldoProveedor Then
     Private Sub AntiguedadDeSaldosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AntiguedadDeSaldosToolStripMenuItem.Click
         Dim frm As New RangoAntiguedadSaldoProveedor
         ModuloCodigo = "RangoAntiguedadSaldoProveedor"
@@ -56,7 +53,6 @@ Partial Public Class MDIPROVEEDORES2
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
         End If
     End Sub
-#End If
 
 #If PANTALLA_RangoDocumentosPendientes Then
     Private Sub PendientesDePagoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PendientesDePagoToolStripMenuItem.Click
@@ -74,7 +70,6 @@ Partial Public Class MDIPROVEEDORES2
     End Sub
 #End If
 
-#If PANTALLA_RangoFacturaCreditoProveedor Then
     Private Sub FacturasACréditoDeProveedoresToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles FacturasACréditoDeProveedoresToolStripMenuItem.Click
         Dim frm As New RangoFacturaCreditoProveedor
         ModuloCodigo = "RangoFacturaCreditoProveedor"
@@ -88,9 +83,7 @@ Partial Public Class MDIPROVEEDORES2
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
         End If
     End Sub
-#End If
 
-#If PANTALLA_RangoRetenciones Then
     Private Sub PorFechaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PorFechaToolStripMenuItem.Click
         Dim frm As New RangoRetenciones
         ' Level 1 users skip both checks. ModuloCodigo is not assigned on that path, so it keeps
@@ -112,7 +105,6 @@ Partial Public Class MDIPROVEEDORES2
             Me.AbreForm(frm)
         End If
     End Sub
-#End If
 
     Private Sub PorProveedorToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PorProveedorToolStripMenuItem.Click
         Dim frm As New ORDENPAGOPORFECHA
@@ -128,7 +120,6 @@ Partial Public Class MDIPROVEEDORES2
         End If
     End Sub
 
-#If PANTALLA_RangoOrdenPagosCheque Then
     Private Sub PorChequeToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PorChequeToolStripMenuItem.Click
         Dim frm As New RangoOrdenPagosCheque
         ModuloCodigo = "Orden de Pago por Cheque"
@@ -142,7 +133,6 @@ Partial Public Class MDIPROVEEDORES2
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
         End If
     End Sub
-#End If
 
 #If PANTALLA_RangoOrdenPagoPendientes Then
     Private Sub PendientesDePagoToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles PendientesDePagoToolStripMenuItem1.Click
@@ -176,7 +166,6 @@ Partial Public Class MDIPROVEEDORES2
     End Sub
 #End If
 
-#If PANTALLA_RangoPagosRealizados Then
     Private Sub PorFormaDePagoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PorFormaDePagoToolStripMenuItem.Click
         Dim frm As New RangoPagosRealizados
         ModuloCodigo = "Pagos por Forma de Pago"
@@ -190,9 +179,7 @@ Partial Public Class MDIPROVEEDORES2
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
         End If
     End Sub
-#End If
 
-#If PANTALLA_RangoNotaCredito Then
     Private Sub NotaDeCréditoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles NotaDeCréditoToolStripMenuItem.Click
         Dim frm As New RangoNotaCredito
         ModuloCodigo = "Pagos con Nota de Crédito"
@@ -206,9 +193,7 @@ Partial Public Class MDIPROVEEDORES2
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
         End If
     End Sub
-#End If
 
-#If PANTALLA_RangoAcumuladosCompPagos Then
     Private Sub AcumuladoDeComprasYPagosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AcumuladoDeComprasYPagosToolStripMenuItem.Click
         Dim frm As New RangoAcumuladosCompPagos
         ModuloCodigo = "Acumulado de Compras y Pagos"
@@ -222,9 +207,7 @@ Partial Public Class MDIPROVEEDORES2
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
         End If
     End Sub
-#End If
 
-#If PANTALLA_RangoPagoAdelantadoNoAplicados Then
     Private Sub AnticiposPendientesDeAplicaciónToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AnticiposPendientesDeAplicaciónToolStripMenuItem.Click
         Dim frm As New RangoPagoAdelantadoNoAplicados
         ModuloCodigo = "Anticipos pendientes de Aplicación"
@@ -238,9 +221,7 @@ Partial Public Class MDIPROVEEDORES2
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
         End If
     End Sub
-#End If
 
-#If PANTALLA_RangoCobroClienteDifCam Then
     Private Sub DiferenciaDeCambioToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DiferenciaDeCambioToolStripMenuItem.Click
         Dim frm As New RangoCobroClienteDifCam
         ModuloCodigo = "Pagos con Diferencia de Cambio"
@@ -254,9 +235,7 @@ Partial Public Class MDIPROVEEDORES2
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
         End If
     End Sub
-#End If
 
-#If PANTALLA_RangoRendicionPagos Then
     Private Sub RendiciónDePagosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RendiciónDePagosToolStripMenuItem.Click
         Dim frm As New RangoRendicionPagos
         ' The permission checks for this item use the module name given here, not the form's class
@@ -272,9 +251,7 @@ Partial Public Class MDIPROVEEDORES2
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
         End If
     End Sub
-#End If
 
-#If PANTALLA_RangoChequeEmitidoProv Then
     Private Sub PorFechaToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles PorFechaToolStripMenuItem1.Click
         Dim frm As New RangoChequeEmitidoProv
         ModuloCodigo = "Listado de Cheques Emitidos"
@@ -288,9 +265,7 @@ Partial Public Class MDIPROVEEDORES2
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
         End If
     End Sub
-#End If
 
-#If PANTALLA_RangoExtractoCuentasProveedor Then
     Private Sub PorProveedorToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles PorProveedorToolStripMenuItem1.Click
         Dim frm As New RangoExtractoCuentasProveedor
         ModuloCodigo = "RangoExtractoCuentasProveedor"
@@ -304,9 +279,7 @@ Partial Public Class MDIPROVEEDORES2
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
         End If
     End Sub
-#End If
 
-#If PANTALLA_ResumenSaldoProveedores Then
     Private Sub ResumenPorProveedorToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ResumenPorProveedorToolStripMenuItem.Click
         Dim frm As New ResumenSaldoProveedores
         ModuloCodigo = "ResumenSaldoProveedores"
@@ -320,7 +293,6 @@ Partial Public Class MDIPROVEEDORES2
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
         End If
     End Sub
-#End If
 
     ''' <summary>
     ''' Without a Handles clause this runs only when attached with AddHandler or called directly.
@@ -333,7 +305,6 @@ Partial Public Class MDIPROVEEDORES2
     End Sub
 
 
-#If PANTALLA_Configuracion Then
     Private Sub SistemaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SistemaToolStripMenuItem.Click
         Dim frm As New Configuracion
         ModuloCodigo = "Configuracion"
@@ -346,9 +317,7 @@ Partial Public Class MDIPROVEEDORES2
         ' check follows.
         frm.ShowDialog()
     End Sub
-#End If
 
-#If PANTALLA_ProveedoresConfig Then
     Private Sub ProveedoresToolStripMenuItem2_Click(sender As Object, e As EventArgs) Handles ProveedoresToolStripMenuItem2.Click
         Dim frm As New ProveedoresConfig
         ModuloCodigo = "Configuración Proveedores"
@@ -361,7 +330,6 @@ Partial Public Class MDIPROVEEDORES2
         ' leaves the configuration window.
         frm.ShowDialog()
     End Sub
-#End If
 
     ''' <summary>
     ''' Asks for the branch number, keeps it in SucursalTimbrado and writes it to ElriVo.xml.

@@ -46,12 +46,10 @@ Partial Public Class MDIPROVEEDORES2
     End Sub
 
 
-#If PANTALLA_Madre Then
     Private Sub MadreToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MadreToolStripMenuItem.Click
         Dim oForm As New Madre
         AbreForm(oForm)
     End Sub
-#End If
 
 
     Private Sub MódulosToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MódulosToolStripMenuItem.Click

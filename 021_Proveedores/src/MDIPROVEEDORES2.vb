@@ -70,7 +70,6 @@ Partial Public Class MDIPROVEEDORES2
 #End If
 
 #Region "MENU ARCHIVOS"
-#If PANTALLA_Banco Then
     ''' <summary>
     ''' Uses the same steps as the suppliers handler, for the banks screen.
     ''' </summary>
@@ -86,8 +85,6 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
-#End If
-#If PANTALLA_Pais Then
     Private Sub PaísToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PaísToolStripMenuItem.Click
         Dim Op As New Pais
         ModuloCodigo = "Pais"
@@ -100,8 +97,6 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
-#End If
-#If PANTALLA_Departamento Then
     Private Sub DepartamentoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DepartamentoToolStripMenuItem.Click
         Dim Op As New Departamento
         ModuloCodigo = "Departamento"
@@ -114,8 +109,6 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
-#End If
-#If PANTALLA_Ciudad Then
     Private Sub CiudadToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CiudadToolStripMenuItem.Click
         Dim Op As New Ciudad
         ModuloCodigo = "Ciudad"
@@ -128,8 +121,6 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
-#End If
-#If PANTALLA_Zona Then
     Private Sub ZonaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZonaToolStripMenuItem.Click
         Dim Op As New Zona
         ModuloCodigo = "Zona"
@@ -142,8 +133,6 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
-#End If
-#If PANTALLA_Sucursal Then
     Private Sub SucursalToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SucursalToolStripMenuItem.Click
         Dim Op As New Sucursal
         ModuloCodigo = "Sucursal"
@@ -156,9 +145,7 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
-#End If
 
-#If PANTALLA_Concepto Then
     Private Sub ConceptosDeNotasDeCréditoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ConceptosDeNotasDeCréditoToolStripMenuItem.Click
         Dim Op As New Concepto
         ' This module key contains spaces, unlike the one-word keys used by the other screens.
@@ -174,8 +161,6 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
-#End If
-#If PANTALLA_Iva Then
     Private Sub IvaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IvaToolStripMenuItem.Click
         Dim Op As New Iva
         ModuloCodigo  = "Iva"
@@ -188,9 +173,7 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
-#End If
 
-#If PANTALLA_Responsable Then
     Private Sub ResponsableToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResponsableToolStripMenuItem.Click
         Dim Op As New Responsable
         ModuloCodigo  = "Responsable"
@@ -203,7 +186,6 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
-#End If
 
 #End Region
 End Class

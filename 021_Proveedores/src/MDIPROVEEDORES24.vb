@@ -105,7 +105,6 @@ Partial Public Class MDIPROVEEDORES2
 
     End Sub
 
-#If PANTALLA_AplicacionPagoAvance Then
     Private Sub AplicarPagosEnAvanceToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AplicarPagosEnAvanceToolStripMenuItem.Click
         Dim Salirf As New AplicacionPagoAvance
 
@@ -125,9 +124,7 @@ Partial Public Class MDIPROVEEDORES2
             Salirf.ShowDialog()
         End If
     End Sub
-#End If
 
-#If PANTALLA_PagoAutomaticoProveedor Then
     Private Sub PagosAutomáticosToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PagosAutomáticosToolStripMenuItem.Click
         Dim Salirf As New PagoAutomaticoProveedor
 
@@ -147,7 +144,6 @@ Partial Public Class MDIPROVEEDORES2
             Salirf.ShowDialog()
         End If
     End Sub
-#End If
 
     Private Sub RetenciónToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RetenciónToolStripMenuItem.Click
         Dim Salirf As New ComprobanteRetencion
@@ -174,7 +170,6 @@ Partial Public Class MDIPROVEEDORES2
 
     End Sub
 
-#If PANTALLA_RangodeComprobantes Then
     Private Sub RangoDeComprobanteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RangoDeComprobanteToolStripMenuItem.Click
         Dim Salirf As New RangodeComprobantes
 
@@ -195,9 +190,7 @@ Partial Public Class MDIPROVEEDORES2
 
         End If
     End Sub
-#End If
 
-#If PANTALLA_RangoMonedaCotizacion Then
     Private Sub CotizaciónDeMonedasToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CotizaciónDeMonedasToolStripMenuItem1.Click
         Dim Salir As New RangoMonedaCotizacion
 
@@ -216,9 +209,7 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
-#End If
 
-#If PANTALLA_RangoProveedores Then
     Private Sub ProveedoresToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ProveedoresToolStripMenuItem1.Click
         Dim Salir As New RangoProveedores
 
@@ -237,9 +228,7 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
-#End If
 
-#If PANTALLA_RangoResumenFacturas Then
     Private Sub ResumenPorFechaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResumenPorFechaToolStripMenuItem.Click
         Dim Salir As New RangoResumenFacturas
 
@@ -258,9 +247,7 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
-#End If
 
-#If PANTALLA_RangoResumenIVA Then
     Private Sub ResumenDeIvaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResumenDeIvaToolStripMenuItem.Click
         Dim Salir As New RangoResumenIVA
 
@@ -279,7 +266,6 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
-#End If
 
 #If PANTALLA_RangoFacturasTipoGasto Then
     Private Sub ResumenPorTipoDeGastoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResumenPorTipoDeGastoToolStripMenuItem.Click
@@ -303,7 +289,6 @@ Partial Public Class MDIPROVEEDORES2
     End Sub
 #End If
 
-#If PANTALLA_ControlCargaComprasFormaPago Then
     Private Sub ControlDeFormaDePagoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ControlDeFormaDePagoToolStripMenuItem.Click
         Dim Salir As New ControlCargaComprasFormaPago
 
@@ -322,6 +307,5 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
-#End If
 
 End Class

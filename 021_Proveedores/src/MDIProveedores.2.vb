@@ -51,7 +51,6 @@ Partial Public Class MDIProveedores
         End If
     End Sub
 
-#If PANTALLA_PagoAutomaticoProveedor Then
     Private Sub PagosAutomaticosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PagosAutomaticosToolStripMenuItem.Click
         Dim PagosAutomaticosProveedor As New PagoAutomaticoProveedor
         ModuloCodigo = "PagoAutomaticoProveedor"
@@ -64,9 +63,7 @@ Partial Public Class MDIProveedores
             PagosAutomaticosProveedor.ShowDialog()
         End If
     End Sub
-#End If
 
-#If PANTALLA_Banco Then
     Private Sub BancosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles BancosToolStripMenuItem.Click
         Dim Bancos As New Banco
         ModuloCodigo = "Banco"
@@ -84,9 +81,7 @@ Partial Public Class MDIProveedores
             End If
         End If
     End Sub
-#End If
 
-#If PANTALLA_AplicacionPagoAvance Then
     Private Sub AplicarPagosEnAvanceToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AplicarPagosEnAvanceToolStripMenuItem.Click
         Dim AplicarPagosEnAvance As New AplicacionPagoAvance
         ModuloCodigo = "AplicacionPagoAvance"
@@ -101,9 +96,7 @@ Partial Public Class MDIProveedores
             AplicarPagosEnAvance.ShowDialog()
         End If
     End Sub
-#End If
 
-#If PANTALLA_RangoFacturasAPagar Then
     Private Sub APagarPorFechaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles APagarPorFechaToolStripMenuItem.Click
         Dim APAgarXFecha As New RangoFacturasAPagar
         ModuloCodigo = "Facturas a Pagar por Fecha"
@@ -118,7 +111,6 @@ Partial Public Class MDIProveedores
             End If
         End If
     End Sub
-#End If
 
 #If PANTALLA_RangoDocumentosPendientes Then
     Private Sub PendienteDePagoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PendienteDePagoToolStripMenuItem.Click
@@ -150,7 +142,6 @@ Partial Public Class MDIProveedores
     End Sub
 #End If
 
-#If PANTALLA_RangoPagosRealizados Then
     Private Sub PorFormaDePagoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PorFormaDePagoToolStripMenuItem.Click
         Dim PagosXFormas As New RangoPagosRealizados
         ModuloCodigo = "Pagos por Forma de Pago"
@@ -163,9 +154,7 @@ Partial Public Class MDIProveedores
             End If
         End If
     End Sub
-#End If
 
-#If PANTALLA_RangoChequeEmitidoProv Then
     Private Sub PorFechaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PorFechaToolStripMenuItem.Click
         Dim ListadoDeChequesEmitidosPorFecha As New RangoChequeEmitidoProv
         ModuloCodigo = "Listado de Cheques Emitidos"
@@ -178,9 +167,7 @@ Partial Public Class MDIProveedores
             End If
         End If
     End Sub
-#End If
 
-#If PANTALLA_RangoExtractoCuentasProveedor Then
     Private Sub PorProveedorToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles PorProveedorToolStripMenuItem1.Click
         Dim PorProveedor As New RangoExtractoCuentasProveedor
         ModuloCodigo = "RangoExtractoCuentasProveedor"
@@ -193,9 +180,7 @@ Partial Public Class MDIProveedores
             End If
         End If
     End Sub
-#End If
 
-#If PANTALLA_RangoProveedores Then
     Private Sub ProveedoresToolStripMenuItem2_Click(sender As Object, e As EventArgs) Handles ProveedoresToolStripMenuItem2.Click
         Dim Proveedor As New RangoProveedores
         ModuloCodigo = "RangoProveedores"
@@ -208,7 +193,6 @@ Partial Public Class MDIProveedores
             End If
         End If
     End Sub
-#End If
 
     Private Sub OrdenDePagoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles OrdenDePagoToolStripMenuItem.Click
         Dim OrdenesPago As New OrdenPago
@@ -225,7 +209,6 @@ Partial Public Class MDIProveedores
         End If
     End Sub
 
-#If PANTALLA_Cotizacion Then
     Private Sub CotizaciónDeMonedasToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles CotizaciónDeMonedasToolStripMenuItem1.Click
         Dim Cotizacioncitas As New Cotizacion
         ' Button1 and Button2 are new buttons that are never added to any form. They fill the new
@@ -247,9 +230,7 @@ Partial Public Class MDIProveedores
 
         End If
     End Sub
-#End If
 
-#If PANTALLA_ResumenSaldoProveedores Then
     Private Sub ResumenPorProveedorToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ResumenPorProveedorToolStripMenuItem.Click
         Dim ResumenSalProv As New ResumenSaldoProveedores
         ModuloCodigo = "ResumenSaldoProveedores"
@@ -262,8 +243,6 @@ Partial Public Class MDIProveedores
             End If
         End If
     End Sub
-#End If
-#If PANTALLA_RangoMovimientosRegistradosProveedor Then
     Private Sub MenuItem59_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim RangoMovRegistradosProv As New RangoMovimientosRegistradosProveedor
         ModuloCodigo = "RangoMovimientosRegistradosProveedor"
@@ -276,7 +255,6 @@ Partial Public Class MDIProveedores
             End If
         End If
     End Sub
-#End If
 
     Private Sub PorProveedorToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PorProveedorToolStripMenuItem.Click
         Dim XPROVEEDORPORFECHA As New ORDENPAGOPORFECHA
@@ -291,7 +269,6 @@ Partial Public Class MDIProveedores
         End If
     End Sub
 
-#If PANTALLA_RangoAntiguedadSaldoProveedor Then
     Private Sub AntiguedadDeSaldosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AntiguedadDeSaldosToolStripMenuItem.Click
         Dim AntiguedadSaldoProv As New RangoAntiguedadSaldoProveedor
         ModuloCodigo = "RangoAntiguedadSaldoProveedor"
@@ -304,7 +281,6 @@ Partial Public Class MDIProveedores
             End If
         End If
     End Sub
-#End If
 
     Private Sub RetencionToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RetencionToolStripMenuItem.Click
         Dim Retenciones As New ComprobanteRetencion
