@@ -7,7 +7,8 @@ Partial Public Class Raltetix
     ''' <summary>
     ''' Adds the invoice typed in the panel (or replaces line LineaFactu while it is modified): the
     ''' amount paid in the receipt's currency (TxtMoneda9) and, in the invoice's, what it takes off
-    ''' the instalment's balance (TxtMoneda14), never more than that balance.
+    ''' the instalment's balance (TxtMoneda14), never more than that balance. As CargarFacturaAfectada
+    ''' does, the amount is converted only when the invoice's currency is not the receipt's.
     ''' </summary>
     Private Sub MakeDatasetFacturas()
         Dim saldo As Decimal = Valor(TxtMoneda14.Text)
@@ -15,7 +16,9 @@ Partial Public Class Raltetix
         Dim cotizacion As Decimal = Valor(TxtMoneda11.Text)
         Dim dec As Integer = DecimalMoneda(CLng(Val(TextBox20.Tag)))
         Dim importe As Decimal = saldo
-        If Valor(TxtMoneda25.Text) <> 0 AndAlso cotizacion <> 0 AndAlso importeRecibo <> 0 Then
+        If CLng(Val(TextBox20.Tag)) = CLng(Val(TextBox6.Tag)) Then
+            If importeRecibo <> 0 Then importe = Math.Min(saldo, importeRecibo)
+        ElseIf Valor(TxtMoneda25.Text) <> 0 AndAlso cotizacion <> 0 AndAlso importeRecibo <> 0 Then
             importe = Math.Min(saldo, Math.Round(importeRecibo * Valor(TxtMoneda25.Text) / cotizacion, dec))
         End If
         If myDataSet2.Tables.Contains("detFactura") = False Then myDataSet2.Tables.Add(detFactura)
@@ -101,6 +104,72 @@ Partial Public Class Raltetix
         End If
         TxtMoneda12.TextoText(total)
         TxtMoneda15.TextoText(Valor(TxtMoneda1.Text) - total)
+    End Sub
+
+    ''' <summary>
+    ''' The image buttons of the payment panel: accept the line typed (AceptaFP), then the totals and
+    ''' the cheques of the receipt (TotalFP); new line.
+    ''' </summary>
+    Private Sub CmdGrabar2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdGrabar2.Click
+        AceptaFP()
+        TotalFP()
+    End Sub
+
+    Private Sub CmdNuevo2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdNuevo2.Click
+        AgregarNuevaFP()
+    End Sub
+
+    ''' <summary>The image buttons of the invoices panel: accept the invoice found; new line.</summary>
+    Private Sub CmdGrabar1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdGrabar1.Click
+        If Val(TextBox18.Tag) = 0 Then
+            TextBox18.Focus()
+            Exit Sub
+        End If
+        MakeDatasetFacturas()
+        MakeStyleFacturas()
+        dgFacturas.DataSource = myDataSet2.tables("detFactura")
+        TotalFacturas()
+        limpiarFactura()
+        TextBox18.Focus()
+    End Sub
+
+    Private Sub CmdNuevo1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdNuevo1.Click
+        limpiarFactura()
+        TextBox18.Focus()
+    End Sub
+
+    ''' <summary>
+    ''' The invoice number (and instalment, when typed) is looked up among the supplier's instalments
+    ''' still owed in the receipt's currency (Debitos_Proveedor); the first one found fills the panel,
+    ''' to be paid in full unless another amount is typed.
+    ''' </summary>
+    Private Sub TextBox18_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox18.Validated, TextBox19.Validated
+        If Not cmdGrabar.Enabled OrElse TextBox18.Text.Trim = "" Then Exit Sub
+        TextBox18.Tag = 0
+        Dim lector As SqlClient.SqlDataReader = SentRaltetix.Debitos_Proveedor(CLng(Val(TextBox3.Tag)), EmpCodigo, CLng(Val(TextBox6.Tag)))
+        Try
+            While lector.Read()
+                If CStr(lector("NUMCOMPRA")).Trim = TextBox18.Text.Trim AndAlso _
+                   (TextBox19.Text.Trim = "" OrElse Val(TextBox19.Text) = CLng(lector("NUMEROCUOTA"))) Then
+                    TextBox17.Text = lector("NUMTIPOCOMPRO")
+                    TextBox23.Text = lector("DESCOMPROBANTE")
+                    TextBox18.Tag = lector("CODCOMPRA")
+                    TextBox19.Text = lector("NUMEROCUOTA")
+                    TextBox20.Text = lector("NUMMONEDA")
+                    TextBox20.Tag = lector("CODMONEDA")
+                    TextBox21.Text = lector("FECHAVCTO")
+                    TxtMoneda11.TextoSQL(lector("COTIZACION1"))
+                    TxtMoneda13.TextoSQL(lector("SALDOCUOTA"))
+                    TxtMoneda14.TextoSQL(lector("SALDOCUOTA"))
+                    TxtMoneda9.TextoSQL(lector("SALDOCUOTA"))
+                    Exit Sub
+                End If
+            End While
+        Finally
+            lector.Close()
+        End Try
+        Mensaje("Codigo no existe...Verifique!!!")
+        TextBox18.Focus()
     End Sub
 
     ''' <summary>Loads the receipt whose code is given.</summary>

@@ -83,16 +83,16 @@ Partial Public Class Raltetix
         ' If no row was of a cheque type and the table was never added to myDataSet, the lookup by
         ' name finds nothing and the grid shows no rows.
         DgCheque.DataSource = myDataSet.tables("detCheque")
-        ' TextBox1 is converted implicitly to Decimal. Blank or non-numeric text throws here,
-        ' after detCheque has already been filled.
-        vlTotal = Me.TextBox1.Text
+        ' The receipt's amount (TxtMoneda1) is converted implicitly to Decimal. Blank or
+        ' non-numeric text throws here, after detCheque has already been filled.
+        vlTotal = Me.TxtMoneda1.Text
         Diferencia = SubTotal - totalCH
         vlTotal = vlTotal - Diferencia
         Diferente = totalCH - vlTotal
         Diferente = 0
-        ' Example: SubTotal 1500 and TextBox1 1000 give TotaFinal 500, because Diferente is always
+        ' Example: SubTotal 1500 and TxtMoneda1 1000 give TotaFinal 500, because Diferente is always
         ' 0 at this point.
-        TotaFinal = ((SubTotal - Me.TextBox1.Text) + Diferente)
+        TotaFinal = ((SubTotal - Me.TxtMoneda1.Text) + Diferente)
         Me.TxtMoneda7.TextoText(SubTotal)
         Me.TxtMoneda8.TextoText(TotaFinal)
         Me.TxtMoneda10.TextoText(totalCH)

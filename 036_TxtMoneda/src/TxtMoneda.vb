@@ -21,7 +21,7 @@ Public Class TxtMoneda
     ''' <summary>Decimals shown; the screens set it as a number or as text, empty meaning none.</summary>
     Public Property TxtMonedaDecimales As String
 
-    ''' <summary>The amount as SQL reads it, set by TextoSQL and TextoText.</summary>
+    ''' <summary>The amount as SQL reads it, set by TextoSQL and TextoText and by what is typed.</summary>
     Public Property TxtMonedaBase As String = "0"
 
     ''' <summary>Shows a value that comes from the database (or any number).</summary>
@@ -39,6 +39,13 @@ Public Class TxtMoneda
         Dim importe As Decimal = Math.Round(Leer(valor), decimales, MidpointRounding.AwayFromZero)
         Text = importe.ToString("N" & decimales, CultureInfo.CurrentCulture)
         TxtMonedaBase = importe.ToString("F" & decimales, CultureInfo.InvariantCulture)
+    End Sub
+
+    ''' <summary>What the user types into the box is the amount too: TxtMonedaBase follows the text.</summary>
+    Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
+        Dim decimales As Integer = CInt(Val(TxtMonedaDecimales))
+        TxtMonedaBase = Math.Round(Leer(Text), decimales, MidpointRounding.AwayFromZero).ToString("F" & decimales, CultureInfo.InvariantCulture)
+        MyBase.OnTextChanged(e)
     End Sub
 
     Private Shared Function Leer(ByVal valor As Object) As Decimal

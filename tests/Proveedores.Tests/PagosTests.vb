@@ -1,0 +1,158 @@
+Imports System.Data.SqlClient
+Imports System.Globalization
+Imports System.Reflection
+Imports System.Threading
+Imports Proveedores
+Imports Xunit
+
+''' <summary>
+''' Movimientos &gt; Pagos (the screen Raltetix) through its handlers, on suppliers of each test's own
+''' whose invoices are written by the program's purchase data class.
+''' </summary>
+<Collection("BaseDeDatos")>
+Public Class PagosTests
+    Implements IDisposable
+
+    Private ReadOnly base As BaseDeDatos
+    Private ReadOnly culturaAnterior As CultureInfo = Thread.CurrentThread.CurrentCulture
+
+    Public Sub New(base As BaseDeDatos)
+        Me.base = base
+        Thread.CurrentThread.CurrentCulture = New CultureInfo("es-PY")
+        Principal.EmpCodigo = 1
+        Principal.SucCodigo = 1
+        Principal.UsuCodigo = 1
+        Principal.NumSistemas = "1"
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Thread.CurrentThread.CurrentCulture = culturaAnterior
+    End Sub
+
+    <Fact>
+    Public Sub Pago_de_una_factura_con_cheque_baja_su_saldo_y_eliminarlo_lo_repone()
+        Dim compra As Long = Proveedor_con_factura(1701, "100.000", "150.000")
+        Using pantalla As New Raltetix
+            Assert.Empty(Dialogos(Sub()
+                                      pantalla.Show()
+                                      Cabecera(pantalla, "1701", "100.000")
+                                      pantalla.CheckedListBox1.SelectedIndex = 0
+                                      Elegir(pantalla.TextBox51, "CHE")
+                                      Elegir(pantalla.TextBox50, "GS")
+                                      Elegir(pantalla.TextBox7, "ITAU")
+                                      pantalla.TextBox11.Text = "5001"
+                                      pantalla.TextBox13.Text = "10/03/2025"
+                                      pantalla.TextBox14.Text = "PROVEEDOR DE PRUEBA"
+                                      Clic(pantalla.CmdGrabar2)
+                                      Clic(pantalla.cmdDebitos)
+                                      Elegir(pantalla.TextBox18, "001-001-1701")
+                                      Clic(pantalla.CmdGrabar1)
+                                      Clic(pantalla.cmdGrabar)
+                                  End Sub))
+            Assert.Equal("Registro guardado correctamente", pantalla.WinPopup1.WinPopupMensaje)
+            Dim recibo As Long = CLng(Valor("SELECT CODRALTETIX FROM RALTETIX WHERE CODPROVEEDOR = 1701"))
+            Assert.Equal(100000D, CDec(Valor("SELECT IMPORTERECIBO FROM RALTETIX WHERE CODRALTETIX = " & recibo)))
+            Assert.Equal(1, CInt(Valor("SELECT TIPPAGO FROM RALTETIX WHERE CODRALTETIX = " & recibo)))
+            Assert.Equal(100000D, CDec(Valor("SELECT IMPORTE FROM FACTURAPAGOAFECTADA WHERE CODRALTETIX = " & recibo & " AND CODCOMPRA = " & compra & " AND NUMEROCUOTA = 1")))
+            Assert.Equal(5001D, CDec(Valor("SELECT NUMEROCHEQUE FROM CHEQUEEMITIDO WHERE CODRALTETIX = " & recibo)))
+            Assert.Equal(0D, Saldo(compra, 1))
+            Assert.Equal(150000D, Saldo(compra, 2))
+
+            Clic(pantalla.cmdUltimo)
+            Assert.Equal(CStr(recibo), pantalla.TextBox1.Text)
+            Assert.Contains("Esta seguro de eliminar?", String.Join(" ", Dialogos(Sub() Clic(pantalla.cmdEliminar), DialogResult.Yes)))
+            Assert.Equal("Registro Eliminado", pantalla.WinPopup1.WinPopupMensaje)
+            Assert.Equal(100000D, Saldo(compra, 1))
+            Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM RALTETIX WHERE CODPROVEEDOR = 1701")))
+            Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM CHEQUEEMITIDO WHERE CODRALTETIX = " & recibo)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Recibo_a_cuenta_queda_con_todo_su_importe_por_aplicar()
+        Proveedor_con_factura(1702, "80.000", "80.000")
+        Using pantalla As New Raltetix
+            Assert.Empty(Dialogos(Sub()
+                                      pantalla.Show()
+                                      Cabecera(pantalla, "1702", "50.000")
+                                      pantalla.CheckedListBox1.SelectedIndex = 1
+                                      Elegir(pantalla.TextBox51, "TRF")
+                                      Elegir(pantalla.TextBox50, "GS")
+                                      Clic(pantalla.CmdGrabar2)
+                                      Clic(pantalla.cmdGrabar)
+                                  End Sub))
+            Assert.Equal("Registro guardado correctamente", pantalla.WinPopup1.WinPopupMensaje)
+            Assert.Equal(0, CInt(Valor("SELECT TIPPAGO FROM RALTETIX WHERE CODPROVEEDOR = 1702")))
+            Assert.Equal(50000D, CDec(Valor("SELECT SALDORECIBO FROM RALTETIX WHERE CODPROVEEDOR = 1702")))
+            Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM FACTURAPAGOAFECTADA F INNER JOIN RALTETIX R ON R.CODRALTETIX = F.CODRALTETIX WHERE R.CODPROVEEDOR = 1702")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Sin_proveedor_o_con_fecha_anterior_al_cierre_no_se_graba()
+        Using pantalla As New Raltetix
+            Assert.Empty(Dialogos(Sub()
+                                      pantalla.Show()
+                                      Elegir(pantalla.TextBox3, "")
+                                  End Sub))
+            Assert.Equal("Ingrese un Proveedor", pantalla.WinPopup1.WinPopupMensaje)
+
+            Dialogos(Sub()
+                         Cabecera(pantalla, "1", "10.000")
+                         pantalla.TextBox9.Text = "31/12/2024"
+                         Clic(pantalla.cmdGrabar)
+                     End Sub)
+            Assert.Equal("Verifique la Fecha ingresada, debe ser mayor a la Fecha de Cierre actual", pantalla.WinPopup1.WinPopupMensaje)
+            Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM RALTETIX WHERE CODPROVEEDOR = 1 AND NUMCOMPROBANTE = 1")))
+        End Using
+    End Sub
+
+    ''' <summary>Supplier, a receipt (REC) numbered as the supplier, and the amount; the currency is the default one.</summary>
+    Private Shared Sub Cabecera(ByVal pantalla As Raltetix, ByVal proveedor As String, ByVal importe As String)
+        Elegir(pantalla.TextBox3, proveedor)
+        Elegir(pantalla.TextBox4, "REC")
+        Elegir(pantalla.TextBox5, proveedor)
+        pantalla.TxtMoneda1.Text = importe
+    End Sub
+
+    ''' <summary>A supplier with one purchase on credit of two instalments; returns the purchase's code.</summary>
+    Private Function Proveedor_con_factura(ByVal proveedor As Integer, ByVal cuota1 As String, ByVal cuota2 As String) As Long
+        Using cnn As New SqlConnection(base.Conexion)
+            cnn.Open()
+            Dim cmd As New SqlCommand("INSERT INTO PROVEEDOR (CODPROVEEDOR, CODEMPRESA, CODUSUARIO, NUMPROVEEDOR, NOMBRE, APELLIDO) " &
+                                      "VALUES (@COD, 1, 1, @NUM, 'PROVEEDOR DE PRUEBA', '')", cnn)
+            cmd.Parameters.AddWithValue("@COD", proveedor)
+            cmd.Parameters.AddWithValue("@NUM", CStr(proveedor))
+            cmd.ExecuteNonQuery()
+        End Using
+        Dim cuotas As New DataTable
+        cuotas.Columns.Add("cuota")
+        cuotas.Columns.Add("vencimiento")
+        cuotas.Columns.Add("importe")
+        cuotas.Rows.Add("1", "05/04/2025", cuota1)
+        cuotas.Rows.Add("2", "05/05/2025", cuota2)
+        Dim total As String = CStr(CDec(cuota1) + CDec(cuota2))
+        Dim compra As Long = New SentFacturaAPagar.FacturaAPagar().insertar(1, 0, 1, 1, 1, 1, proveedor, 1, "001-001-" & proveedor, #3/5/2025#, "1", "1", "0", total,
+            "0", total, "0", "", "1", cuotas, 1, "1", New DataTable, "", "0", "0", "", "", "", 0, "", "1", "0", "0", "0")
+        Assert.NotEqual(0L, compra)
+        Return compra
+    End Function
+
+    ''' <summary>Types the text into the box and leaves it, as the user does.</summary>
+    Private Shared Sub Elegir(ByVal caja As TextBox, ByVal texto As String)
+        caja.Text = texto
+        GetType(Control).GetMethod("OnValidated", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(caja, {EventArgs.Empty})
+    End Sub
+
+    Private Function Saldo(ByVal compra As Long, ByVal cuota As Integer) As Decimal
+        Return CDec(Valor("SELECT SALDOCUOTA FROM FACTURAPAGAR WHERE CODCOMPRA = " & compra & " AND NUMEROCUOTA = " & cuota))
+    End Function
+
+    Private Function Valor(ByVal sql As String) As Object
+        Using cnn As New SqlConnection(base.Conexion)
+            cnn.Open()
+            Return New SqlCommand(sql, cnn).ExecuteScalar()
+        End Using
+    End Function
+
+End Class
