@@ -107,6 +107,39 @@ Public Class PagosTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Generacion_para_otros_bancos_exporta_las_facturas_del_proveedor()
+        Dim compra As Long = Proveedor_con_factura(1703, "100.000", "150.000")
+        Ejecutar("INSERT INTO CUENTABANCARIAPROVEEDOR (CODBANCO, CODEMPRESA, CODMONEDA, CODPROVEEDOR, NUMCUENTA, PORDEFECTO) VALUES (1, 1, 1, 1703, '4455667', 1)")
+        Dim carpeta As String = IO.Path.Combine(IO.Path.GetTempPath(), "bancos-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(carpeta)
+        Try
+            Using pantalla As New PagoProveedoresBancos
+                Dim dichos As List(Of String) = Dialogos(Sub()
+                                                             pantalla.Show()
+                                                             pantalla.TextBox3.Text = "1703"
+                                                             pantalla.TextBox4.Text = "1703"
+                                                             pantalla.TextBox5.Text = "001122"
+                                                             pantalla.Fecha1.Text = Today.ToString("dd/MM/yyyy")
+                                                             pantalla.TextBox9.Text = "pagos"
+                                                             pantalla.TextBox8.Text = carpeta
+                                                             Clic(pantalla.cmdMostrar)
+                                                             Clic(pantalla.Button2)
+                                                         End Sub, DialogResult.Yes)
+                Assert.Contains("Se han exportado las planillas cargadas", dichos)
+            End Using
+            Dim libro = New Microsoft.Office.Interop.Excel.Application().Workbooks.Open(IO.Path.Combine(carpeta, "pagos.xlsx"))
+            Dim celdas = libro.ActiveSheet.Cells
+            Assert.Equal("CTA. DEBITO", CStr(celdas(1, 2).Value))
+            Assert.Equal("001122", CStr(celdas(2, 2).Value).Trim)
+            Assert.Equal(250000D, CDec(celdas(2, 3).Value))
+            Assert.Equal("4455667", CStr(celdas(2, 6).Value))
+            Assert.Null(celdas(3, 2).Value)
+        Finally
+            IO.Directory.Delete(carpeta, True)
+        End Try
+    End Sub
+
     ''' <summary>Supplier, a receipt (REC) numbered as the supplier, and the amount; the currency is the default one.</summary>
     Private Shared Sub Cabecera(ByVal pantalla As Raltetix, ByVal proveedor As String, ByVal importe As String)
         Elegir(pantalla.TextBox3, proveedor)
@@ -147,6 +180,13 @@ Public Class PagosTests
     Private Function Saldo(ByVal compra As Long, ByVal cuota As Integer) As Decimal
         Return CDec(Valor("SELECT SALDOCUOTA FROM FACTURAPAGAR WHERE CODCOMPRA = " & compra & " AND NUMEROCUOTA = " & cuota))
     End Function
+
+    Private Sub Ejecutar(ByVal sql As String)
+        Using cnn As New SqlConnection(base.Conexion)
+            cnn.Open()
+            Call New SqlCommand(sql, cnn).ExecuteNonQuery()
+        End Using
+    End Sub
 
     Private Function Valor(ByVal sql As String) As Object
         Using cnn As New SqlConnection(base.Conexion)
