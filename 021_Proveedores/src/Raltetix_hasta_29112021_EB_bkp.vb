@@ -6,7 +6,7 @@ Partial Public Class Raltetix_hasta_29112021_EB_bkp
     Inherits System.Windows.Forms.Form
 
     Dim sentFuncion As Funcion.Funcion
-    Dim mensajeSiNo As New frmMensajeSiNo
+    Dim mensajeSiNo As frmMensajeSiNo
     ''' <summary>
     ''' This field has the same name as the Funcion namespace in its own type, and it has the same
     ''' type as sentFuncion. Inside this class, an unqualified Funcion can bind to the field instead
