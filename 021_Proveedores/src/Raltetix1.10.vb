@@ -1,6 +1,7 @@
 ' The invoices a receipt pays, which no piece of Raltetix held: the line typed in the debits panel
 ' added to detFactura (as NotaCredito adds its invoices, with the panel's own boxes), its grid
-' style, the clearing of the panel, the totals, and the loading of an existing receipt.
+' style, the clearing of the panel, the totals, and the loading of an existing receipt; the image
+' buttons of both panels and the invoice's lookup; the loading of a planilla (RaltetixPlanilla).
 Partial Public Class Raltetix
     Inherits System.Windows.Forms.Form
 
@@ -170,6 +171,77 @@ Partial Public Class Raltetix
         End Try
         Mensaje("Codigo no existe...Verifique!!!")
         TextBox18.Focus()
+    End Sub
+
+    ''' <summary>The planilla the receipt pays (RaltetixPlanilla); 0 for a payment of this screen.</summary>
+    Protected CodPlanilla As Long
+    ''' <summary>The till (NUMCAJA) and expense concept (TIPOEGRESO) of the payment line being added.</summary>
+    Private NumCaja As Long
+    Private CodConcepto As Long
+
+    ''' <summary>
+    ''' The payment of what the planilla of this branch numbered numPlanilla pays the supplier: its
+    ''' instalments still owed (Raltetix_FacturaAfectadaPL), paid in full, make the receipt's amount;
+    ''' its forms of payment (Raltetix_FormaPagoPlanilla, with their till and concept) and its cheques
+    ''' (Raltetix_FormaPagoPL) are the payment lines. Rows with no amount are the readers' empty totals.
+    ''' </summary>
+    Protected Sub CargarPlanilla(ByVal numPlanilla As String)
+        Dim proveedor As Long = CLng(Val(TextBox3.Tag))
+        Dim sucursal As Long = CLng(Val(TextBox2.Tag))
+        CodPlanilla = sentFuncion.Validar_Tabla("CODPLANILLA", "PLANILLA", "CODSUCURSAL = " & sucursal & " AND NUMPLANILLA", numPlanilla, EmpCodigo)
+        If CodPlanilla = 0 Then
+            Mensaje("Codigo no existe...Verifique!!!")
+            Exit Sub
+        End If
+        CargarFacturaAfectada(SentRaltetix.Raltetix_FacturaAfectadaPL(proveedor, numPlanilla, sucursal))
+        TotalFacturas()
+        TxtMoneda1.TextoText(TxtMoneda12.Text)
+        CheckedListBox1.SelectedIndex = 0
+        myDataSet = New DataSet
+        crearTablaFormaPago()
+        limpiarFP()
+        For Each cheques As Boolean In {False, True}
+            Dim lector As SqlClient.SqlDataReader
+            If cheques Then
+                lector = SentRaltetix.Raltetix_FormaPagoPL(proveedor, numPlanilla, sucursal)
+            Else
+                lector = SentRaltetix.Raltetix_FormaPagoPlanilla(proveedor, numPlanilla, sucursal)
+            End If
+            Try
+                While lector.Read()
+                    If IsDBNull(lector("IMPORTE")) OrElse CDec(lector("IMPORTE")) = 0 Then Continue While
+                    TextBox51.Text = lector("NUMTIPOPAGO")
+                    TextBox51.Tag = lector("CODTIPOPAGO")
+                    TextBox24.Text = lector("DESTIPOPAGO")
+                    TextBox50.Text = CStr(lector("NUMMONEDA")).Trim
+                    TextBox50.Tag = lector("CODMONEDA")
+                    TextBox25.Text = CStr(lector("DESMONEDA")).Trim
+                    TxtMoneda5.TextoSQL(lector("COTIZACION1"))
+                    TxtMoneda6.TextoSQL(lector("COTIZACION2"))
+                    TxtMoneda4.TextoSQL(lector("IMPORTE"))
+                    If cheques Then
+                        TextBox7.Text = lector("NUMBANCO")
+                        TextBox7.Tag = lector("CODBANCO")
+                        TextBox8.Text = lector("BANCO")
+                        TextBox11.Text = lector("NUMEROCHEQUE")
+                        TextBox13.Text = lector("FECHAVENCIMIENTO")
+                        TextBox14.Text = lector("BENEFICIARIO")
+                    Else
+                        NumCaja = CLng(lector("NUMCAJA"))
+                        CodConcepto = CLng(lector("CODCONCEPTO"))
+                    End If
+                    MakeDatasetFormaPago()
+                    limpiarFP()
+                    NumCaja = 0
+                    CodConcepto = 0
+                End While
+            Finally
+                lector.Close()
+            End Try
+        Next
+        MakeStyleFormaPago()
+        dgformas.DataSource = myDataSet.tables("detFormaPago")
+        TotalFP()
     End Sub
 
     ''' <summary>Loads the receipt whose code is given.</summary>

@@ -158,7 +158,7 @@ Partial Public Class Raltetix
                 ' set by Nuevo.
                 If cmdGrabar.Text = "&Grabar" Then
 
-                    TextBox1.Text = SentRaltetix.Insertar_Recibo(UsuCodigo, TextBox2.Tag, EmpCodigo, TextBox4.Tag, TextBox5.Text, TextBox12.Text, TextBox9.Text, TxtMoneda2.txtMonedaBase, CLng(TextBox6.Tag), TxtMoneda25.txtMonedaBase, TxtMoneda26.txtMonedaBase, TextBox3.Tag, detFormaPago, detFactura, detCheque, cantdecimalRecibo, TxtMoneda8.txtMonedaBase, TxtMoneda1.txtMonedaBase, 0)
+                    TextBox1.Text = SentRaltetix.Insertar_Recibo(UsuCodigo, TextBox2.Tag, EmpCodigo, TextBox4.Tag, TextBox5.Text, TextBox12.Text, TextBox9.Text, TxtMoneda2.txtMonedaBase, CLng(TextBox6.Tag), TxtMoneda25.txtMonedaBase, TxtMoneda26.txtMonedaBase, TextBox3.Tag, detFormaPago, detFactura, detCheque, cantdecimalRecibo, TxtMoneda8.txtMonedaBase, TxtMoneda1.txtMonedaBase, CodPlanilla)
                     ' Insertar_Recibo returns the new receipt code. A value of zero or less is
                     ' treated as a failed save.
                     If TextBox1.Text > 0 Then

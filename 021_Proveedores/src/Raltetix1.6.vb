@@ -2,11 +2,12 @@ Imports System.Data.SqlClient
 Partial Public Class Raltetix
     Inherits System.Windows.Forms.Form
 
-    Private Sub CargarFacturaAfectada()
+    Private Sub CargarFacturaAfectada(Optional ByVal lector As SqlDataReader = Nothing)
         myDataSet2 = New DataSet()
         MakeTableFacturas()
-        ' TextBox1 must hold a number, because CLng throws on empty or non-numeric text.
-        Dim myReader As SqlDataReader = Me.SentRaltetix.Raltetix_FacturaAfectada(CLng(Me.TextBox1.Text), Principal.EmpCodigo)
+        ' Without a reader, the invoices of the receipt shown: TextBox1 must hold a number, because
+        ' CLng throws on empty or non-numeric text.
+        Dim myReader As SqlDataReader = If(lector, Me.SentRaltetix.Raltetix_FacturaAfectada(CLng(Me.TextBox1.Text), Principal.EmpCodigo))
         ' Clearing happens before the loop and again after each row, so every row starts from
         ' empty boxes.
         limpiarFactura()
@@ -104,6 +105,9 @@ Partial Public Class Raltetix
         detFormaPago.Columns.Add(CodBanco)
         detFormaPago.Columns.Add(Vencimiento)
         detFormaPago.Columns.Add(Beneficiario)
+        ' The till and expense concept of a cash line, which Insertar_Recibo writes to CAJAEGRESOS.
+        detFormaPago.Columns.Add("NumCaja", GetType(System.Int64))
+        detFormaPago.Columns.Add("CodConcepto", GetType(System.Int64))
     End Sub
 
     Private Sub MakeDatasetFormaPago()
@@ -189,6 +193,8 @@ Partial Public Class Raltetix
             detFormaPago.Rows(Lin - 1)("CodBanco") = Me.TextBox7.Tag
             detFormaPago.Rows(Lin - 1)("Vencimiento") = Me.TextBox13.Text
             detFormaPago.Rows(Lin - 1)("Beneficiario") = Me.TextBox14.Text
+            If NumCaja <> 0 Then detFormaPago.Rows(Lin - 1)("NumCaja") = NumCaja
+            If CodConcepto <> 0 Then detFormaPago.Rows(Lin - 1)("CodConcepto") = CodConcepto
         End If
     End Sub
 

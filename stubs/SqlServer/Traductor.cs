@@ -180,11 +180,23 @@ sealed class Traductor(Catalogo catalogo, Func<string, T> tipoVariable)
         }
         var grupo = qs.GroupByClause == null ? "" : " GROUP BY " + string.Join(", ", qs.GroupByClause.GroupingSpecifications.Select(g =>
             g is ExpressionGroupingSpecification eg ? Expr(eg.Expression, amb, out _) : throw NoSoportado(g)));
-        var tener = qs.HavingClause == null ? "" : " HAVING " + Cond(qs.HavingClause.SearchCondition, amb);
+        string tener = "", tenerIzado = "";
+        if (qs.HavingClause != null)
+        {
+            // A HAVING whose subqueries use the aggregates is checked on the outer level, over the
+            // aggregates computed in the inner query.
+            try { tener = " HAVING " + Cond(qs.HavingClause.SearchCondition, amb); }
+            catch (Izar iz) when (iz.Ambito == amb && !amb.Izar)
+            {
+                amb.Izar = true;
+                tenerIzado = " WHERE " + Cond(qs.HavingClause.SearchCondition, amb);
+                amb.Izar = false;
+            }
+        }
         var distinto = qs.UniqueRowFilter == UniqueRowFilter.Distinct ? "DISTINCT " : "";
         var salida = cols;
         string Alias(int i) => salida[i].Nombre.Length > 0 ? " AS " + Q(salida[i].Nombre) : "";
-        if (!elems.Any(x => x.Izado))
+        if (!elems.Any(x => x.Izado) && tenerIzado == "")
         {
             var lista = string.Join(", ", elems.Select((x, i) => x.Sql + Alias(i)));
             return $"SELECT {distinto}{lista}{desde}{donde}{grupo}{tener}{Orden(qs.OrderByClause, amb, cols)}";
@@ -195,7 +207,7 @@ sealed class Traductor(Catalogo catalogo, Func<string, T> tipoVariable)
         var interior = elems.Select((x, i) => (x, i)).Where(p => !p.x.Izado).Select(p => $"{p.x.Sql} AS \"_e{p.i}\"")
             .Concat(amb.Izados.Select((h, i) => $"{h} AS \"_h{i}\""));
         var exterior = elems.Select((x, i) => (x.Izado ? x.Sql : $"{Q(amb.Grupo)}.\"_e{i}\"") + Alias(i));
-        return $"SELECT {distinto}{string.Join(", ", exterior)} FROM (SELECT {string.Join(", ", interior)}{desde}{donde}{grupo}{tener}) AS {Q(amb.Grupo)}{orden}";
+        return $"SELECT {distinto}{string.Join(", ", exterior)} FROM (SELECT {string.Join(", ", interior)}{desde}{donde}{grupo}{tener}) AS {Q(amb.Grupo)}{tenerIzado}{orden}";
     }
 
     string Orden(OrderByClause o, Ambito amb, List<Col> cols)

@@ -89,6 +89,30 @@ Public Class PagosTests
     End Sub
 
     <Fact>
+    Public Sub Pago_de_planilla_salda_sus_cuotas_en_efectivo_con_la_caja_y_el_concepto_de_la_planilla()
+        Dim compra As Long = Proveedor_con_factura(1704, "100.000", "150.000")
+        Ejecutar("INSERT INTO PLANILLA (CODPLANILLA, CODEMPRESA, CODSUCURSAL, CODMONEDA, CODUSUARIO, COTIZACION1, COTIZACION2, NUMPLANILLA, FECHAPLANILLA, FECGRA) " &
+                 "VALUES (1704, 1, 1, 1, 1, 1, 1, 1704, '20250310', '20250310')")
+        Ejecutar("INSERT INTO PLANILLADETALLE (CODPLANILLADET, CODPLANILLA, CODCOMPRA, CODPROVEEDOR, NUMEROCUOTA, IMPORTE, SALDO, IMPORTERETENCION) " &
+                 "VALUES (1704, 1704, " & compra & ", 1704, 1, 100000, 100000, 0)")
+        Ejecutar("INSERT INTO PLANILLAFORMAPAGO (CODEMPRESA, CODPLANILLA, CODPROVEEDOR, CODTIPOEGRESO, CODTIPOPAGO, CODUSUARIO, FECGRA, IMPORTE, MODALIDADPAGO, NUMCAJA) " &
+                 "VALUES (1, 1704, 1704, 1, 1, 1, '20250310', 100000, 1, 1)")
+        Using pantalla As New RaltetixPlanilla
+            Assert.Empty(Dialogos(Sub()
+                                      pantalla.Show()
+                                      Cabecera(pantalla, "1704", "")
+                                      Elegir(pantalla.txtPlanilla, "1704")
+                                      Clic(pantalla.cmdGrabar)
+                                  End Sub))
+            Assert.Equal("Registro guardado correctamente", pantalla.WinPopup1.WinPopupMensaje)
+        End Using
+        Dim recibo As Long = CLng(Valor("SELECT CODRALTETIX FROM RALTETIX WHERE CODPROVEEDOR = 1704 AND CODPLANILLA = 1704 AND IMPORTERECIBO = 100000"))
+        Assert.Equal(0D, Saldo(compra, 1))
+        Assert.Equal(150000D, Saldo(compra, 2))
+        Assert.Equal(100000D, CDec(Valor("SELECT IMPORTE FROM CAJAEGRESOS WHERE CODRALTETIX = " & recibo & " AND NUMCAJA = 1 AND CODTIPOEGRESO = 1")))
+    End Sub
+
+    <Fact>
     Public Sub Sin_proveedor_o_con_fecha_anterior_al_cierre_no_se_graba()
         Using pantalla As New Raltetix
             Assert.Empty(Dialogos(Sub()
