@@ -30,6 +30,14 @@ Public Class PagosTests
     End Sub
 
     <Fact>
+    Public Sub Movimientos_Pagos_abre_la_pantalla_de_pagos()
+        Using mdi As New MDIProveedores
+            mdi.Show()
+            Assert.Contains(Dialogos(Sub() Clic(mdi.PagosToolStripMenuItem)), Function(dicho) dicho.StartsWith("Pagos:"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Pago_de_una_factura_con_cheque_baja_su_saldo_y_eliminarlo_lo_repone()
         Dim compra As Long = Proveedor_con_factura(1701, "100.000", "150.000")
         Using pantalla As New Raltetix
