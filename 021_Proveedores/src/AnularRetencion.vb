@@ -86,7 +86,7 @@ Public Class AnularRetencion
         Dim path As String = ass.Location
         Dim dir As String = path
         dir = System.IO.Path.GetDirectoryName(path)
-        Dim fichero As New FileInfo(dir & "\OndaNet.xml")
+        Dim fichero As New FileInfo(dir & "\ElriVo.xml")
         Dim docXML As New XmlDocument
         ' With no resolver, no external DTDs or entities are fetched while loading.
         docXML.XmlResolver = Nothing
@@ -110,7 +110,7 @@ Public Class AnularRetencion
         Dim path As String = ass.Location
         Dim dir As String = path
         dir = System.IO.Path.GetDirectoryName(path)
-        Dim fichero As New FileInfo(dir & "\OndaNet.xml")
+        Dim fichero As New FileInfo(dir & "\ElriVo.xml")
         Dim docXML As New XmlDocument
         docXML.XmlResolver = Nothing
         docXML.Load(fichero.FullName)

@@ -36,7 +36,7 @@ Partial Public Class ComprobanteRetencionTesakaRenta
     End Sub
 
     Sub Configuraciones()
-        Dim Archivo As New IO.FileInfo(IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.Location) + "\OndaNet.xml")
+        Dim Archivo As New IO.FileInfo(IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.Location) + "\ElriVo.xml")
         Dim Documento As New XmlDocument()
         Documento.Load(Archivo.FullName)
         Dim Cadena As String
@@ -52,7 +52,7 @@ Partial Public Class ComprobanteRetencionTesakaRenta
 
 
     Private Sub ComprobanteRetencion_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
-        Dim Archivo As New IO.FileInfo(IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.Location) + "\OndaNet.xml")
+        Dim Archivo As New IO.FileInfo(IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.Location) + "\ElriVo.xml")
         Dim Documento As New xmlDocument()
         Documento.Load(Archivo.FullName)
         Dim Cadena As String

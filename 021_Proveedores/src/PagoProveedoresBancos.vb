@@ -91,7 +91,7 @@ Public Class PagoProveedoresBancos
         Dim sAssemblyDirectoryName As String
         sAssemblyDirectoryName = AssemblyBase
         sAssemblyDirectoryName = System.IO.Path.GetDirectoryName(AssemblyBase)
-        Dim ConfigFile As New FileInfo(sAssemblyDirectoryName & "\OndaNet.xml")
+        Dim ConfigFile As New FileInfo(sAssemblyDirectoryName & "\ElriVo.xml")
         Dim xmlconfig As XmlDocument = New XmlDocument()
         xmlconfig.Load(ConfigFile.FullName)
         Dim nodo As XmlNode
@@ -126,7 +126,7 @@ Public Class PagoProveedoresBancos
         Dim sAssemblyDirectoryName As String
         sAssemblyDirectoryName = AssemblyBase
         sAssemblyDirectoryName = System.IO.Path.GetDirectoryName(AssemblyBase)
-        Dim ConfigFile As New FileInfo(sAssemblyDirectoryName & "\OndaNet.xml")
+        Dim ConfigFile As New FileInfo(sAssemblyDirectoryName & "\ElriVo.xml")
         Dim xmlconfig As XmlDocument = New XmlDocument()
         xmlconfig.Load(ConfigFile.FullName)
         Dim nodo As XmlNode

@@ -66,7 +66,7 @@ Partial Public Class PlanillaMenu
         Direccion = Path.GetDirectoryName(StrObtenerUbicacionDelEnsamblado)
         ' The settings file must sit next to the executing assembly. A missing file, or a missing
         ' configuration/Usuario element, throws here or on the Item calls below.
-        Dim filename As New FileInfo(Direccion + "\OndaNet.xml")
+        Dim filename As New FileInfo(Direccion + "\ElriVo.xml")
 
         Dim oXmlDoc As New XmlDocument
         oXmlDoc.Load(filename.FullName)
@@ -107,7 +107,7 @@ Partial Public Class PlanillaMenu
         StrObtenerUbicacionDelEnsamblado = oAssembly.Location
         Direccion = StrObtenerUbicacionDelEnsamblado
         Direccion = Path.GetDirectoryName(StrObtenerUbicacionDelEnsamblado)
-        Dim filename As New FileInfo(Direccion + "\OndaNet.xml")
+        Dim filename As New FileInfo(Direccion + "\ElriVo.xml")
 
         Dim oXmlDoc As New XmlDocument
         oXmlDoc.Load(filename.FullName)

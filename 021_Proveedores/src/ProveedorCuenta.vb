@@ -12,7 +12,7 @@ Imports System.Drawing.Drawing2D
 ''' <summary>
 ''' This form maintains a provider's bank accounts: insert, modify and delete of bank, account,
 ''' currency and default flag, listed in dGCotizacion. Window state and gradient colours persist in
-''' OndaNet.xml.
+''' ElriVo.xml.
 ''' </summary>
 Public Class ProveedorCuenta
 
@@ -99,11 +99,11 @@ End Sub
         ubicacion = ensamblacion.Location
         DirectorioAplicacion = ubicacion
         DirectorioAplicacion = System.IO.Path.GetDirectoryName(ubicacion)
-        ' Settings come from OndaNet.xml beside the executing assembly. Keys under
+        ' Settings come from ElriVo.xml beside the executing assembly. Keys under
         ' configuration/Usuario are the form's Name, plus "Color1" and "Color2".
-        Directorio = New FileInfo(DirectorioAplicacion & "\OndaNet.xml")
+        Directorio = New FileInfo(DirectorioAplicacion & "\ElriVo.xml")
 
-        'Lee Archivo OndaNet.xml que contiene las colecciones de los diferentes formularios
+        'Lee Archivo ElriVo.xml que contiene las colecciones de los diferentes formularios
         RepositorioXML = New XmlDocument
         RepositorioXML.Load(Directorio.FullName)
 
@@ -142,9 +142,9 @@ End Sub
         'Para que retornara el nombre del directorio padre al de la ubicación
         DirectorioAplicacion = ubicacion
         DirectorioAplicacion = System.IO.Path.GetDirectoryName(ubicacion)
-        Directorio = New FileInfo(DirectorioAplicacion & "\OndaNet.xml")
+        Directorio = New FileInfo(DirectorioAplicacion & "\ElriVo.xml")
 
-        'Lee Archivo OndaNet.xml que contiene las colecciones de los diferentes formularios
+        'Lee Archivo ElriVo.xml que contiene las colecciones de los diferentes formularios
         RepositorioXML = New XmlDocument
         RepositorioXML.Load(Directorio.FullName)
 
