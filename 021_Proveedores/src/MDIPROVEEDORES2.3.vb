@@ -1,7 +1,6 @@
 Partial Public Class MDIPROVEEDORES2
     Inherits MetroFramework.Forms.MetroForm
 
-#If PANTALLA_RangoFacturasTipoGastoCaja Then
     ''' <summary>
     ''' Each report handler in this class follows one order: set ModuloCodigo, run the entry check,
     ''' open the form, then run the report permission check on that form.
@@ -24,7 +23,6 @@ Partial Public Class MDIPROVEEDORES2
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
         End If
     End Sub
-#End If
 
     Private Sub APagarPorFechaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles APagarPorFechaToolStripMenuItem.Click
         Dim frm As New RangoFacturasAPagar
@@ -54,7 +52,6 @@ Partial Public Class MDIPROVEEDORES2
         End If
     End Sub
 
-#If PANTALLA_RangoDocumentosPendientes Then
     Private Sub PendientesDePagoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PendientesDePagoToolStripMenuItem.Click
         Dim frm As New RangoDocumentosPendientes
         ModuloCodigo = "Facturas Pendientes de Pago"
@@ -68,7 +65,6 @@ Partial Public Class MDIPROVEEDORES2
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
         End If
     End Sub
-#End If
 
     Private Sub FacturasACréditoDeProveedoresToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles FacturasACréditoDeProveedoresToolStripMenuItem.Click
         Dim frm As New RangoFacturaCreditoProveedor
@@ -134,7 +130,6 @@ Partial Public Class MDIPROVEEDORES2
         End If
     End Sub
 
-#If PANTALLA_RangoOrdenPagoPendientes Then
     Private Sub PendientesDePagoToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles PendientesDePagoToolStripMenuItem1.Click
         Dim frm As New RangoOrdenPagoPendientes
         ModuloCodigo = "Orden de Pago Pendiente"
@@ -148,9 +143,7 @@ Partial Public Class MDIPROVEEDORES2
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
         End If
     End Sub
-#End If
 
-#If PANTALLA_RangoPagoFecha Then
     Private Sub ResumenPorFechaToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles ResumenPorFechaToolStripMenuItem1.Click
         Dim frm As New RangoPagoFecha
         ModuloCodigo = "Resumen de Pagos por Fecha"
@@ -164,7 +157,6 @@ Partial Public Class MDIPROVEEDORES2
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
         End If
     End Sub
-#End If
 
     Private Sub PorFormaDePagoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PorFormaDePagoToolStripMenuItem.Click
         Dim frm As New RangoPagosRealizados

@@ -119,7 +119,6 @@ Partial Public Class MDIPROVEEDORES2
         End If
     End Sub
 
-#If PANTALLA_frmGeneraRetencionTesaka Then
     Private Sub GeneracionMasivaTesakaTXTToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GeneracionMasivaTesakaTXTToolStripMenuItem.Click
         Dim ofrmGeneraRetencionTesaka As New frmGeneraRetencionTesaka
         Principal.ModuloCodigo = "Retencion"
@@ -129,6 +128,5 @@ Partial Public Class MDIPROVEEDORES2
             AbreForm(ofrmGeneraRetencionTesaka)
         End If
     End Sub
-#End If
 
 End Class

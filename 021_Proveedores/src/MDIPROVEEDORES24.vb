@@ -267,7 +267,6 @@ Partial Public Class MDIPROVEEDORES2
         End If
     End Sub
 
-#If PANTALLA_RangoFacturasTipoGasto Then
     Private Sub ResumenPorTipoDeGastoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResumenPorTipoDeGastoToolStripMenuItem.Click
         Dim Salir As New RangoFacturasTipoGasto
 
@@ -287,7 +286,6 @@ Partial Public Class MDIPROVEEDORES2
             End If
         End If
     End Sub
-#End If
 
     Private Sub ControlDeFormaDePagoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ControlDeFormaDePagoToolStripMenuItem.Click
         Dim Salir As New ControlCargaComprasFormaPago

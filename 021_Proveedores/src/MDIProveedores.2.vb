@@ -112,7 +112,6 @@ Partial Public Class MDIProveedores
         End If
     End Sub
 
-#If PANTALLA_RangoDocumentosPendientes Then
     Private Sub PendienteDePagoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PendienteDePagoToolStripMenuItem.Click
         Dim PendienteDePago As New RangoDocumentosPendientes
         ModuloCodigo = "Facturas Pendientes de Pago"
@@ -125,9 +124,7 @@ Partial Public Class MDIProveedores
             End If
         End If
     End Sub
-#End If
 
-#If PANTALLA_RangoPagoFecha Then
     Private Sub ResumenPorFechaToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles ResumenPorFechaToolStripMenuItem1.Click
         Dim RXFecha As New RangoPagoFecha
         ModuloCodigo = "Resumen de Pagos por Fecha"
@@ -140,7 +137,6 @@ Partial Public Class MDIProveedores
             End If
         End If
     End Sub
-#End If
 
     Private Sub PorFormaDePagoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PorFormaDePagoToolStripMenuItem.Click
         Dim PagosXFormas As New RangoPagosRealizados

@@ -233,4 +233,34 @@ Public Module Principal
     End Function
 #End Region
 
+#Region "Informes"
+    ''' <summary>The rows a report query gives for the session's company (the parameter @empresa), as the table the report reads.</summary>
+    Public Function DatosInforme(ByVal nombre As String, ByVal sql As String) As DataTable
+        Dim dt As New DataTable(nombre)
+        Dim ser As New BD.ABD
+        Dim cnn As SqlConnection = ser.Abrir()
+        Try
+            Using cmd As New SqlCommand(sql, cnn)
+                cmd.Parameters.AddWithValue("@empresa", EmpCodigo)
+                Using da As New SqlDataAdapter(cmd)
+                    da.Fill(dt)
+                End Using
+            End Using
+        Finally
+            ser.Cerrar(cnn)
+        End Try
+        Return dt
+    End Function
+
+    ''' <summary>Shows the report, given its data, in a report window.</summary>
+    Public Sub MostrarInforme(ByVal informe As CrystalDecisions.CrystalReports.Engine.ReportDocument, ByVal ParamArray tablas() As DataTable)
+        Dim datos As New DataSet("DsBalance")
+        datos.Tables.AddRange(tablas)
+        informe.SetDataSource(datos)
+        Dim ver As New VerInformes
+        ver.MyCrystalReportViewer1.ReportSource = informe
+        ver.Show()
+    End Sub
+#End Region
+
 End Module
