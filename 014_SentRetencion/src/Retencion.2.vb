@@ -387,10 +387,10 @@ Partial Public Class Retencion
                 IMPFACTURA = DTCOMPRAS.Rows(J - 1).Item("RetenCompra")
                 IMPFACTURA = IMPFACTURA.Replace(".", "")
                 IMPFACTURA = IMPFACTURA.Replace(",", ".")
-                MCSTR = DTCOMPRAS.Rows(DTCOMPRAS.Rows.Count - 1).Item("MonedaCompra")
+                MCSTR = DTCOMPRAS.Rows(J - 1).Item("MonedaCompra")
                 MC = sentFuncion.Descripcion_Tabla("CODMONEDA", "MONEDA", "NUMMONEDA", MCSTR, CodEmpresa)
-                C1 = DTCOMPRAS.Rows(DTCOMPRAS.Rows.Count - 1).Item("Cot1Compra")
-                C2 = DTCOMPRAS.Rows(DTCOMPRAS.Rows.Count - 1).Item("Cot2Compra")
+                C1 = DTCOMPRAS.Rows(J - 1).Item("Cot1Compra")
+                C2 = DTCOMPRAS.Rows(J - 1).Item("Cot2Compra")
                 sql = ""
                 ' Reinserted rows carry only these seven columns. The percentage, CUOTA and ...MR
                 ' columns that Insertar fills are not rewritten.

@@ -160,12 +160,12 @@ Partial Public Class Retencion
                 If CONDICION_RENTA = 1 Then
                     IMPFACTURA1 = DTCOMPRAS.Rows(J - 1)("RetenCompraRenta")
                 End If
-                MCSTR = DTCOMPRAS.Rows(COntCOmpras - 1)("MonedaCompra")
+                MCSTR = DTCOMPRAS.Rows(J - 1)("MonedaCompra")
                 ' The purchase currency arrives as its NUMMONEDA text and is turned into CODMONEDA
                 ' for the insert.
                 MC = sentFuncion.Descripcion_Tabla("CODMONEDA", "MONEDA", "NUMMONEDA", MCSTR, CodEmpresa)
-                C1 = DTCOMPRAS.Rows(COntCOmpras - 1)("Cot1Compra")
-                C2 = DTCOMPRAS.Rows(COntCOmpras - 1)("Cot2Compra")
+                C1 = DTCOMPRAS.Rows(J - 1)("Cot1Compra")
+                C2 = DTCOMPRAS.Rows(J - 1)("Cot2Compra")
 
                 ' Same separator conversion as for the header amounts, done once per purchase row.
                 IMPFACTURA = IMPFACTURA.Replace(".", "")
