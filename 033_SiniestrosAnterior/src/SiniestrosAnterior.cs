@@ -50,8 +50,7 @@ namespace SiniestrosAnterior
 			cmd.Transaction = myTrans;
 
 			try {
-				// An empty deposit number is swapped for the text "NULL" before binding, so it is
-				// sent as a string value.
+				// An empty deposit number becomes the "NULL" marker, which is bound as DBNull below.
 				if (Operators.CompareString(credito, "", false) == 0)
 					credito = "NULL";
 
@@ -79,7 +78,7 @@ namespace SiniestrosAnterior
 				cmd.Parameters.AddWithValue("@MONTOGASTO", monto2 ?? "");
 				cmd.Parameters.AddWithValue("@DESCRIPCION1", descripcion1 ?? "");
 				cmd.Parameters.AddWithValue("@DESCRIPCION2", descripcion2 ?? "");
-				cmd.Parameters.AddWithValue("@NRODEPOSITO", credito);
+				cmd.Parameters.AddWithValue("@NRODEPOSITO", credito == "NULL" ? (object)DBNull.Value : credito);
 
 				if (Operators.CompareString(fproceso, "", false) != 0) {
 					// This runs in the same batch as the DECLARE, so @CODIGO still holds the key
