@@ -261,6 +261,24 @@ Public Module Principal
         ver.MyCrystalReportViewer1.ReportSource = informe
         ver.Show()
     End Sub
+
+    ''' <summary>
+    ''' Puts on every row of the report's table what the screen gives its heading: the report's
+    ''' currency, its rate (as the screen shows it; empty or unreadable is 0) and the decimals.
+    ''' </summary>
+    Public Function Encabezado(ByVal tabla As DataTable, ByVal moneda As String, ByVal cotizacion As String, ByVal decimales As Integer) As DataTable
+        Dim valor As Decimal
+        Decimal.TryParse(cotizacion, Globalization.NumberStyles.Number, Globalization.CultureInfo.CurrentCulture, valor)
+        tabla.Columns.Add("MONEDAINFORME", GetType(String))
+        tabla.Columns.Add("COTIZACIONINFORME", GetType(Decimal))
+        tabla.Columns.Add("DECIMALES", GetType(Integer))
+        For Each fila As DataRow In tabla.Rows
+            fila("MONEDAINFORME") = If(moneda, "").Trim
+            fila("COTIZACIONINFORME") = valor
+            fila("DECIMALES") = decimales
+        Next
+        Return tabla
+    End Function
 #End Region
 
 End Module
