@@ -19,4 +19,11 @@ Public Class FuncionTablasTests
         Assert.Equal("0", funcion.Descripcion_Tabla("DESMONEDA", "MONEDA", "CODMONEDA", "2", "9"))
     End Sub
 
+    <Fact>
+    Public Sub Validar_Tabla_de_cuatro_argumentos_busca_sin_empresa_y_admite_la_condicion_entera()
+        ' As Funcion.6.vb calls it: the whole condition in campo_buscado, the rest cut off by "---".
+        Assert.Equal(2L, funcion.Validar_Tabla("CODMONEDA", "MONEDA", "NUMMONEDA", "DL"))
+        Assert.Equal(2L, funcion.Validar_Tabla("CODMONEDA", "MONEDA", "CODMONEDA > 0 ---", ""))
+    End Sub
+
 End Class
