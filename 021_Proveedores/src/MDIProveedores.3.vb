@@ -1,6 +1,6 @@
 Imports MetroFramework
-Partial Public Class MDIPROVEEDORES2
-    Inherits MetroFramework.Forms.MetroForm
+Partial Public Class MDIProveedores
+    Inherits System.Windows.Forms.Form
 
     ''' <summary>
     ''' Opens a form as an MDI child and keeps at most one open child per form Name. If a child with
@@ -31,20 +31,19 @@ Partial Public Class MDIPROVEEDORES2
 
 
     Private Sub texto()
-        MetroLink2.Text = Principal.SucDescripcion.Trim
-        ' Shows the value of Principal.IpMaquina prefixed with "PC ".
-        MetroLink1.Text = "PC " & Principal.IpMaquina.Trim
-        MetroLink4.Text = Principal.EmpDescripcion.Trim
+        lblDatosSucursal.Text = Principal.SucDescripcion.Trim
+        lblUsuario.Text = Principal.UsuDescripcion.Trim
+        lblEmpresa.Text = Principal.EmpDescripcion.Trim
         ' The version shown is the executable's last write time, formatted by the current culture,
         ' not an assembly version number.
-        Me.MetroLabel1.Text = "Elrivo - Proveedores - Versión: " & CDate(System.IO.File.GetLastWriteTime(Application.ExecutablePath))
+        Me.lblVersion.Text = "Elrivo - Proveedores - Versión: " & CDate(System.IO.File.GetLastWriteTime(Application.ExecutablePath))
     End Sub
 
     ''' <summary>
     ''' Every menu handler follows the same order: set ModuloCodigo, check menu access, open the
     ''' form, then apply button permissions to it.
     ''' </summary>
-    Private Sub ProveedoresToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ProveedoresToolStripMenuItem.Click
+    Private Sub ProveedoresToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ProveedoresToolStripMenuItem1.Click
         Dim Op As New Proveedor
         ' ModuloCodigo is shared state read by both calls below, so it must be assigned before
         ' them.
@@ -68,21 +67,6 @@ Partial Public Class MDIPROVEEDORES2
     End Sub
 
 #Region "MENU ARCHIVOS"
-    ''' <summary>
-    ''' Uses the same steps as the suppliers handler, for the banks screen.
-    ''' </summary>
-    Private Sub BancosToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BancosToolStripMenuItem.Click
-        Dim Op As New Banco
-        ModuloCodigo  = "Banco"
-        If sentfuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 16, "Control de Acceso")
-        Else
-            AbreForm(Op)
-            If sentfuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Op.cmdAnterior, Op.cmdPrimero, Op.cmdSiguiente, Op.cmdUltimo, Op.cmdEliminar, Op.cmdBuscar, Op.cmdNuevo, Op.cmdModificar, EmpCodigo) = False Then
-                MsgBox("Usuario no tiene Permiso", 64, "Error")
-            End If
-        End If
-    End Sub
     Private Sub PaísToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PaísToolStripMenuItem.Click
         Dim Op As New Pais
         ModuloCodigo = "Pais"

@@ -1,6 +1,6 @@
 Imports MetroFramework
-Partial Public Class MDIPROVEEDORES2
-    Inherits MetroFramework.Forms.MetroForm
+Partial Public Class MDIProveedores
+    Inherits System.Windows.Forms.Form
 
     ''' <summary>
     ''' Every menu handler follows the same pattern. It sets ModuloCodigo, asks Entrar_OpciondeMenu
@@ -120,24 +120,6 @@ Partial Public Class MDIPROVEEDORES2
         End If
     End Sub
 
-    Private Sub CotizaciónDeMonedasToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CotizaciónDeMonedasToolStripMenuItem.Click
-        Dim frm As New Cotizacion
-        ' These two buttons belong to no form. They fill the new and modify slots of the
-        ' permission call, so whatever the call does to those slots never reaches a control on
-        ' Cotizacion.
-        Dim SSS As New MetroFormCustomControls.CustomButton
-        Dim SSD As New MetroFormCustomControls.CustomButton
-        ModuloCodigo = "Cotización de Monedas"
-        If sentfuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
-        Else
-            AbreForm(frm)
-            If sentfuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", frm.cmdAnterior, frm.cmdPrimero, frm.cmdSiguiente, frm.cmdUltimo, frm.cmdEliminar, frm.cmdBuscar, SSS, SSD, EmpCodigo) = False Then
-                MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
-            End If
-        End If
-    End Sub
-
     Private Sub FacturasAPagarToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FacturasAPagarToolStripMenuItem.Click
         Dim frm As New DebitosProveedores
 
@@ -158,25 +140,6 @@ Partial Public Class MDIPROVEEDORES2
         End If
 
         ' Unlike the catalogs opened through AbreForm, this window is shown modally.
-        frm.ShowDialog()
-
-    End Sub
-
-    Private Sub OrdenDePagoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OrdenDePagoToolStripMenuItem.Click
-        Dim frm As New OrdenPagoCOPIA
-
-        ModuloCodigo = "OrdenPago"
-        If sentfuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
-            Return
-        End If
-
-        ' This uses the same order as invoices to pay: permissions first, then the modal
-        ' ShowDialog.
-        If sentfuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", frm.cmdAnterior, frm.cmdPrimero, frm.cmdSiguiente, frm.cmdUltimo, frm.cmdEliminar, frm.cmdBuscar, frm.cmdNuevo, frm.cmdModificar, EmpCodigo) = False Then
-            MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
-        End If
-
         frm.ShowDialog()
 
     End Sub

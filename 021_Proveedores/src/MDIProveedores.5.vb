@@ -1,5 +1,5 @@
-Partial Public Class MDIPROVEEDORES2
-    Inherits MetroFramework.Forms.MetroForm
+Partial Public Class MDIProveedores
+    Inherits System.Windows.Forms.Form
 
     ''' <summary>
     ''' Each report handler in this class follows one order: set ModuloCodigo, run the entry check,
@@ -24,49 +24,8 @@ Partial Public Class MDIPROVEEDORES2
         End If
     End Sub
 
-    Private Sub APagarPorFechaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles APagarPorFechaToolStripMenuItem.Click
-        Dim frm As New RangoFacturasAPagar
-        ModuloCodigo = "Facturas a Pagar por Fecha"
-        Dim PermisoModulo = sentfuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
-        If PermisoModulo = 0 Then
-            MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
-            Exit Sub
-        End If
-        Me.AbreForm(frm)
-        If Not sentfuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", frm.cmdMostrar, EmpCodigo) Then
-            MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
-        End If
-    End Sub
-
-    Private Sub AntiguedadDeSaldosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AntiguedadDeSaldosToolStripMenuItem.Click
-        Dim frm As New RangoAntiguedadSaldoProveedor
-        ModuloCodigo = "RangoAntiguedadSaldoProveedor"
-        Dim PermisoModulo = sentfuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
-        If PermisoModulo = 0 Then
-            MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
-            Exit Sub
-        End If
-        Me.AbreForm(frm)
-        If Not sentfuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", frm.cmdMostrar, EmpCodigo) Then
-            MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
-        End If
-    End Sub
-
-    Private Sub PendientesDePagoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PendientesDePagoToolStripMenuItem.Click
-        Dim frm As New RangoDocumentosPendientes
-        ModuloCodigo = "Facturas Pendientes de Pago"
-        Dim PermisoModulo = sentfuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
-        If PermisoModulo = 0 Then
-            MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
-            Exit Sub
-        End If
-        Me.AbreForm(frm)
-        If Not sentfuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", frm.cmdMostrar, EmpCodigo) Then
-            MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
-        End If
-    End Sub
-
-    Private Sub FacturasACréditoDeProveedoresToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles FacturasACréditoDeProveedoresToolStripMenuItem.Click
+    ' Its item (Informes > Facturas > Facturas a Crédito de Proveedores) is only in MDIPROVEEDORES2's menu.
+    Private Sub FacturasACréditoDeProveedoresToolStripMenuItem_Click(sender As Object, e As EventArgs)
         Dim frm As New RangoFacturaCreditoProveedor
         ModuloCodigo = "RangoFacturaCreditoProveedor"
         Dim PermisoModulo = sentfuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
@@ -80,7 +39,7 @@ Partial Public Class MDIPROVEEDORES2
         End If
     End Sub
 
-    Private Sub PorFechaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PorFechaToolStripMenuItem.Click
+    Private Sub PorFechaToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles PorFechaToolStripMenuItem1.Click
         Dim frm As New RangoRetenciones
         ' Level 1 users skip both checks. ModuloCodigo is not assigned on that path, so it keeps
         ' whatever value the last handler set.
@@ -102,20 +61,6 @@ Partial Public Class MDIPROVEEDORES2
         End If
     End Sub
 
-    Private Sub PorProveedorToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PorProveedorToolStripMenuItem.Click
-        Dim frm As New ORDENPAGOPORFECHA
-        ModuloCodigo = "Orden de Pago por Proveedor"
-        Dim PermisoModulo = sentfuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
-        If PermisoModulo = 0 Then
-            MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
-            Exit Sub
-        End If
-        Me.AbreForm(frm)
-        If Not sentfuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", frm.cmdMostrar, EmpCodigo) Then
-            MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
-        End If
-    End Sub
-
     Private Sub PorChequeToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PorChequeToolStripMenuItem.Click
         Dim frm As New RangoOrdenPagosCheque
         ModuloCodigo = "Orden de Pago por Cheque"
@@ -130,7 +75,7 @@ Partial Public Class MDIPROVEEDORES2
         End If
     End Sub
 
-    Private Sub PendientesDePagoToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles PendientesDePagoToolStripMenuItem1.Click
+    Private Sub PendientesDePagoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PendientesDePagoToolStripMenuItem.Click
         Dim frm As New RangoOrdenPagoPendientes
         ModuloCodigo = "Orden de Pago Pendiente"
         Dim PermisoModulo = sentfuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
@@ -144,35 +89,7 @@ Partial Public Class MDIPROVEEDORES2
         End If
     End Sub
 
-    Private Sub ResumenPorFechaToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles ResumenPorFechaToolStripMenuItem1.Click
-        Dim frm As New RangoPagoFecha
-        ModuloCodigo = "Resumen de Pagos por Fecha"
-        Dim PermisoModulo = sentfuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
-        If PermisoModulo = 0 Then
-            MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
-            Exit Sub
-        End If
-        Me.AbreForm(frm)
-        If Not sentfuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", frm.cmdMostrar, EmpCodigo) Then
-            MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
-        End If
-    End Sub
-
-    Private Sub PorFormaDePagoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PorFormaDePagoToolStripMenuItem.Click
-        Dim frm As New RangoPagosRealizados
-        ModuloCodigo = "Pagos por Forma de Pago"
-        Dim PermisoModulo = sentfuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
-        If PermisoModulo = 0 Then
-            MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
-            Exit Sub
-        End If
-        Me.AbreForm(frm)
-        If Not sentfuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", frm.cmdMostrar, EmpCodigo) Then
-            MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
-        End If
-    End Sub
-
-    Private Sub NotaDeCréditoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles NotaDeCréditoToolStripMenuItem.Click
+    Private Sub NotaDeCréditoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles NotaDeCreditoToolStripMenuItem.Click
         Dim frm As New RangoNotaCredito
         ModuloCodigo = "Pagos con Nota de Crédito"
         Dim PermisoModulo = sentfuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
@@ -228,7 +145,7 @@ Partial Public Class MDIPROVEEDORES2
         End If
     End Sub
 
-    Private Sub RendiciónDePagosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RendiciónDePagosToolStripMenuItem.Click
+    Private Sub RendiciónDePagosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RendicionDePagosToolStripMenuItem.Click
         Dim frm As New RangoRendicionPagos
         ' The permission checks for this item use the module name given here, not the form's class
         ' name.
@@ -244,52 +161,7 @@ Partial Public Class MDIPROVEEDORES2
         End If
     End Sub
 
-    Private Sub PorFechaToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles PorFechaToolStripMenuItem1.Click
-        Dim frm As New RangoChequeEmitidoProv
-        ModuloCodigo = "Listado de Cheques Emitidos"
-        Dim PermisoModulo = sentfuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
-        If PermisoModulo = 0 Then
-            MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
-            Exit Sub
-        End If
-        Me.AbreForm(frm)
-        If Not sentfuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", frm.cmdMostrar, EmpCodigo) Then
-            MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
-        End If
-    End Sub
-
-    Private Sub PorProveedorToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles PorProveedorToolStripMenuItem1.Click
-        Dim frm As New RangoExtractoCuentasProveedor
-        ModuloCodigo = "RangoExtractoCuentasProveedor"
-        Dim PermisoModulo = sentfuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
-        If PermisoModulo = 0 Then
-            MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
-            Exit Sub
-        End If
-        Me.AbreForm(frm)
-        If Not sentfuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", frm.cmdMostrar, EmpCodigo) Then
-            MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
-        End If
-    End Sub
-
-    Private Sub ResumenPorProveedorToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ResumenPorProveedorToolStripMenuItem.Click
-        Dim frm As New ResumenSaldoProveedores
-        ModuloCodigo = "ResumenSaldoProveedores"
-        Dim PermisoModulo = sentfuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
-        If PermisoModulo = 0 Then
-            MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
-            Exit Sub
-        End If
-        Me.AbreForm(frm)
-        If Not sentfuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", frm.cmdMostrar, EmpCodigo) Then
-            MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
-        End If
-    End Sub
-
-    ''' <summary>
-    ''' Without a Handles clause this runs only when attached with AddHandler or called directly.
-    ''' </summary>
-    Private Sub MDIPROVEEDORES2_Load(sender As Object, e As EventArgs)
+    Private Sub MDIProveedores_Load(sender As Object, e As EventArgs) Handles Me.Load
         ' CheckForIllegalCrossThreadCalls is Shared. Setting it turns off the cross-thread check
         ' for every control in the process, not only this form.
         Control.CheckForIllegalCrossThreadCalls = False
@@ -310,7 +182,7 @@ Partial Public Class MDIPROVEEDORES2
         frm.ShowDialog()
     End Sub
 
-    Private Sub ProveedoresToolStripMenuItem2_Click(sender As Object, e As EventArgs) Handles ProveedoresToolStripMenuItem2.Click
+    Private Sub ProveedoresToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ProveedoresToolStripMenuItem.Click
         Dim frm As New ProveedoresConfig
         ModuloCodigo = "Configuración Proveedores"
         Dim PermisoModulo = sentfuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)

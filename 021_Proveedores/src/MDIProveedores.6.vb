@@ -2,8 +2,8 @@ Imports Funcion
 Imports MetroFramework
 Imports MetroFormCustomControls
 
-Partial Public Class MDIPROVEEDORES2
-    Inherits MetroFramework.Forms.MetroForm
+Partial Public Class MDIProveedores
+    Inherits System.Windows.Forms.Form
 
 
     Private Sub CajaTimbradoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CajaTimbradoToolStripMenuItem.Click
@@ -64,14 +64,15 @@ Partial Public Class MDIPROVEEDORES2
     End Sub
 
 
-    Private Sub SalirToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SalirToolStripMenuItem.Click
+    Private Sub SalirToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SalirToolStripMenuItem1.Click
         ' End stops the process at once, after the Close call.
         Me.Close()
         End
     End Sub
 
 
-    Private Sub PagosPorOrdenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PagosPorOrdenToolStripMenuItem.Click
+    ' Its item (Movimientos > Pagos por Orden) is only in MDIPROVEEDORES2's menu.
+    Private Sub PagosPorOrdenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim f As New Raltetix
 
 
@@ -89,7 +90,7 @@ Partial Public Class MDIPROVEEDORES2
 
     End Sub
 
-    Private Sub RetenciónTesakaToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RetenciónTesakaToolStripMenuItem1.Click
+    Private Sub RetenciónTesakaToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RetencionToolStripMenuItem1.Click
         Dim ofrmComprobRetencionTesaka As New ComprobanteRetencionTesaka
 
         Principal.ModuloCodigo = "Retencion"
@@ -106,7 +107,8 @@ Partial Public Class MDIPROVEEDORES2
 
     End Sub
 
-    Private Sub GenerarMasivaDeRetencionesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GenerarMasivaDeRetencionesToolStripMenuItem.Click
+    ' Its item (Movimientos > Retencion > Generar masiva de retenciones) is only in MDIPROVEEDORES2's menu.
+    Private Sub GenerarMasivaDeRetencionesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim oForm As New frmGeneracionRetenciones
 
         ' All three withholding screens share the "Retencion" code, so one access right opens them
@@ -119,7 +121,7 @@ Partial Public Class MDIPROVEEDORES2
         End If
     End Sub
 
-    Private Sub GeneracionMasivaTesakaTXTToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GeneracionMasivaTesakaTXTToolStripMenuItem.Click
+    Private Sub GeneracionMasivaTesakaTXTToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GeneracionMasivaTesakaToolStripMenuItem.Click
         Dim ofrmGeneraRetencionTesaka As New frmGeneraRetencionTesaka
         Principal.ModuloCodigo = "Retencion"
         If sentfuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then

@@ -1,6 +1,6 @@
 Imports System.Data.SqlClient
-Partial Public Class MDIPROVEEDORES2
-    Inherits MetroFramework.Forms.MetroForm
+Partial Public Class MDIProveedores
+    Inherits System.Windows.Forms.Form
 
     ''' <summary>
     ''' Every menu entry follows the same two steps: Entrar_OpciondeMenu decides whether the module
@@ -79,96 +79,11 @@ Partial Public Class MDIPROVEEDORES2
         End If
     End Sub
 
-    Private Sub PagosToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PagosToolStripMenuItem.Click
-        Dim PASalir As New Raltetix
-
-        Principal.ModuloCodigo = "Raltetix"
-        'CONTROL DE ACCESO A ESTE MODULO
-        If sentfuncion.Entrar_OpciondeMenu(Principal.UsuCodigo, ModuloCodigo, Principal.EmpCodigo, Principal.NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
-        Else
-            'CONTROL DE PERMISOS POR USUARIO
-            If sentfuncion.Otorgarpermisos_sin_AlgunBoton(ModuloCodigo, NumSistemas, UsuCodigo, _
-                                    "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", _
-                                    PASalir.cmdAnterior, PASalir.cmdPrimero, PASalir.cmdSiguiente, PASalir.cmdUltimo, _
-                                    PASalir.cmdEliminar, PASalir.cmdBuscar, PASalir.cmdNuevo, Principal.EmpCodigo) Then
-            Else
-                MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
-            End If
-            ' Tag has to be assigned before ShowDialog, because the line after ShowDialog only
-            ' runs once the form has closed.
-            PASalir.Tag = 1
-            PASalir.ShowDialog()
-        End If
-
-    End Sub
-
-    Private Sub AplicarPagosEnAvanceToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AplicarPagosEnAvanceToolStripMenuItem.Click
-        Dim Salirf As New AplicacionPagoAvance
-
-        ' This module code is the key looked up by both the access check and the permission call.
-        Principal.ModuloCodigo = "AplicacionPagoAvance"
-        If sentfuncion.Entrar_OpciondeMenu(Principal.UsuCodigo, ModuloCodigo, Principal.EmpCodigo, Principal.NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
-        Else
-            'CONTROL DE PERMISOS POR USUARIO
-            If sentfuncion.Otorgarpermisos_sin_AlgunBoton(ModuloCodigo, NumSistemas, UsuCodigo, _
-                                     "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", _
-                                     Salirf.cmdAnterior, Salirf.cmdPrimero, Salirf.cmdSiguiente, Salirf.cmdUltimo, _
-                                     Salirf.cmdEliminar, Salirf.cmdBuscar, Salirf.cmdNuevo, Principal.EmpCodigo) Then
-            Else
-                MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
-            End If
-            Salirf.ShowDialog()
-        End If
-    End Sub
-
-    Private Sub PagosAutomáticosToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PagosAutomáticosToolStripMenuItem.Click
-        Dim Salirf As New PagoAutomaticoProveedor
-
-        ' This module code is the key looked up by both the access check and the permission call.
-        Principal.ModuloCodigo = "PagoAutomaticoProveedor"
-        If sentfuncion.Entrar_OpciondeMenu(Principal.UsuCodigo, ModuloCodigo, Principal.EmpCodigo, Principal.NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
-        Else
-            'CONTROL DE PERMISOS POR USUARIO
-            If sentfuncion.Otorgarpermisos_sin_AlgunBoton(ModuloCodigo, NumSistemas, UsuCodigo, _
-                                     "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", _
-                                     Salirf.cmdAnterior, Salirf.cmdPrimero, Salirf.cmdSiguiente, Salirf.cmdUltimo, _
-                                     Salirf.cmdEliminar, Salirf.cmdBuscar, Salirf.cmdNuevo, Principal.EmpCodigo) Then
-            Else
-                MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
-            End If
-            Salirf.ShowDialog()
-        End If
-    End Sub
-
-    Private Sub RetenciónToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RetenciónToolStripMenuItem.Click
-        Dim Salirf As New ComprobanteRetencion
-
-        ' This module code is the key looked up by both the access check and the permission call.
-        Principal.ModuloCodigo = "Retencion"
-        If sentfuncion.Entrar_OpciondeMenu(Principal.UsuCodigo, ModuloCodigo, Principal.EmpCodigo, Principal.NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
-        Else
-            'CONTROL DE PERMISOS POR USUARIO
-            If sentfuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo, _
-                                                "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", _
-                                                Salirf.cmdAnterior, Salirf.cmdPrimero, Salirf.cmdSiguiente, Salirf.cmdUltimo, _
-                                                Salirf.cmdEliminar, Salirf.cmdbuscar, Salirf.cmdNuevo, Salirf.cmdModificar, Principal.EmpCodigo) Then
-            Else
-                MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
-            End If
-            Salirf.ShowDialog()
-
-        End If
-    End Sub
-
     Private Sub GeneraciónMasivaTesakaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
     End Sub
 
-    Private Sub RangoDeComprobanteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RangoDeComprobanteToolStripMenuItem.Click
+    Private Sub RangoDeComprobanteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RangoDeComprobantesToolStripMenuItem.Click
         Dim Salirf As New RangodeComprobantes
 
         Principal.ModuloCodigo = "Rango de Comprobantes"
@@ -189,7 +104,7 @@ Partial Public Class MDIPROVEEDORES2
         End If
     End Sub
 
-    Private Sub CotizaciónDeMonedasToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CotizaciónDeMonedasToolStripMenuItem1.Click
+    Private Sub CotizaciónDeMonedasToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CotizaciónDeMonedasToolStripMenuItem.Click
         Dim Salir As New RangoMonedaCotizacion
 
         Principal.ModuloCodigo = "Listado de Cotización de Monedas"
@@ -197,25 +112,6 @@ Partial Public Class MDIPROVEEDORES2
         If sentfuncion.Entrar_OpciondeMenu(Principal.UsuCodigo, ModuloCodigo, Principal.EmpCodigo, Principal.NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
         Else
-            AbreForm(Salir)
-            'CONTROL DE PERMISOS POR USUARIO
-            If sentfuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, _
-                                                "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", _
-                                                Salir.cmdMostrar, Principal.EmpCodigo) Then
-            Else
-                MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
-            End If
-        End If
-    End Sub
-
-    Private Sub ProveedoresToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ProveedoresToolStripMenuItem1.Click
-        Dim Salir As New RangoProveedores
-
-        Principal.ModuloCodigo = "RangoProveedores"
-        If sentfuncion.Entrar_OpciondeMenu(Principal.UsuCodigo, ModuloCodigo, Principal.EmpCodigo, Principal.NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
-        Else
-            ' The form goes to AbreForm before cmdMostrar is set by the permission call.
             AbreForm(Salir)
             'CONTROL DE PERMISOS POR USUARIO
             If sentfuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, _
@@ -246,7 +142,7 @@ Partial Public Class MDIPROVEEDORES2
         End If
     End Sub
 
-    Private Sub ResumenDeIvaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResumenDeIvaToolStripMenuItem.Click
+    Private Sub ResumenDeIvaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResumenIVAToolStripMenuItem.Click
         Dim Salir As New RangoResumenIVA
 
         Principal.ModuloCodigo = "Resumen de IVA en Facturas"
