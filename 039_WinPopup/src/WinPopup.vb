@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The pop-up the screens show their messages in: a title over the message, painted in the
-''' control's colours. Setting WinPopupAutoShow to True shows it in front of the screen. With
+''' control's colours. Setting WinPopupAutoShow to True shows it in front of the screen, False hides it. With
 ''' WinPopupAutoHide it goes away by itself after a few seconds; with WinPopupGosth it then
 ''' fades into the colour behind it, one step every WinPopupGosthSpeed milliseconds.
 ''' </summary>
@@ -26,7 +26,8 @@ Public Class WinPopup
         End Get
         Set(ByVal value As Boolean)
             mostrado = value
-            If value AndAlso Not DesignMode Then Mostrar()
+            If DesignMode Then Return
+            If value Then Mostrar() Else Visible = False
         End Set
     End Property
 
