@@ -120,6 +120,7 @@ Partial Public Class MDIProveedores
         End If
     End Sub
 
+#If PANTALLA_DebitosProveedores Then
     Private Sub FacturasAPagarToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FacturasAPagarToolStripMenuItem.Click
         Dim frm As New DebitosProveedores
 
@@ -143,5 +144,6 @@ Partial Public Class MDIProveedores
         frm.ShowDialog()
 
     End Sub
+#End If
 
 End Class

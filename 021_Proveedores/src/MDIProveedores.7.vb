@@ -55,6 +55,7 @@ Partial Public Class MDIProveedores
         End If
     End Sub
 
+#If PANTALLA_RaltetixPlanilla Then
     Private Sub PagoDePlanillaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PagoDePlanillaToolStripMenuItem.Click
         ' This button is created here and never placed on a form. It fills the cmdModificar slot
         ' of the permission call, so whatever that call sets on it has no visible effect.
@@ -78,6 +79,7 @@ Partial Public Class MDIProveedores
             End If
         End If
     End Sub
+#End If
 
     Private Sub GeneraciónMasivaTesakaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
