@@ -41,7 +41,7 @@ Public Class MenuTests
     <Fact>
     Public Sub Con_todos_los_permisos_Bancos_se_abre_con_todos_sus_botones()
         UsuCodigo = 1
-        Using mdi As New MDIPROVEEDORES2
+        Using mdi As New MDIProveedores
             mdi.Show()
             Assert.Empty(Dialogos(Sub() Clic(mdi.BancosToolStripMenuItem)))
             Dim banco As Banco = mdi.MdiChildren.OfType(Of Banco)().Single()
@@ -54,7 +54,7 @@ Public Class MenuTests
     <Fact>
     Public Sub Sin_el_modulo_el_acceso_se_niega_y_no_se_abre_nada()
         UsuCodigo = 2
-        Using mdi As New MDIPROVEEDORES2
+        Using mdi As New MDIProveedores
             mdi.Show()
             Assert.Equal({"Acceso Denegado"}, Dialogos(Sub() Clic(mdi.BancosToolStripMenuItem)))
             Assert.Empty(mdi.MdiChildren)
@@ -64,7 +64,7 @@ Public Class MenuTests
     <Fact>
     Public Sub Con_permiso_solo_de_consulta_los_botones_que_graban_y_el_de_mostrar_quedan_apagados()
         UsuCodigo = 2
-        Using mdi As New MDIPROVEEDORES2
+        Using mdi As New MDIProveedores
             mdi.Show()
             ConModulo("Banco", 1, 0, Sub()
                                          Assert.Empty(Dialogos(Sub() Clic(mdi.BancosToolStripMenuItem)))
