@@ -110,6 +110,20 @@ Public Class InformesTests
         Return recibo
     End Function
 
+    ''' <summary>The main window's menu option opens its screen (Pendiente de Pago: InicioTests).</summary>
+    <Theory>
+    <InlineData("ResumenPorFechaToolStripMenuItem1", GetType(RangoPagoFecha))>
+    <InlineData("ResumenPorTipoDeGastoToolStripMenuItem", GetType(RangoFacturasTipoGasto))>
+    <InlineData("ResumenDeGastosPorCajaToolStripMenuItem", GetType(RangoFacturasTipoGastoCaja))>
+    Public Sub La_opcion_del_menu_abre_su_pantalla(ByVal opcion As String, ByVal pantalla As Type)
+        Using principal As New MDIProveedores
+            principal.Show()
+            Dim item = CType(GetType(MDIProveedores).GetProperty(opcion, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).GetValue(principal), ToolStripItem)
+            Assert.Empty(Dialogos(Sub() Clic(item)))
+            Assert.IsType(pantalla, Assert.Single(principal.MdiChildren))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub Pendiente_de_pago_lista_las_cuotas_con_saldo_del_rango()
         ' Supplier 1901 owes the second instalment of a purchase of March (the first is paid) and one of
