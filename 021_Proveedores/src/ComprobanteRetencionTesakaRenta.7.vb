@@ -162,7 +162,6 @@ Partial Public Class ComprobanteRetencionTesakaRenta
             KeyAscii = 0
         End If
 
-#If PANTALLA_Proveedor Then
         If KeyAscii = 43 Then ' +
             Dim fpro As New Proveedor
             If Val(TextBox10.Tag) <> 0 Then
@@ -176,7 +175,6 @@ Partial Public Class ComprobanteRetencionTesakaRenta
             fpro.Dispose()
             e.Handled = True
         End If
-#End If
 
         If KeyAscii = 0 Then e.Handled = True
     End Sub
