@@ -315,6 +315,79 @@ public class OrdenCompraProveedor
 		}
 
 		/// <summary>
+		/// Saves the changes to an order (OrdenCompraProveedores' Modificar): the header keeps its
+		/// key, branch, voucher type and number, and takes the other values; its lines are replaced
+		/// by those of detDetalle (same columns as in Insertar). One transaction with the audit entry;
+		/// true only after commit.
+		/// </summary>
+		public bool Modificar(string codordencompra, string codEmpresa, string codUsuario, string CodSucursal, string CodComprobante,
+		string NumeroComprobante, string fechaMovimiento, string CodProveedor, string CodResponsable,
+		string CodMoneda, string Cotizacion1, string Cotizacion2,
+		string codorigen, string TotalImporte, string TotalIva, System.Data.DataTable detDetalle)
+		{
+			cnn = ser.Abrir();
+			SqlCommand SqlCmd = cnn.CreateCommand();
+			myTrans = cnn.BeginTransaction(IsolationLevel.ReadCommitted, "OrdenCompraModificar");
+			SqlCmd.Transaction = myTrans;
+			try
+			{
+				SqlCmd.CommandText = "UPDATE ORDENCOMPRAPROVEEDOR SET CODUSUARIO = @codusuario, CODPROVEEDOR = @codproveedor, "
+				+ "CODMONEDA = @codmoneda, CODRESPONSABLE = @codresponsable, FECHAORDEN = @fechaorden, COTIZACION1 = @cotizacion1, "
+				+ "COTIZACION2 = @cotizacion2, CODORIGEN = @codorigen, TOTALIMPORTE = @totalimporte, TOTALIVA = @totaliva, FECGRA = GETDATE() "
+				+ "WHERE CODORDENCOMPRA = @codorden \r\n"
+				+ "DELETE FROM ORDENCOMPRAPROVEEDORDETALLE WHERE CODORDENCOMPRA = @codorden";
+				SqlCmd.Parameters.AddWithValue("@codorden", codordencompra ?? "");
+				SqlCmd.Parameters.AddWithValue("@codusuario", codUsuario ?? "");
+				SqlCmd.Parameters.AddWithValue("@codproveedor", CodProveedor ?? "");
+				SqlCmd.Parameters.AddWithValue("@codmoneda", CodMoneda ?? "");
+				SqlCmd.Parameters.AddWithValue("@codresponsable", CodResponsable ?? "");
+				SqlCmd.Parameters.AddWithValue("@fechaorden", fechaMovimiento ?? "");
+				SqlCmd.Parameters.AddWithValue("@cotizacion1", Cotizacion1 ?? "");
+				SqlCmd.Parameters.AddWithValue("@cotizacion2", Cotizacion2 ?? "");
+				SqlCmd.Parameters.AddWithValue("@codorigen", codorigen ?? "");
+				SqlCmd.Parameters.AddWithValue("@totalimporte", TotalImporte ?? "");
+				SqlCmd.Parameters.AddWithValue("@totaliva", TotalIva ?? "");
+				SqlCmd.ExecuteNonQuery();
+				foreach (DataRow linea in detDetalle.Rows)
+				{
+					SqlCmd.CommandText = "INSERT INTO ORDENCOMPRAPROVEEDORDETALLE (CODORDENCOMPRA, CODLINEA, DESCRIPCION, COSTO, CANTIDAD, OBSERVACION, CODIVA, PORCENTAJEIVA) "
+					+ "VALUES (@codorden, @lin, @descripcion, @costo, @cantidad, @observacion, @codiva, @poriva)";
+					SqlCmd.Parameters.Clear();
+					SqlCmd.Parameters.AddWithValue("@codorden", codordencompra ?? "");
+					SqlCmd.Parameters.AddWithValue("@lin", Convert.ToString(linea["Lin"]));
+					// Amounts come as the screen shows them ("1.234,50"), as in Insertar.
+					SqlCmd.Parameters.AddWithValue("@costo", Convert.ToString(linea["PrecioUnitario"]).Replace(".", "").Replace(",", "."));
+					SqlCmd.Parameters.AddWithValue("@cantidad", Convert.ToString(linea["Cantidad"]).Replace(".", "").Replace(",", "."));
+					SqlCmd.Parameters.AddWithValue("@poriva", Convert.ToString(linea["PorIva"]).Replace(".", "").Replace(",", "."));
+					SqlCmd.Parameters.AddWithValue("@codiva", Convert.ToString(linea["CODIVA"]));
+					SqlCmd.Parameters.AddWithValue("@descripcion", Convert.ToString(linea["Descripcion"]));
+					SqlCmd.Parameters.AddWithValue("@observacion", Convert.ToString(linea["Observacion"]));
+					SqlCmd.ExecuteNonQuery();
+				}
+				SqlCmd.Parameters.Clear();
+				auditoria.InsertarMovimiento("Orden de Compra a Proveedor", sentfuncion.Descripcion_Tabla("DESSUCURSAL", "SUCURSAL", "CODSUCURSAL",CodSucursal, codEmpresa), sentfuncion.Descripcion_Tabla("DESCOMPROBANTE", "TIPOCOMPROBANTE", "CODCOMPROBANTE",CodComprobante, codEmpresa) + " Proveedor= " + sentfuncion.Descripcion_Tabla("RTRIM(NOMBRE)+' '+RTRIM(APELLIDO)", "PROVEEDOR", "CODPROVEEDOR", CodProveedor, codEmpresa),NumeroComprobante, sentfuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "CODMONEDA",CodMoneda, codEmpresa), Cotizacion1, Cotizacion2, fechaMovimiento, fechaMovimiento, "",TotalImporte, Convert.ToString(detDetalle.Rows.Count), 0,1,0, Convert.ToInt64(codUsuario), Convert.ToInt64(codEmpresa), SqlCmd);
+				myTrans.Commit();
+				return true;
+			}
+			catch(Exception ex)
+			{
+				try
+				{
+					myTrans.Rollback("OrdenCompraModificar");
+				}
+				catch(SqlException)
+				{
+				}
+				Microsoft.VisualBasic.Interaction.MsgBox("Error" + "\r\n" + ex.Message, Microsoft.VisualBasic.MsgBoxStyle.OkOnly, null);
+				return false;
+			}
+			finally
+			{
+				ser.Cerrar(ref cnn);
+			}
+		}
+
+		/// <summary>
 		/// Returns every order key for one company; the caller walks this list to move between
 		/// records.
 		/// </summary>

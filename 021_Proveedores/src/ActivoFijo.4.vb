@@ -1,7 +1,3 @@
-Imports System.IO
-Imports System.Reflection
-Imports System.Xml
-
 ''' <summary>
 ''' The fixed asset's toolbar, its load and save through sentActivoFijo.ActivoFijo (023), the
 ''' currency, account and code fields the other pieces leave without handlers, and the window
@@ -19,37 +15,13 @@ Partial Public Class ActivoFijo
         TxtMoneda2.TxtMonedaDecimales = 2
         TxtMoneda3.TxtMonedaDecimales = CANDECIMALESIMPORTE
         TxtMoneda4.TxtMonedaDecimales = 4
-        Configuraciones(False)
+        Ventana.Configuraciones(Me, TopLeftColor, BottomRightColor, False)
         Limpiar()
         HabilitarBotones()
     End Sub
 
     Private Sub ActivoFijo_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        Configuraciones(True)
-    End Sub
-
-    ''' <summary>Reads (or, on closing, writes back) the window state and the two background colours.</summary>
-    Private Sub Configuraciones(ByVal guardar As Boolean)
-        Dim archivo As String = Path.GetDirectoryName(Assembly.GetExecutingAssembly.Location) & "\ElriVo.xml"
-        Dim docXML As New XmlDocument
-        docXML.Load(archivo)
-        For Each nodo As XmlNode In docXML("configuration")("Usuario")
-            If nodo.Name <> "add" Then Continue For
-            Dim valor As XmlNode = nodo.Attributes.GetNamedItem("value")
-            Select Case nodo.Attributes.GetNamedItem("key").Value
-                Case Name
-                    If guardar Then
-                        valor.Value = If(WindowState = FormWindowState.Maximized, "1", "0")
-                    Else
-                        WindowState = If(valor.Value = "1", FormWindowState.Maximized, FormWindowState.Normal)
-                    End If
-                Case Name & "Color1"
-                    If guardar Then valor.Value = TopLeftColor.Color.Name Else TopLeftColor.Color = Color.FromName(valor.Value)
-                Case Name & "Color2"
-                    If guardar Then valor.Value = BottomRightColor.Color.Name Else BottomRightColor.Color = Color.FromName(valor.Value)
-            End Select
-        Next
-        If guardar Then docXML.Save(archivo)
+        Ventana.Configuraciones(Me, TopLeftColor, BottomRightColor, True)
     End Sub
 
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
@@ -57,10 +29,7 @@ Partial Public Class ActivoFijo
     End Sub
 
     Protected Overrides Sub OnPaintBackground(ByVal e As PaintEventArgs)
-        If ClientRectangle.Width = 0 OrElse ClientRectangle.Height = 0 Then Exit Sub
-        Using brocha As New Drawing2D.LinearGradientBrush(ClientRectangle, TopLeftColor.Color, BottomRightColor.Color, Drawing2D.LinearGradientMode.ForwardDiagonal)
-            e.Graphics.FillRectangle(brocha, ClientRectangle)
-        End Using
+        PintarFondo(Me, TopLeftColor, BottomRightColor, e)
     End Sub
 
     Private Sub ActivoFijo_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Resize
