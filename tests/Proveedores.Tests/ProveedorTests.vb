@@ -81,13 +81,15 @@ Public Class ProveedorTests
     End Sub
 
     <Fact>
-    Public Sub Proveedor_abierto_con_un_proveedor_lo_muestra()
-        Using frm As New Proveedor
-            frm.Tag = 3
-            frm.Show()
-            Assert.Equal("3", frm.TextBox1.Text)
-            Assert.Equal(3L, CLng(frm.TextBox1.Tag))
-            Assert.Equal("BENITEZ", frm.TextBox2.Text)
+    Public Sub La_retencion_de_renta_abre_Proveedor_con_el_suyo_y_lee_el_elegido()
+        Using frm As New ComprobanteRetencionTesakaRenta
+            frm.TextBox10.Tag = 3
+            ' "+" in the supplier's box opens Proveedor on that supplier; closing it gives back the one shown.
+            Dim dichos As List(Of String) = Dialogos(Sub() frm.TextBox10.GetType().GetMethod("OnKeyPress", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm.TextBox10, {New KeyPressEventArgs("+"c)}))
+            Assert.StartsWith("Proveedores", Assert.Single(dichos))
+            Assert.Equal(3L, CLng(frm.TextBox10.Tag))
+            Assert.Equal("3", frm.TextBox10.Text)
+            Assert.Equal("BENITEZ JUAN", frm.Label1.Text)
         End Using
     End Sub
 
@@ -115,6 +117,51 @@ Public Class ProveedorTests
             Assert.Equal(1, CInt(fila("CODEMPRESA")))
             Assert.Equal("100-200300", CType(frm.dGCotizacion.DataSource, DataTable).Rows(0)("NUMCUENTA"))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub ProveedorSimple_graba_por_InsertarSimple()
+        Using frm As New ProveedorSimple
+            frm.Show()
+            frm.TextBox2.Text = "FERRETERIA CENTRAL"
+            Assert.Equal({"Debe ingresar el Código de proveedor."}, Clic(frm.cmdGrabar))
+            frm.TextBox1.Text = "S901"
+            frm.TextBox3.Text = "80099999-1"
+            frm.TextBox6.Text = "15999999"
+            frm.Fecha1.Text = "30/06/2026"
+            frm.TxtConta1.Tag = 4
+            frm.TxtConta2.Tag = 5
+            frm.CheckBox1.Checked = True
+            ' The screen closes after saving; the fields it leaves check themselves again then.
+            Assert.Equal("Proveedor grabado correctamente.", Clic(frm.cmdGrabar)(0))
+        End Using
+        Dim fila As DataRow = Filas("SELECT APELLIDO, RUC, NROTIMBRADO, CODPLANCUENTA, CODPLANCTAANTICIPO, EXENTO, CONVERT(VARCHAR(10), VALIDEZ, 103) AS VALIDEZ FROM PROVEEDOR WHERE NUMPROVEEDOR = 'S901'")(0)
+        Assert.Equal("FERRETERIA CENTRAL", fila("APELLIDO").ToString.Trim)
+        Assert.Equal("80099999-1", fila("RUC"))
+        Assert.Equal(4, CInt(fila("CODPLANCUENTA")))
+        Assert.Equal(5, CInt(fila("CODPLANCTAANTICIPO")))
+        Assert.Equal(1, CInt(fila("EXENTO")))
+        Assert.Equal("30/06/2026", fila("VALIDEZ"))
+    End Sub
+
+    <Fact>
+    Public Sub ProveedorRapido_graba_por_InsertarRapido()
+        Using frm As New ProveedorRapido
+            frm.Show()
+            frm.TextBox1.Text = "R902"
+            frm.TextBox2.Text = "MARIA"
+            frm.TextBox3.Text = "LOPEZ"
+            Assert.Equal({"Ingrese un DNI o un RUC"}, Clic(frm.cmdGrabar))
+            frm.TextBox4.Text = "2345678"
+            frm.TextBox17.Text = "LUQUE"
+            Assert.Equal("Registro guardado correctamente", Clic(frm.cmdGrabar)(0))
+            Assert.Equal(DialogResult.OK, frm.DialogResult)
+        End Using
+        Dim fila As DataRow = Filas("SELECT NOMBRE, APELLIDO, NUMCEDULA, DIRECCION FROM PROVEEDOR WHERE NUMPROVEEDOR = 'R902'")(0)
+        Assert.Equal("MARIA", fila("NOMBRE").ToString.Trim)
+        Assert.Equal("LOPEZ", fila("APELLIDO").ToString.Trim)
+        Assert.Equal("2345678", fila("NUMCEDULA"))
+        Assert.Equal("LUQUE", fila("DIRECCION"))
     End Sub
 
 End Class
