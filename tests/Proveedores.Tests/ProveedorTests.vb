@@ -94,7 +94,7 @@ Public Class ProveedorTests
     End Sub
 
     <Fact>
-    Public Sub ProveedorCuenta_graba_una_cuenta_bancaria_del_proveedor()
+    Public Sub ProveedorCuenta_graba_modifica_y_borra_una_cuenta_bancaria()
         ' Opened as Proveedor's Cuentas Bancarias opens it, on supplier 2.
         Using frm As New ProveedorCuenta
             frm.desdeMaestroPro = True
@@ -116,6 +116,19 @@ Public Class ProveedorTests
             Assert.Equal(1, CInt(fila("PORDEFECTO")))
             Assert.Equal(1, CInt(fila("CODEMPRESA")))
             Assert.Equal("100-200300", CType(frm.dGCotizacion.DataSource, DataTable).Rows(0)("NUMCUENTA"))
+
+            ' The account clicked in the grid is changed, then deleted.
+            Dim celda As Rectangle = frm.dGCotizacion.GetCellBounds(0, 1)
+            Dialogos(Sub() frm.dGCotizacion.GetType().GetMethod("OnMouseUp", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm.dGCotizacion,
+                         {New MouseEventArgs(MouseButtons.Left, 1, celda.X + 5, celda.Y + 5, 0)}))
+            Assert.Equal("CONT", frm.txtBanco.Text)
+            Clic(frm.cmdModificar)
+            frm.txtCuentaBancaria.Text = "100-999999"
+            frm.chkPorDefecto.Checked = False
+            Assert.Equal({"Se ha modificado correctamente"}, Clic(frm.cmdGrabar))
+            Assert.Equal(0, CInt(Filas("SELECT PORDEFECTO FROM CUENTABANCARIAPROVEEDOR WHERE CODPROVEEDOR = 2 AND NUMCUENTA = '100-999999'")(0)(0)))
+            Assert.Contains("Registro Eliminado...", Clic(frm.cmdEliminar, DialogResult.Yes))
+            Assert.Empty(Filas("SELECT * FROM CUENTABANCARIAPROVEEDOR WHERE CODPROVEEDOR = 2"))
         End Using
     End Sub
 
