@@ -39,7 +39,6 @@ Partial Public Class MDIProveedores
         Me.lblVersion.Text = "Elrivo - Proveedores - Versión: " & CDate(System.IO.File.GetLastWriteTime(Application.ExecutablePath))
     End Sub
 
-#If PANTALLA_Proveedor Then
     ''' <summary>
     ''' Every menu handler follows the same order: set ModuloCodigo, check menu access, open the
     ''' form, then apply button permissions to it.
@@ -66,7 +65,6 @@ Partial Public Class MDIProveedores
             End If
         End If
     End Sub
-#End If
 
 #Region "MENU ARCHIVOS"
     Private Sub PaísToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PaísToolStripMenuItem.Click
