@@ -380,7 +380,7 @@ INICIO:
 
             CodComprobante = sentFuncion.Validar_Tabla("CODCOMPROBANTE", "TIPOCOMPROBANTE", "NUMTIPOCOMPRO", "RET", EmpCodigo)
             'VERIFICA SI EXISTE UN COMPROBANTE QUE ESTE CON EL NOMBRE DE LA MAQUINA INGRESADO EN INDENTIFICAR MAQUINA
-            nroComprobante = sentFuncion.Descripcion_Tabla("NROTIMBRADO", "DETPC", "IP=" & IpMaquina & " AND CODCOMPROBANTE=" & CodComprobante & " AND CODSUCURSAL", SucCodigo, EmpCodigo)
+            nroComprobante = sentFuncion.Descripcion_Tabla("NROTIMBRADO", "DETPC", "IP='" & IpMaquina & "' AND CODCOMPROBANTE=" & CodComprobante & " AND CODSUCURSAL", SucCodigo, EmpCodigo)
             nomImpresora = sentFuncion.Descripcion_Tabla("IMPRESORA", "DETPC", "CODSUCURSAL = " & SucCodigo & " AND CODCOMPROBANTE = " & CodComprobante & " AND IP", IpMaquina, EmpCodigo)
             If sentFuncion.Validar_Tabla_cod_string("ULTIMO", "DETPC", "CODSUCURSAL = " & SucCodigo & " AND CODCOMPROBANTE =" & CodComprobante & " AND IP", IpMaquina, EmpCodigo) Then
             Else

@@ -40,6 +40,9 @@ Partial Public Class DesmarcarComprobantes
             TxtMoneda5.TextoSQL(IvaRetencion)
             TxtMoneda4.TextoSQL(CDec(fila("SALDOFACTURA")) - IvaRetencion)
             TxtMoneda9.TextoSQL(CDec(fila("IMPORTEFACTURA")))
+            ' The purchase's exempt and taxed totals, as SentPlanilla.Insertar reads them (plain numbers).
+            TxtMoneda6.Text = sentFuncion.Descripcion_Tabla("ISNULL(TOTALEXENTA,0)", "COMPRAS", "CODCOMPRA", numcompra, EmpCodigo)
+            TxtMoneda7.Text = sentFuncion.Descripcion_Tabla("ISNULL(TOTALGRAVADA,0)", "COMPRAS", "CODCOMPRA", numcompra, EmpCodigo)
             FlatCheckBox3.Checked = CInt(fila("AUTORIZADO")) = 1
             Call MakeDataGenerar()
         Next

@@ -82,7 +82,7 @@ Partial Public Class Planilla
     End Sub
 
     Private Sub ColorChanged(ByVal sender As System.Object, _
-                  ByVal e As System.EventArgs)
+                  ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
 
         ' Refresh the form (repaint)
         Me.Refresh()
@@ -158,7 +158,7 @@ Partial Public Class Planilla
     ''' Only entries already in the file are updated. A key missing from ElriVo.xml is never added,
     ''' so that setting is not saved.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim Asm As Assembly = System.Reflection.Assembly.GetExecutingAssembly
         Dim ruta As String = Asm.Location
         Dim AppName As String = ruta
@@ -260,7 +260,7 @@ Partial Public Class Planilla
     ''' The grid style is rebuilt because one column width depends on the form width. Any failure is
     ''' swallowed so the resize still completes.
     ''' </summary>
-    Private Sub _Resize(sender As Object, e As EventArgs)
+    Private Sub _Resize(sender As Object, e As EventArgs) Handles Me.Resize
         MoverLinea(Me, False)
         Try
             MakeDataStyle()
@@ -381,6 +381,7 @@ Partial Public Class Planilla
         TxtMoneda12.Font = New Font("Microsoft Sans Serif", 12, FontStyle.Bold)
         TxtMoneda12.ForeColor = Color.Blue
 
+        MakeTable()
         AddHandler Me.KeyPress, AddressOf Salir
     End Sub
 
@@ -422,7 +423,7 @@ Partial Public Class Planilla
     ''' Texto runs after AsignarEventos, so its bold 12-point fonts replace the ones AsignarEventos
     ''' just assigned.
     ''' </summary>
-    Private Sub _Load(sender As Object, e As EventArgs)
+    Private Sub _Load(sender As Object, e As EventArgs) Handles MyBase.Load
         AsignarEventos(Me)
         HabilitarBotones()
         Texto()
@@ -434,6 +435,7 @@ Partial Public Class Planilla
         CargarDatos = True
         VerificarDatos()
         Me.cmdNuevo.Focus()
+        If DT IsNot Nothing Then CargarDetalleOtro()
     End Sub
 
     ''' <summary>

@@ -1,0 +1,165 @@
+Imports System.Data.SqlClient
+Imports System.Globalization
+Imports System.Reflection
+Imports System.Threading
+Imports Proveedores
+Imports Xunit
+
+''' <summary>
+''' The payment sheets (Movimientos > Planilla): a sheet of the instalments DesmarcarComprobantes
+''' lists, a sheet typed on Carga de Planilla, its forms of payment and the bank file, through the
+''' screens' handlers, on suppliers and invoices of each test's own (the invoices written by the
+''' program's purchase data class).
+''' </summary>
+<Collection("BaseDeDatos")>
+Public Class PlanillaTests
+    Implements IDisposable
+
+    Private ReadOnly base As BaseDeDatos
+    Private ReadOnly culturaAnterior As CultureInfo = Thread.CurrentThread.CurrentCulture
+    Private Const Maquina As String = "PC-PLANILLA"
+
+    Public Sub New(base As BaseDeDatos)
+        Me.base = base
+        Thread.CurrentThread.CurrentCulture = New CultureInfo("es-PY")
+        Principal.EmpCodigo = 1
+        Principal.SucCodigo = 1
+        Principal.UsuCodigo = 1
+        Principal.NumSistemas = "1"
+        Principal.IpMaquina = Maquina
+        ' This workstation's ranges: sheets (PLA) from 41 and withholding vouchers (RET) from 121.
+        If CInt(Valor("SELECT COUNT(*) FROM DETPC WHERE IP = '" & Maquina & "'")) = 0 Then
+            Ejecutar("INSERT INTO DETPC (CODEMPRESA, CODSUCURSAL, IP, CODCOMPROBANTE, ULTIMO, RANGO1, RANGO2, NROTIMBRADO) VALUES (1, 1, '" & Maquina & "', 6, 40, 1, 999, '0')")
+            Ejecutar("INSERT INTO DETPC (CODEMPRESA, CODSUCURSAL, IP, CODCOMPROBANTE, ULTIMO, RANGO1, RANGO2, NROTIMBRADO) VALUES (1, 1, '" & Maquina & "', 3, 120, 1, 999, '12345678')")
+        End If
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Thread.CurrentThread.CurrentCulture = culturaAnterior
+    End Sub
+
+    <Fact>
+    Public Sub Desmarcar_comprobantes_genera_la_planilla_de_las_cuotas_vencidas_y_las_marca()
+        Dim compra As Long = Proveedor_con_factura(1701, "55.000", "55.000", retencionIva:=True)
+        Using pantalla As New DesmarcarComprobantes(False)
+            Sin(Dialogos(Sub()
+                                      pantalla.Show()
+                                      Elegir(pantalla.TextBox4, "1701")
+                                      pantalla.Fecha5.Text = "31/12/2025"
+                                      Clic(pantalla.cmdVerificar)
+                                  End Sub))
+            Assert.Equal(2, pantalla.DataGrid1.BindingContext(pantalla.DataGrid1.DataSource).Count)
+
+            Dim grabada As String = Nothing
+            Sin(EnModal(Of Planilla)(Sub() Clic(pantalla.cmdGenerar),
+                                 Sub(planilla)
+                                     Assert.Equal(2, planilla.dgDetalle.BindingContext(planilla.dgDetalle.DataSource).Count)
+                                     Assert.Equal("104.000", planilla.TxtMoneda9.Text)
+                                     Clic(planilla.cmdGrabar)
+                                     grabada = planilla.WinPopup1.WinPopupMensaje
+                                 End Sub))
+            Assert.Equal("Registro guardado correctamente", grabada)
+        End Using
+        Dim codigo As Long = CLng(Valor("SELECT MAX(CODPLANILLA) FROM PLANILLADETALLE WHERE CODPROVEEDOR = 1701"))
+        Assert.Equal(41, CInt(Valor("SELECT NUMPLANILLA FROM PLANILLA WHERE CODPLANILLA = " & codigo)))
+        Assert.Equal(104000D, CDec(Valor("SELECT TOTALPLANILLA FROM PLANILLA WHERE CODPLANILLA = " & codigo)))
+        Assert.Equal(2, CInt(Valor("SELECT COUNT(*) FROM PLANILLADETALLE WHERE CODPLANILLA = " & codigo & " AND CODCOMPRA = " & compra)))
+        Assert.Equal(2, CInt(Valor("SELECT COUNT(*) FROM FACTURAPAGAR WHERE CODCOMPRA = " & compra & " AND RET = 2")))
+        Assert.Equal(6000D, CDec(Valor("SELECT SUM(IMPORTE) FROM PAGORETENCION WHERE CODPROVEEDOR = 1701")))
+    End Sub
+
+    ''' <summary>
+    ''' Runs the action; when a modal T opens meanwhile, does what is given on it and closes it. Any other
+    ''' modal window (a message box, ...) is answered OK; what those said is returned.
+    ''' </summary>
+    Private Shared Function EnModal(Of T As Form)(ByVal accion As Action, ByVal enPantalla As Action(Of T)) As List(Of String)
+        Dim fallo As Exception = Nothing
+        Dim dichos As New List(Of String)
+        Dim abiertas As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form)())
+        Dim atendida As Boolean = False
+        ' Two clocks: the screen's work runs inside the first one's tick, so the windows it opens are
+        ' answered by the second.
+        Dim reloj As New System.Windows.Forms.Timer With {.Interval = 50}
+        Dim otras As New System.Windows.Forms.Timer With {.Interval = 50}
+        AddHandler reloj.Tick, Sub()
+                                   For Each f As T In Application.OpenForms.OfType(Of T)().ToList()
+                                       If atendida OrElse abiertas.Contains(f) OrElse Not f.Modal OrElse Not f.Visible Then Continue For
+                                       atendida = True
+                                       Try
+                                           enPantalla(f)
+                                       Catch ex As Exception
+                                           fallo = ex
+                                       End Try
+                                       f.Close()
+                                   Next
+                               End Sub
+        AddHandler otras.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                       If abiertas.Contains(f) OrElse TypeOf f Is T OrElse Not f.Modal OrElse Not f.Visible Then Continue For
+                                       Dim campo As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+                                       dichos.Add(If(campo IsNot Nothing, CStr(campo.GetValue(f)), f.Text))
+                                       f.DialogResult = DialogResult.OK
+                                   Next
+                               End Sub
+        reloj.Start()
+        otras.Start()
+        Try
+            accion()
+        Finally
+            reloj.Dispose()
+            otras.Dispose()
+        End Try
+        If fallo IsNot Nothing Then Throw New Exception("En la pantalla " & GetType(T).Name & ": " & String.Join(" | ", dichos), fallo)
+        Return dichos
+    End Function
+
+    ''' <summary>
+    ''' A supplier with one purchase on credit of two instalments due in March and April 2025 (IVA
+    ''' 10.000 of 110.000); with retencionIva its product is of the 30% VAT withholding type.
+    ''' Returns the purchase's code.
+    ''' </summary>
+    Private Function Proveedor_con_factura(ByVal proveedor As Integer, ByVal cuota1 As String, ByVal cuota2 As String, Optional ByVal retencionIva As Boolean = False) As Long
+        Ejecutar("INSERT INTO PROVEEDOR (CODPROVEEDOR, CODEMPRESA, CODUSUARIO, NUMPROVEEDOR, NOMBRE, APELLIDO, RUC, CODIDENTIFICACION, MARCARETENCION) " &
+                 "VALUES (" & proveedor & ", 1, 1, '" & proveedor & "', 'PROVEEDOR', 'DE PLANILLA', '8000" & proveedor & "-1', 11, " & If(retencionIva, 1, 0) & ")")
+        Dim cuotas As New DataTable
+        cuotas.Columns.Add("cuota")
+        cuotas.Columns.Add("vencimiento")
+        cuotas.Columns.Add("importe")
+        cuotas.Rows.Add("1", "05/03/2025", cuota1)
+        cuotas.Rows.Add("2", "05/04/2025", cuota2)
+        Dim total As String = CStr(CDec(cuota1) + CDec(cuota2))
+        Dim compra As Long = New SentFacturaAPagar.FacturaAPagar().insertar(1, 0, 1, 1, 1, 1, proveedor, 1, "001001000" & proveedor, #2/5/2025#, "1", "1", "0", "100000",
+            "10000", total, "0", "", "1", cuotas, 1, "1", New DataTable, "", "0", "0", "", "", "", 0, "", "1", "0", "0", "0")
+        Assert.NotEqual(0L, compra)
+        ' The purchase's product (written by the stock system, which this program does not hold).
+        Ejecutar("INSERT INTO PRODUCTOS (CODPRODUCTO, CODEMPRESA, DESPRODUCTO, CODTIPORETEN) VALUES (" & proveedor & ", 1, 'PRODUCTO', " & If(retencionIva, 1, "NULL") & ")")
+        Ejecutar("INSERT INTO COMPRASDETALLE (CODCOMPRA, CODPRODUCTO, CANTIDADCOMPRA, COSTOBRUTO, IVA) VALUES (" & compra & ", " & proveedor & ", 1, " & total.Replace(".", "") & ", 10)")
+        Return compra
+    End Function
+
+    ''' <summary>Types a code into the box and leaves it, as the user does.</summary>
+    Private Shared Sub Elegir(ByVal caja As TextBox, ByVal codigo As String)
+        caja.Text = codigo
+        GetType(Control).GetMethod("OnValidated", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(caja, {EventArgs.Empty})
+    End Sub
+
+    Private Shared Sub Sin(ByVal dichos As List(Of String))
+        If dichos.Count > 0 Then Throw New Exception(String.Join(vbLf, dichos))
+    End Sub
+
+    Private Function Valor(ByVal sql As String) As Object
+        Using cnn As New SqlConnection(base.Conexion)
+            cnn.Open()
+            Return New SqlCommand(sql, cnn).ExecuteScalar()
+        End Using
+    End Function
+
+    Private Sub Ejecutar(ByVal sql As String)
+        Using cnn As New SqlConnection(base.Conexion)
+            cnn.Open()
+            Dim cmd As New SqlCommand(sql, cnn)
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+End Class
