@@ -68,11 +68,54 @@ Public Class PlanillaTests
         Assert.Equal(6000D, CDec(Valor("SELECT SUM(IMPORTE) FROM PAGORETENCION WHERE CODPROVEEDOR = 1701")))
     End Sub
 
+    <Fact>
+    Public Sub Carga_de_planilla_graba_las_cuotas_tecleadas_con_la_retencion_del_proveedor_y_la_elimina()
+        Dim compra As Long = Proveedor_con_factura(1702, "55.000", "55.000", retencionIva:=True)
+        If CInt(Valor("SELECT COUNT(*) FROM PROVEEDORESCONFIG WHERE CODMONEDA = 1")) = 0 Then
+            Ejecutar("INSERT INTO PROVEEDORESCONFIG (CODCONFIG, CODEMPRESA, CODMONEDA, PORCENTAJERETEN, IMPORTEMINRETEN) VALUES (1701, 1, 1, 30, 0)")
+        End If
+        Dim numero As String = Nothing
+        Using mdi As New MDIProveedores
+            mdi.Show()
+            Sin(EnModal(Of Planilla)(Sub() Clic(mdi.CargaDePlanillaToolStripMenuItem),
+                                     Sub(planilla)
+                                         Clic(planilla.cmdNuevo)
+                                         Elegir(planilla.TextBox2, "1702")
+                                         Clic(planilla.cmdGrabar)
+                                         Assert.Equal("Ingrese al menos una factura", planilla.WinPopup1.WinPopupMensaje)
+                                         Elegir(planilla.TextBox9, "0010010001702")
+                                         Elegir(planilla.TxtMoneda3, "1")
+                                         Assert.Equal("55.000", planilla.TxtMoneda4.Text)
+                                         Assert.Equal("3.000", planilla.TxtMoneda6.Text)
+                                         Clic(planilla.Volcar2)
+                                         Clic(planilla.cmdGrabar)
+                                         Assert.Equal("Registro guardado correctamente", planilla.WinPopup1.WinPopupMensaje)
+                                         numero = planilla.Textbox4.Text
+                                         Assert.Equal("52.000", planilla.TxtMoneda9.Text)
+                                     End Sub))
+        End Using
+        Dim codigo As Long = CLng(Valor("SELECT MAX(CODPLANILLA) FROM PLANILLADETALLE WHERE CODCOMPRA = " & compra))
+        Assert.Equal(numero, CStr(Valor("SELECT NUMPLANILLA FROM PLANILLA WHERE CODPLANILLA = " & codigo)))
+        Assert.Equal(52000D, CDec(Valor("SELECT SALDO FROM PLANILLADETALLE WHERE CODPLANILLA = " & codigo & " AND NUMEROCUOTA = 1")))
+        Assert.Equal(3000D, CDec(Valor("SELECT IMPORTERETENCION FROM PLANILLADETALLE WHERE CODPLANILLA = " & codigo)))
+
+        Using planilla As New Planilla
+            Sin(Dialogos(Sub()
+                             planilla.Show()
+                             Clic(planilla.cmdUltimo)
+                             Assert.Equal(numero, planilla.Textbox4.Text)
+                             Clic(planilla.cmdEliminar)
+                         End Sub, DialogResult.Yes).Where(Function(d) Not d.StartsWith("¿Desea eliminar")).ToList())
+        End Using
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM PLANILLA WHERE CODPLANILLA = " & codigo)))
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM PLANILLADETALLE WHERE CODPLANILLA = " & codigo)))
+    End Sub
+
     ''' <summary>
     ''' Runs the action; when a modal T opens meanwhile, does what is given on it and closes it. Any other
     ''' modal window (a message box, ...) is answered OK; what those said is returned.
     ''' </summary>
-    Private Shared Function EnModal(Of T As Form)(ByVal accion As Action, ByVal enPantalla As Action(Of T)) As List(Of String)
+    Private Shared Function EnModal(Of T As Form)(ByVal accion As Action, ByVal enPantalla As Action(Of T), Optional ByVal respuesta As DialogResult = DialogResult.OK) As List(Of String)
         Dim fallo As Exception = Nothing
         Dim dichos As New List(Of String)
         Dim abiertas As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form)())
@@ -98,7 +141,7 @@ Public Class PlanillaTests
                                        If abiertas.Contains(f) OrElse TypeOf f Is T OrElse Not f.Modal OrElse Not f.Visible Then Continue For
                                        Dim campo As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
                                        dichos.Add(If(campo IsNot Nothing, CStr(campo.GetValue(f)), f.Text))
-                                       f.DialogResult = DialogResult.OK
+                                       f.DialogResult = respuesta
                                    Next
                                End Sub
         reloj.Start()
@@ -110,6 +153,7 @@ Public Class PlanillaTests
             otras.Dispose()
         End Try
         If fallo IsNot Nothing Then Throw New Exception("En la pantalla " & GetType(T).Name & ": " & String.Join(" | ", dichos), fallo)
+        If Not atendida Then Throw New Exception("No se abrió la pantalla " & GetType(T).Name & ": " & String.Join(" | ", dichos))
         Return dichos
     End Function
 
