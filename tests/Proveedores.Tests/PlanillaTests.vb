@@ -41,6 +41,7 @@ Public Class PlanillaTests
     <Fact>
     Public Sub Desmarcar_comprobantes_genera_la_planilla_de_las_cuotas_vencidas_y_las_marca()
         Dim compra As Long = Proveedor_con_factura(1701, "55.000", "55.000", retencionIva:=True)
+        Dim ultimo As Integer = CInt(Valor("SELECT ULTIMO FROM DETPC WHERE CODCOMPROBANTE = 6 AND IP = '" & Maquina & "'"))
         Using pantalla As New DesmarcarComprobantes(False)
             Sin(Dialogos(Sub()
                                       pantalla.Show()
@@ -61,7 +62,7 @@ Public Class PlanillaTests
             Assert.Equal("Registro guardado correctamente", grabada)
         End Using
         Dim codigo As Long = CLng(Valor("SELECT MAX(CODPLANILLA) FROM PLANILLADETALLE WHERE CODPROVEEDOR = 1701"))
-        Assert.Equal(41, CInt(Valor("SELECT NUMPLANILLA FROM PLANILLA WHERE CODPLANILLA = " & codigo)))
+        Assert.Equal(ultimo + 1, CInt(Valor("SELECT NUMPLANILLA FROM PLANILLA WHERE CODPLANILLA = " & codigo)))
         Assert.Equal(104000D, CDec(Valor("SELECT TOTALPLANILLA FROM PLANILLA WHERE CODPLANILLA = " & codigo)))
         Assert.Equal(2, CInt(Valor("SELECT COUNT(*) FROM PLANILLADETALLE WHERE CODPLANILLA = " & codigo & " AND CODCOMPRA = " & compra)))
         Assert.Equal(2, CInt(Valor("SELECT COUNT(*) FROM FACTURAPAGAR WHERE CODCOMPRA = " & compra & " AND RET = 2")))
