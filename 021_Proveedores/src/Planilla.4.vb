@@ -1,10 +1,10 @@
 ' The handlers of Planilla (Movimientos > Planilla > Carga de Planilla), which no piece held: the
 ' toolbar, the header's codes, the lines typed (an invoice's instalment of the supplier, with the
 ' VAT withheld at the supplier's rate) and the lines DesmarcarComprobantes hands it in DT.
-' A sheet typed here is saved through SentPlanilla1 (whose detail is this screen's: CodCompra,
-' Cuota, Reten, ImporteCuota, ImporteRetencion, Saldo); one handed in DT through SentPlanilla,
-' which reads DT's columns, marks the instalments (FACTURAPAGAR.RET = 2) and writes the
-' withholding vouchers.
+' The sheet is saved through SentPlanilla.Insertar, which reads the columns of DT (the typed lines
+' are given them as DesmarcarComprobantes gives its own), stores each line's supplier, marks the
+' instalments (FACTURAPAGAR.RET = 2) and writes the withholding vouchers; it is shown through
+' SentPlanilla and SentPlanilla1 (CargarDetalleTable) and deleted through SentPlanilla1.Eliminar.
 Partial Public Class Planilla
     Inherits System.Windows.Forms.Form
 
@@ -71,16 +71,10 @@ Partial Public Class Planilla
         If detPlanilla.Rows.Count = 0 Then
             Mensaje("Ingrese al menos una factura", WinPopup1) : TextBox9.Focus() : Exit Sub
         End If
-        Dim codigo As Long
-        If DT IsNot Nothing Then
-            Dim timbrado As Long = CLng(Val(sentFuncion.Descripcion_Tabla("NROTIMBRADO", "DETPC", "IP = '" & IpMaquina.Replace("'", "''") & "' AND CODCOMPROBANTE = " & _
-                sentFuncion.Validar_Tabla("CODCOMPROBANTE", "TIPOCOMPROBANTE", "NUMTIPOCOMPRO", "RET", EmpCodigo) & " AND CODSUCURSAL", TextBox17.Tag, EmpCodigo)))
-            codigo = sentPlanilla.Insertar(UsuCodigo, EmpCodigo, CLng(TextBox6.Tag), CLng(TextBox3.Tag), Textbox4.Text, Fecha2.FechaCadena, TxtMoneda1.Text, TxtMoneda2.Text, _
-                TxtMoneda12.Text, TxtMoneda8.Text, TxtMoneda9.Text, CLng(TextBox17.Tag), IpMaquina, DT, CLng(exenta), timbrado, CLng(totalGravadaCompra), 0, 0, 0)
-        Else
-            codigo = sentPlanilla1.Insertar(UsuCodigo, EmpCodigo, CLng(TextBox6.Tag), CLng(TextBox3.Tag), Textbox4.Text, Fecha2.FechaCadena, TxtMoneda1.Text, TxtMoneda2.Text, _
-                TxtMoneda12.Text, TxtMoneda8.Text, TxtMoneda9.Text, CLng(TextBox17.Tag), IpMaquina, detPlanilla)
-        End If
+        Dim timbrado As Long = CLng(Val(sentFuncion.Descripcion_Tabla("NROTIMBRADO", "DETPC", "IP = '" & IpMaquina.Replace("'", "''") & "' AND CODCOMPROBANTE = " & _
+            sentFuncion.Validar_Tabla("CODCOMPROBANTE", "TIPOCOMPROBANTE", "NUMTIPOCOMPRO", "RET", EmpCodigo) & " AND CODSUCURSAL", TextBox17.Tag, EmpCodigo)))
+        Dim codigo As Long = sentPlanilla.Insertar(UsuCodigo, EmpCodigo, CLng(TextBox6.Tag), CLng(TextBox3.Tag), Textbox4.Text, Fecha2.FechaCadena, TxtMoneda1.Text, TxtMoneda2.Text, _
+            TxtMoneda12.Text, TxtMoneda8.Text, TxtMoneda9.Text, CLng(TextBox17.Tag), IpMaquina, If(DT, DetalleTecleado()), CLng(exenta), timbrado, CLng(totalGravadaCompra), 0, 0, 0)
         If codigo = 0 Then Exit Sub
         Mensaje("Registro guardado correctamente", WinPopup1)
         DT = Nothing
@@ -359,6 +353,32 @@ Partial Public Class Planilla
         Linea = fila + 1
         CargarLinea()
     End Sub
+
+    ''' <summary>
+    ''' The typed lines with the columns SentPlanilla.Insertar reads, as DesmarcarComprobantes fills
+    ''' them: the instalment (ImporteCuota, "Saldo Factura"), the VAT withheld and its rate, what is
+    ''' paid, and the purchase's date and totals (its VAT as DatosCompra takes it).
+    ''' </summary>
+    Private Function DetalleTecleado() As DataTable
+        Dim detalle As New DataTable("DtGenerar")
+        For Each columna As String In {"Codcompra", "Nro. Cuota", "Nro. Proveedor", "Saldo Factura", "Retencion", "Importe Pago", "Porcentaje", "Fecha de Compra",
+                                       "IMPORTECOMPRA", "IMPORTEIVA", "GRAVADA", "EXENTA", "VALORIVA", "MONTO", "BASE"}
+            detalle.Columns.Add(columna, GetType(String))
+        Next
+        For Each linea As DataRow In detPlanilla.Rows
+            Dim compra As String = linea("CodCompra").ToString
+            Dim importe As Decimal = CDec(linea("ImporteCuota"))
+            Dim iva As Decimal = sentDesmarcar.DatosCompra(CLng(compra), CLng(Val(linea("Cuota").ToString)), importe, CInt(Val(TxtMoneda4.TxtMonedaDecimales)))
+            Dim total As String = sentFuncion.Descripcion_Tabla("ISNULL(TOTALCOMPRA,0)", "COMPRAS", "CODCOMPRA", compra, EmpCodigo)
+            detalle.Rows.Add(compra, CStr(Val(linea("Cuota").ToString)), CStr(Val(TextBox2.Tag)), linea("ImporteCuota"), linea("ImporteRetencion"), linea("Saldo"),
+                             CStr(CDec(linea("Reten"))), sentFuncion.Descripcion_Tabla("CONVERT(VARCHAR(10),FECHACOMPRA,103)", "COMPRAS", "CODCOMPRA", compra, EmpCodigo),
+                             Formato(CDec(Val(total))), Formato(iva),
+                             sentFuncion.Descripcion_Tabla("ISNULL(TOTALGRAVADA,0)", "COMPRAS", "CODCOMPRA", compra, EmpCodigo),
+                             sentFuncion.Descripcion_Tabla("ISNULL(TOTALEXENTA,0)", "COMPRAS", "CODCOMPRA", compra, EmpCodigo),
+                             linea("ImporteRetencion"), Formato(CDec(Val(total))), Formato(importe - iva))
+        Next
+        Return detalle
+    End Function
 
     Private Sub MostrarDetalle()
         MakeDataStyle()

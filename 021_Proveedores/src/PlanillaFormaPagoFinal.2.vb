@@ -287,6 +287,9 @@ Partial Public Class PlanillaFormaPagoFinal
                     ' Fecha keeps the txtFecha2 text at the time of saving, separate from the due
                     ' date in Vencimiento.
                     dtCheque.Rows(i)("Fecha") = txtFecha2.FechaCadena 'Aqui la fecha 
+                    ' The cheque pays the line: its supplier and amount.
+                    dtCheque.Rows(i)("codProveedor") = CodProveedor
+                    dtCheque.Rows(i)("ImporteCheque") = CDec(TxtImporteFormaPago.Text)
                     ' Debitado is 1 only when txtFecha2 is strictly earlier than the due date.
                     ' With a due date one day after txtFecha2 it is 1; on the due date or later it
                     ' is 0. CDate parses both strings with the current culture and throws if
@@ -335,6 +338,8 @@ Partial Public Class PlanillaFormaPagoFinal
             dtCheque.Rows(cantRows - 1)("Vencimiento") = Fecha
             dtCheque.Rows(cantRows - 1)("CodDebito") = CodigoDebito
             dtCheque.Rows(cantRows - 1)("Fecha") = txtFecha2.FechaCadena
+            dtCheque.Rows(cantRows - 1)("codProveedor") = CodProveedor
+            dtCheque.Rows(cantRows - 1)("ImporteCheque") = CDec(TxtImporteFormaPago.Text)
 
             If CDate(txtFecha2.FechaCadena) < CDate(Fecha) Then              'Si la fecha es menor a su vencimiento
                 debitado = 1

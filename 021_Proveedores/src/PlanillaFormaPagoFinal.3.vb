@@ -164,7 +164,7 @@ Partial Public Class PlanillaFormaPagoFinal
     End Sub
 
 
-    Private Sub dgFormaPago_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub dgFormaPago_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgFormaPago.MouseUp
         Dim dg As DataGrid, ht As DataGrid.HitTestInfo, lineaAnt As Integer
         ' When modificar is 0, the grid cannot be used to pick a line.
         If modificar = 0 Then
@@ -292,11 +292,11 @@ Partial Public Class PlanillaFormaPagoFinal
     End Sub
 
 
-    Private Sub TabControl1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TabControl1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabControl1.SelectedIndexChanged
         MostrarDataGridFormaPago()
     End Sub
 
-    Private Sub cmdAceptar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdAceptar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAceptar.Click
         ' Compares the totals as the labels display them, so the labels' rounding decides equality
         ' and parsing follows the current culture. The check applies only when modificar is 1.
         If CDec(Label74.Text) <> CDec(Label75.Text) And modificar = 1 Then
@@ -494,7 +494,7 @@ Partial Public Class PlanillaFormaPagoFinal
     End Sub
 
 
-    Private Sub TextBox6_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox6_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox6.KeyPress
         Dim tecla As Short = Asc(e.KeyChar)
         ' Keys not in StringCadena are swallowed. Enter (13) moves to the next field, and '*' (42)
         ' opens the voucher lookup and is consumed so it is not typed.
@@ -524,7 +524,7 @@ Partial Public Class PlanillaFormaPagoFinal
         End If
     End Sub
 
-    Private Sub TextBox7_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox7_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox7.KeyPress
         Dim tecla As Short = Asc(e.KeyChar)
         Dim strCadenaNumero As String
         ' Only digits, backspace and Enter pass.
@@ -540,7 +540,7 @@ Partial Public Class PlanillaFormaPagoFinal
         End If
     End Sub
 
-    Private Sub Fecha2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Fecha2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Fecha2.KeyPress
         Dim tecla As Short = Asc(e.KeyChar)
 
         If tecla = 13 Then TxtMoneda37.Focus()

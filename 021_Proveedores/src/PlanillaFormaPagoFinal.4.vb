@@ -202,21 +202,21 @@ Partial Public Class PlanillaFormaPagoFinal
     Private Sub LimpiarDetalle()
         detFormaPago.Rows.Clear()
     End Sub
-    Private Sub cmdUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdUltimo.Click
         ' The payment lines are cleared before moving, so the next record starts with an empty
         ' detail.
         LimpiarDetalle()
         Ultimo()
     End Sub
-    Private Sub cmdSiguiente_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdSiguiente_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSiguiente.Click
         LimpiarDetalle()
         Siguiente()
     End Sub
-    Private Sub cmdAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAnterior.Click
         LimpiarDetalle()
         Anterior()
     End Sub
-    Private Sub cmdPrimero_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdPrimero_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPrimero.Click
         LimpiarDetalle()
         Primero()
     End Sub
@@ -226,7 +226,7 @@ Partial Public Class PlanillaFormaPagoFinal
         AsignarDataBinds()
     End Sub
 
-    Private Sub LinkLabel2_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel2_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
         CargarDetalle()
     End Sub
     Private Sub CargarDetalle()
@@ -274,10 +274,10 @@ Partial Public Class PlanillaFormaPagoFinal
         End Try
         cmdNuevo.Focus()
     End Sub
-    Private Sub LinkLabel5_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel5_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel5.LinkClicked
         RangoOrdenPagoOtros()
     End Sub
-    Private Sub cmdBuscar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdBuscar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBuscar.Click
         Buscar()
     End Sub
     Private Sub Buscar()

@@ -169,7 +169,7 @@ Partial Public Class PlanillaFormaPagoFinal
             Next
         End If
     End Sub
-    Private Sub btn_Compras_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub btn_Compras_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles btn_Compras.LinkClicked
         ' Agenda results are built only the first time. Later clicks reuse them.
         If Agenda.dtResultado.Rows.Count = 0 Then
             Agenda.Tag = Me.Tag
@@ -191,7 +191,7 @@ Partial Public Class PlanillaFormaPagoFinal
 
     End Sub
 
-    Private Sub Label74_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Label74_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label74.TextChanged
 
         ' If either label is not numeric, the link keeps its current visibility and CDec is never
         ' reached.
@@ -208,7 +208,7 @@ Partial Public Class PlanillaFormaPagoFinal
 
     End Sub
 
-    Private Sub LinkLabel6_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel6_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel6.LinkClicked
         Dim NFO As New RangoImpreCheque
         ' The dialog gets this DataTable itself, not a copy.
         NFO.dtdebitos = dtCheque

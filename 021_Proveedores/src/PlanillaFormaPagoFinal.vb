@@ -7,7 +7,7 @@ Partial Public Class PlanillaFormaPagoFinal
 
 
 
-    Private Sub TextBox27_Validated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TextBox27_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox27.Validated
         If cmdAceptaFormaPago.Enabled = False Then Exit Sub
         If Not (TextBox30.Text.Length <> 0 And TextBox27.Text.Length <> 0) Then Exit Sub
         TextBox30.Tag = sentfuncion.Descripcion_Tabla("CODBANCO", "BANCO", "NUMBANCO", TextBox30.Text, EmpCodigo)
@@ -31,11 +31,11 @@ Partial Public Class PlanillaFormaPagoFinal
         End If
     End Sub
 
-    Private Sub TextBox3_Validated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TextBox3_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox3.Validated
         Mensaje(sentfuncion.validacion_codigo_tabla_dependiente(cmdAceptaFormaPago, TextBox3, Label5, "CODTIPODEBITO", "TIPODEBITO", "DESTIPODEBITO", "NUMTIPODEBITO", EmpCodigo), WinPopup1)
     End Sub
 
-    Private Sub TextBox4_Validated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TextBox4_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox4.Validated
         Mensaje(sentfuncion.validacion_codigo_tabla_dependiente(cmdAceptaFormaPago, TextBox4, Label7, "CODTIPOCHEQUE", "TIPOCHEQUE", "DESTIPOCHEQUE", "NUMTIPOCHEQUE", EmpCodigo), WinPopup1)
         If modificarCheque = False Then
             Dim rango As Long = CLng(sentfuncion.Descripcion_Tabla("RANGO2", "CHEQUERA", "CODBANCO = " & TextBox30.Tag & "" & "  and CODTIPOCHEQUE = " & TextBox4.Tag _
@@ -52,18 +52,18 @@ Partial Public Class PlanillaFormaPagoFinal
         End If
     End Sub
 
-    Private Sub TextBox28_Validated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TextBox28_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox28.Validated
         If cmdAceptaFormaPago.Enabled = False Then Exit Sub
         If TextBox28.Text.Trim <> "" Then
             If Not IsDate(TextBox28.Text.Trim) Then Mensaje("La fecha esta mal escrita", WinPopup1) : TextBox28.Text = ""
         End If
     End Sub
 
-    Private Sub TextBox32_Validated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TextBox32_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox32.Validated
         Mensaje(sentfuncion.validacion_codigo_tabla_dependiente(cmdAceptaFormaPago, TextBox32, Label68, "CODTARJETA", "TIPOTARJETA", "DESTARJETA", "NUMTIPOTARJE", EmpCodigo), WinPopup1)
     End Sub
 
-    Private Sub TextBox29_Validated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TextBox29_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox29.Validated
         Mensaje(sentfuncion.validacion_codigo_tabla_dependiente(cmdAceptaFormaPago, TextBox29, Label50, "CODBANCO", "CUENTABANCARIA", "DESCRIPCION", "CODBANCO = " & Val(TextBox30.Tag) & " AND NUMCUENTA", EmpCodigo), WinPopup1)
         If TextBox30.Text.Trim <> "" And TextBox29.Text.Trim <> "" Then
             Label50.Tag = sentfuncion.Descripcion_Tabla("CODMONEDA", "CUENTABANCARIA", "CODBANCO = " & Val(TextBox30.Tag) & " AND NUMCUENTA", TextBox29.Text, EmpCodigo)
@@ -75,7 +75,7 @@ Partial Public Class PlanillaFormaPagoFinal
         End If
     End Sub
 
-    Private Sub TextBox24_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TextBox24_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox24.GotFocus
         If TextBox24.Text = "" Then MonedaPredeterminadaPago()
     End Sub
 
@@ -127,11 +127,11 @@ Partial Public Class PlanillaFormaPagoFinal
         End If
     End Sub
 
-    Private Sub cmdAceptaFormaPago_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmdAceptaFormaPago_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdAceptaFormaPago.Click
         AgregarDetalleFormaPago()
     End Sub
 
-    Private Sub cmdEliminaFormaPago_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmdEliminaFormaPago_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdEliminaFormaPago.Click
         EliminarDetalleFormaPago()
     End Sub
 

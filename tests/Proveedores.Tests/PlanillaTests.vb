@@ -99,6 +99,9 @@ Public Class PlanillaTests
         Assert.Equal(numero, CStr(Valor("SELECT NUMPLANILLA FROM PLANILLA WHERE CODPLANILLA = " & codigo)))
         Assert.Equal(52000D, CDec(Valor("SELECT SALDO FROM PLANILLADETALLE WHERE CODPLANILLA = " & codigo & " AND NUMEROCUOTA = 1")))
         Assert.Equal(3000D, CDec(Valor("SELECT IMPORTERETENCION FROM PLANILLADETALLE WHERE CODPLANILLA = " & codigo)))
+        Assert.Equal(1702, CInt(Valor("SELECT CODPROVEEDOR FROM PLANILLADETALLE WHERE CODPLANILLA = " & codigo)))
+        Assert.Equal(2, CInt(Valor("SELECT RET FROM FACTURAPAGAR WHERE CODCOMPRA = " & compra & " AND NUMEROCUOTA = 1")))
+        Assert.Equal(3000D, CDec(Valor("SELECT SUM(IMPORTE) FROM PAGORETENCION WHERE CODPROVEEDOR = 1702")))
 
         Using planilla As New Planilla
             Sin(Dialogos(Sub()
@@ -110,6 +113,83 @@ Public Class PlanillaTests
         End Using
         Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM PLANILLA WHERE CODPLANILLA = " & codigo)))
         Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM PLANILLADETALLE WHERE CODPLANILLA = " & codigo)))
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM PAGORETENCION WHERE CODPROVEEDOR = 1702")))
+    End Sub
+
+    <Fact>
+    Public Sub Las_formas_de_pago_de_la_planilla_graban_el_cheque_que_paga_sus_cuotas_y_se_imprime()
+        Dim compra As Long = Proveedor_con_factura(1703, "55.000", "55.000")
+        Dim codigo As Long = Planilla_tecleada("1703", compra, 2)
+        Cuenta_con_chequera()
+        Using pantalla As New PlanillaFormaPagoFinal
+            Sin(Dialogos(Sub()
+                             pantalla.Show()
+                             Clic(pantalla.cmdUltimo)
+                             Assert.Equal(codigo, CLng(pantalla.Tag))
+                             Assert.Equal("110.000", pantalla.TxtMoneda9.Text)
+                             Clic(pantalla.cmdModificar)
+                             Clic(pantalla.cmdGrabar)
+                             Assert.Equal("Ingrese una Forma de Pago", pantalla.WinPopup1.WinPopupMensaje)
+                             Elegir(pantalla.TextBox38, "1703")
+                             Elegir(pantalla.TextBox5, "CHE")
+                             pantalla.TxtMoneda32.Text = "110.000"
+                             Elegir(pantalla.TextBox30, "ITAU")
+                             Elegir(pantalla.TextBox29, "700800900")
+                             Elegir(pantalla.TextBox3, "CHE")
+                             Elegir(pantalla.TextBox4, "1")
+                             Assert.Equal("301", pantalla.TextBox27.Text)
+                             Elegir(pantalla.TextBox27, pantalla.TextBox27.Text)
+                             Elegir(pantalla.TextBox28, "05/06/2025")
+                             Clic(pantalla.cmdAceptaFormaPago)
+                             Assert.Equal("110.000", pantalla.Label74.Text)
+                             Clic(pantalla.cmdGrabar)
+                         End Sub))
+            Assert.Equal("Registro guardado correctamente", pantalla.WinPopup1.WinPopupMensaje)
+            Assert.Equal(110000D, CDec(Valor("SELECT IMPORTE FROM PLANILLAFORMAPAGO WHERE CODPLANILLA = " & codigo & " AND CODTIPOPAGO = 2 AND CODPROVEEDOR = 1703")))
+            Assert.Equal(110000D, CDec(Valor("SELECT IMPORTE FROM DEBITOS WHERE CODPLANILLA = " & codigo & " AND NUMBOLETA = 301 AND CODPROVEEDOR = 1703")))
+            Assert.Equal(2, CInt(Valor("SELECT COUNT(*) FROM ORDENPAGOCHEQUE O INNER JOIN DEBITOS D ON D.CODDEBITO = O.CODDEBITO WHERE D.CODPLANILLA = " & codigo)))
+            Assert.Equal(301, CInt(Valor("SELECT ULTIMONUMERO FROM CHEQUERA WHERE NUMCUENTA = '700800900'")))
+
+            Dim impreso As String = Nothing
+            Sin(EnModal(Of RangoImpreCheque)(Sub() Enlace(pantalla.LinkLabel6),
+                                              Sub(cheques)
+                                                  cheques.TextBox1.Text = "302"
+                                                  Clic(cheques.cmdImprimir)
+                                                  Assert.Equal("No hay cheques en el rango", cheques.WinPopup1.WinPopupMensaje)
+                                                  cheques.TextBox1.Text = "301"
+                                                  Clic(cheques.cmdImprimir)
+                                                  impreso = cheques.WinPopup1.WinPopupMensaje
+                                              End Sub))
+            Assert.Equal("Se imprimieron 1 cheques", impreso)
+            Assert.Equal(1, CInt(Valor("SELECT ESTADOIMPRESION FROM DEBITOS WHERE CODPLANILLA = " & codigo)))
+        End Using
+    End Sub
+
+    ''' <summary>A sheet typed on Carga de Planilla with the purchase's first instalments of the supplier; returns its code.</summary>
+    Private Function Planilla_tecleada(ByVal proveedor As String, ByVal compra As Long, ByVal cuotas As Integer) As Long
+        Using planilla As New Planilla
+            Sin(Dialogos(Sub()
+                             planilla.Show()
+                             Clic(planilla.cmdNuevo)
+                             Elegir(planilla.TextBox2, proveedor)
+                             For cuota As Integer = 1 To cuotas
+                                 Elegir(planilla.TextBox9, "001001000" & proveedor)
+                                 Elegir(planilla.TxtMoneda3, CStr(cuota))
+                                 Clic(planilla.Volcar2)
+                             Next
+                             Clic(planilla.cmdGrabar)
+                             Assert.Equal("Registro guardado correctamente", planilla.WinPopup1.WinPopupMensaje)
+                         End Sub))
+        End Using
+        Return CLng(Valor("SELECT MAX(CODPLANILLA) FROM PLANILLADETALLE WHERE CODCOMPRA = " & compra))
+    End Function
+
+    ''' <summary>A current account of bank 1 in guaraníes, and its chequebook of "al día" cheques up to 300.</summary>
+    Private Sub Cuenta_con_chequera()
+        If CInt(Valor("SELECT COUNT(*) FROM CUENTABANCARIA WHERE NUMCUENTA = '700800900'")) = 0 Then
+            Ejecutar("INSERT INTO CUENTABANCARIA (CODBANCO, CODEMPRESA, CODMONEDA, NUMCUENTA, DESCRIPCION) VALUES (1, 1, 1, '700800900', 'CUENTA DE PLANILLAS')")
+            Ejecutar("INSERT INTO CHEQUERA (CODBANCO, CODEMPRESA, CODTIPOCHEQUE, NUMCUENTA, RANGO2, ULTIMONUMERO) VALUES (1, 1, 1, '700800900', 900, 300)")
+        End If
     End Sub
 
     ''' <summary>
@@ -181,6 +261,11 @@ Public Class PlanillaTests
         Ejecutar("INSERT INTO COMPRASDETALLE (CODCOMPRA, CODPRODUCTO, CANTIDADCOMPRA, COSTOBRUTO, IVA) VALUES (" & compra & ", " & proveedor & ", 1, " & total.Replace(".", "") & ", 10)")
         Return compra
     End Function
+
+    ''' <summary>Clicks the link of the label, as the user does.</summary>
+    Private Shared Sub Enlace(ByVal etiqueta As LinkLabel)
+        GetType(LinkLabel).GetMethod("OnLinkClicked", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(etiqueta, {New LinkLabelLinkClickedEventArgs(etiqueta.Links(0))})
+    End Sub
 
     ''' <summary>Types a code into the box and leaves it, as the user does.</summary>
     Private Shared Sub Elegir(ByVal caja As TextBox, ByVal codigo As String)
