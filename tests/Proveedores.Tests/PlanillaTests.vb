@@ -165,6 +165,54 @@ Public Class PlanillaTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub El_archivo_del_banco_lleva_la_planilla_del_proveedor_con_su_cuenta_y_sus_facturas()
+        Dim compra As Long = Proveedor_con_factura(1704, "55.000", "55.000")
+        Ejecutar("UPDATE PROVEEDOR SET CODBANCO = 1, TELEFONO = '021 555', EMAIL = 'pagos@1704.com.py' WHERE CODPROVEEDOR = 1704")
+        Ejecutar("INSERT INTO CUENTABANCARIAPROVEEDOR (CODBANCO, CODEMPRESA, CODMONEDA, CODPROVEEDOR, NUMCUENTA, PORDEFECTO) VALUES (1, 1, 1, 1704, '123-456', 1)")
+        Cuenta_con_chequera()
+        Dim codigo As Long = Planilla_tecleada("1704", compra, 2)
+        ' The lines paid by transfer: no screen of the program marks them (TXTBANCO), the file reads the mark.
+        Ejecutar("UPDATE PLANILLADETALLE SET TXTBANCO = 1 WHERE CODPLANILLA = " & codigo)
+        Dim numero As String = CStr(Valor("SELECT NUMPLANILLA FROM PLANILLA WHERE CODPLANILLA = " & codigo))
+        Dim carpeta As String = IO.Path.Combine(IO.Path.GetTempPath(), "planilla-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(carpeta)
+        Try
+            Using pantalla As New GenerarDocumentoPlanillaPago
+                Sin(Dialogos(Sub()
+                                 pantalla.Show()
+                                 Clic(pantalla.Button1)
+                                 Assert.Equal("Ingrese un banco", pantalla.WinPopup1.WinPopupMensaje)
+                                 Elegir(pantalla.txtBanco, "ITAU")
+                             End Sub))
+                Sin(EnModal(Of Buscador)(Sub() GetType(Control).GetMethod("OnKeyPress", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(pantalla.txtCuenta, {New KeyPressEventArgs("*"c)}),
+                                         Sub(busqueda)
+                                             busqueda.Controls.OfType(Of TextBox)().Single().Text = "700800900"
+                                             GetType(Buscador).GetMethod("ProcessCmdKey", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(busqueda, {New Message(), Keys.Enter})
+                                         End Sub))
+                Assert.Equal("700800900", pantalla.txtCuenta.Text)
+                Sin(Dialogos(Sub()
+                                 pantalla.txtNumero.Text = "77"
+                                 pantalla.fechaVcto.Text = "30/06/2025"
+                                 Elegir(pantalla.txtDesdePlanilla, numero)
+                                 Clic(pantalla.Button1)
+                                 Assert.Equal("Se ha cargado 2 comprobantes para exportar", pantalla.WinPopup1.WinPopupMensaje)
+                                 pantalla.TextBox3.Text = carpeta
+                                 Clic(pantalla.cmdMostrar)
+                             End Sub))
+            End Using
+            Dim lineas As String() = IO.File.ReadAllLines(IO.Directory.GetFiles(carpeta, "PLANILLA_PAGO_" & numero & "_AL_*.txt").Single())
+            Assert.Equal(4, lineas.Length)
+            Assert.Equal(lineas(2), lineas(3))
+            Assert.StartsWith("L001" & "77".PadRight(16) & "20250630", lineas(0))
+            Assert.StartsWith("A" & numero.PadRight(30) & "PYG" & "11000000".PadLeft(18, "0"c) & "002" & "04" & "80001704-1".PadRight(25) & "DE PLANILLA PROVEEDOR", lineas(1))
+            Assert.EndsWith("00700800900" & "123456".PadLeft(16, "0"c), lineas(1))
+            Assert.StartsWith("CR001-001-0001704" & "".PadRight(10) & "3" & "11000000".PadLeft(18, "0"c) & "5500000".PadLeft(18, "0"c), lineas(2))
+        Finally
+            IO.Directory.Delete(carpeta, True)
+        End Try
+    End Sub
+
     ''' <summary>A sheet typed on Carga de Planilla with the purchase's first instalments of the supplier; returns its code.</summary>
     Private Function Planilla_tecleada(ByVal proveedor As String, ByVal compra As Long, ByVal cuotas As Integer) As Long
         Using planilla As New Planilla
