@@ -213,6 +213,40 @@ Public Class PlanillaTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Consulta_de_planilla_muestra_la_planilla_y_graba_sus_cheques()
+        Dim compra As Long = Proveedor_con_factura(1705, "55.000", "55.000")
+        Dim codigo As Long = Planilla_tecleada("1705", compra, 1)
+        Cuenta_con_chequera()
+        Dim numero As String = Nothing
+        Using mdi As New MDIProveedores
+            mdi.Show()
+            Sin(EnModal(Of DebitosPlanilla)(Sub() Clic(mdi.ConsultaDePlanillaToolStripMenuItem),
+                                            Sub(consulta)
+                                                Clic(consulta.cmdUltimo)
+                                                Assert.Equal(CStr(Valor("SELECT NUMPLANILLA FROM PLANILLA WHERE CODPLANILLA = " & codigo)), consulta.Textbox4.Text)
+                                                Assert.Equal("55.000", consulta.TxtMoneda9.Text)
+                                                Clic(consulta.cmdNuevo)
+                                                Elegir(consulta.TextBox2, "1705")
+                                                Clic(consulta.Volcar2)
+                                                Assert.Equal("Ingrese un Banco", consulta.WinPopup1.WinPopupMensaje)
+                                                Elegir(consulta.TextBox14, "ITAU")
+                                                Elegir(consulta.TextBox5, "700800900")
+                                                Elegir(consulta.TextBox8, "CHE")
+                                                Elegir(consulta.TextBox15, "1")
+                                                numero = consulta.TextBox1.Text
+                                                consulta.Fecha3.Text = "30/06/2025"
+                                                consulta.TxtMoneda3.Text = "55.000"
+                                                Clic(consulta.Volcar2)
+                                                Clic(consulta.cmdGrabar)
+                                                Assert.Equal("Registro guardado correctamente", consulta.WinPopup1.WinPopupMensaje)
+                                                Assert.Equal("55.000", consulta.TxtMoneda4.Text)
+                                            End Sub))
+        End Using
+        Assert.Equal(55000D, CDec(Valor("SELECT IMPORTE FROM DEBITOS WHERE CODPLANILLA = " & codigo & " AND CODPROVEEDOR = 1705 AND NUMBOLETA = " & numero)))
+        Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM ORDENPAGOCHEQUE O INNER JOIN DEBITOS D ON D.CODDEBITO = O.CODDEBITO WHERE D.CODPLANILLA = " & codigo)))
+    End Sub
+
     ''' <summary>A sheet typed on Carga de Planilla with the purchase's first instalments of the supplier; returns its code.</summary>
     Private Function Planilla_tecleada(ByVal proveedor As String, ByVal compra As Long, ByVal cuotas As Integer) As Long
         Using planilla As New Planilla
