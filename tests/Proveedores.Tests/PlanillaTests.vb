@@ -121,6 +121,7 @@ Public Class PlanillaTests
         Dim compra As Long = Proveedor_con_factura(1703, "55.000", "55.000")
         Dim codigo As Long = Planilla_tecleada("1703", compra, 2)
         Cuenta_con_chequera()
+        Dim cheque As Integer = CInt(Valor("SELECT ULTIMONUMERO FROM CHEQUERA WHERE NUMCUENTA = '700800900'")) + 1
         Using pantalla As New PlanillaFormaPagoFinal
             Sin(Dialogos(Sub()
                              pantalla.Show()
@@ -137,7 +138,7 @@ Public Class PlanillaTests
                              Elegir(pantalla.TextBox29, "700800900")
                              Elegir(pantalla.TextBox3, "CHE")
                              Elegir(pantalla.TextBox4, "1")
-                             Assert.Equal("301", pantalla.TextBox27.Text)
+                             Assert.Equal(CStr(cheque), pantalla.TextBox27.Text)
                              Elegir(pantalla.TextBox27, pantalla.TextBox27.Text)
                              Elegir(pantalla.TextBox28, "05/06/2025")
                              Clic(pantalla.cmdAceptaFormaPago)
@@ -146,19 +147,19 @@ Public Class PlanillaTests
                          End Sub))
             Assert.Equal("Registro guardado correctamente", pantalla.WinPopup1.WinPopupMensaje)
             Assert.Equal(110000D, CDec(Valor("SELECT IMPORTE FROM PLANILLAFORMAPAGO WHERE CODPLANILLA = " & codigo & " AND CODTIPOPAGO = 2 AND CODPROVEEDOR = 1703")))
-            Assert.Equal(110000D, CDec(Valor("SELECT IMPORTE FROM DEBITOS WHERE CODPLANILLA = " & codigo & " AND NUMBOLETA = 301 AND CODPROVEEDOR = 1703")))
+            Assert.Equal(110000D, CDec(Valor("SELECT IMPORTE FROM DEBITOS WHERE CODPLANILLA = " & codigo & " AND NUMBOLETA = " & cheque & " AND CODPROVEEDOR = 1703")))
             Assert.Equal(2, CInt(Valor("SELECT COUNT(*) FROM ORDENPAGOCHEQUE O INNER JOIN DEBITOS D ON D.CODDEBITO = O.CODDEBITO WHERE D.CODPLANILLA = " & codigo)))
-            Assert.Equal(301, CInt(Valor("SELECT ULTIMONUMERO FROM CHEQUERA WHERE NUMCUENTA = '700800900'")))
+            Assert.Equal(cheque, CInt(Valor("SELECT ULTIMONUMERO FROM CHEQUERA WHERE NUMCUENTA = '700800900'")))
 
             Dim impreso As String = Nothing
             Sin(EnModal(Of RangoImpreCheque)(Sub() Enlace(pantalla.LinkLabel6),
-                                              Sub(cheques)
-                                                  cheques.TextBox1.Text = "302"
-                                                  Clic(cheques.cmdImprimir)
-                                                  Assert.Equal("No hay cheques en el rango", cheques.WinPopup1.WinPopupMensaje)
-                                                  cheques.TextBox1.Text = "301"
-                                                  Clic(cheques.cmdImprimir)
-                                                  impreso = cheques.WinPopup1.WinPopupMensaje
+                                              Sub(impresion)
+                                                  impresion.TextBox1.Text = CStr(cheque + 1)
+                                                  Clic(impresion.cmdImprimir)
+                                                  Assert.Equal("No hay cheques en el rango", impresion.WinPopup1.WinPopupMensaje)
+                                                  impresion.TextBox1.Text = CStr(cheque)
+                                                  Clic(impresion.cmdImprimir)
+                                                  impreso = impresion.WinPopup1.WinPopupMensaje
                                               End Sub))
             Assert.Equal("Se imprimieron 1 cheques", impreso)
             Assert.Equal(1, CInt(Valor("SELECT ESTADOIMPRESION FROM DEBITOS WHERE CODPLANILLA = " & codigo)))
