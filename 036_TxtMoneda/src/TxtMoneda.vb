@@ -3,7 +3,8 @@ Imports System.Globalization
 
 ''' <summary>
 ''' The amount box of the screens. TextoSQL and TextoText read a value (a number, a database
-''' value, or text written in the current culture: "1.234,5" under es-PY) and show it with
+''' value, or text written in the current culture: "1.234,5" under es-PY; TextoSQL also reads text as
+''' SQL writes a number, "1234.50", one decimal point and no comma) and show it with
 ''' thousands separators and TxtMonedaDecimales decimals ("1.234,50"), which CDec reads back.
 ''' TxtMonedaBase keeps the same amount as the data classes send it to SQL: no thousands
 ''' separators and a point for decimals ("1234.50"). Empty or unreadable text counts as 0.
@@ -26,6 +27,10 @@ Public Class TxtMoneda
 
     ''' <summary>Shows a value that comes from the database (or any number).</summary>
     Public Sub TextoSQL(ByVal valor As Object)
+        If TypeOf valor Is String AndAlso CStr(valor).Split("."c).Length = 2 AndAlso Not CStr(valor).Contains(",") Then
+            Dim importe As Decimal
+            If Decimal.TryParse(CStr(valor), NumberStyles.Number, CultureInfo.InvariantCulture, importe) Then valor = importe
+        End If
         Mostrar(valor)
     End Sub
 

@@ -132,7 +132,9 @@ sealed class Traductor(Catalogo catalogo, Func<string, T> tipoVariable)
 
     string Especificacion(QuerySpecification qs, Ambito padre, out List<Col> cols, IList<T> destino)
     {
-        if (qs.TopRowFilter != null) throw NoSoportado(qs.TopRowFilter);
+        // TOP n (not PERCENT or WITH TIES) is SQLite's LIMIT n, after the ORDER BY.
+        if (qs.TopRowFilter != null && (qs.TopRowFilter.Percent || qs.TopRowFilter.WithTies)) throw NoSoportado(qs.TopRowFilter);
+        var limite = qs.TopRowFilter == null ? "" : " LIMIT " + Expr(qs.TopRowFilter.Expression, new Ambito(padre), out _);
         var amb = new Ambito(padre);
         var desde = qs.FromClause == null ? "" : " FROM " + string.Join(", ", qs.FromClause.TableReferences.Select(r => Fuente(r, amb)));
         var donde = Donde(qs.WhereClause, amb);
@@ -187,7 +189,7 @@ sealed class Traductor(Catalogo catalogo, Func<string, T> tipoVariable)
         if (!elems.Any(x => x.Izado))
         {
             var lista = string.Join(", ", elems.Select((x, i) => x.Sql + Alias(i)));
-            return $"SELECT {distinto}{lista}{desde}{donde}{grupo}{tener}{Orden(qs.OrderByClause, amb, cols)}";
+            return $"SELECT {distinto}{lista}{desde}{donde}{grupo}{tener}{Orden(qs.OrderByClause, amb, cols)}{limite}";
         }
         amb.Izar = true;
         var orden = Orden(qs.OrderByClause, amb, cols);
@@ -195,7 +197,7 @@ sealed class Traductor(Catalogo catalogo, Func<string, T> tipoVariable)
         var interior = elems.Select((x, i) => (x, i)).Where(p => !p.x.Izado).Select(p => $"{p.x.Sql} AS \"_e{p.i}\"")
             .Concat(amb.Izados.Select((h, i) => $"{h} AS \"_h{i}\""));
         var exterior = elems.Select((x, i) => (x.Izado ? x.Sql : $"{Q(amb.Grupo)}.\"_e{i}\"") + Alias(i));
-        return $"SELECT {distinto}{string.Join(", ", exterior)} FROM (SELECT {string.Join(", ", interior)}{desde}{donde}{grupo}{tener}) AS {Q(amb.Grupo)}{orden}";
+        return $"SELECT {distinto}{string.Join(", ", exterior)} FROM (SELECT {string.Join(", ", interior)}{desde}{donde}{grupo}{tener}) AS {Q(amb.Grupo)}{orden}{limite}";
     }
 
     string Orden(OrderByClause o, Ambito amb, List<Col> cols)
