@@ -88,7 +88,6 @@ Partial Public Class DebitosProveedores
     End Sub
 
     Private Sub LinkLabel2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LinkLabel2.Click
-#If PANTALLA_ComprasFormaPagoCONRETENCION Then
 
         If TxtMoneda7.Text = "" Then
             TxtMoneda6.Focus()
@@ -139,7 +138,6 @@ Partial Public Class DebitosProveedores
                 Me.cmdNuevo.Focus()
             End If
         End If
-#End If
     End Sub
 
     Private Sub MakeTableFormaPago()
@@ -367,7 +365,6 @@ Partial Public Class DebitosProveedores
 
 
     Private Sub LinkLabel1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LinkLabel1.Click
-#If PANTALLA_ComprasTipoGasto Then
 
         Dim tasaComprasTipoGasto As New ComprasTipoGasto
         tasaComprasTipoGasto.canDecimales = candecimales
@@ -408,7 +405,6 @@ Partial Public Class DebitosProveedores
             Me.cmdNuevo.Focus()
         End If
 
-#End If
     End Sub
 
     Private Sub TextBox7_KeyDown1(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox7.KeyDown

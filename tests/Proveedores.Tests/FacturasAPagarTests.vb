@@ -1,0 +1,161 @@
+Imports System.Data.SqlClient
+Imports System.Reflection
+Imports Xunit
+
+''' <summary>
+''' Facturas a Pagar (DebitosProveedores) driven through its buttons and fields: a cash invoice with its
+''' payment form, a credit invoice with its instalments, its change and its deletion.
+''' </summary>
+<Collection("BaseDeDatos")>
+Public Class FacturasAPagarTests
+
+    Private ReadOnly base As BaseDeDatos
+
+    Public Sub New(base As BaseDeDatos)
+        Me.base = base
+        EmpCodigo = 1
+        SucCodigo = 1
+        UsuCodigo = 1
+        UsuDescripcion = "ADMIN"
+        NumSistemas = "1"
+        IpMaquina = "127.0.0.1"
+        Ejecutar("IF NOT EXISTS (SELECT * FROM RESPONSABLE WHERE NUMRESPONSABLE = 'FAP') " &
+                 "INSERT INTO RESPONSABLE (CODEMPRESA, CODUSUARIO, DESRESPONSABLE, NUMRESPONSABLE) VALUES (1, 1, 'COMPRAS', 'FAP')")
+    End Sub
+
+    Private Sub Ejecutar(ByVal sql As String)
+        Using cnn As New SqlConnection(base.Conexion), cmd As New SqlCommand(sql, cnn)
+            cnn.Open()
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    Private Function Filas(ByVal sql As String) As DataRowCollection
+        Dim dt As New DataTable
+        Using da As New SqlDataAdapter(sql, base.Conexion)
+            da.Fill(dt)
+        End Using
+        Return dt.Rows
+    End Function
+
+    ''' <summary>Types the text in the box and leaves it, as the user does (its Validated handler runs).</summary>
+    Private Shared Sub Escribir(ByVal caja As Control, ByVal texto As String)
+        caja.Text = texto
+        GetType(Control).GetMethod("OnValidated", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(caja, {EventArgs.Empty})
+    End Sub
+
+    Private Shared Sub Tecla(ByVal caja As Control, ByVal tecla As Char)
+        GetType(Control).GetMethod("OnKeyPress", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(caja, {New KeyPressEventArgs(tecla)})
+    End Sub
+
+    ''' <summary>Runs the action; when a window of type T opens, hands it to the user's steps.</summary>
+    Private Shared Sub ConVentana(Of T As Form)(ByVal accion As Action, ByVal pasos As Action(Of T))
+        Dim reloj As New Timer With {.Interval = 50}
+        AddHandler reloj.Tick, Sub()
+                                   Dim f As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
+                                   If f Is Nothing OrElse Not f.Visible Then Exit Sub
+                                   reloj.Stop()
+                                   pasos(f)
+                               End Sub
+        reloj.Start()
+        Try
+            accion()
+        Finally
+            reloj.Stop()
+            reloj.Dispose()
+        End Try
+    End Sub
+
+    Private Sub Cabecera(ByVal frm As DebitosProveedores, ByVal numero As String)
+        Escribir(frm.TextBox2, "1")
+        Escribir(frm.TextBox3, "FAC")
+        Escribir(frm.TextBox6, numero)
+        Escribir(frm.TextBox5, "FAP")
+        Escribir(frm.TextBox14, "01")
+        frm.TxtMoneda6.Text = "0"
+        frm.TxtMoneda9.Text = "100.000"
+        frm.TxtMoneda8.Text = "10.000"
+        Tecla(frm.TxtMoneda8, ChrW(13))
+    End Sub
+
+    <Fact>
+    Public Sub Factura_contado_con_su_forma_de_pago()
+        Using frm As New DebitosProveedores
+            Dialogos(Sub() frm.Show())
+            Dialogos(Sub() Pantallas.Clic(frm.cmdNuevo))
+            Dialogos(Sub() Cabecera(frm, "001-001-0000101"))
+            Assert.Equal("110.000", frm.TxtMoneda7.Text)
+            ConVentana(Of ComprasFormaPagoCONRETENCION)(Sub() Pantallas.Clic(frm.LinkLabel2),
+                Sub(fp)
+                    fp.txtTipoPago.Text = "EFE"
+                    fp.txtCaja.Text = "01"
+                    fp.txtConcepto.Text = "01"
+                    fp.TxtImporte.Text = "107.000"
+                    Pantallas.Clic(fp.cmdAgregar)
+                    Pantallas.Clic(fp.cmdAceptar)
+                    Assert.Equal("El total de Forma de Pago ingresado no coincide con el total de la Factura", fp.WinPopup1.WinPopupMensaje)
+                    fp.txtTipoPago.Text = "RET"
+                    fp.txtComprobanteRet.Text = "RET"
+                    fp.txtNumero.Text = "001-001-0000055"
+                    Pantallas.Clic(fp.cmdAgregar)
+                    Pantallas.Clic(fp.cmdAceptar)
+                End Sub)
+            Assert.Equal({"ElriVo: Desea Imprimir el Comprobante.?"}, Dialogos(Sub() Pantallas.Clic(frm.cmdGrabar), DialogResult.No))
+            Dim compra As DataRow = Filas("SELECT * FROM COMPRAS WHERE NUMCOMPRA = '001-001-0000101'")(0)
+            Assert.Equal(110000D, CDec(compra("TOTALCOMPRA")))
+            Assert.Equal(3000D, CDec(compra("IMPORTERETENCION")))
+            Assert.Equal(1, CInt(compra("CODGASTO")))
+            Dim codigo As Long = CLng(compra("CODCOMPRA"))
+            Dim pagos = Filas("SELECT F.IMPORTE, T.NUMTIPOPAGO, E.NUMCAJA FROM COMPRASFORMAPAGO F INNER JOIN TIPOPAGO T ON F.CODTIPOPAGO = T.CODTIPOPAGO " &
+                              "LEFT JOIN CAJAEGRESOS E ON F.CODEGRESO = E.CODEGRESO WHERE F.CODCOMPRA = " & codigo & " ORDER BY F.CODPAGO")
+            Assert.Equal({"EFE 107000 1", "RET 3000 "}, pagos.Cast(Of DataRow).Select(Function(r) r(1).ToString.Trim & " " & CDec(r(0)).ToString("0") & " " & r(2).ToString))
+            Assert.Equal(3000D, CDec(Filas("SELECT P.IMPORTE FROM COMPRASRETENCION C INNER JOIN PAGORETENCION P ON C.CODRETEN = P.CODRETEN " &
+                                           "WHERE C.CODCOMPRA = " & codigo & " AND P.NUMRETEN = '001-001-0000055'")(0)(0)))
+            Assert.Single(Filas("SELECT * FROM ORDENPAGO WHERE CODCOMPRA = " & codigo))
+            ' The screen moves to the invoice just saved and shows it back.
+            Assert.Equal("001-001-0000101", frm.TextBox6.Text)
+            Assert.Equal("MERCADERIAS", frm.Label36.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Factura_credito_con_sus_cuotas_se_modifica_y_se_elimina()
+        Using frm As New DebitosProveedores
+            Dialogos(Sub() frm.Show())
+            Dialogos(Sub() Pantallas.Clic(frm.cmdNuevo))
+            Pantallas.Clic(frm.cmdGrabar)
+            Assert.Equal("No ha seleccionado un Proveedor", frm.WinPopup1.WinPopupMensaje)
+
+            Dialogos(Sub() Cabecera(frm, "001-001-0000102"))
+            frm.RadioButton2.Checked = True
+            frm.NumericUpDown1.Value = 2
+            Escribir(frm.TextBox22, "15/01/2027")
+            Assert.Equal("110.000", frm.TxtMoneda14.Text)
+            Dialogos(Sub() Pantallas.Clic(frm.cmdGrabar), DialogResult.No)
+            Dim codigo As Long = CLng(Filas("SELECT CODCOMPRA FROM COMPRAS WHERE NUMCOMPRA = '001-001-0000102'")(0)(0))
+            Assert.Equal({"1 15/01/2027 55000", "2 15/02/2027 55000"},
+                         Filas("SELECT NUMEROCUOTA, CONVERT(VARCHAR(10), FECHAVCTO, 103), SALDOCUOTA FROM FACTURAPAGAR WHERE CODCOMPRA = " & codigo &
+                               " ORDER BY NUMEROCUOTA").Cast(Of DataRow).Select(Function(r) r(0).ToString & " " & r(1).ToString & " " & CDec(r(2)).ToString("0")))
+            Assert.Empty(Filas("SELECT * FROM COMPRASFORMAPAGO WHERE CODCOMPRA = " & codigo))
+
+            Assert.Equal({"ElriVo: Desea modificar el Comprobante"}, Dialogos(Sub() Pantallas.Clic(frm.cmdModificar), DialogResult.Yes))
+            Escribir(frm.TextBox6, "001-001-0000103")
+            Escribir(frm.TextBox14, "02")
+            frm.CheckBox1.Checked = True
+            Dialogos(Sub() Pantallas.Clic(frm.cmdGrabar), DialogResult.Yes)
+            Dim compra As DataRow = Filas("SELECT * FROM COMPRAS WHERE CODCOMPRA = " & codigo)(0)
+            Assert.Equal("001-001-0000103", compra("NUMCOMPRA").ToString.Trim)
+            Assert.Equal(2, CInt(compra("CODGASTO")))
+            Assert.Equal(1, CInt(compra("HECHAUKA")))
+            Assert.Equal(2, Filas("SELECT * FROM FACTURAPAGAR WHERE CODCOMPRA = " & codigo).Count)
+
+            Assert.Contains("ElriVo: Desea eliminar el Comprobante", Dialogos(Sub() Pantallas.Clic(frm.cmdEliminar), DialogResult.Yes))
+            Assert.Equal("Registro eliminado correctamente", frm.WinPopup1.WinPopupMensaje)
+            Assert.Empty(Filas("SELECT * FROM COMPRAS WHERE CODCOMPRA = " & codigo))
+            Assert.Empty(Filas("SELECT * FROM FACTURAPAGAR WHERE CODCOMPRA = " & codigo))
+            Assert.Empty(Filas("SELECT * FROM ORDENPAGO WHERE CODCOMPRA = " & codigo))
+        End Using
+    End Sub
+
+End Class
+
