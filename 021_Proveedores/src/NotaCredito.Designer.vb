@@ -59,8 +59,15 @@ Partial Class NotaCredito
     Friend WithEvents TxtMoneda20 As TxtMoneda.TxtMoneda
     Friend WithEvents TextBox26 As System.Windows.Forms.TextBox
 
+    ''' <summary>Creates what the screen uses before its controls: the data classes, the record sets and the instalment table.</summary>
     Public Sub New()
         MyBase.New()
+        sentFuncion = New Funcion.Funcion()
+        sentNotaCredito = New SentNotaCredito.SentNotaCredito()
+        dsRecorrer = New DataSet()
+        dsMoverNotasCredito = New DataSet()
+        detcobranza = New DataTable("detcobranza")
+        CargarDatos = True
         InitializeComponent()
     End Sub
 

@@ -131,8 +131,14 @@ Partial Public Class Funcion
         Dim maximo As Long
         Dim m As String = ""
         sql = ""
+        ' The screens add conditions after the company's code ("1 AND CODPROVEEDOR = 2"): they follow it in the WHERE.
+        Dim condiciones As String = ""
+        If codigo_empresa IsNot Nothing AndAlso codigo_empresa.Trim.Contains(" ") Then
+            condiciones = codigo_empresa.Trim.Substring(codigo_empresa.Trim.IndexOf(" "))
+            codigo_empresa = codigo_empresa.Trim.Substring(0, codigo_empresa.Trim.IndexOf(" "))
+        End If
         sql = "SELECT ISNULL(MAX(" & nombre_campo & "), 0) AS maximo FROM " & nombre_tabla & " where " & campo_buscado & _
-              " = @valor and codempresa = @empresa "
+              " = @valor and codempresa = @empresa " & condiciones
 
         Try
             cmd = New SqlCommand(sql, cnn)

@@ -3,15 +3,14 @@ Imports System.Reflection
 Imports Xunit
 
 ''' <summary>
-''' Facturas a Pagar (DebitosProveedores) driven through its buttons and fields: a cash invoice with its
-''' payment form, a credit invoice with its instalments, its change and its deletion.
+''' What the tests of the supplier-invoice screens share: the session of company 1, the database they
+''' look at, and typing in a box as the user does.
 ''' </summary>
-<Collection("BaseDeDatos")>
-Public Class FacturasAPagarTests
+Public MustInherit Class PruebaDePantalla
 
-    Private ReadOnly base As BaseDeDatos
+    Protected ReadOnly base As BaseDeDatos
 
-    Public Sub New(base As BaseDeDatos)
+    Protected Sub New(base As BaseDeDatos)
         Me.base = base
         EmpCodigo = 1
         SucCodigo = 1
@@ -19,18 +18,16 @@ Public Class FacturasAPagarTests
         UsuDescripcion = "ADMIN"
         NumSistemas = "1"
         IpMaquina = "127.0.0.1"
-        Ejecutar("IF NOT EXISTS (SELECT * FROM RESPONSABLE WHERE NUMRESPONSABLE = 'FAP') " &
-                 "INSERT INTO RESPONSABLE (CODEMPRESA, CODUSUARIO, DESRESPONSABLE, NUMRESPONSABLE) VALUES (1, 1, 'COMPRAS', 'FAP')")
     End Sub
 
-    Private Sub Ejecutar(ByVal sql As String)
+    Protected Sub Ejecutar(ByVal sql As String)
         Using cnn As New SqlConnection(base.Conexion), cmd As New SqlCommand(sql, cnn)
             cnn.Open()
             cmd.ExecuteNonQuery()
         End Using
     End Sub
 
-    Private Function Filas(ByVal sql As String) As DataRowCollection
+    Protected Function Filas(ByVal sql As String) As DataRowCollection
         Dim dt As New DataTable
         Using da As New SqlDataAdapter(sql, base.Conexion)
             da.Fill(dt)
@@ -39,17 +36,17 @@ Public Class FacturasAPagarTests
     End Function
 
     ''' <summary>Types the text in the box and leaves it, as the user does (its Validated handler runs).</summary>
-    Private Shared Sub Escribir(ByVal caja As Control, ByVal texto As String)
+    Protected Shared Sub Escribir(ByVal caja As Control, ByVal texto As String)
         caja.Text = texto
         GetType(Control).GetMethod("OnValidated", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(caja, {EventArgs.Empty})
     End Sub
 
-    Private Shared Sub Tecla(ByVal caja As Control, ByVal tecla As Char)
+    Protected Shared Sub Tecla(ByVal caja As Control, ByVal tecla As Char)
         GetType(Control).GetMethod("OnKeyPress", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(caja, {New KeyPressEventArgs(tecla)})
     End Sub
 
     ''' <summary>Runs the action; when a window of type T opens, hands it to the user's steps.</summary>
-    Private Shared Sub ConVentana(Of T As Form)(ByVal accion As Action, ByVal pasos As Action(Of T))
+    Protected Shared Sub ConVentana(Of T As Form)(ByVal accion As Action, ByVal pasos As Action(Of T))
         Dim reloj As New Timer With {.Interval = 50}
         AddHandler reloj.Tick, Sub()
                                    Dim f As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
@@ -64,6 +61,22 @@ Public Class FacturasAPagarTests
             reloj.Stop()
             reloj.Dispose()
         End Try
+    End Sub
+
+End Class
+
+''' <summary>
+''' Facturas a Pagar (DebitosProveedores) driven through its buttons and fields: a cash invoice with its
+''' payment forms (cash and withholding), a credit invoice with its instalments, its change and its deletion.
+''' </summary>
+<Collection("BaseDeDatos")>
+Public Class FacturasAPagarTests
+    Inherits PruebaDePantalla
+
+    Public Sub New(base As BaseDeDatos)
+        MyBase.New(base)
+        Ejecutar("IF NOT EXISTS (SELECT * FROM RESPONSABLE WHERE NUMRESPONSABLE = 'FAP') " &
+                 "INSERT INTO RESPONSABLE (CODEMPRESA, CODUSUARIO, DESRESPONSABLE, NUMRESPONSABLE) VALUES (1, 1, 'COMPRAS', 'FAP')")
     End Sub
 
     Private Sub Cabecera(ByVal frm As DebitosProveedores, ByVal numero As String)
