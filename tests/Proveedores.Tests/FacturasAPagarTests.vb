@@ -170,5 +170,13 @@ Public Class FacturasAPagarTests
         End Using
     End Sub
 
-End Class
+    <Fact>
+    Public Sub Movimientos_Facturas_a_Pagar_abre_la_pantalla()
+        Using mdi As New MDIProveedores
+            mdi.Show()
+            Dim dichos = Dialogos(Sub() Pantallas.Clic(mdi.FacturasAPagarToolStripMenuItem))
+            Assert.StartsWith("Facturas a Pagar:", Assert.Single(dichos))
+        End Using
+    End Sub
 
+End Class
