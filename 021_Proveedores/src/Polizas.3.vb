@@ -415,43 +415,43 @@ Partial Public Class Polizas
         Configuraciones()
     End Sub
 
-    Private Sub cmdNuevo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdNuevo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdNuevo.Click
         Nuevo()
     End Sub
 
-    Private Sub cmdGrabar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdGrabar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdGrabar.Click
         Grabar()
     End Sub
 
-    Private Sub cmdPrimero_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdPrimero_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPrimero.Click
         Primero()
     End Sub
 
-    Private Sub cmdAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAnterior.Click
         Anterior()
     End Sub
 
-    Private Sub cmdSiguiente_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdSiguiente_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSiguiente.Click
         Siguiente()
     End Sub
 
-    Private Sub cmdUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdUltimo.Click
         Ultimo()
     End Sub
 
-    Private Sub cmdEliminar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdEliminar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdEliminar.Click
         Eliminar()
     End Sub
 
-    Private Sub cmdCancelar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdCancelar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancelar.Click
         Cancelar()
     End Sub
 
-    Private Sub cmdModificar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdModificar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdModificar.Click
         Modificar()
     End Sub
 
-    Private Sub cmdBuscar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdBuscar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBuscar.Click
         Buscar()
     End Sub
 
