@@ -8,7 +8,7 @@ Partial Public Class SupplierPaymentForm
 	Dim condiciones As String
 	Dim dtNew As DataTable
 	Dim orden As String
-	Dim _database As New BD.ConnectionManager
+	Dim _database As BD.ConnectionManager
 
     Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
     Friend WithEvents TextBox2 As System.Windows.Forms.TextBox
