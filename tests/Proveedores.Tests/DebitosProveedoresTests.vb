@@ -70,7 +70,7 @@ End Class
 ''' payment forms (cash and withholding), a credit invoice with its instalments, its change and its deletion.
 ''' </summary>
 <Collection("BaseDeDatos")>
-Public Class FacturasAPagarTests
+Public Class DebitosProveedoresTests
     Inherits PruebaDePantalla
 
     Public Sub New(base As BaseDeDatos)

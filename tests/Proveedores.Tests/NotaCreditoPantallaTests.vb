@@ -6,7 +6,7 @@ Imports Xunit
 ''' debit's instalment picked in the panel of debits.
 ''' </summary>
 <Collection("BaseDeDatos")>
-Public Class NotaCreditoTests
+Public Class NotaCreditoPantallaTests
     Inherits PruebaDePantalla
 
     Public Sub New(base As BaseDeDatos)
