@@ -40,12 +40,13 @@ Public Class PlanillaTests
 
     <Fact>
     Public Sub Desmarcar_comprobantes_genera_la_planilla_de_las_cuotas_vencidas_y_las_marca()
-        Dim compra As Long = Proveedor_con_factura(1701, "55.000", "55.000", retencionIva:=True)
+        Dim proveedor As Integer
+        Dim compra As Long = Proveedor_con_factura(proveedor, "55.000", "55.000", retencionIva:=True)
         Dim ultimo As Integer = CInt(Valor("SELECT ULTIMO FROM DETPC WHERE CODCOMPROBANTE = 6 AND IP = '" & Maquina & "'"))
         Using pantalla As New DesmarcarComprobantes(False)
             Sin(Dialogos(Sub()
                                       pantalla.Show()
-                                      Elegir(pantalla.TextBox4, "1701")
+                                      Elegir(pantalla.TextBox4, CStr(proveedor))
                                       pantalla.Fecha5.Text = "31/12/2025"
                                       Clic(pantalla.cmdVerificar)
                                   End Sub))
@@ -61,19 +62,20 @@ Public Class PlanillaTests
                                  End Sub))
             Assert.Equal("Registro guardado correctamente", grabada)
         End Using
-        Dim codigo As Long = CLng(Valor("SELECT MAX(CODPLANILLA) FROM PLANILLADETALLE WHERE CODPROVEEDOR = 1701"))
+        Dim codigo As Long = CLng(Valor("SELECT MAX(CODPLANILLA) FROM PLANILLADETALLE WHERE CODPROVEEDOR = " & proveedor))
         Assert.Equal(ultimo + 1, CInt(Valor("SELECT NUMPLANILLA FROM PLANILLA WHERE CODPLANILLA = " & codigo)))
         Assert.Equal(104000D, CDec(Valor("SELECT TOTALPLANILLA FROM PLANILLA WHERE CODPLANILLA = " & codigo)))
         Assert.Equal(2, CInt(Valor("SELECT COUNT(*) FROM PLANILLADETALLE WHERE CODPLANILLA = " & codigo & " AND CODCOMPRA = " & compra)))
         Assert.Equal(2, CInt(Valor("SELECT COUNT(*) FROM FACTURAPAGAR WHERE CODCOMPRA = " & compra & " AND RET = 2")))
-        Assert.Equal(6000D, CDec(Valor("SELECT SUM(IMPORTE) FROM PAGORETENCION WHERE CODPROVEEDOR = 1701")))
+        Assert.Equal(6000D, CDec(Valor("SELECT SUM(IMPORTE) FROM PAGORETENCION WHERE CODPROVEEDOR = " & proveedor)))
     End Sub
 
     <Fact>
     Public Sub Carga_de_planilla_graba_las_cuotas_tecleadas_con_la_retencion_del_proveedor_y_la_elimina()
-        Dim compra As Long = Proveedor_con_factura(1702, "55.000", "55.000", retencionIva:=True)
+        Dim proveedor As Integer
+        Dim compra As Long = Proveedor_con_factura(proveedor, "55.000", "55.000", retencionIva:=True)
         If CInt(Valor("SELECT COUNT(*) FROM PROVEEDORESCONFIG WHERE CODMONEDA = 1")) = 0 Then
-            Ejecutar("INSERT INTO PROVEEDORESCONFIG (CODCONFIG, CODEMPRESA, CODMONEDA, PORCENTAJERETEN, IMPORTEMINRETEN) VALUES (1701, 1, 1, 30, 0)")
+            Ejecutar("INSERT INTO PROVEEDORESCONFIG (CODCONFIG, CODEMPRESA, CODMONEDA, PORCENTAJERETEN, IMPORTEMINRETEN) SELECT ISNULL(MAX(CODCONFIG), 0) + 1, 1, 1, 30, 0 FROM PROVEEDORESCONFIG")
         End If
         Dim numero As String = Nothing
         Using mdi As New MDIProveedores
@@ -81,10 +83,10 @@ Public Class PlanillaTests
             Sin(EnModal(Of Planilla)(Sub() Clic(mdi.CargaDePlanillaToolStripMenuItem),
                                      Sub(planilla)
                                          Clic(planilla.cmdNuevo)
-                                         Elegir(planilla.TextBox2, "1702")
+                                         Elegir(planilla.TextBox2, CStr(proveedor))
                                          Clic(planilla.cmdGrabar)
                                          Assert.Equal("Ingrese al menos una factura", planilla.WinPopup1.WinPopupMensaje)
-                                         Elegir(planilla.TextBox9, "0010010001702")
+                                         Elegir(planilla.TextBox9, Factura(proveedor))
                                          Elegir(planilla.TxtMoneda3, "1")
                                          Assert.Equal("55.000", planilla.TxtMoneda4.Text)
                                          Assert.Equal("3.000", planilla.TxtMoneda6.Text)
@@ -99,9 +101,9 @@ Public Class PlanillaTests
         Assert.Equal(numero, CStr(Valor("SELECT NUMPLANILLA FROM PLANILLA WHERE CODPLANILLA = " & codigo)))
         Assert.Equal(52000D, CDec(Valor("SELECT SALDO FROM PLANILLADETALLE WHERE CODPLANILLA = " & codigo & " AND NUMEROCUOTA = 1")))
         Assert.Equal(3000D, CDec(Valor("SELECT IMPORTERETENCION FROM PLANILLADETALLE WHERE CODPLANILLA = " & codigo)))
-        Assert.Equal(1702, CInt(Valor("SELECT CODPROVEEDOR FROM PLANILLADETALLE WHERE CODPLANILLA = " & codigo)))
+        Assert.Equal(proveedor, CInt(Valor("SELECT CODPROVEEDOR FROM PLANILLADETALLE WHERE CODPLANILLA = " & codigo)))
         Assert.Equal(2, CInt(Valor("SELECT RET FROM FACTURAPAGAR WHERE CODCOMPRA = " & compra & " AND NUMEROCUOTA = 1")))
-        Assert.Equal(3000D, CDec(Valor("SELECT SUM(IMPORTE) FROM PAGORETENCION WHERE CODPROVEEDOR = 1702")))
+        Assert.Equal(3000D, CDec(Valor("SELECT SUM(IMPORTE) FROM PAGORETENCION WHERE CODPROVEEDOR = " & proveedor)))
 
         Using planilla As New Planilla
             Sin(Dialogos(Sub()
@@ -113,13 +115,14 @@ Public Class PlanillaTests
         End Using
         Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM PLANILLA WHERE CODPLANILLA = " & codigo)))
         Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM PLANILLADETALLE WHERE CODPLANILLA = " & codigo)))
-        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM PAGORETENCION WHERE CODPROVEEDOR = 1702")))
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM PAGORETENCION WHERE CODPROVEEDOR = " & proveedor)))
     End Sub
 
     <Fact>
     Public Sub Las_formas_de_pago_de_la_planilla_graban_el_cheque_que_paga_sus_cuotas_y_se_imprime()
-        Dim compra As Long = Proveedor_con_factura(1703, "55.000", "55.000")
-        Dim codigo As Long = Planilla_tecleada("1703", compra, 2)
+        Dim proveedor As Integer
+        Dim compra As Long = Proveedor_con_factura(proveedor, "55.000", "55.000")
+        Dim codigo As Long = Planilla_tecleada(CStr(proveedor), compra, 2)
         Cuenta_con_chequera()
         Dim cheque As Integer = CInt(Valor("SELECT ULTIMONUMERO FROM CHEQUERA WHERE NUMCUENTA = '700800900'")) + 1
         Using pantalla As New PlanillaFormaPagoFinal
@@ -131,7 +134,7 @@ Public Class PlanillaTests
                              Clic(pantalla.cmdModificar)
                              Clic(pantalla.cmdGrabar)
                              Assert.Equal("Ingrese una Forma de Pago", pantalla.WinPopup1.WinPopupMensaje)
-                             Elegir(pantalla.TextBox38, "1703")
+                             Elegir(pantalla.TextBox38, CStr(proveedor))
                              Elegir(pantalla.TextBox5, "CHE")
                              pantalla.TxtMoneda32.Text = "110.000"
                              Elegir(pantalla.TextBox30, "ITAU")
@@ -146,8 +149,8 @@ Public Class PlanillaTests
                              Clic(pantalla.cmdGrabar)
                          End Sub))
             Assert.Equal("Registro guardado correctamente", pantalla.WinPopup1.WinPopupMensaje)
-            Assert.Equal(110000D, CDec(Valor("SELECT IMPORTE FROM PLANILLAFORMAPAGO WHERE CODPLANILLA = " & codigo & " AND CODTIPOPAGO = 2 AND CODPROVEEDOR = 1703")))
-            Assert.Equal(110000D, CDec(Valor("SELECT IMPORTE FROM DEBITOS WHERE CODPLANILLA = " & codigo & " AND NUMBOLETA = " & cheque & " AND CODPROVEEDOR = 1703")))
+            Assert.Equal(110000D, CDec(Valor("SELECT IMPORTE FROM PLANILLAFORMAPAGO WHERE CODPLANILLA = " & codigo & " AND CODTIPOPAGO = 2 AND CODPROVEEDOR = " & proveedor)))
+            Assert.Equal(110000D, CDec(Valor("SELECT IMPORTE FROM DEBITOS WHERE CODPLANILLA = " & codigo & " AND NUMBOLETA = " & cheque & " AND CODPROVEEDOR = " & proveedor)))
             Assert.Equal(2, CInt(Valor("SELECT COUNT(*) FROM ORDENPAGOCHEQUE O INNER JOIN DEBITOS D ON D.CODDEBITO = O.CODDEBITO WHERE D.CODPLANILLA = " & codigo)))
             Assert.Equal(cheque, CInt(Valor("SELECT ULTIMONUMERO FROM CHEQUERA WHERE NUMCUENTA = '700800900'")))
 
@@ -168,11 +171,12 @@ Public Class PlanillaTests
 
     <Fact>
     Public Sub El_archivo_del_banco_lleva_la_planilla_del_proveedor_con_su_cuenta_y_sus_facturas()
-        Dim compra As Long = Proveedor_con_factura(1704, "55.000", "55.000")
-        Ejecutar("UPDATE PROVEEDOR SET CODBANCO = 1, TELEFONO = '021 555', EMAIL = 'pagos@1704.com.py' WHERE CODPROVEEDOR = 1704")
-        Ejecutar("INSERT INTO CUENTABANCARIAPROVEEDOR (CODBANCO, CODEMPRESA, CODMONEDA, CODPROVEEDOR, NUMCUENTA, PORDEFECTO) VALUES (1, 1, 1, 1704, '123-456', 1)")
+        Dim proveedor As Integer
+        Dim compra As Long = Proveedor_con_factura(proveedor, "55.000", "55.000")
+        Ejecutar("UPDATE PROVEEDOR SET CODBANCO = 1, TELEFONO = '021 555', EMAIL = 'pagos@planilla.com.py' WHERE CODPROVEEDOR = " & proveedor)
+        Ejecutar("INSERT INTO CUENTABANCARIAPROVEEDOR (CODBANCO, CODEMPRESA, CODMONEDA, CODPROVEEDOR, NUMCUENTA, PORDEFECTO) VALUES (1, 1, 1, " & proveedor & ", '123-456', 1)")
         Cuenta_con_chequera()
-        Dim codigo As Long = Planilla_tecleada("1704", compra, 2)
+        Dim codigo As Long = Planilla_tecleada(CStr(proveedor), compra, 2)
         ' The lines paid by transfer: no screen of the program marks them (TXTBANCO), the file reads the mark.
         Ejecutar("UPDATE PLANILLADETALLE SET TXTBANCO = 1 WHERE CODPLANILLA = " & codigo)
         Dim numero As String = CStr(Valor("SELECT NUMPLANILLA FROM PLANILLA WHERE CODPLANILLA = " & codigo))
@@ -206,9 +210,9 @@ Public Class PlanillaTests
             Assert.Equal(4, lineas.Length)
             Assert.Equal(lineas(2), lineas(3))
             Assert.StartsWith("L001" & "77".PadRight(16) & "20250630", lineas(0))
-            Assert.StartsWith("A" & numero.PadRight(30) & "PYG" & "11000000".PadLeft(18, "0"c) & "002" & "04" & "80001704-1".PadRight(25) & "DE PLANILLA PROVEEDOR", lineas(1))
+            Assert.StartsWith("A" & numero.PadRight(30) & "PYG" & "11000000".PadLeft(18, "0"c) & "002" & "04" & ("8000" & proveedor & "-1").PadRight(25) & "DE PLANILLA PROVEEDOR", lineas(1))
             Assert.EndsWith("00700800900" & "123456".PadLeft(16, "0"c), lineas(1))
-            Assert.StartsWith("CR001-001-0001704" & "".PadRight(10) & "3" & "11000000".PadLeft(18, "0"c) & "5500000".PadLeft(18, "0"c), lineas(2))
+            Assert.StartsWith("CR001-001-" & proveedor.ToString("0000000") & "".PadRight(10) & "3" & "11000000".PadLeft(18, "0"c) & "5500000".PadLeft(18, "0"c), lineas(2))
         Finally
             IO.Directory.Delete(carpeta, True)
         End Try
@@ -216,8 +220,9 @@ Public Class PlanillaTests
 
     <Fact>
     Public Sub Consulta_de_planilla_muestra_la_planilla_y_graba_sus_cheques()
-        Dim compra As Long = Proveedor_con_factura(1705, "55.000", "55.000")
-        Dim codigo As Long = Planilla_tecleada("1705", compra, 1)
+        Dim proveedor As Integer
+        Dim compra As Long = Proveedor_con_factura(proveedor, "55.000", "55.000")
+        Dim codigo As Long = Planilla_tecleada(CStr(proveedor), compra, 1)
         Cuenta_con_chequera()
         Dim numero As String = Nothing
         Using mdi As New MDIProveedores
@@ -228,7 +233,7 @@ Public Class PlanillaTests
                                                 Assert.Equal(CStr(Valor("SELECT NUMPLANILLA FROM PLANILLA WHERE CODPLANILLA = " & codigo)), consulta.Textbox4.Text)
                                                 Assert.Equal("55.000", consulta.TxtMoneda9.Text)
                                                 Clic(consulta.cmdNuevo)
-                                                Elegir(consulta.TextBox2, "1705")
+                                                Elegir(consulta.TextBox2, CStr(proveedor))
                                                 Clic(consulta.Volcar2)
                                                 Assert.Equal("Ingrese un Banco", consulta.WinPopup1.WinPopupMensaje)
                                                 Elegir(consulta.TextBox14, "ITAU")
@@ -244,7 +249,7 @@ Public Class PlanillaTests
                                                 Assert.Equal("55.000", consulta.TxtMoneda4.Text)
                                             End Sub))
         End Using
-        Assert.Equal(55000D, CDec(Valor("SELECT IMPORTE FROM DEBITOS WHERE CODPLANILLA = " & codigo & " AND CODPROVEEDOR = 1705 AND NUMBOLETA = " & numero)))
+        Assert.Equal(55000D, CDec(Valor("SELECT IMPORTE FROM DEBITOS WHERE CODPLANILLA = " & codigo & " AND CODPROVEEDOR = " & proveedor & " AND NUMBOLETA = " & numero)))
         Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM ORDENPAGOCHEQUE O INNER JOIN DEBITOS D ON D.CODDEBITO = O.CODDEBITO WHERE D.CODPLANILLA = " & codigo)))
     End Sub
 
@@ -256,7 +261,7 @@ Public Class PlanillaTests
                              Clic(planilla.cmdNuevo)
                              Elegir(planilla.TextBox2, proveedor)
                              For cuota As Integer = 1 To cuotas
-                                 Elegir(planilla.TextBox9, "001001000" & proveedor)
+                                 Elegir(planilla.TextBox9, Factura(CInt(proveedor)))
                                  Elegir(planilla.TxtMoneda3, CStr(cuota))
                                  Clic(planilla.Volcar2)
                              Next
@@ -326,7 +331,8 @@ Public Class PlanillaTests
     ''' 10.000 of 110.000); with retencionIva its product is of the 30% VAT withholding type.
     ''' Returns the purchase's code.
     ''' </summary>
-    Private Function Proveedor_con_factura(ByVal proveedor As Integer, ByVal cuota1 As String, ByVal cuota2 As String, Optional ByVal retencionIva As Boolean = False) As Long
+    Private Function Proveedor_con_factura(ByRef proveedor As Integer, ByVal cuota1 As String, ByVal cuota2 As String, Optional ByVal retencionIva As Boolean = False) As Long
+        proveedor = CInt(Valor("SELECT ISNULL(MAX(CODPROVEEDOR), 0) + 1 FROM PROVEEDOR"))
         Ejecutar("INSERT INTO PROVEEDOR (CODPROVEEDOR, CODEMPRESA, CODUSUARIO, NUMPROVEEDOR, NOMBRE, APELLIDO, RUC, CODIDENTIFICACION, MARCARETENCION) " &
                  "VALUES (" & proveedor & ", 1, 1, '" & proveedor & "', 'PROVEEDOR', 'DE PLANILLA', '8000" & proveedor & "-1', 11, " & If(retencionIva, 1, 0) & ")")
         Dim cuotas As New DataTable
@@ -336,12 +342,13 @@ Public Class PlanillaTests
         cuotas.Rows.Add("1", "05/03/2025", cuota1)
         cuotas.Rows.Add("2", "05/04/2025", cuota2)
         Dim total As String = CStr(CDec(cuota1) + CDec(cuota2))
-        Dim compra As Long = New SentFacturaAPagar.FacturaAPagar().insertar(1, 0, 1, 1, 1, 1, proveedor, 1, "001001000" & proveedor, #2/5/2025#, "1", "1", "0", "100000",
+        Dim compra As Long = New SentFacturaAPagar.FacturaAPagar().insertar(1, 0, 1, 1, 1, 1, proveedor, 1, Factura(proveedor), #2/5/2025#, "1", "1", "0", "100000",
             "10000", total, "0", "", "1", cuotas, 1, "1", New DataTable, "", "0", "0", "", "", "", 0, "", "1", "0", "0", "0")
         Assert.NotEqual(0L, compra)
         ' The purchase's product (written by the stock system, which this program does not hold).
-        Ejecutar("INSERT INTO PRODUCTOS (CODPRODUCTO, CODEMPRESA, DESPRODUCTO, CODTIPORETEN) VALUES (" & proveedor & ", 1, 'PRODUCTO', " & If(retencionIva, 1, "NULL") & ")")
-        Ejecutar("INSERT INTO COMPRASDETALLE (CODCOMPRA, CODPRODUCTO, CANTIDADCOMPRA, COSTOBRUTO, IVA) VALUES (" & compra & ", " & proveedor & ", 1, " & total.Replace(".", "") & ", 10)")
+        Dim producto As Integer = CInt(Valor("SELECT ISNULL(MAX(CODPRODUCTO), 0) + 1 FROM PRODUCTOS"))
+        Ejecutar("INSERT INTO PRODUCTOS (CODPRODUCTO, CODEMPRESA, DESPRODUCTO, CODTIPORETEN) VALUES (" & producto & ", 1, 'PRODUCTO', " & If(retencionIva, 1, "NULL") & ")")
+        Ejecutar("INSERT INTO COMPRASDETALLE (CODCOMPRA, CODPRODUCTO, CANTIDADCOMPRA, COSTOBRUTO, IVA) VALUES (" & compra & ", " & producto & ", 1, " & total.Replace(".", "") & ", 10)")
         Return compra
     End Function
 
@@ -349,6 +356,11 @@ Public Class PlanillaTests
     Private Shared Sub Enlace(ByVal etiqueta As LinkLabel)
         GetType(LinkLabel).GetMethod("OnLinkClicked", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(etiqueta, {New LinkLabelLinkClickedEventArgs(etiqueta.Links(0))})
     End Sub
+
+    ''' <summary>The number of the supplier's invoice.</summary>
+    Private Shared Function Factura(ByVal proveedor As Integer) As String
+        Return "001001" & proveedor.ToString("0000000")
+    End Function
 
     ''' <summary>Types a code into the box and leaves it, as the user does.</summary>
     Private Shared Sub Elegir(ByVal caja As TextBox, ByVal codigo As String)
