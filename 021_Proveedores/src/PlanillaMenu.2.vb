@@ -314,6 +314,7 @@ Partial Public Class PlanillaMenu
         TxtMoneda12.Font = New Font("Microsoft Sans Serif", 12, FontStyle.Bold)
         TxtMoneda12.ForeColor = Color.Blue
 
+        MakeTable()
         ' The form gets the ESC handler too, besides the children covered by AsignarEventos.
         AddHandler Me.KeyPress, AddressOf Me.Salir
     End Sub

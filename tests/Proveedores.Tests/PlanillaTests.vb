@@ -253,6 +253,37 @@ Public Class PlanillaTests
         Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM ORDENPAGOCHEQUE O INNER JOIN DEBITOS D ON D.CODDEBITO = O.CODDEBITO WHERE D.CODPLANILLA = " & codigo)))
     End Sub
 
+    <Fact>
+    Public Sub PlanillaMenu_graba_la_planilla_por_SentPlanilla1_la_muestra_y_rehace_sus_totales()
+        Dim proveedor As Integer
+        Dim compra As Long = Proveedor_con_factura(proveedor, "55.000", "55.000")
+        Using menu As New PlanillaMenu
+            Sin(Dialogos(Sub()
+                             menu.Show()
+                             Clic(menu.cmdNuevo)
+                             Clic(menu.cmdGrabar)
+                             Assert.Equal("Ingrese al menos una factura", menu.WinPopup1.WinPopupMensaje)
+                             Elegir(menu.TextBox9, Factura(proveedor))
+                             Assert.Equal("DE PLANILLA PROVEEDOR", menu.TextBox1.Text)
+                             Elegir(menu.TxtMoneda3, "2")
+                             Assert.Equal("55.000", menu.TxtMoneda4.Text)
+                             GetType(Control).GetMethod("OnKeyPress", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(menu.TxtMoneda6, {New KeyPressEventArgs(ChrW(13))})
+                             Clic(menu.cmdGrabar)
+                             Assert.Equal("Registro guardado correctamente", menu.WinPopup1.WinPopupMensaje)
+                         End Sub))
+            Dim codigo As Long = CLng(menu.Tag)
+            Assert.Equal(55000D, CDec(Valor("SELECT IMPORTE FROM PLANILLADETALLE WHERE CODPLANILLA = " & codigo & " AND CODCOMPRA = " & compra & " AND NUMEROCUOTA = 2")))
+            Ejecutar("UPDATE PLANILLA SET TOTALPLANILLA = 0 WHERE CODPLANILLA = " & codigo)
+            Sin(Dialogos(Sub()
+                             Clic(menu.cmdUltimo)
+                             Assert.Equal("0", menu.TxtMoneda9.Text)
+                             Clic(menu.cmdModificar)
+                         End Sub))
+            Assert.Equal("55.000", menu.TxtMoneda9.Text)
+            Assert.Equal("DE PLANILLA PROVEEDOR", CType(menu.dgDetalle.DataSource, DataTable).Rows(0)("Proveedor").ToString)
+        End Using
+    End Sub
+
     ''' <summary>A sheet typed on Carga de Planilla with the purchase's first instalments of the supplier; returns its code.</summary>
     Private Function Planilla_tecleada(ByVal proveedor As String, ByVal compra As Long, ByVal cuotas As Integer) As Long
         Using planilla As New Planilla
