@@ -251,20 +251,13 @@ Partial Public Class PlanillaFormaPagoFinal
         AbrirCajero(False)
     End Sub
 
-    ''' <summary>The till's expense concept (TIPOEGRESO belongs to no company).</summary>
+    ''' <summary>The till's expense concept.</summary>
     Private Sub TextBox2_Validated(ByVal sender As Object, ByVal e As EventArgs) Handles TextBox2.Validated
-        CodConcepto = 0
-        NumConcepto = ""
-        DesConcepto = ""
-        Label2.Text = ""
         If TextBox2.Text.Trim = "" Then Exit Sub
-        CodConcepto = sentfuncion.Validar_Tabla("CODTIPOEGRESO", "TIPOEGRESO", "NUMTIPOEGRESO", TextBox2.Text.Trim)
-        If CodConcepto = 0 Then
-            Mensaje("Codigo No Existe!!!", WinPopup1) : TextBox2.Focus() : Exit Sub
-        End If
+        Mensaje(sentfuncion.validacion_codigo_tabla_dependiente(cmdAceptaFormaPago, TextBox2, Label2, "CODTIPOEGRESO", "TIPOEGRESO", "DESTIPOEGRESO", "NUMTIPOEGRESO", EmpCodigo), WinPopup1)
+        CodConcepto = CLng(Val(TextBox2.Tag))
         NumConcepto = TextBox2.Text.Trim
-        DesConcepto = sentfuncion.ExecuteScalar("SELECT RTRIM(DESTIPOEGRESO) FROM TIPOEGRESO WHERE CODTIPOEGRESO = " & CodConcepto)
-        Label2.Text = DesConcepto
+        DesConcepto = Label2.Text.Trim
     End Sub
 
     Private Sub TextBox30_Validated(ByVal sender As Object, ByVal e As EventArgs) Handles TextBox30.Validated

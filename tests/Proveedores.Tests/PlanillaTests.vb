@@ -146,6 +146,11 @@ Public Class PlanillaTests
                              Elegir(pantalla.TextBox28, "05/06/2025")
                              Clic(pantalla.cmdAceptaFormaPago)
                              Assert.Equal("110.000", pantalla.Label74.Text)
+                             Enlace(pantalla.btn_Compras)
+                             Using vista As AgendaAnterior = Application.OpenForms.OfType(Of AgendaAnterior)().Single()
+                                 Assert.Equal("110.000", vista.TxtMoneda8.Text)
+                                 Assert.Equal({"CHE", "CHE"}, CType(vista.dgDetalle.DataSource, DataTable).Rows.Cast(Of DataRow)().Select(Function(f) f("NUMTIPOPAGO").ToString).ToArray())
+                             End Using
                              Clic(pantalla.cmdGrabar)
                          End Sub))
             Assert.Equal("Registro guardado correctamente", pantalla.WinPopup1.WinPopupMensaje)
@@ -282,6 +287,34 @@ Public Class PlanillaTests
             Assert.Equal("55.000", menu.TxtMoneda9.Text)
             Assert.Equal("DE PLANILLA PROVEEDOR", CType(menu.dgDetalle.DataSource, DataTable).Rows(0)("Proveedor").ToString)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub El_pago_masivo_en_efectivo_de_Agenda_paga_las_cuotas_marcadas_por_la_caja()
+        Dim proveedor As Integer
+        Dim compra As Long = Proveedor_con_factura(proveedor, "55.000", "55.000")
+        Dim codigo As Long = Planilla_tecleada(CStr(proveedor), compra, 1)
+        If CInt(Valor("SELECT COUNT(*) FROM CUENTACAJAPAGO WHERE CODTIPOPAGO = 1")) = 0 Then
+            Ejecutar("INSERT INTO CUENTACAJAPAGO (CODEMPRESA, CODTIPOPAGO, NUMCAJA) VALUES (1, 1, 1)")
+        End If
+        Using pantalla As New PlanillaFormaPagoFinal
+            Sin(Dialogos(Sub()
+                             pantalla.Show()
+                             Clic(pantalla.cmdUltimo)
+                             Clic(pantalla.cmdModificar)
+                         End Sub))
+            Sin(EnModal(Of Agenda)(Sub() Enlace(pantalla.LinkLabel1),
+                                   Sub(agenda)
+                                       Elegir(agenda.txtConcepto, "01")
+                                       agenda.FlatCheckBox1.Checked = True
+                                       Assert.Equal("55.000", agenda.TxtMoneda8.Text)
+                                       Clic(agenda.cmdretencion)
+                                   End Sub))
+            Assert.Equal("55.000", pantalla.Label74.Text)
+            Sin(Dialogos(Sub() Clic(pantalla.cmdGrabar)))
+            Assert.Equal("Registro guardado correctamente", pantalla.WinPopup1.WinPopupMensaje)
+        End Using
+        Assert.Equal(55000D, CDec(Valor("SELECT IMPORTE FROM PLANILLAFORMAPAGO WHERE CODPLANILLA = " & codigo & " AND CODTIPOPAGO = 1 AND NUMCAJA = 1 AND CODTIPOEGRESO = 1")))
     End Sub
 
     ''' <summary>A sheet typed on Carga de Planilla with the purchase's first instalments of the supplier; returns its code.</summary>
