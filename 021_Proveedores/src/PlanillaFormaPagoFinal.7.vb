@@ -34,6 +34,7 @@ Partial Public Class PlanillaFormaPagoFinal
 
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
         If disposing AndAlso components IsNot Nothing Then components.Dispose()
+        If disposing AndAlso Agenda IsNot Nothing Then Agenda.Dispose()
         MyBase.Dispose(disposing)
     End Sub
 
@@ -166,6 +167,7 @@ Partial Public Class PlanillaFormaPagoFinal
         importeTotal = CDec(TxtMoneda9.Text)
         Label75.Text = TxtMoneda9.Text
         CalcularVuelto()
+        Agenda.Dispose()
         Agenda = New Agenda
         Agenda.Tag = codigo
     End Sub

@@ -56,16 +56,11 @@ Partial Public Class PlanillaMenu
         TextBox6.Tag = fila("CODMONEDA") : TextBox6.Text = fila("NUMMONEDA").ToString : Label21.Text = fila("DESMONEDA").ToString
         TxtMoneda1.TextoSQL(fila("COTIZACION1"))
         TxtMoneda2.TextoSQL(fila("COTIZACION2"))
-        Dim lineas As New DataTable
-        Dim lector As SqlClient.SqlDataReader = SentPlanilla.CargarDetalle(codigo)
-        Try
-            lineas.Load(lector)
-        Finally
-            lector.Close()
-        End Try
-        For Each linea As DataRow In lineas.Rows
-            detPlanilla.Rows.Add(detPlanilla.Rows.Count + 1, linea("CODCOMPRA"), linea("NUMCOMPRA"), linea("PROVEEDOR"), linea("NUMEROCUOTA").ToString,
-                                 Formato(linea("PORCENRETEN")), Formato(linea("IMPORTECUOTA")), Formato(linea("IMPORTERETENCION")), Formato(linea("SALDO")), linea("CODPROVEEDOR").ToString)
+        For Each linea As DataRow In SentPlanilla.CargarDetalleTable(codigo).Rows
+            Dim proveedor As String = sentFuncion.Descripcion_Tabla("CODPROVEEDOR", "COMPRAS", "CODCOMPRA", linea("CODCOMPRA"), EmpCodigo)
+            detPlanilla.Rows.Add(detPlanilla.Rows.Count + 1, linea("CODCOMPRA"), linea("NUMCOMPRA"),
+                                 sentFuncion.Descripcion_Tabla("RTRIM(APELLIDO) + ' ' + RTRIM(NOMBRE)", "PROVEEDOR", "CODPROVEEDOR", proveedor, EmpCodigo), linea("CUOTA").ToString,
+                                 Formato(linea("RETEN")), Formato(linea("IMPORTECUOTA")), Formato(linea("IMPORTERETENCION")), Formato(linea("SALDO")), proveedor)
         Next
         TxtMoneda12.TextoSQL(fila("TOTALFACTURAS"))
         TxtMoneda8.TextoSQL(fila("TOTALRETENCION"))
