@@ -45,21 +45,21 @@ Public Class PlanillaTests
         Dim ultimo As Integer = CInt(Valor("SELECT ULTIMO FROM DETPC WHERE CODCOMPROBANTE = 6 AND IP = '" & Maquina & "'"))
         Using pantalla As New DesmarcarComprobantes(False)
             Sin(Dialogos(Sub()
-                                      pantalla.Show()
-                                      Elegir(pantalla.TextBox4, CStr(proveedor))
-                                      pantalla.Fecha5.Text = "31/12/2025"
-                                      Clic(pantalla.cmdVerificar)
-                                  End Sub))
+                             pantalla.Show()
+                             Elegir(pantalla.TextBox4, CStr(proveedor))
+                             pantalla.Fecha5.Text = "31/12/2025"
+                             Clic(pantalla.cmdVerificar)
+                         End Sub))
             Assert.Equal(2, pantalla.DataGrid1.BindingContext(pantalla.DataGrid1.DataSource).Count)
 
             Dim grabada As String = Nothing
             Sin(EnModal(Of Planilla)(Sub() Clic(pantalla.cmdGenerar),
-                                 Sub(planilla)
-                                     Assert.Equal(2, planilla.dgDetalle.BindingContext(planilla.dgDetalle.DataSource).Count)
-                                     Assert.Equal("104.000", planilla.TxtMoneda9.Text)
-                                     Clic(planilla.cmdGrabar)
-                                     grabada = planilla.WinPopup1.WinPopupMensaje
-                                 End Sub))
+                                     Sub(planilla)
+                                         Assert.Equal(2, planilla.dgDetalle.BindingContext(planilla.dgDetalle.DataSource).Count)
+                                         Assert.Equal("104.000", planilla.TxtMoneda9.Text)
+                                         Clic(planilla.cmdGrabar)
+                                         grabada = planilla.WinPopup1.WinPopupMensaje
+                                     End Sub))
             Assert.Equal("Registro guardado correctamente", grabada)
         End Using
         Dim codigo As Long = CLng(Valor("SELECT MAX(CODPLANILLA) FROM PLANILLADETALLE WHERE CODPROVEEDOR = " & proveedor))
@@ -432,6 +432,7 @@ Public Class PlanillaTests
         GetType(Control).GetMethod("OnValidated", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(caja, {EventArgs.Empty})
     End Sub
 
+    ''' <summary>Fails with what the windows said, when they said anything.</summary>
     Private Shared Sub Sin(ByVal dichos As List(Of String))
         If dichos.Count > 0 Then Throw New Exception(String.Join(vbLf, dichos))
     End Sub
