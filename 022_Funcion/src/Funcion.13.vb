@@ -299,7 +299,15 @@ Partial Public Class Funcion
         ser = New BD.ABD
         cnn = ser.Abrir
         sql = ""
-        sql = "SELECT RTRIM(" & nombre_campo & ") AS DESCRIPCION FROM " & nombre_tabla & " WHERE " & campo_buscado & " = @VALOR  "
+        ' A condition that opens a subquery ("CODDEBITO = (SELECT ... WHERE NROORDEN") is closed by the
+        ' value the callers give ("5)"): the parenthesis goes in the statement, the rest in @VALOR.
+        Dim cierre As String = ""
+        Do While If(variable_ingresada, "").TrimEnd.EndsWith(")") AndAlso campo_buscado.Split("("c).Length > campo_buscado.Split(")"c).Length + cierre.Length
+            variable_ingresada = variable_ingresada.TrimEnd
+            variable_ingresada = variable_ingresada.Substring(0, variable_ingresada.Length - 1)
+            cierre &= ")"
+        Loop
+        sql = "SELECT RTRIM(" & nombre_campo & ") AS DESCRIPCION FROM " & nombre_tabla & " WHERE " & campo_buscado & " = @VALOR " & cierre
         Try
             cmd = New SqlClient.SqlCommand(sql, cnn)
             cmd.Parameters.AddWithValue("@VALOR", If(variable_ingresada, ""))

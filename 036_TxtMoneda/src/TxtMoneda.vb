@@ -26,24 +26,31 @@ Public Class TxtMoneda
 
     ''' <summary>Shows a value that comes from the database (or any number).</summary>
     Public Sub TextoSQL(ByVal valor As Object)
-        Mostrar(valor)
+        Mostrar(valor, True)
     End Sub
 
     ''' <summary>Shows again, formatted, the text the user typed.</summary>
     Public Sub TextoText(ByVal texto As Object)
-        Mostrar(texto)
+        Mostrar(texto, False)
     End Sub
 
-    Private Sub Mostrar(ByVal valor As Object)
+    Private Sub Mostrar(ByVal valor As Object, ByVal desdeSql As Boolean)
         Dim decimales As Integer = CInt(Val(TxtMonedaDecimales))
-        Dim importe As Decimal = Math.Round(Leer(valor), decimales, MidpointRounding.AwayFromZero)
+        Dim importe As Decimal = Math.Round(Leer(valor, desdeSql), decimales, MidpointRounding.AwayFromZero)
         Text = importe.ToString("N" & decimales, CultureInfo.CurrentCulture)
         TxtMonedaBase = importe.ToString("F" & decimales, CultureInfo.InvariantCulture)
     End Sub
 
-    Private Shared Function Leer(ByVal valor As Object) As Decimal
+    ''' <summary>
+    ''' Text as SQL Server writes a number (a point before two decimals, or four, no thousands:
+    ''' "500000.00") is read as such when it comes to TextoSQL; other text in the current culture.
+    ''' </summary>
+    Private Shared Function Leer(ByVal valor As Object, ByVal desdeSql As Boolean) As Decimal
         If valor Is Nothing OrElse IsDBNull(valor) Then Return 0
         If Not TypeOf valor Is String Then Return Convert.ToDecimal(valor)
+        If desdeSql AndAlso System.Text.RegularExpressions.Regex.IsMatch(CStr(valor).Trim, "^-?\d+\.(\d{1,2}|\d{4,})$") Then
+            Return Decimal.Parse(CStr(valor).Trim, CultureInfo.InvariantCulture)
+        End If
         Dim importe As Decimal
         Decimal.TryParse(CStr(valor), NumberStyles.Number, CultureInfo.CurrentCulture, importe)
         Return importe

@@ -1,0 +1,310 @@
+Imports System.Data.SqlClient
+Imports System.Reflection
+Imports Xunit
+
+''' <summary>
+''' The payment-order screens: OrdenPago (Movimientos > Orden de Pago), ReemplazoOrdenPago, frmCargarOrdenPago and
+''' the reports ORDENPAGOPORFECHA and RangoOrdenPagoPendientes (Informes > Orden de Pago).
+''' </summary>
+<Collection("BaseDeDatos")>
+Public Class OrdenPagoTests
+
+    Private ReadOnly base As BaseDeDatos
+
+    Public Sub New(base As BaseDeDatos)
+        Me.base = base
+        EmpCodigo = 1
+        SucCodigo = 1
+        UsuCodigo = 1
+        NumSistemas = "1"
+    End Sub
+
+    Private Sub Ejecutar(ByVal ParamArray sentencias() As String)
+        Using cnn As New SqlConnection(base.Conexion)
+            cnn.Open()
+            For Each sql As String In sentencias
+                Call New SqlCommand(sql, cnn).ExecuteNonQuery()
+            Next
+        End Using
+    End Sub
+
+    Private Function Consultar(ByVal sql As String) As DataTable
+        Dim dt As New DataTable
+        Using da As New SqlDataAdapter(sql, base.Conexion)
+            da.Fill(dt)
+        End Using
+        Return dt
+    End Function
+
+    ''' <summary>A purchase of the supplier in guaranies, cash (MODALIDADPAGO 0).</summary>
+    Private Sub Compra(ByVal codigo As Integer, ByVal proveedor As Integer, ByVal total As Integer, Optional ByVal fecha As String = "10/03/2025")
+        Ejecutar("INSERT INTO COMPRAS (CODCOMPRA, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODCOMPROBANTE, CODMONEDA, NUMCOMPRA, FECHACOMPRA, COTIZACION1, COTIZACION2, MODALIDADPAGO, TOTALCOMPRA) " &
+                 "VALUES (" & codigo & ", 1, 1, " & proveedor & ", 1, 1, '001-001-000" & codigo & "', '" & fecha & "', 1, 7350, 0, " & total & ")")
+    End Sub
+
+    ''' <summary>Leaves the control as the user does, raising its Validated.</summary>
+    Private Shared Sub Validar(ByVal control As Control)
+        control.GetType().GetMethod("OnValidated", BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {GetType(EventArgs)}, Nothing).Invoke(control, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Types the purchase number in the detail, leaves its boxes and adds the line (Volcar1).</summary>
+    Private Shared Sub AgregarCompra(ByVal f As OrdenPago, ByVal codigo As Integer)
+        Dialogos(Sub()
+                     f.TextBox19.Text = "001-001-000" & codigo
+                     Validar(f.TextBox19)
+                     Validar(f.TextBox22)
+                     Validar(f.TxtMoneda4)
+                     Clic(f.Volcar1)
+                 End Sub)
+    End Sub
+
+    ''' <summary>A new order in guaranies of the supplier for the purchases, through the screen; returns its number.</summary>
+    Private Shared Function NuevaOrden(ByVal f As OrdenPago, ByVal proveedor As String, ByVal concepto As String, ByVal ParamArray compras() As Integer) As Long
+        Clic(f.cmdNuevo)
+        f.TextBox8.Text = "GS"
+        Validar(f.TextBox8)
+        f.TextBox9.Text = concepto
+        f.TextBox17.Text = proveedor
+        Validar(f.TextBox17)
+        For Each codigo As Integer In compras
+            AgregarCompra(f, codigo)
+        Next
+        Dim dichos = Dialogos(Sub() Clic(f.cmdGrabar))
+        Dim numero As Long = CLng(Val(dichos.First().Split("º"c).Last()))
+        Assert.Equal("Registro guardado correctamente con el Nº  " & numero, dichos.First())
+        Return numero
+    End Function
+
+    Private Function Detalle(ByVal numero As Long) As String()
+        Return Consultar("SELECT CODCOMPRA, IMPORTE FROM ORDENPAGODETALLE WHERE NROORDEN = " & numero & " ORDER BY CODCOMPRA").Rows.Cast(Of DataRow)() _
+            .Select(Function(r) CStr(r("CODCOMPRA")) & "=" & CDec(r("IMPORTE"))).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub Una_orden_nueva_graba_su_detalle_y_marca_sus_compras()
+        Compra(9801, 2, 500000)
+        Compra(9802, 2, 300000)
+        Using f As New OrdenPago
+            f.Show()
+            Dim numero = NuevaOrden(f, "2", "PAGO A IMPORTADORA", 9801, 9802)
+
+            Dim orden As DataRow = Consultar("SELECT * FROM ORDENPAGO WHERE NROORDEN = " & numero).Rows.Cast(Of DataRow)().Single()
+            Assert.Equal(2, CInt(orden("CODPROVEEDOR")))
+            Assert.Equal(1, CInt(orden("CODMONEDA")))
+            Assert.Equal(800000D, CDec(orden("IMPORTE")))
+            Assert.Equal("PAGO A IMPORTADORA", orden("CONCEPTO"))
+            Assert.Equal(1, CInt(orden("ESTADO")))
+            Assert.Equal({"9801=500000,00", "9802=300000,00"}, Detalle(numero))
+            Assert.Equal({numero, numero}, Consultar("SELECT NROORDEN FROM COMPRAS WHERE CODCOMPRA IN (9801, 9802)").Rows.Cast(Of DataRow)().Select(Function(r) CLng(r(0))))
+            ' The screen shows the order just saved, with its purchases.
+            Assert.Equal(CStr(numero), f.TextBox1.Text)
+            Assert.Equal("800.000", f.TxtMoneda3.Text)
+            Assert.Equal(2, CType(f.dgCompras.DataSource, DataTable).Rows.Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Modificar_una_orden_cambia_su_concepto_y_sus_compras()
+        Compra(9811, 1, 200000)
+        Compra(9812, 1, 50000)
+        Using f As New OrdenPago
+            f.Show()
+            Dim numero = NuevaOrden(f, "1", "PRIMER CONCEPTO", 9811)
+
+            Assert.Empty(Dialogos(Sub() Clic(f.cmdModificar)))
+            Assert.Equal("&Grabar Mod.", f.cmdGrabar.Text)
+            f.TextBox9.Text = "CONCEPTO CORREGIDO"
+            AgregarCompra(f, 9812)
+            Dim dichos = Dialogos(Sub() Clic(f.cmdGrabar))
+
+            Assert.Equal("Registro Modificado", dichos.First())
+            Dim orden As DataRow = Consultar("SELECT * FROM ORDENPAGO WHERE NROORDEN = " & numero).Rows.Cast(Of DataRow)().Single()
+            Assert.Equal("CONCEPTO CORREGIDO", orden("CONCEPTO"))
+            Assert.Equal(250000D, CDec(orden("IMPORTE")))
+            Assert.Equal({"9811=200000,00", "9812=50000,00"}, Detalle(numero))
+            Assert.Equal(numero, CLng(Consultar("SELECT NROORDEN FROM COMPRAS WHERE CODCOMPRA = 9812").Rows(0)(0)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Eliminar_una_orden_borra_la_orden_y_libera_sus_compras()
+        Compra(9821, 3, 120000)
+        Compra(9822, 3, 80000)
+        Using f As New OrdenPago
+            f.Show()
+            Dim numero = NuevaOrden(f, "3", "A ELIMINAR", 9821, 9822)
+
+            Dim dichos = Dialogos(Sub() Clic(f.cmdEliminar), DialogResult.Yes)
+
+            Assert.Equal({"ElriVo: Esta seguro de eliminar " & numero & " ?", "Registro Eliminado"}, dichos)
+            Assert.Equal(0, Consultar("SELECT NROORDEN FROM ORDENPAGO WHERE NROORDEN = " & numero).Rows.Count)
+            Assert.Empty(Detalle(numero))
+            Assert.All(Consultar("SELECT NROORDEN FROM COMPRAS WHERE CODCOMPRA IN (9821, 9822)").Rows.Cast(Of DataRow)(), Sub(r) Assert.True(IsDBNull(r(0))))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Una_orden_sin_moneda_no_se_graba_y_una_de_compras_no_se_modifica_ni_elimina()
+        ' An order the purchase screen made (ESTADO 0).
+        Ejecutar("INSERT INTO ORDENPAGO (NROORDEN, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODMONEDA, FECORDEN, CONCEPTO, IMPORTE, COTIZACION1, COTIZACION2, ESTADO, SALDO) VALUES (9830, 1, 1, 1, 1, '01/03/2025', 'DE COMPRAS', 1000, 1, 1, 0, 0)")
+        Using f As New OrdenPago
+            f.Show()
+            Dim dichos = Dialogos(Sub()
+                                      Clic(f.cmdNuevo)
+                                      Clic(f.cmdGrabar)
+                                  End Sub)
+            Assert.Equal({"Ingrese la Moneda de la Orden"}, dichos)
+            Dialogos(Sub() Clic(f.cmdCancelar))
+            Dialogos(Sub() Clic(f.cmdUltimo))
+            Assert.Equal("9830", f.TextBox1.Text)
+            Assert.Equal({"Esta Orden no se puede Modificar, se Ingreso por Compras"}, Dialogos(Sub() Clic(f.cmdModificar)))
+            Assert.Equal({"Esta Orden no se puede Eliminar, se Ingreso por Compras"}, Dialogos(Sub() Clic(f.cmdEliminar), DialogResult.Yes))
+            Assert.Equal(1, Consultar("SELECT NROORDEN FROM ORDENPAGO WHERE NROORDEN = 9830").Rows.Count)
+
+            ' One of this screen (ESTADO 1) that a cheque already pays.
+            Ejecutar("UPDATE ORDENPAGO SET ESTADO = 1 WHERE NROORDEN = 9830",
+                     "INSERT INTO DEBITOS (CODDEBITO, CODEMPRESA, NUMBOLETA, IMPORTE) VALUES (9830, 1, 445566, 1000)",
+                     "INSERT INTO ORDENPAGOCHEQUE (CODAFECTADA, CODDEBITO, NROORDEN, CODEMPRESA, IMPORTE) VALUES (9830, 9830, 9830, 1, 1000)",
+                     "INSERT INTO COMPRASCHEQUESEMITIDOS (CODDEBITO, CODEMPRESA, IMPORTE) VALUES (9830, 1, 1000)")
+            Dialogos(Sub() Clic(f.cmdUltimo))
+            Assert.Empty(Dialogos(Sub() Clic(f.cmdModificar)))
+            Assert.Equal("Este comprobante no se puede moficar porque ya fue afectado al cheque nro 445566", f.WinPopup1.WinPopupMensaje)
+            Assert.True(f.cmdModificar.Enabled)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Reemplazar_la_orden_de_una_compra_la_pasa_a_la_nueva_y_borra_la_anterior()
+        ' Purchase 9841 went to order 9841 on its own; order 9842 of the same supplier has 700000 to apply.
+        Compra(9841, 1, 500000)
+        Ejecutar("INSERT INTO ORDENPAGO (NROORDEN, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODMONEDA, FECORDEN, CONCEPTO, IMPORTE, COTIZACION1, COTIZACION2, ESTADO, CODCOMPRA, SALDO) VALUES (9841, 1, 1, 1, 1, '10/03/2025', 'DE LA COMPRA', 500000, 1, 1, 0, 9841, 0)",
+                 "INSERT INTO ORDENPAGO (NROORDEN, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODMONEDA, FECORDEN, CONCEPTO, IMPORTE, COTIZACION1, COTIZACION2, ESTADO, SALDO) VALUES (9842, 1, 1, 1, 1, '05/03/2025', 'ANTICIPO', 700000, 1, 1, 1, 700000)",
+                 "UPDATE COMPRAS SET NROORDEN = 9841 WHERE CODCOMPRA = 9841")
+        Using f As New ReemplazoOrdenPago
+            f.Show()
+            Assert.Equal("Ingrese un Proveedor", Dialogos(Sub() Clic(f.cmdProcesar)).First())
+
+            Dialogos(Sub()
+                         f.TextBox1.Text = "1"
+                         Validar(f.TextBox1)
+                         f.TextBox3.Text = "FAC"
+                         Validar(f.TextBox3)
+                         f.TextBox4.Text = "001-001-0009841"
+                         Validar(f.TextBox4)
+                         f.TextBox5.Text = "9842"
+                         Validar(f.TextBox5)
+                     End Sub)
+            Assert.Equal("9841", f.TextBox2.Text)
+            Assert.Equal("500.000", f.TxtMoneda4.Text)
+            Assert.Equal("700.000", f.TxtMoneda1.Text)
+            Dim dichos = Dialogos(Sub() Clic(f.cmdProcesar), DialogResult.Yes)
+
+            Assert.Equal({"¿Está seguro de realizar este proceso?", "Registro actualizado correctamente"}, dichos.Take(2))
+            Assert.Equal(9842, CInt(Consultar("SELECT NROORDEN FROM COMPRAS WHERE CODCOMPRA = 9841").Rows(0)(0)))
+            Assert.Equal(200000D, CDec(Consultar("SELECT SALDO FROM ORDENPAGO WHERE NROORDEN = 9842").Rows(0)(0)))
+            Assert.Equal(0, Consultar("SELECT NROORDEN FROM ORDENPAGO WHERE NROORDEN = 9841").Rows.Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Cargar_orden_de_pago_lista_sus_compras_y_no_acepta_mas_que_el_recibo()
+        Compra(9851, 2, 400000, "01/02/2025")
+        Compra(9852, 2, 250000, "15/02/2025")
+        Dim numero As Long
+        Using f As New OrdenPago
+            f.Show()
+            numero = NuevaOrden(f, "2", "PARA EL RECIBO", 9852, 9851)
+        End Using
+
+        Using f As New frmCargarOrdenPago(numero, 500000D)
+            f.Show()
+            Dim filas = f.dgComprasOrdenPago.Rows.Cast(Of DataGridViewRow)().ToList()
+            Assert.Equal({"001-001-0009851", "001-001-0009852"}, filas.Select(Function(r) CStr(r.Cells("NumCompra").Value)))
+            Assert.Equal({400000D, 250000D}, filas.Select(Function(r) CDec(r.Cells("Total").Value)))
+
+            Clic(f.btnMarcarTodo)
+            Assert.Equal({"El total de las facturas supera al total del recibo, verifique..."}, Dialogos(Sub() Clic(f.btnAceptar)))
+            Clic(f.btnDesmarcarTodo)
+            f.dtComprasOrdenPago.Rows(0)("Seleccionar") = 1
+            Assert.Empty(Dialogos(Sub() Clic(f.btnAceptar)))
+            Assert.Equal(DialogResult.Yes, f.DialogResult)
+        End Using
+    End Sub
+
+    ''' <summary>Clicks cmdMostrar; returns what the dialogs said and the rows of the report window it opened (Nothing when none).</summary>
+    Private Shared Function Mostrar(ByVal cmdMostrar As Button) As (Dichos As List(Of String), Informe As Object, Filas As DataTable)
+        Dim antes As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form)())
+        Dim dichos As List(Of String) = Dialogos(Sub() Clic(cmdMostrar))
+        Dim ver As VerInformes = Application.OpenForms.OfType(Of VerInformes)().FirstOrDefault(Function(v) Not antes.Contains(v))
+        If ver Is Nothing Then Return (dichos, Nothing, Nothing)
+        Dim visor = ver.MyCrystalReportViewer1
+        Dim filas = CType(visor.Controls.OfType(Of DataGridView)().Single().DataSource, DataTable)
+        ver.Close()
+        Return (dichos, visor.ReportSource, filas)
+    End Function
+
+    <Fact>
+    Public Sub Ordenes_por_proveedor_muestra_las_del_rango_de_fechas_y_proveedores()
+        Compra(9861, 3, 90000)
+        Ejecutar("INSERT INTO ORDENPAGO (NROORDEN, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODMONEDA, FECORDEN, CONCEPTO, IMPORTE, COTIZACION1, COTIZACION2, ESTADO) VALUES (9861, 1, 1, 3, 1, '20/06/2024', 'JUNIO', 90000, 1, 1, 1)",
+                 "INSERT INTO ORDENPAGODETALLE (NROORDEN, CODCOMPRA, IMPORTE, SALDO, NROCUOTA) VALUES (9861, 9861, 90000, 0, 0)",
+                 "INSERT INTO ORDENPAGO (NROORDEN, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODMONEDA, FECORDEN, CONCEPTO, IMPORTE, COTIZACION1, COTIZACION2, ESTADO) VALUES (9862, 1, 1, 3, 1, '01/07/2024', 'JULIO', 10000, 1, 1, 1)")
+        Using pantalla As New ORDENPAGOPORFECHA
+            Dialogos(Sub() pantalla.Show())
+            pantalla.Fecha1.Text = "01/06/2024"
+            pantalla.Fecha2.Text = "30/06/2024"
+            pantalla.TextBox3.Text = "3"
+            pantalla.TextBox4.Text = "3"
+            Dim informe = Mostrar(pantalla.cmdMostrar)
+
+            Assert.Empty(informe.Dichos)
+            Assert.IsType(Of infOrdenPagoPorFecha)(informe.Informe)
+            Dim fila As DataRow = informe.Filas.Rows.Cast(Of DataRow)().Single()
+            Assert.Equal(9861, CInt(fila("NROORDEN")))
+            Assert.Equal("001-001-0009861", fila("NUMCOMPRA"))
+            Assert.Equal(90000D, CDec(fila("IMPORTEDETALLE")))
+
+            pantalla.Fecha1.Text = "30/06/2024"
+            pantalla.Fecha2.Text = "01/06/2024"
+            informe = Mostrar(pantalla.cmdMostrar)
+            Assert.Equal({"La fecha desde debe ser Menor"}, informe.Dichos)
+            Assert.Null(informe.Informe)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Ordenes_pendientes_muestra_las_que_ningun_cheque_paga()
+        ' Two orders of supplier 3 in August 2024; a cheque already pays the second.
+        Compra(9871, 3, 60000)
+        Compra(9872, 3, 70000)
+        Ejecutar("INSERT INTO ORDENPAGO (NROORDEN, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODMONEDA, FECORDEN, CONCEPTO, IMPORTE, COTIZACION1, COTIZACION2, ESTADO) VALUES (9871, 1, 1, 3, 1, '05/08/2024', 'PENDIENTE', 60000, 1, 1, 1)",
+                 "INSERT INTO ORDENPAGODETALLE (NROORDEN, CODCOMPRA, IMPORTE, SALDO, NROCUOTA) VALUES (9871, 9871, 60000, 0, 0)",
+                 "INSERT INTO ORDENPAGO (NROORDEN, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODMONEDA, FECORDEN, CONCEPTO, IMPORTE, COTIZACION1, COTIZACION2, ESTADO) VALUES (9872, 1, 1, 3, 1, '06/08/2024', 'PAGADA', 70000, 1, 1, 1)",
+                 "INSERT INTO ORDENPAGODETALLE (NROORDEN, CODCOMPRA, IMPORTE, SALDO, NROCUOTA) VALUES (9872, 9872, 70000, 0, 0)",
+                 "INSERT INTO ORDENPAGOCHEQUE (CODAFECTADA, CODDEBITO, NROORDEN, CODEMPRESA, IMPORTE) VALUES (9872, 9872, 9872, 1, 70000)")
+        Using pantalla As New RangoOrdenPagoPendientes
+            Dialogos(Sub() pantalla.Show())
+            pantalla.Fecha1.Text = "01/08/2024"
+            pantalla.Fecha2.Text = "31/08/2024"
+            pantalla.TextBox11.Text = "FAC"
+            pantalla.TextBox10.Text = "FAC"
+            Assert.Empty(Dialogos(Sub() Validar(pantalla.TextBox10)))
+            Assert.Equal("FACTURA", pantalla.Label19.Text)
+            Dim informe = Mostrar(pantalla.cmdMostrar)
+
+            Assert.Empty(informe.Dichos)
+            Assert.IsType(Of infOrdenPagoPendientes)(informe.Informe)
+            Dim fila As DataRow = informe.Filas.Rows.Cast(Of DataRow)().Single()
+            Assert.Equal(9871, CInt(fila("NROORDEN")))
+            Assert.Equal("001-001-0009871", fila("NUMCOMPRA"))
+            Assert.Equal(60000D, CDec(fila("IMPORTE")))
+
+            pantalla.TextBox11.Text = "NC"
+            pantalla.TextBox10.Text = "FAC"
+            informe = Mostrar(pantalla.cmdMostrar)
+            Assert.Equal({"El Hasta no puede ser menor al desde. Favor Verifique...."}, informe.Dichos)
+            Assert.Null(informe.Informe)
+        End Using
+    End Sub
+
+End Class
