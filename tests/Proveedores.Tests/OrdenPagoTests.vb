@@ -36,11 +36,23 @@ Public Class OrdenPagoTests
         Return dt
     End Function
 
-    ''' <summary>A purchase of the supplier in guaranies, cash (MODALIDADPAGO 0).</summary>
-    Private Sub Compra(ByVal codigo As Integer, ByVal proveedor As Integer, ByVal total As Integer, Optional ByVal fecha As String = "10/03/2025")
+    ''' <summary>An invoice of the supplier in guaranies, cash (MODALIDADPAGO 0) unless said.</summary>
+    Private Sub Compra(ByVal codigo As Integer, ByVal proveedor As Integer, ByVal total As Integer, Optional ByVal fecha As String = "10/03/2025", Optional ByVal modalidad As Integer = 0)
         Ejecutar("INSERT INTO COMPRAS (CODCOMPRA, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODCOMPROBANTE, CODMONEDA, NUMCOMPRA, FECHACOMPRA, COTIZACION1, COTIZACION2, MODALIDADPAGO, TOTALCOMPRA) " &
-                 "VALUES (" & codigo & ", 1, 1, " & proveedor & ", 1, 1, '001-001-000" & codigo & "', '" & fecha & "', 1, 7350, 0, " & total & ")")
+                 "VALUES (" & codigo & ", 1, 1, " & proveedor & ", 1, 1, '001-001-000" & codigo & "', '" & fecha & "', 1, 7350, " & modalidad & ", " & total & ")")
     End Sub
+
+    ''' <summary>
+    ''' An order of the supplier in guaranies under the next free number (which it returns), ESTADO 1 as this
+    ''' screen makes them, 0 as the purchase screen does, then with its own purchase.
+    ''' </summary>
+    Private Function Orden(ByVal proveedor As Integer, ByVal fecha As String, ByVal importe As Integer, Optional ByVal estado As Integer = 1,
+                           Optional ByVal compra As String = "NULL", Optional ByVal saldo As String = "NULL") As Long
+        Dim numero As Long = CLng(Consultar("SELECT ISNULL(MAX(NROORDEN), 0) + 1 FROM ORDENPAGO").Rows(0)(0))
+        Ejecutar("INSERT INTO ORDENPAGO (NROORDEN, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODMONEDA, FECORDEN, CONCEPTO, IMPORTE, COTIZACION1, COTIZACION2, ESTADO, CODCOMPRA, SALDO) " &
+                 "VALUES (" & numero & ", 1, 1, " & proveedor & ", 1, '" & fecha & "', 'PRUEBA', " & importe & ", 1, 1, " & estado & ", " & compra & ", " & saldo & ")")
+        Return numero
+    End Function
 
     ''' <summary>Leaves the control as the user does, raising its Validated.</summary>
     Private Shared Sub Validar(ByVal control As Control)
@@ -146,7 +158,7 @@ Public Class OrdenPagoTests
     <Fact>
     Public Sub Una_orden_sin_moneda_no_se_graba_y_una_de_compras_no_se_modifica_ni_elimina()
         ' An order the purchase screen made (ESTADO 0).
-        Ejecutar("INSERT INTO ORDENPAGO (NROORDEN, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODMONEDA, FECORDEN, CONCEPTO, IMPORTE, COTIZACION1, COTIZACION2, ESTADO, SALDO) VALUES (9830, 1, 1, 1, 1, '01/03/2025', 'DE COMPRAS', 1000, 1, 1, 0, 0)")
+        Dim numero = Orden(1, "01/03/2025", 1000, estado:=0, saldo:="0")
         Using f As New OrdenPago
             f.Show()
             Dim dichos = Dialogos(Sub()
@@ -156,15 +168,15 @@ Public Class OrdenPagoTests
             Assert.Equal({"Ingrese la Moneda de la Orden"}, dichos)
             Dialogos(Sub() Clic(f.cmdCancelar))
             Dialogos(Sub() Clic(f.cmdUltimo))
-            Assert.Equal("9830", f.TextBox1.Text)
+            Assert.Equal(CStr(numero), f.TextBox1.Text)
             Assert.Equal({"Esta Orden no se puede Modificar, se Ingreso por Compras"}, Dialogos(Sub() Clic(f.cmdModificar)))
             Assert.Equal({"Esta Orden no se puede Eliminar, se Ingreso por Compras"}, Dialogos(Sub() Clic(f.cmdEliminar), DialogResult.Yes))
-            Assert.Equal(1, Consultar("SELECT NROORDEN FROM ORDENPAGO WHERE NROORDEN = 9830").Rows.Count)
+            Assert.Equal(1, Consultar("SELECT NROORDEN FROM ORDENPAGO WHERE NROORDEN = " & numero).Rows.Count)
 
             ' One of this screen (ESTADO 1) that a cheque already pays.
-            Ejecutar("UPDATE ORDENPAGO SET ESTADO = 1 WHERE NROORDEN = 9830",
+            Ejecutar("UPDATE ORDENPAGO SET ESTADO = 1 WHERE NROORDEN = " & numero,
                      "INSERT INTO DEBITOS (CODDEBITO, CODEMPRESA, NUMBOLETA, IMPORTE) VALUES (9830, 1, 445566, 1000)",
-                     "INSERT INTO ORDENPAGOCHEQUE (CODAFECTADA, CODDEBITO, NROORDEN, CODEMPRESA, IMPORTE) VALUES (9830, 9830, 9830, 1, 1000)",
+                     "INSERT INTO ORDENPAGOCHEQUE (CODAFECTADA, CODDEBITO, NROORDEN, CODEMPRESA, IMPORTE) VALUES (9830, 9830, " & numero & ", 1, 1000)",
                      "INSERT INTO COMPRASCHEQUESEMITIDOS (CODDEBITO, CODEMPRESA, IMPORTE) VALUES (9830, 1, 1000)")
             Dialogos(Sub() Clic(f.cmdUltimo))
             Assert.Empty(Dialogos(Sub() Clic(f.cmdModificar)))
@@ -175,11 +187,11 @@ Public Class OrdenPagoTests
 
     <Fact>
     Public Sub Reemplazar_la_orden_de_una_compra_la_pasa_a_la_nueva_y_borra_la_anterior()
-        ' Purchase 9841 went to order 9841 on its own; order 9842 of the same supplier has 700000 to apply.
+        ' Purchase 9841 went to an order of its own; a later order of the same supplier has 700000 to apply.
         Compra(9841, 1, 500000)
-        Ejecutar("INSERT INTO ORDENPAGO (NROORDEN, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODMONEDA, FECORDEN, CONCEPTO, IMPORTE, COTIZACION1, COTIZACION2, ESTADO, CODCOMPRA, SALDO) VALUES (9841, 1, 1, 1, 1, '10/03/2025', 'DE LA COMPRA', 500000, 1, 1, 0, 9841, 0)",
-                 "INSERT INTO ORDENPAGO (NROORDEN, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODMONEDA, FECORDEN, CONCEPTO, IMPORTE, COTIZACION1, COTIZACION2, ESTADO, SALDO) VALUES (9842, 1, 1, 1, 1, '05/03/2025', 'ANTICIPO', 700000, 1, 1, 1, 700000)",
-                 "UPDATE COMPRAS SET NROORDEN = 9841 WHERE CODCOMPRA = 9841")
+        Dim anterior = Orden(1, "10/03/2025", 500000, estado:=0, compra:="9841", saldo:="0")
+        Dim nueva = Orden(1, "05/03/2025", 700000, saldo:="700000")
+        Ejecutar("UPDATE COMPRAS SET NROORDEN = " & anterior & " WHERE CODCOMPRA = 9841")
         Using f As New ReemplazoOrdenPago
             f.Show()
             Assert.Equal("Ingrese un Proveedor", Dialogos(Sub() Clic(f.cmdProcesar)).First())
@@ -191,18 +203,18 @@ Public Class OrdenPagoTests
                          Validar(f.TextBox3)
                          f.TextBox4.Text = "001-001-0009841"
                          Validar(f.TextBox4)
-                         f.TextBox5.Text = "9842"
+                         f.TextBox5.Text = CStr(nueva)
                          Validar(f.TextBox5)
                      End Sub)
-            Assert.Equal("9841", f.TextBox2.Text)
+            Assert.Equal(CStr(anterior), f.TextBox2.Text)
             Assert.Equal("500.000", f.TxtMoneda4.Text)
             Assert.Equal("700.000", f.TxtMoneda1.Text)
             Dim dichos = Dialogos(Sub() Clic(f.cmdProcesar), DialogResult.Yes)
 
             Assert.Equal({"¿Está seguro de realizar este proceso?", "Registro actualizado correctamente"}, dichos.Take(2))
-            Assert.Equal(9842, CInt(Consultar("SELECT NROORDEN FROM COMPRAS WHERE CODCOMPRA = 9841").Rows(0)(0)))
-            Assert.Equal(200000D, CDec(Consultar("SELECT SALDO FROM ORDENPAGO WHERE NROORDEN = 9842").Rows(0)(0)))
-            Assert.Equal(0, Consultar("SELECT NROORDEN FROM ORDENPAGO WHERE NROORDEN = 9841").Rows.Count)
+            Assert.Equal(nueva, CLng(Consultar("SELECT NROORDEN FROM COMPRAS WHERE CODCOMPRA = 9841").Rows(0)(0)))
+            Assert.Equal(200000D, CDec(Consultar("SELECT SALDO FROM ORDENPAGO WHERE NROORDEN = " & nueva).Rows(0)(0)))
+            Assert.Equal(0, Consultar("SELECT NROORDEN FROM ORDENPAGO WHERE NROORDEN = " & anterior).Rows.Count)
         End Using
     End Sub
 
@@ -246,9 +258,9 @@ Public Class OrdenPagoTests
     <Fact>
     Public Sub Ordenes_por_proveedor_muestra_las_del_rango_de_fechas_y_proveedores()
         Compra(9861, 3, 90000)
-        Ejecutar("INSERT INTO ORDENPAGO (NROORDEN, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODMONEDA, FECORDEN, CONCEPTO, IMPORTE, COTIZACION1, COTIZACION2, ESTADO) VALUES (9861, 1, 1, 3, 1, '20/06/2024', 'JUNIO', 90000, 1, 1, 1)",
-                 "INSERT INTO ORDENPAGODETALLE (NROORDEN, CODCOMPRA, IMPORTE, SALDO, NROCUOTA) VALUES (9861, 9861, 90000, 0, 0)",
-                 "INSERT INTO ORDENPAGO (NROORDEN, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODMONEDA, FECORDEN, CONCEPTO, IMPORTE, COTIZACION1, COTIZACION2, ESTADO) VALUES (9862, 1, 1, 3, 1, '01/07/2024', 'JULIO', 10000, 1, 1, 1)")
+        Dim junio = Orden(3, "20/06/2024", 90000)
+        Orden(3, "01/07/2024", 10000)
+        Ejecutar("INSERT INTO ORDENPAGODETALLE (NROORDEN, CODCOMPRA, IMPORTE, SALDO, NROCUOTA) VALUES (" & junio & ", 9861, 90000, 0, 0)")
         Using pantalla As New ORDENPAGOPORFECHA
             Dialogos(Sub() pantalla.Show())
             pantalla.Fecha1.Text = "01/06/2024"
@@ -260,7 +272,7 @@ Public Class OrdenPagoTests
             Assert.Empty(informe.Dichos)
             Assert.IsType(Of infOrdenPagoPorFecha)(informe.Informe)
             Dim fila As DataRow = informe.Filas.Rows.Cast(Of DataRow)().Single()
-            Assert.Equal(9861, CInt(fila("NROORDEN")))
+            Assert.Equal(junio, CLng(fila("NROORDEN")))
             Assert.Equal("001-001-0009861", fila("NUMCOMPRA"))
             Assert.Equal(90000D, CDec(fila("IMPORTEDETALLE")))
 
@@ -273,19 +285,20 @@ Public Class OrdenPagoTests
     End Sub
 
     <Fact>
-    Public Sub Ordenes_pendientes_muestra_las_que_ningun_cheque_paga()
-        ' Two orders of supplier 3 in August 2024; a cheque already pays the second.
-        Compra(9871, 3, 60000)
-        Compra(9872, 3, 70000)
-        Ejecutar("INSERT INTO ORDENPAGO (NROORDEN, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODMONEDA, FECORDEN, CONCEPTO, IMPORTE, COTIZACION1, COTIZACION2, ESTADO) VALUES (9871, 1, 1, 3, 1, '05/08/2024', 'PENDIENTE', 60000, 1, 1, 1)",
-                 "INSERT INTO ORDENPAGODETALLE (NROORDEN, CODCOMPRA, IMPORTE, SALDO, NROCUOTA) VALUES (9871, 9871, 60000, 0, 0)",
-                 "INSERT INTO ORDENPAGO (NROORDEN, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODMONEDA, FECORDEN, CONCEPTO, IMPORTE, COTIZACION1, COTIZACION2, ESTADO) VALUES (9872, 1, 1, 3, 1, '06/08/2024', 'PAGADA', 70000, 1, 1, 1)",
-                 "INSERT INTO ORDENPAGODETALLE (NROORDEN, CODCOMPRA, IMPORTE, SALDO, NROCUOTA) VALUES (9872, 9872, 70000, 0, 0)",
-                 "INSERT INTO ORDENPAGOCHEQUE (CODAFECTADA, CODDEBITO, NROORDEN, CODEMPRESA, IMPORTE) VALUES (9872, 9872, 9872, 1, 70000)")
+    Public Sub Ordenes_pendientes_muestra_las_cuotas_que_sus_compras_aun_deben()
+        ' An order of this screen for both instalments of a credit purchase of supplier 3; the second is paid.
+        Compra(9871, 3, 60000, modalidad:=1)
+        Ejecutar("INSERT INTO FACTURAPAGAR (CODCOMPRA, CODEMPRESA, NUMEROCUOTA, FECHAVCTO, IMPORTECUOTA, SALDOCUOTA) VALUES (9871, 1, 1, '10/08/2024', 30000, 30000)",
+                 "INSERT INTO FACTURAPAGAR (CODCOMPRA, CODEMPRESA, NUMEROCUOTA, FECHAVCTO, IMPORTECUOTA, SALDOCUOTA) VALUES (9871, 1, 2, '10/09/2024', 30000, 0)")
+        Dim numero = Orden(3, "05/08/2024", 60000)
+        Ejecutar("INSERT INTO ORDENPAGODETALLE (NROORDEN, CODCOMPRA, IMPORTE, SALDO, NROCUOTA) VALUES (" & numero & ", 9871, 30000, 0, 1)",
+                 "INSERT INTO ORDENPAGODETALLE (NROORDEN, CODCOMPRA, IMPORTE, SALDO, NROCUOTA) VALUES (" & numero & ", 9871, 30000, 0, 2)")
         Using pantalla As New RangoOrdenPagoPendientes
             Dialogos(Sub() pantalla.Show())
             pantalla.Fecha1.Text = "01/08/2024"
             pantalla.Fecha2.Text = "31/08/2024"
+            pantalla.TextBox3.Text = "3"
+            pantalla.TextBox4.Text = "3"
             pantalla.TextBox11.Text = "FAC"
             pantalla.TextBox10.Text = "FAC"
             Assert.Empty(Dialogos(Sub() Validar(pantalla.TextBox10)))
@@ -295,15 +308,29 @@ Public Class OrdenPagoTests
             Assert.Empty(informe.Dichos)
             Assert.IsType(Of infOrdenPagoPendientes)(informe.Informe)
             Dim fila As DataRow = informe.Filas.Rows.Cast(Of DataRow)().Single()
-            Assert.Equal(9871, CInt(fila("NROORDEN")))
+            Assert.Equal(numero, CLng(fila("NROORDEN")))
             Assert.Equal("001-001-0009871", fila("NUMCOMPRA"))
-            Assert.Equal(60000D, CDec(fila("IMPORTE")))
+            Assert.Equal(1, CInt(fila("NUMEROCUOTA")))
+            Assert.Equal(30000D, CDec(fila("SALDOCUOTA")))
 
             pantalla.TextBox11.Text = "NC"
             pantalla.TextBox10.Text = "FAC"
             informe = Mostrar(pantalla.cmdMostrar)
             Assert.Equal({"El Hasta no puede ser menor al desde. Favor Verifique...."}, informe.Dichos)
             Assert.Null(informe.Informe)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub El_menu_abre_cada_pantalla()
+        Using mdi As New MDIProveedores
+            mdi.Show()
+            For Each opcion In {(mdi.OrdenDePagoToolStripMenuItem, GetType(OrdenPago)),
+                                (mdi.PorProveedorToolStripMenuItem, GetType(ORDENPAGOPORFECHA)),
+                                (mdi.PendientesDePagoToolStripMenuItem, GetType(RangoOrdenPagoPendientes))}
+                Assert.Empty(Dialogos(Sub() Clic(opcion.Item1)))
+                Assert.Single(mdi.MdiChildren, Function(f) f.GetType() Is opcion.Item2)
+            Next
         End Using
     End Sub
 
