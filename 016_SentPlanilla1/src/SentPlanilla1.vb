@@ -194,7 +194,7 @@ Public Class SentPlanilla1
                 codproveedor = sentFuncion.Validar_Tabla("codproveedor", "planilladetalle", "codcompra = " & codcompra & " and codplanilla = " & Codigo & " --", Codigo, CODEMPRESA)
                 coddebito = sentFuncion.Validar_Tabla("CODDEBITO", "debitos", "codplanilla = " & Codigo & " and codproveedor", codproveedor, CODEMPRESA)
                 codigodebito = sentFuncion.Validar_Tabla("ESTADOIMPRESION", "DEBITOS", "CODDEBITO", coddebito, CODEMPRESA)
-                codCheque2 = sentFuncion.Validar_Tabla("coddebito", "COMPRASCHEQUESEMITIDOS", "CODDEBITO ", coddebito & "' --", CODEMPRESA)
+                codCheque2 = sentFuncion.Validar_Tabla("coddebito", "COMPRASCHEQUESEMITIDOS", "CODDEBITO ", coddebito)
 
                 codretencion = CType(sentFuncion.Descripcion_Tabla("'') AS NADA, ISNULL(P.CODRETEN,0", "PAGORETENCION P INNER JOIN PAGORETENFACTURA F ON P.CODRETEN = F.CODRETEN ", _
                                                                "F.CODCOMPRA = " & codcompra & " AND P.CODEMPRESA = " & CODEMPRESA & " --------", "FULANO", 1), Int64)
@@ -317,7 +317,7 @@ Public Class SentPlanilla1
                 codproveedor = sentFuncion.Validar_Tabla("codproveedor", "planilladetalle", "codcompra = " & codcompra & " and codplanilla = " & Codigo & " --", Codigo, CODEMPRESA)
                 coddebito = sentFuncion.Validar_Tabla("CODDEBITO", "debitos", "codplanilla = " & Codigo & " and codproveedor", codproveedor, CODEMPRESA)
                 codigodebito = sentFuncion.Validar_Tabla("ESTADOIMPRESION", "DEBITOS", "CODDEBITO", coddebito, CODEMPRESA)
-                codCheque2 = sentFuncion.Validar_Tabla("coddebito", "COMPRASCHEQUESEMITIDOS", "CODDEBITO ", coddebito & "' --", CODEMPRESA)
+                codCheque2 = sentFuncion.Validar_Tabla("coddebito", "COMPRASCHEQUESEMITIDOS", "CODDEBITO ", coddebito)
 
                 codretencion = CType(sentFuncion.Descripcion_Tabla("'') AS NADA, ISNULL(P.CODRETEN,0", "PAGORETENCION P INNER JOIN PAGORETENFACTURA F ON P.CODRETEN = F.CODRETEN ", _
                                                                "F.CODCOMPRA = " & codcompra & " AND P.CODEMPRESA = " & CODEMPRESA & " --------", "FULANO", 1), Int64)
@@ -427,7 +427,7 @@ Public Class SentPlanilla1
                                    "PD.CODCOMPRA = " & codcompra & " AND P.CODEMPRESA = " & CODEMPRESA & " --------", "Mengano", 1)
                     coddebito = sentFuncion.Validar_Tabla("CODDEBITO", "debitos", "codplanilla = " & Codigo & " and codproveedor", codproveedor, CODEMPRESA)
                     codigodebito = sentFuncion.Validar_Tabla("ESTADOIMPRESION", "DEBITOS", "CODDEBITO", coddebito, CODEMPRESA)
-                    codCheque2 = sentFuncion.Validar_Tabla("coddebito", "COMPRASCHEQUESEMITIDOS", "CODDEBITO ", coddebito & "' --", CODEMPRESA)
+                    codCheque2 = sentFuncion.Validar_Tabla("coddebito", "COMPRASCHEQUESEMITIDOS", "CODDEBITO ", coddebito)
 
                     codretencion = CType(sentFuncion.Descripcion_Tabla("'') AS NADA, ISNULL(P.CODRETEN,0", "PAGORETENCION P INNER JOIN PAGORETENFACTURA F ON P.CODRETEN = F.CODRETEN ", _
                                                                    "F.CODCOMPRA = " & codcompra & " AND P.CODEMPRESA = " & CODEMPRESA & " --------", "FULANO", 1), Int64)
@@ -553,7 +553,7 @@ Public Class SentPlanilla1
                                    "PD.CODCOMPRA = " & codcompra & " AND P.CODEMPRESA = " & CODEMPRESA & " --------", "Mengano", 1)
                     coddebito = sentFuncion.Validar_Tabla("CODDEBITO", "debitos", "codplanilla = " & Codigo & " and codproveedor", codproveedor, CODEMPRESA)
                     codigodebito = sentFuncion.Validar_Tabla("ESTADOIMPRESION", "DEBITOS", "CODDEBITO", coddebito, CODEMPRESA)
-                    codCheque2 = sentFuncion.Validar_Tabla("coddebito", "COMPRASCHEQUESEMITIDOS", "CODDEBITO ", coddebito & "' --", CODEMPRESA)
+                    codCheque2 = sentFuncion.Validar_Tabla("coddebito", "COMPRASCHEQUESEMITIDOS", "CODDEBITO ", coddebito)
 
                     codretencion = CType(sentFuncion.Descripcion_Tabla("'') AS NADA, ISNULL(P.CODRETEN,0", "PAGORETENCION P INNER JOIN PAGORETENFACTURA F ON P.CODRETEN = F.CODRETEN ", _
                                                                    "F.CODCOMPRA = " & codcompra & " AND P.CODEMPRESA = " & CODEMPRESA & " --------", "FULANO", 1), Int64)
