@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Reflection
 Imports Xunit
 
 ''' <summary>
@@ -108,9 +109,15 @@ Public Class ComprobanteRetencionTests
             Clic(frm.cmdGrabar)
             Assert.Equal("0010020000399", CStr(Filas("SELECT NUMRETEN FROM PAGORETENCION WHERE CODRETEN = " & codigo)(0)(0)))
 
+            ' Found again through the search, from the first voucher.
             Clic(frm.cmdPrimero)
-            Clic(frm.cmdUltimo)
+            ConVentana(Of Buscador)(Sub() Clic(frm.cmdbuscar),
+                                    Sub(busqueda)
+                                        busqueda.Controls.OfType(Of TextBox)().Single().Text = "0010020000399"
+                                        GetType(Buscador).GetMethod("ProcessCmdKey", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(busqueda, {New Message(), Keys.Enter})
+                                    End Sub)
             Assert.Equal("0010020000399", frm.TextBox5.Text)
+            Assert.Equal("R" & proveedor, frm.TextBox10.Text)
             Assert.Equal(1, frm.dgCompras.BindingContext(frm.dgCompras.DataSource).Count)
 
             Dialogos(Sub() Clic(frm.cmdEliminar), DialogResult.Yes)
