@@ -42,7 +42,7 @@ Public Class ComprobanteRetencionTests
     End Function
 
     <Fact>
-    Public Sub Graba_la_retencion_de_una_cuota_la_imprime_la_renumera_y_la_elimina()
+    Public Sub Pide_el_proveedor_y_graba_imprime_busca_renumera_y_elimina_la_retencion_de_una_cuota()
         Dim proveedor As Integer
         Dim compra As Long = Proveedor_con_factura(proveedor)
         Using mdi As New MDIProveedores
