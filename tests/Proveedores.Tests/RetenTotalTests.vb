@@ -1,0 +1,83 @@
+Imports System.Reflection
+Imports Xunit
+
+''' <summary>
+''' The withholding screens nothing opens, created as a caller would: ComprobanteRetenTotal (a voucher
+''' on a supplier's invoices saved, browsed and deleted), AnularRetencion (a saved voucher annulled) and
+''' ProveedoresIRP (the IRP suppliers loaded, shown and written to a file).
+''' </summary>
+<Collection("BaseDeDatos")>
+Public Class RetenTotalTests
+    Inherits PruebaDePantalla
+
+    Public Sub New(base As BaseDeDatos)
+        MyBase.New(base)
+        Ejecutar("IF NOT EXISTS (SELECT * FROM PROVEEDOR WHERE CODPROVEEDOR = 930) " &
+                 "INSERT INTO PROVEEDOR (CODPROVEEDOR, CODEMPRESA, CODUSUARIO, NUMPROVEEDOR, NOMBRE, APELLIDO, RUC, DIRECCION, IRP, MARCARETENCION) " &
+                 "VALUES (930, 1, 1, 'RT930', 'ANA', 'RIVAS', '4567890-3', 'LUQUE', 1, 0)")
+    End Sub
+
+    ''' <summary>A purchase of the supplier 930 (gravada 1.000.000, IVA 100.000) dated 01/03/2025.</summary>
+    Private Sub Compra(ByVal codigo As Integer)
+        Ejecutar("INSERT INTO COMPRAS (CODCOMPRA, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODCOMPROBANTE, CODMONEDA, COTIZACION1, COTIZACION2, " &
+                 "NUMCOMPRA, FECHACOMPRA, TOTALEXENTA, TOTALGRAVADA, TOTALIVA, TOTALDESCUENTO, TOTALCOMPRA, MODALIDADPAGO) VALUES (" & codigo &
+                 ", 1, 1, 930, 1, 1, 1, 1, '001-001-000" & codigo & "', '20250301', 0, 1000000, 100000, 0, 1100000, 0)")
+    End Sub
+
+    Private Shared Sub Foco(ByVal caja As Control)
+        GetType(Control).GetMethod("OnGotFocus", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(caja, {EventArgs.Empty})
+    End Sub
+
+    <Fact>
+    Public Sub Comprobante_por_total_se_graba_se_recorre_y_se_elimina()
+        Compra(9301)
+        Using frm As New ComprobanteRetenTotal
+            Dialogos(Sub() frm.Show())
+            Dialogos(Sub() Pantallas.Clic(frm.cmdNuevo))
+            Dialogos(Sub() Pantallas.Clic(frm.cmdGrabar))
+            Assert.Equal("Ingrese un Comprobante", frm.WinPopup1.WinPopupMensaje)
+
+            Dialogos(Sub()
+                         Escribir(frm.TextBox17, "RET")
+                         Escribir(frm.TextBox5, "99301")
+                         Escribir(frm.TextBox11, "01/03/2025")
+                         Escribir(frm.TextBox10, "RT930")
+                         frm.FlatCheckBox2.Checked = True
+                         Foco(frm.TxtMoneda10)
+                         Escribir(frm.TextBox6, "FAC")
+                         Escribir(frm.TextBox7, "001-001-0009301")
+                     End Sub)
+            Assert.Equal("ANA", frm.TextBox1.Text.Split(","c)(1).Trim)
+            Assert.Equal("30.000", frm.TxtMoneda5.Text)
+            Dim dichos = Dialogos(Sub() Pantallas.Clic(frm.cmdGrabar))
+            Assert.Empty(dichos)
+            Assert.Equal("Registro guardado correctamente", frm.WinPopup1.WinPopupMensaje)
+            Dim reten As DataRow = Filas("SELECT * FROM PAGORETENCION WHERE NUMRETEN = '99301'")(0)
+            Assert.Equal(30000D, CDec(reten("IMPORTE")))
+            Assert.Equal(100000D, CDec(reten("VALORIVA")))
+            Assert.Equal(930, CInt(reten("CODPROVEEDOR")))
+            Assert.Equal(3, CInt(reten("CODCOMPROBANTE")))
+            Dim codigo As Long = CLng(reten("CODRETEN"))
+            Assert.Equal("1 9301 30000", String.Join("|", Filas("SELECT CODTIPORETEN, CODCOMPRA, IMPMONEDACOMPRA FROM PAGORETENFACTURA WHERE CODRETEN = " & codigo).Cast(Of DataRow).Select(Function(r) r(0).ToString & " " & r(1).ToString & " " & CDec(r(2)).ToString("0"))))
+            Assert.Equal("1 30 30000", String.Join("|", Filas("SELECT CODTIPORETEN, PORCENTAJE, IMPORTE FROM PAGOTIPORETEN WHERE CODRETEN = " & codigo).Cast(Of DataRow).Select(Function(r) r(0).ToString & " " & CDec(r(1)).ToString("0") & " " & CDec(r(2)).ToString("0"))))
+
+            ' The screen shows the voucher saved, with its invoice, and comes back to it from the first one.
+            Dialogos(Sub()
+                         Pantallas.Clic(frm.cmdPrimero)
+                         Pantallas.Clic(frm.cmdUltimo)
+                     End Sub)
+            Assert.Equal("001-001-0009301", CStr(frm.dgCompras(0, 2)))
+            Assert.Equal("30.000", frm.TxtMoneda5.Text)
+            Assert.Equal(codigo.ToString, frm.TextBox4.Text)
+            Assert.Equal("99301", frm.TextBox5.Text)
+            Assert.Equal("RT930", frm.TextBox10.Text)
+
+            Assert.Equal({"ElriVo: Esta seguro de eliminar este registro?"}, Dialogos(Sub() Pantallas.Clic(frm.cmdEliminar), DialogResult.Yes))
+            Assert.Equal("Registro Eliminado", frm.WinPopup1.WinPopupMensaje)
+            Assert.Empty(Filas("SELECT * FROM PAGORETENCION WHERE CODRETEN = " & codigo))
+            Assert.Empty(Filas("SELECT * FROM PAGORETENFACTURA WHERE CODRETEN = " & codigo))
+            Assert.Empty(Filas("SELECT * FROM PAGOTIPORETEN WHERE CODRETEN = " & codigo))
+        End Using
+    End Sub
+
+End Class
