@@ -39,7 +39,7 @@ Public Class RetenTotalTests
 
             Dialogos(Sub()
                          Escribir(frm.TextBox17, "RET")
-                         Escribir(frm.TextBox5, "99301")
+                         Escribir(frm.TextBox5, "9999301")
                          Escribir(frm.TextBox11, "01/03/2025")
                          Escribir(frm.TextBox10, "RT930")
                          frm.FlatCheckBox2.Checked = True
@@ -52,7 +52,7 @@ Public Class RetenTotalTests
             Dim dichos = Dialogos(Sub() Pantallas.Clic(frm.cmdGrabar))
             Assert.Empty(dichos)
             Assert.Equal("Registro guardado correctamente", frm.WinPopup1.WinPopupMensaje)
-            Dim reten As DataRow = Filas("SELECT * FROM PAGORETENCION WHERE NUMRETEN = '99301'")(0)
+            Dim reten As DataRow = Filas("SELECT * FROM PAGORETENCION WHERE NUMRETEN = '9999301'")(0)
             Assert.Equal(30000D, CDec(reten("IMPORTE")))
             Assert.Equal(100000D, CDec(reten("VALORIVA")))
             Assert.Equal(930, CInt(reten("CODPROVEEDOR")))
@@ -69,7 +69,7 @@ Public Class RetenTotalTests
             Assert.Equal("001-001-0009301", CStr(frm.dgCompras(0, 2)))
             Assert.Equal("30.000", frm.TxtMoneda5.Text)
             Assert.Equal(codigo.ToString, frm.TextBox4.Text)
-            Assert.Equal("99301", frm.TextBox5.Text)
+            Assert.Equal("9999301", frm.TextBox5.Text)
             Assert.Equal("RT930", frm.TextBox10.Text)
 
             Assert.Equal({"ElriVo: Esta seguro de eliminar este registro?"}, Dialogos(Sub() Pantallas.Clic(frm.cmdEliminar), DialogResult.Yes))
@@ -77,6 +77,38 @@ Public Class RetenTotalTests
             Assert.Empty(Filas("SELECT * FROM PAGORETENCION WHERE CODRETEN = " & codigo))
             Assert.Empty(Filas("SELECT * FROM PAGORETENFACTURA WHERE CODRETEN = " & codigo))
             Assert.Empty(Filas("SELECT * FROM PAGOTIPORETEN WHERE CODRETEN = " & codigo))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Anular_Retencion_anula_un_comprobante_grabado()
+        Compra(9302)
+        Ejecutar("INSERT INTO PAGORETENCION (CODRETEN, CODEMPRESA, CODSUCURSAL, CODUSUARIO, CODCOMPROBANTE, CODPROVEEDOR, CODMONEDA, COTIZACION1, COTIZACION2, " &
+                 "NUMRETEN, FECHA, ESTADO, VALORIVA, MONTO, BASE, IMPORTE, MONTOIVA, MONTORENTA) VALUES (9302, 1, 1, 1, 3, 930, 1, 1, 1, '19302', '20250301', 0, " &
+                 "100000, 1100000, 1000000, 30000, 30000, 0)")
+        Ejecutar("INSERT INTO PAGORETENFACTURA (CODRETEN, CODTIPORETEN, CODCOMPRA, IMPMONEDACOMPRA, CODMONEDA, COTIZACION1, COTIZACION2) VALUES (9302, 1, 9302, 30000, 1, 1, 1)")
+        Ejecutar("INSERT INTO COMPRASRETENCION (CODCOMPRA, CODPAGO, CODRETEN, CODMONEDA, COTIZACION1, COTIZACION2, IMPORTE) VALUES (9302, 1, 9302, 1, 1, 1, 30000)")
+        Ejecutar("INSERT INTO COMPRASFORMAPAGO (CODCOMPRA, CODPAGO, CODTIPOPAGO, CODMONEDA, COTIZACION1, COTIZACION2, IMPORTE) VALUES (9302, 1, 3, 1, 1, 1, 30000)")
+        Using frm As New AnularRetencion
+            Dialogos(Sub() frm.Show())
+            Assert.Equal({"Ingrese un Comprobante"}, Dialogos(Sub() Pantallas.Clic(frm.cmdAnular)))
+            Dialogos(Sub()
+                         Escribir(frm.TextBox3, "RET")
+                         Escribir(frm.TextBox4, "19302")
+                     End Sub)
+            Assert.Equal("COMPROBANTE DE RETENCION", frm.Label20.Text)
+            Assert.Equal("RT930", frm.TextBox1.Text)
+            Assert.Equal("30.000", frm.TxtMoneda4.Text)
+            Dim dichos = Dialogos(Sub() Pantallas.Clic(frm.cmdAnular), DialogResult.Yes)
+            Assert.Equal("Comprobante anulado correctamente", dichos.Last().Split(":"c).Last().Trim)
+            Dim reten As DataRow = Filas("SELECT * FROM PAGORETENCION WHERE CODRETEN = 9302")(0)
+            Assert.Equal(1, CInt(reten("ESTADO")))
+            Assert.Equal(0D, CDec(reten("IMPORTE")))
+            Assert.Equal(0D, CDec(reten("MONTOIVA")))
+            Assert.Empty(Filas("SELECT * FROM PAGORETENFACTURA WHERE CODRETEN = 9302"))
+            Assert.Empty(Filas("SELECT * FROM COMPRASRETENCION WHERE CODCOMPRA = 9302"))
+            Assert.Empty(Filas("SELECT * FROM COMPRASFORMAPAGO WHERE CODCOMPRA = 9302"))
+            Assert.Equal("", frm.TextBox4.Text)
         End Using
     End Sub
 
