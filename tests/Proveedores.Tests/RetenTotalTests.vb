@@ -112,4 +112,40 @@ Public Class RetenTotalTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Proveedores_IRP_carga_muestra_y_genera_el_archivo()
+        Ejecutar("INSERT INTO PROVEEDOR (CODPROVEEDOR, CODEMPRESA, CODUSUARIO, NUMPROVEEDOR, NOMBRE, APELLIDO, RUC, IRP) VALUES (931, 1, 1, 'RT931', 'LUIS', 'PAEZ', '3456789-1', 1)")
+        Ejecutar("INSERT INTO COMPRAS (CODCOMPRA, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODCOMPROBANTE, CODMONEDA, COTIZACION1, COTIZACION2, NUMCOMPRA, " &
+                 "FECHACOMPRA, TOTALEXENTA, TOTALGRAVADA, TOTALIVA, TOTALDESCUENTO, TOTALCOMPRA, MODALIDADPAGO) VALUES (9311, 1, 1, 931, 1, 1, 1, 1, " &
+                 "'001-001-0009311', '19990415', 0, 450000, 50000, 0, 500000, 0)")
+        Using frm As New ProveedoresIRP
+            Dialogos(Sub() frm.Show())
+            frm.Fecha1.Text = "01/01/1999"
+            frm.Fecha2.Text = "31/03/1999"
+            Assert.Equal({"No hay datos para cargar"}, Dialogos(Sub() Pantallas.Clic(frm.cmdCargar)))
+            Assert.False(frm.cmdMostrar.Enabled)
+
+            frm.Fecha2.Text = "30/04/1999"
+            Assert.Empty(Dialogos(Sub() Pantallas.Clic(frm.cmdCargar)))
+            Assert.True(frm.cmdMostrar.Enabled)
+            Assert.False(frm.cmdCargar.Enabled)
+
+            Dim antes As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form)())
+            Assert.Empty(Dialogos(Sub() Pantallas.Clic(frm.cmdMostrar)))
+            Dim ver As VerInformes = Application.OpenForms.OfType(Of VerInformes)().First(Function(f) Not antes.Contains(f))
+            Dim datos As DataTable = ver.MyCrystalReportViewer1.Controls.OfType(Of ListBox)().Single().Items.Cast(Of DataTable)().Single()
+            ver.Close()
+            Assert.Equal({"2", "1"}, datos.Rows.Cast(Of DataRow)().Select(Function(f) f("TIPOFILA").ToString).ToArray())
+            Assert.Equal("01/01/1999", datos.Rows(1)("FECHADESDE").ToString)
+
+            Dim archivo As String = IO.Path.GetTempFileName()
+            Try
+                Assert.True(frm.generarTXT(archivo))
+                Assert.Contains("1;3456789;1;0;500000;;;;;;;;;;;;;;;;;;;", IO.File.ReadAllLines(archivo))
+            Finally
+                IO.File.Delete(archivo)
+            End Try
+        End Using
+    End Sub
+
 End Class
