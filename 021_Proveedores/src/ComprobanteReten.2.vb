@@ -388,7 +388,7 @@ Partial Public Class ComprobanteReten
     End Sub
 
 
-    Private Sub TextBox7_Validated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TextBox7_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox7.Validated
         Dim filas As Integer
         Dim Cod As String
 
@@ -479,7 +479,7 @@ Partial Public Class ComprobanteReten
 
     End Sub
 
-    Private Sub TextBox7_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox7_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox7.KeyPress
 
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
 
@@ -518,7 +518,7 @@ Partial Public Class ComprobanteReten
         End If
     End Sub
 
-    Private Sub TextBox10_Validated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TextBox10_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox10.Validated
 
         If Me.cmdGrabar.Enabled = True Then
             If Me.cmdGrabar.Text = "&Grabar" Then
@@ -539,7 +539,7 @@ Partial Public Class ComprobanteReten
 
     End Sub
 
-    Private Sub TextBox10_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox10_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox10.KeyPress
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
 
         If KeyAscii = System.Windows.Forms.Keys.Enter Then
@@ -597,7 +597,7 @@ Partial Public Class ComprobanteReten
     End Sub
 
 
-    Private Sub dgCompras_MouseUp(sender As Object, e As MouseEventArgs)
+    Private Sub dgCompras_MouseUp(sender As Object, e As MouseEventArgs) Handles dgCompras.MouseUp
         If Me.cmdGrabar.Enabled = True Or Me.cmdGrabar.Text = "&Grabar Mod." Then
 
             Try

@@ -4,8 +4,6 @@ Imports System.Math
 Partial Public Class ComprobanteReten
     Inherits System.Windows.Forms.Form
 
-    Private EXENTA As Decimal
-
     Private Sub Mostrar_datagrid_Pago()
         '*** RESERVADO PARA ESTO***
         Try
@@ -291,7 +289,6 @@ Partial Public Class ComprobanteReten
                 MONEDACOMPRASTR = sentFuncion.Descripcion_Tabla("NUMMONEDA", "MONEDA", "CODMONEDA", MonedaCompra, Principal.EmpCodigo)
                 Cot1Compra = drc.Item("COTIZACION1")
                 Cot2Compra = drc.Item("COTIZACION2")
-                EXENTA = drc.Item("TOTALEXENTA")
 
                 ' Runs once per row and must come after all of that row's fields are set.
                 MakeDatasetcompras()

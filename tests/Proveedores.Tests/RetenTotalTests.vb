@@ -3,8 +3,9 @@ Imports Xunit
 
 ''' <summary>
 ''' The withholding screens nothing opens, created as a caller would: ComprobanteRetenTotal (a voucher
-''' on a supplier's invoices saved, browsed and deleted), AnularRetencion (a saved voucher annulled) and
-''' ProveedoresIRP (the IRP suppliers loaded, shown and written to a file).
+''' on a supplier's invoices saved, browsed and deleted), AnularRetencion (a saved voucher annulled),
+''' ProveedoresIRP (the IRP suppliers loaded, shown and written to a file) and ComprobanteReten (its clone on
+''' SentRetencion.Retencion: a voucher saved, browsed and deleted).
 ''' </summary>
 <Collection("BaseDeDatos")>
 Public Class RetenTotalTests
@@ -145,6 +146,51 @@ Public Class RetenTotalTests
             Finally
                 IO.File.Delete(archivo)
             End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Comprobante_de_retencion_se_graba_se_recorre_y_se_elimina()
+        Compra(9304)
+        Using frm As New ComprobanteReten
+            Dialogos(Sub() frm.Show())
+            Dialogos(Sub() Pantallas.Clic(frm.cmdNuevo))
+            Dialogos(Sub() Escribir(frm.TextBox10, "RT999"))
+            Assert.Equal("Codigo no existe...Verifique!!!", frm.WinPopup1.WinPopupMensaje)
+            Dialogos(Sub()
+                         Escribir(frm.TextBox17, "RET")
+                         Escribir(frm.TextBox5, "9999304")
+                         Escribir(frm.TextBox11, "01/03/2025")
+                         Escribir(frm.TextBox10, "RT930")
+                         frm.FlatCheckBox2.Checked = True
+                         Foco(frm.TxtMoneda10)
+                         Escribir(frm.TextBox6, "FAC")
+                         frm.TxtMoneda11.Text = "30.000"
+                         Escribir(frm.TextBox7, "001-001-0009304")
+                     End Sub)
+            Assert.Equal("100.000", frm.TxtMoneda4.Text)
+            frm.TxtMoneda5.Text = "30.000"
+            Assert.Empty(Dialogos(Sub() Pantallas.Clic(frm.cmdGrabar)))
+            Assert.Equal("Registro guardado correctamente", frm.WinPopup1.WinPopupMensaje)
+            Dim reten As DataRow = Filas("SELECT * FROM PAGORETENCION WHERE NUMRETEN = '9999304'")(0)
+            Dim codigo As Long = CLng(reten("CODRETEN"))
+            Assert.Equal(30000D, CDec(reten("IMPORTE")))
+            Assert.Equal(100000D, CDec(reten("VALORIVA")))
+            Assert.Equal("1 9304 30000", String.Join("|", Filas("SELECT CODTIPORETEN, CODCOMPRA, IMPMONEDACOMPRA FROM PAGORETENFACTURA WHERE CODRETEN = " & codigo).Cast(Of DataRow).Select(Function(r) r(0).ToString & " " & r(1).ToString & " " & CDec(r(2)).ToString("0"))))
+
+            Dialogos(Sub()
+                         Pantallas.Clic(frm.cmdPrimero)
+                         Pantallas.Clic(frm.cmdUltimo)
+                     End Sub)
+            Assert.Equal(codigo.ToString, frm.TextBox4.Text)
+            Assert.Equal("9999304", frm.TextBox5.Text)
+            Assert.Equal("001-001-0009304", CStr(frm.dgCompras(0, 2)))
+            Assert.Equal("30.000", frm.TxtMoneda5.Text)
+
+            Assert.Equal({"ElriVo: Esta seguro de eliminar este registro?"}, Dialogos(Sub() Pantallas.Clic(frm.cmdEliminar), DialogResult.Yes))
+            Assert.Equal("Registro Eliminado", frm.WinPopup1.WinPopupMensaje)
+            Assert.Empty(Filas("SELECT * FROM PAGORETENCION WHERE CODRETEN = " & codigo))
+            Assert.Empty(Filas("SELECT * FROM PAGORETENFACTURA WHERE CODRETEN = " & codigo))
         End Using
     End Sub
 
