@@ -25,13 +25,26 @@ Public Class RetenTotalTests
                  ", 1, 1, 930, 1, 1, 1, 1, '001-001-000" & codigo & "', '20250301', 0, 1000000, 100000, 0, 1100000, 0)")
     End Sub
 
+    ''' <summary>Goes to the first voucher, then forward until the code shows (as many steps as there are vouchers).</summary>
+    Private Sub Recorrer(ByVal primero As Control, ByVal siguiente As Control, ByVal codigo As Control, ByVal buscado As String)
+        Dim vueltas As Integer = Filas("SELECT COUNT(*) FROM PAGORETENCION WHERE CODEMPRESA = 1")(0)(0)
+        Dialogos(Sub()
+                     Pantallas.Clic(primero)
+                     While codigo.Text <> buscado AndAlso vueltas > 0
+                         Pantallas.Clic(siguiente)
+                         vueltas -= 1
+                     End While
+                 End Sub)
+        Assert.Equal(buscado, codigo.Text)
+    End Sub
+
     Private Shared Sub Foco(ByVal caja As Control)
         GetType(Control).GetMethod("OnGotFocus", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(caja, {EventArgs.Empty})
     End Sub
 
     <Fact>
     Public Sub Comprobante_por_total_se_graba_se_recorre_y_se_elimina()
-        Compra(9301)
+        Compra(7301)
         Using frm As New ComprobanteRetenTotal
             Dialogos(Sub() frm.Show())
             Dialogos(Sub() Pantallas.Clic(frm.cmdNuevo))
@@ -46,7 +59,7 @@ Public Class RetenTotalTests
                          frm.FlatCheckBox2.Checked = True
                          Foco(frm.TxtMoneda10)
                          Escribir(frm.TextBox6, "FAC")
-                         Escribir(frm.TextBox7, "001-001-0009301")
+                         Escribir(frm.TextBox7, "001-001-0007301")
                      End Sub)
             Assert.Equal("ANA", frm.TextBox1.Text.Split(","c)(1).Trim)
             Assert.Equal("30.000", frm.TxtMoneda5.Text)
@@ -59,17 +72,13 @@ Public Class RetenTotalTests
             Assert.Equal(930, CInt(reten("CODPROVEEDOR")))
             Assert.Equal(3, CInt(reten("CODCOMPROBANTE")))
             Dim codigo As Long = CLng(reten("CODRETEN"))
-            Assert.Equal("1 9301 30000", String.Join("|", Filas("SELECT CODTIPORETEN, CODCOMPRA, IMPMONEDACOMPRA FROM PAGORETENFACTURA WHERE CODRETEN = " & codigo).Cast(Of DataRow).Select(Function(r) r(0).ToString & " " & r(1).ToString & " " & CDec(r(2)).ToString("0"))))
+            Assert.Equal("1 7301 30000", String.Join("|", Filas("SELECT CODTIPORETEN, CODCOMPRA, IMPMONEDACOMPRA FROM PAGORETENFACTURA WHERE CODRETEN = " & codigo).Cast(Of DataRow).Select(Function(r) r(0).ToString & " " & r(1).ToString & " " & CDec(r(2)).ToString("0"))))
             Assert.Equal("1 30 30000", String.Join("|", Filas("SELECT CODTIPORETEN, PORCENTAJE, IMPORTE FROM PAGOTIPORETEN WHERE CODRETEN = " & codigo).Cast(Of DataRow).Select(Function(r) r(0).ToString & " " & CDec(r(1)).ToString("0") & " " & CDec(r(2)).ToString("0"))))
 
-            ' The screen shows the voucher saved, with its invoice, and comes back to it from the first one.
-            Dialogos(Sub()
-                         Pantallas.Clic(frm.cmdPrimero)
-                         Pantallas.Clic(frm.cmdUltimo)
-                     End Sub)
-            Assert.Equal("001-001-0009301", CStr(frm.dgCompras(0, 2)))
+            ' The arrows go over the company's vouchers from the first one to the one saved, shown with its invoice.
+            Recorrer(frm.cmdPrimero, frm.cmdSiguiente, frm.TextBox4, codigo.ToString)
+            Assert.Equal("001-001-0007301", CStr(frm.dgCompras(0, 2)))
             Assert.Equal("30.000", frm.TxtMoneda5.Text)
-            Assert.Equal(codigo.ToString, frm.TextBox4.Text)
             Assert.Equal("9999301", frm.TextBox5.Text)
             Assert.Equal("RT930", frm.TextBox10.Text)
 
@@ -83,13 +92,13 @@ Public Class RetenTotalTests
 
     <Fact>
     Public Sub Anular_Retencion_anula_un_comprobante_grabado()
-        Compra(9302)
+        Compra(7302)
         Ejecutar("INSERT INTO PAGORETENCION (CODRETEN, CODEMPRESA, CODSUCURSAL, CODUSUARIO, CODCOMPROBANTE, CODPROVEEDOR, CODMONEDA, COTIZACION1, COTIZACION2, " &
-                 "NUMRETEN, FECHA, ESTADO, VALORIVA, MONTO, BASE, IMPORTE, MONTOIVA, MONTORENTA) VALUES (9302, 1, 1, 1, 3, 930, 1, 1, 1, '19302', '20250301', 0, " &
+                 "NUMRETEN, FECHA, ESTADO, VALORIVA, MONTO, BASE, IMPORTE, MONTOIVA, MONTORENTA) VALUES (7302, 1, 1, 1, 3, 930, 1, 1, 1, '19302', '20250301', 0, " &
                  "100000, 1100000, 1000000, 30000, 30000, 0)")
-        Ejecutar("INSERT INTO PAGORETENFACTURA (CODRETEN, CODTIPORETEN, CODCOMPRA, IMPMONEDACOMPRA, CODMONEDA, COTIZACION1, COTIZACION2) VALUES (9302, 1, 9302, 30000, 1, 1, 1)")
-        Ejecutar("INSERT INTO COMPRASRETENCION (CODCOMPRA, CODPAGO, CODRETEN, CODMONEDA, COTIZACION1, COTIZACION2, IMPORTE) VALUES (9302, 1, 9302, 1, 1, 1, 30000)")
-        Ejecutar("INSERT INTO COMPRASFORMAPAGO (CODCOMPRA, CODPAGO, CODTIPOPAGO, CODMONEDA, COTIZACION1, COTIZACION2, IMPORTE) VALUES (9302, 1, 3, 1, 1, 1, 30000)")
+        Ejecutar("INSERT INTO PAGORETENFACTURA (CODRETEN, CODTIPORETEN, CODCOMPRA, IMPMONEDACOMPRA, CODMONEDA, COTIZACION1, COTIZACION2) VALUES (7302, 1, 7302, 30000, 1, 1, 1)")
+        Ejecutar("INSERT INTO COMPRASRETENCION (CODCOMPRA, CODPAGO, CODRETEN, CODMONEDA, COTIZACION1, COTIZACION2, IMPORTE) VALUES (7302, 1, 7302, 1, 1, 1, 30000)")
+        Ejecutar("INSERT INTO COMPRASFORMAPAGO (CODCOMPRA, CODPAGO, CODTIPOPAGO, CODMONEDA, COTIZACION1, COTIZACION2, IMPORTE) VALUES (7302, 1, 3, 1, 1, 1, 30000)")
         Using frm As New AnularRetencion
             Dialogos(Sub() frm.Show())
             Assert.Equal({"Ingrese un Comprobante"}, Dialogos(Sub() Pantallas.Clic(frm.cmdAnular)))
@@ -102,13 +111,13 @@ Public Class RetenTotalTests
             Assert.Equal("30.000", frm.TxtMoneda4.Text)
             Dim dichos = Dialogos(Sub() Pantallas.Clic(frm.cmdAnular), DialogResult.Yes)
             Assert.Equal("Comprobante anulado correctamente", dichos.Last().Split(":"c).Last().Trim)
-            Dim reten As DataRow = Filas("SELECT * FROM PAGORETENCION WHERE CODRETEN = 9302")(0)
+            Dim reten As DataRow = Filas("SELECT * FROM PAGORETENCION WHERE CODRETEN = 7302")(0)
             Assert.Equal(1, CInt(reten("ESTADO")))
             Assert.Equal(0D, CDec(reten("IMPORTE")))
             Assert.Equal(0D, CDec(reten("MONTOIVA")))
-            Assert.Empty(Filas("SELECT * FROM PAGORETENFACTURA WHERE CODRETEN = 9302"))
-            Assert.Empty(Filas("SELECT * FROM COMPRASRETENCION WHERE CODCOMPRA = 9302"))
-            Assert.Empty(Filas("SELECT * FROM COMPRASFORMAPAGO WHERE CODCOMPRA = 9302"))
+            Assert.Empty(Filas("SELECT * FROM PAGORETENFACTURA WHERE CODRETEN = 7302"))
+            Assert.Empty(Filas("SELECT * FROM COMPRASRETENCION WHERE CODCOMPRA = 7302"))
+            Assert.Empty(Filas("SELECT * FROM COMPRASFORMAPAGO WHERE CODCOMPRA = 7302"))
             Assert.Equal("", frm.TextBox4.Text)
         End Using
     End Sub
@@ -117,8 +126,8 @@ Public Class RetenTotalTests
     Public Sub Proveedores_IRP_carga_muestra_y_genera_el_archivo()
         Ejecutar("INSERT INTO PROVEEDOR (CODPROVEEDOR, CODEMPRESA, CODUSUARIO, NUMPROVEEDOR, NOMBRE, APELLIDO, RUC, IRP) VALUES (931, 1, 1, 'RT931', 'LUIS', 'PAEZ', '3456789-1', 1)")
         Ejecutar("INSERT INTO COMPRAS (CODCOMPRA, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODCOMPROBANTE, CODMONEDA, COTIZACION1, COTIZACION2, NUMCOMPRA, " &
-                 "FECHACOMPRA, TOTALEXENTA, TOTALGRAVADA, TOTALIVA, TOTALDESCUENTO, TOTALCOMPRA, MODALIDADPAGO) VALUES (9311, 1, 1, 931, 1, 1, 1, 1, " &
-                 "'001-001-0009311', '19990415', 0, 450000, 50000, 0, 500000, 0)")
+                 "FECHACOMPRA, TOTALEXENTA, TOTALGRAVADA, TOTALIVA, TOTALDESCUENTO, TOTALCOMPRA, MODALIDADPAGO) VALUES (7311, 1, 1, 931, 1, 1, 1, 1, " &
+                 "'001-001-0007311', '19990415', 0, 450000, 50000, 0, 500000, 0)")
         Using frm As New ProveedoresIRP
             Dialogos(Sub() frm.Show())
             frm.Fecha1.Text = "01/01/1999"
@@ -151,7 +160,7 @@ Public Class RetenTotalTests
 
     <Fact>
     Public Sub Comprobante_de_retencion_se_graba_se_recorre_y_se_elimina()
-        Compra(9304)
+        Compra(7304)
         Using frm As New ComprobanteReten
             Dialogos(Sub() frm.Show())
             Dialogos(Sub() Pantallas.Clic(frm.cmdNuevo))
@@ -166,7 +175,7 @@ Public Class RetenTotalTests
                          Foco(frm.TxtMoneda10)
                          Escribir(frm.TextBox6, "FAC")
                          frm.TxtMoneda11.Text = "30.000"
-                         Escribir(frm.TextBox7, "001-001-0009304")
+                         Escribir(frm.TextBox7, "001-001-0007304")
                      End Sub)
             Assert.Equal("100.000", frm.TxtMoneda4.Text)
             frm.TxtMoneda5.Text = "30.000"
@@ -176,15 +185,11 @@ Public Class RetenTotalTests
             Dim codigo As Long = CLng(reten("CODRETEN"))
             Assert.Equal(30000D, CDec(reten("IMPORTE")))
             Assert.Equal(100000D, CDec(reten("VALORIVA")))
-            Assert.Equal("1 9304 30000", String.Join("|", Filas("SELECT CODTIPORETEN, CODCOMPRA, IMPMONEDACOMPRA FROM PAGORETENFACTURA WHERE CODRETEN = " & codigo).Cast(Of DataRow).Select(Function(r) r(0).ToString & " " & r(1).ToString & " " & CDec(r(2)).ToString("0"))))
+            Assert.Equal("1 7304 30000", String.Join("|", Filas("SELECT CODTIPORETEN, CODCOMPRA, IMPMONEDACOMPRA FROM PAGORETENFACTURA WHERE CODRETEN = " & codigo).Cast(Of DataRow).Select(Function(r) r(0).ToString & " " & r(1).ToString & " " & CDec(r(2)).ToString("0"))))
 
-            Dialogos(Sub()
-                         Pantallas.Clic(frm.cmdPrimero)
-                         Pantallas.Clic(frm.cmdUltimo)
-                     End Sub)
-            Assert.Equal(codigo.ToString, frm.TextBox4.Text)
+            Recorrer(frm.cmdPrimero, frm.cmdSiguiente, frm.TextBox4, codigo.ToString)
             Assert.Equal("9999304", frm.TextBox5.Text)
-            Assert.Equal("001-001-0009304", CStr(frm.dgCompras(0, 2)))
+            Assert.Equal("001-001-0007304", CStr(frm.dgCompras(0, 2)))
             Assert.Equal("30.000", frm.TxtMoneda5.Text)
 
             Assert.Equal({"ElriVo: Esta seguro de eliminar este registro?"}, Dialogos(Sub() Pantallas.Clic(frm.cmdEliminar), DialogResult.Yes))
