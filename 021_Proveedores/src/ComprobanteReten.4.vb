@@ -1,7 +1,7 @@
 ' What ComprobanteReten lacked to open and do its jobs, from ComprobanteRetenTotal (the form it was cloned from):
 ' its constructor, its own events (Load, Closing, Resize, the colour pickers), the toolbar (new, save, delete,
-' cancel, search, the moves over the company's vouchers), the loading of a voucher and the header boxes'
-' handlers, adapted to SentRetencion.Retencion, the data class this screen declares.
+' cancel, search, the moves over the company's vouchers; Grabar also saves a voucher being modified), the loading of a
+' voucher and the header boxes' handlers, adapted to SentRetencion.Retencion, the data class this screen declares.
 Imports System.Math
 Imports System.Xml
 Imports Funcion.Cadenas
@@ -194,17 +194,29 @@ Partial Public Class ComprobanteReten
         ElseIf dtCompras.Rows.Count = 0 Then
             Mensaje("Ingrese las compras de la retención")
             TextBox7.Focus()
-        ElseIf sentRetencion.Insertar(TextBox5.Text.Trim, CDate(TextBox11.Text), TextBox9.Text.Trim, TxtMoneda4.Text, TxtMoneda2.Text, TxtMoneda3.Text, Val(TextBox10.Tag), _
-                                      TxtMoneda5.Text, TxtMoneda22.Text, Val(TxtMoneda10.TxtMonedaBase), Val(TxtMoneda7.TxtMonedaBase), Val(TxtMoneda10.Tag), Val(TxtMoneda7.Tag), _
-                                      dtCompras, COHEFICIENTE, dtPagoRetenNc, TextBox13.Text.Trim, TextBox14.Text.Trim, TxtMoneda22.Text, TxtMoneda8.Text, SucCodigo, _
-                                      Val(TextBox18.Tag), CInt(Val(TxtMoneda18.TxtMonedaBase)), CInt(Val(TxtMoneda17.TxtMonedaBase)), UsuCodigo, EmpCodigo, _
-                                      If(FlatCheckBox2.Checked, 1, 0), If(FlatCheckBox1.Checked, 1, 0), Val(TextBox17.Tag)) Then
-            Mensaje("Registro guardado correctamente")
-            Botones(False)
-            CargarDatos = True
-            Ultimo()
         Else
-            Mensaje("El registro no se ha guardado")
+            Dim grabado As Boolean
+            If Me.cmdGrabar.Text = "&Grabar Mod." Then
+                grabado = sentRetencion.Modificar(Val(TextBox4.Text), TextBox5.Text.Trim, CDate(TextBox11.Text), TextBox9.Text.Trim, TxtMoneda4.Text, TxtMoneda2.Text, TxtMoneda3.Text, _
+                                                  Val(TextBox10.Tag), TxtMoneda5.Text, CInt(Val(TxtMoneda10.TxtMonedaBase)), Val(TxtMoneda10.Tag), dtCompras, dtPagoRetenNc, COHEFICIENTE, _
+                                                  TextBox13.Text.Trim, TextBox14.Text.Trim, TxtMoneda22.Text, TxtMoneda8.Text, Val(TextBox18.Tag), CInt(Val(TxtMoneda18.TxtMonedaBase)), _
+                                                  CInt(Val(TxtMoneda17.TxtMonedaBase)), UsuCodigo, EmpCodigo, SucCodigo)
+            Else
+                grabado = sentRetencion.Insertar(TextBox5.Text.Trim, CDate(TextBox11.Text), TextBox9.Text.Trim, TxtMoneda4.Text, TxtMoneda2.Text, TxtMoneda3.Text, Val(TextBox10.Tag), _
+                                                 TxtMoneda5.Text, TxtMoneda22.Text, Val(TxtMoneda10.TxtMonedaBase), Val(TxtMoneda7.TxtMonedaBase), Val(TxtMoneda10.Tag), Val(TxtMoneda7.Tag), _
+                                                 dtCompras, COHEFICIENTE, dtPagoRetenNc, TextBox13.Text.Trim, TextBox14.Text.Trim, TxtMoneda22.Text, TxtMoneda8.Text, SucCodigo, _
+                                                 Val(TextBox18.Tag), CInt(Val(TxtMoneda18.TxtMonedaBase)), CInt(Val(TxtMoneda17.TxtMonedaBase)), UsuCodigo, EmpCodigo, _
+                                                 If(FlatCheckBox2.Checked, 1, 0), If(FlatCheckBox1.Checked, 1, 0), Val(TextBox17.Tag))
+            End If
+            If grabado Then
+                Mensaje("Registro guardado correctamente")
+                Me.cmdGrabar.Text = "&Grabar"
+                Botones(False)
+                CargarDatos = True
+                Ultimo()
+            Else
+                Mensaje("El registro no se ha guardado")
+            End If
         End If
     End Sub
 
@@ -282,6 +294,7 @@ Partial Public Class ComprobanteReten
         TextBox18.DataBindings.Add(New Binding("Tag", DsMover, "Table.CODMONEDA"))
         TextBox18.DataBindings.Add(New Binding("Text", DsMover, "Table.NUMMONEDA"))
         TextBox17.DataBindings.Add(New Binding("Text", DsMover, "Table.NUMCOMPROBANTE"))
+        TextBox17.DataBindings.Add(New Binding("Tag", DsMover, "Table.CODCOMPROBANTE"))
         Label39.DataBindings.Add(New Binding("Text", DsMover, "Table.DESCOMPROBANTE"))
         TextBox11.DataBindings.Add(New Binding("Text", DsMover, "Table.FECHA"))
         TextBox10.DataBindings.Add(New Binding("Text", DsMover, "Table.NUMPROVEEDOR"))

@@ -5,7 +5,8 @@ Imports Xunit
 ''' The withholding screens nothing opens, created as a caller would: ComprobanteRetenTotal (a voucher
 ''' on a supplier's invoices saved, browsed and deleted), AnularRetencion (a saved voucher annulled),
 ''' ProveedoresIRP (the IRP suppliers loaded, shown and written to a file) and ComprobanteReten (its clone on
-''' SentRetencion.Retencion: a voucher saved, browsed and deleted).
+''' SentRetencion.Retencion: its lines picked and deleted, a voucher saved, modified, browsed, shown in its
+''' report and deleted).
 ''' </summary>
 <Collection("BaseDeDatos")>
 Public Class RetenTotalTests
@@ -158,9 +159,21 @@ Public Class RetenTotalTests
         End Using
     End Sub
 
+    ''' <summary>Clicks the row of the voucher's invoice grid, as the user picks a line.</summary>
+    Private Shared Sub Linea(ByVal frm As ComprobanteReten, ByVal fila As Integer)
+        Dim celda As Rectangle = frm.dgCompras.GetCellBounds(fila, 1)
+        GetType(Control).GetMethod("OnMouseUp", BindingFlags.Instance Or BindingFlags.NonPublic).
+            Invoke(frm.dgCompras, {New MouseEventArgs(MouseButtons.Left, 1, celda.X + 2, celda.Y + 2, 0)})
+    End Sub
+
+    Private Function Lineas(ByVal codigo As Long) As String
+        Return String.Join("|", Filas("SELECT CODTIPORETEN, CODCOMPRA, IMPMONEDACOMPRA FROM PAGORETENFACTURA WHERE CODRETEN = " & codigo & " ORDER BY CODCOMPRA").Cast(Of DataRow).Select(Function(r) r(0).ToString & " " & r(1).ToString & " " & CDec(r(2)).ToString("0")))
+    End Function
+
     <Fact>
-    Public Sub Comprobante_de_retencion_se_graba_se_recorre_y_se_elimina()
+    Public Sub Comprobante_de_retencion_se_graba_sus_lineas_se_borran_se_modifica_se_recorre_se_informa_y_se_elimina()
         Compra(7304)
+        Compra(7305)
         Using frm As New ComprobanteReten
             Dialogos(Sub() frm.Show())
             Dialogos(Sub() Pantallas.Clic(frm.cmdNuevo))
@@ -173,25 +186,67 @@ Public Class RetenTotalTests
                          Escribir(frm.TextBox10, "RT930")
                          frm.FlatCheckBox2.Checked = True
                          Foco(frm.TxtMoneda10)
-                         Escribir(frm.TextBox6, "FAC")
-                         frm.TxtMoneda11.Text = "30.000"
-                         Escribir(frm.TextBox7, "001-001-0007304")
+                         For Each factura As String In {"001-001-0007304", "001-001-0007305"}
+                             Escribir(frm.TextBox6, "FAC")
+                             frm.TxtMoneda11.Text = "30.000"
+                             Escribir(frm.TextBox7, factura)
+                         Next
                      End Sub)
+            Assert.Equal("200.000", frm.TxtMoneda4.Text)
+            frm.TxtMoneda5.Text = "60.000"
+
+            ' The second line is picked in the grid (its invoice shows in the line's boxes), cleared with the
+            ' new-line button, picked again and deleted with the delete-line button: its IVA and withholding
+            ' leave the totals.
+            Linea(frm, 1)
+            Assert.Equal("001-001-0007305", frm.TextBox7.Text)
+            Pantallas.Clic(frm.CmdNuevo1)
+            Assert.Equal("", frm.TextBox7.Text)
+            Linea(frm, 1)
+            Assert.Equal({"ElriVo: Desea eliminar la compra FAC 001-001-0007305"}, Dialogos(Sub() Pantallas.Clic(frm.CmdBorrar1), DialogResult.Yes).Select(Function(d) d.Trim))
+            Assert.Equal(1, CType(frm.dgCompras.DataSource, DataTable).Rows.Count)
             Assert.Equal("100.000", frm.TxtMoneda4.Text)
-            frm.TxtMoneda5.Text = "30.000"
+            Assert.Equal("30.000", frm.TxtMoneda5.Text)
+
             Assert.Empty(Dialogos(Sub() Pantallas.Clic(frm.cmdGrabar)))
             Assert.Equal("Registro guardado correctamente", frm.WinPopup1.WinPopupMensaje)
             Dim reten As DataRow = Filas("SELECT * FROM PAGORETENCION WHERE NUMRETEN = '9999304'")(0)
             Dim codigo As Long = CLng(reten("CODRETEN"))
             Assert.Equal(30000D, CDec(reten("IMPORTE")))
             Assert.Equal(100000D, CDec(reten("VALORIVA")))
-            Assert.Equal("1 7304 30000", String.Join("|", Filas("SELECT CODTIPORETEN, CODCOMPRA, IMPMONEDACOMPRA FROM PAGORETENFACTURA WHERE CODRETEN = " & codigo).Cast(Of DataRow).Select(Function(r) r(0).ToString & " " & r(1).ToString & " " & CDec(r(2)).ToString("0"))))
+            Assert.Equal("1 7304 30000", Lineas(codigo))
 
+            ' Modificar: the loaded voucher gets the other invoice back, a new concept and total, saved over it.
             Recorrer(frm.cmdPrimero, frm.cmdSiguiente, frm.TextBox4, codigo.ToString)
             Assert.Equal("9999304", frm.TextBox5.Text)
             Assert.Equal("001-001-0007304", CStr(frm.dgCompras(0, 2)))
             Assert.Equal("30.000", frm.TxtMoneda5.Text)
+            Pantallas.Clic(frm.cmdModificar)
+            Assert.Equal("&Grabar Mod.", frm.cmdGrabar.Text)
+            Dialogos(Sub()
+                         Escribir(frm.TextBox9, "RETENCION MODIFICADA")
+                         Escribir(frm.TextBox6, "FAC")
+                         frm.TxtMoneda11.Text = "20.000"
+                         Escribir(frm.TextBox7, "001-001-0007305")
+                     End Sub)
+            frm.TxtMoneda5.Text = "50.000"
+            Assert.Empty(Dialogos(Sub() Pantallas.Clic(frm.cmdGrabar)))
+            Assert.Equal("Registro guardado correctamente", frm.WinPopup1.WinPopupMensaje)
+            Assert.Equal("&Grabar", frm.cmdGrabar.Text)
+            reten = Filas("SELECT * FROM PAGORETENCION WHERE CODRETEN = " & codigo)(0)
+            Assert.Equal("RETENCION MODIFICADA", CStr(reten("CONCEPTO")))
+            Assert.Equal(50000D, CDec(reten("IMPORTE")))
+            Assert.Equal("1 7304 30000|1 7305 20000", Lineas(codigo))
 
+            Recorrer(frm.cmdPrimero, frm.cmdSiguiente, frm.TextBox4, codigo.ToString)
+            Assert.Equal("RETENCION MODIFICADA", frm.TextBox9.Text)
+            ' Reporte shows the voucher as it now stands in the report window.
+            Dim antes As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form)())
+            Assert.Empty(Dialogos(Sub() Pantallas.Clic(frm.cmdReporte)))
+            Dim ver As VerInformes = Application.OpenForms.OfType(Of VerInformes)().First(Function(f) Not antes.Contains(f))
+            Dim tablas = ver.MyCrystalReportViewer1.Controls.OfType(Of ListBox)().Single().Items.Cast(Of DataTable)().ToList()
+            ver.Close()
+            Assert.Equal("9999304 RETENCION MODIFICADA", tablas(0).Rows(0)("NUMRETEN").ToString & " " & tablas(0).Rows(0)("CONCEPTO").ToString)
             Assert.Equal({"ElriVo: Esta seguro de eliminar este registro?"}, Dialogos(Sub() Pantallas.Clic(frm.cmdEliminar), DialogResult.Yes))
             Assert.Equal("Registro Eliminado", frm.WinPopup1.WinPopupMensaje)
             Assert.Empty(Filas("SELECT * FROM PAGORETENCION WHERE CODRETEN = " & codigo))
