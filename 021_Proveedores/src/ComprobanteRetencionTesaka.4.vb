@@ -375,7 +375,7 @@ Partial Public Class ComprobanteRetencionTesaka
 
         If cmdGrabar.Enabled Then
             If TextBox7.Text.Trim <> "" Then
-                TextBox7.Tag = sentFuncion.Validar_Tabla("C.CODCOMPRA", "COMPRAS C LEFT OUTER JOIN FACTURAPAGAR FP ON FP.CODCOMPRA = C.CODCOMPRA", "((C.FECHACOMPRA >= CAST('01/05/2010' AS DATETIME) AND C.MODALIDADPAGO = 0   AND C.CODCOMPRA NOT IN(SELECT P.CODCOMPRA FROM PAGORETENFACTURA P INNER JOIN PAGORETENCION F ON P.CODRETEN = F.CODRETEN WHERE F.ESTADO <> 1) )  OR (ISNULL(FP.SALDOCUOTA,1) > 0 AND C.MODALIDADPAGO = 1 AND (FP.IMPORTECUOTA - ISNULL((SELECT SUM(R.IMPMONEDACOMPRA) FROM PAGORETENFACTURA R WHERE R.CODCOMPRA = FP.CODCOMPRA AND FP.NUMEROCUOTA = R.CUOTA),0)) > 0 )) AND C.CODPROVEEDOR = " & Val(TextBox10.Tag) & " AND C.CODEMPRESA = " & EmpCodigo & " AND C.NUMCOMPRA ", TextBox7.Text.Trim.Replace("'", "''") & "' ---", EmpCodigo)
+                TextBox7.Tag = sentFuncion.Validar_Tabla("C.CODCOMPRA", "COMPRAS C LEFT OUTER JOIN FACTURAPAGAR FP ON FP.CODCOMPRA = C.CODCOMPRA", "((C.FECHACOMPRA >= CAST('01/05/2010' AS DATETIME) AND C.MODALIDADPAGO = 0   AND C.CODCOMPRA NOT IN(SELECT P.CODCOMPRA FROM PAGORETENFACTURA P INNER JOIN PAGORETENCION F ON P.CODRETEN = F.CODRETEN WHERE F.ESTADO <> 1) )  OR (ISNULL(FP.SALDOCUOTA,1) > 0 AND C.MODALIDADPAGO = 1 AND (FP.IMPORTECUOTA - ISNULL((SELECT SUM(R.IMPMONEDACOMPRA) FROM PAGORETENFACTURA R WHERE R.CODCOMPRA = FP.CODCOMPRA AND FP.NUMEROCUOTA = R.CUOTA),0)) > 0 )) AND C.CODPROVEEDOR = " & Val(TextBox10.Tag) & " AND C.CODEMPRESA = " & EmpCodigo & " AND C.NUMCOMPRA ", TextBox7.Text.Trim)
                 If Val(TextBox7.Tag) = 0 Then
                     Me.TxtMoneda9.Tag = 0 ' Modalidad
                     Mensaje("Código no existe")
@@ -404,7 +404,7 @@ Partial Public Class ComprobanteRetencionTesaka
                 'Esto es si el documento fue emitido en credito
                 If Val(TxtMoneda9.Tag) = 1 Then
                     'Buscamos la cuota en la tabla de factura a pagar, si tiene saldo
-                    TextBox7.Tag = sentFuncion.Validar_Tabla("C.CODCOMPRA", "COMPRAS C INNER JOIN FACTURAPAGAR FP ON FP.CODCOMPRA = C.CODCOMPRA", " (ISNULL(FP.SALDOCUOTA,1) > 0 AND C.MODALIDADPAGO = 1 AND (FP.IMPORTECUOTA - ISNULL((SELECT SUM(R.IMPMONEDACOMPRA) FROM PAGORETENFACTURA R WHERE R.CODCOMPRA = FP.CODCOMPRA AND FP.NUMEROCUOTA = R.CUOTA),0)) > 0) AND FP.NUMEROCUOTA = " & Val(TxtMoneda9.Text) & " AND C.CODPROVEEDOR = " & Val(TextBox10.Tag) & " AND C.CODEMPRESA = " & EmpCodigo & " AND C.NUMCOMPRA ", TextBox7.Text.Trim.Replace("'", "''") & "' ---", EmpCodigo)
+                    TextBox7.Tag = sentFuncion.Validar_Tabla("C.CODCOMPRA", "COMPRAS C INNER JOIN FACTURAPAGAR FP ON FP.CODCOMPRA = C.CODCOMPRA", " (ISNULL(FP.SALDOCUOTA,1) > 0 AND C.MODALIDADPAGO = 1 AND (FP.IMPORTECUOTA - ISNULL((SELECT SUM(R.IMPMONEDACOMPRA) FROM PAGORETENFACTURA R WHERE R.CODCOMPRA = FP.CODCOMPRA AND FP.NUMEROCUOTA = R.CUOTA),0)) > 0) AND FP.NUMEROCUOTA = " & Val(TxtMoneda9.Text) & " AND C.CODPROVEEDOR = " & Val(TextBox10.Tag) & " AND C.CODEMPRESA = " & EmpCodigo & " AND C.NUMCOMPRA ", TextBox7.Text.Trim)
                     If Val(TextBox7.Tag) = 0 Then
                         agregarNuevoDetalle()
                         Mensaje("Código no existe")

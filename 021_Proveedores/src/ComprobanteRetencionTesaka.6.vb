@@ -105,10 +105,10 @@ Partial Public Class ComprobanteRetencionTesaka
                 Exit Sub
             End If
 
-            ' With no purchase lines, every amount is sent as 0 and the last argument is 1. Buscar
-            ' shows ESTADO = 1 as "Anulado".
+            ' With no purchase lines, every amount is sent as 0, with no payment order (0) and the state
+            ' (the last argument) 1. Buscar shows ESTADO = 1 as "Anulado".
             If dtCompras.Rows.Count = 0 Then
-                TextBox5.Tag = sentRetencion.Insertar(NROTIMBRADO, Val(Me.TextBox17.Tag), TextBox5.Text, Fecha1.FechaCadena, Val(Me.TextBox10.Tag), Val(Me.TextBox18.Tag), Me.TxtMoneda18.TxtMonedaBase, Me.TxtMoneda17.TxtMonedaBase, 0, 0, 0, 0, 0, 0, TextBox9.Text.Trim, TextBox13.Text.Trim, TextBox14.Text.Trim, dtCompras, Principal.IpMaquina, Principal.SucursalTimbrado, Principal.CajaTimbrado, Val(Me.TextBox6.Tag), Principal.EmpCodigo, Principal.UsuCodigo, 1)
+                TextBox5.Tag = sentRetencion.Insertar(NROTIMBRADO, Val(Me.TextBox17.Tag), TextBox5.Text, Fecha1.FechaCadena, Val(Me.TextBox10.Tag), Val(Me.TextBox18.Tag), Me.TxtMoneda18.TxtMonedaBase, Me.TxtMoneda17.TxtMonedaBase, 0, 0, 0, 0, 0, 0, TextBox9.Text.Trim, TextBox13.Text.Trim, TextBox14.Text.Trim, dtCompras, Principal.IpMaquina, Principal.SucursalTimbrado, Principal.CajaTimbrado, Val(Me.TextBox6.Tag), Principal.EmpCodigo, Principal.UsuCodigo, 0, 1)
             Else
                 TextBox5.Tag = sentRetencion.Insertar(NROTIMBRADO, Val(Me.TextBox17.Tag), TextBox5.Text, Fecha1.FechaCadena, Val(Me.TextBox10.Tag), Val(Me.TextBox18.Tag), Me.TxtMoneda18.TxtMonedaBase, Me.TxtMoneda17.TxtMonedaBase, Me.TxtMoneda2.TxtMonedaBase, Me.TxtMoneda3.TxtMonedaBase, Me.TxtMoneda4.TxtMonedaBase, Me.TxtMoneda10.TxtMonedaBase, Me.TxtMoneda31.TxtMonedaBase, Me.TxtMoneda5.TxtMonedaBase, TextBox9.Text.Trim, TextBox13.Text.Trim, TextBox14.Text.Trim, dtCompras, Principal.IpMaquina, Principal.SucursalTimbrado, Principal.CajaTimbrado, Val(Me.TextBox6.Tag), Principal.EmpCodigo, Principal.UsuCodigo, 0)
             End If
@@ -2006,8 +2006,8 @@ Partial Public Class ComprobanteRetencionTesaka
             Exit Sub
         End If
         ' This is the default folder under the application directory, used when the folder dialog
-        ' is cancelled.
-        rutaDestino = dbapp & "Retenciones"
+        ' is cancelled (Combine: the base directory may come without its closing separator).
+        rutaDestino = IO.Path.Combine(dbapp, "Retenciones")
         If FolderBrowserDialog1.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             rutaDestino = FolderBrowserDialog1.SelectedPath
         End If

@@ -26,7 +26,7 @@ Partial Public Class ComprobanteRetencionTesakaRenta
                 "                                AND FP.NUMEROCUOTA = R.CUOTA),0)) > 0 )) " & vbCrLf & _
                 "                                AND C.CODPROVEEDOR = " & Val(Me.TextBox10.Tag) & " " & vbCrLf & _
                 "                                AND C.CODEMPRESA = " & EmpCodigo & " " & vbCrLf & _
-                " AND C.NUMCOMPRA ", TextBox7.Text.Trim.Replace("'", "''") & "' ---", EmpCodigo)
+                " AND C.NUMCOMPRA ", TextBox7.Text.Trim)
                 If Val(TextBox7.Tag) = 0 Then
                     TxtMoneda9.Tag = 0
                     Mensaje("Código no existe")
@@ -50,7 +50,7 @@ Partial Public Class ComprobanteRetencionTesakaRenta
             If Val(Me.TextBox7.Tag) <> 0 Then
                 If Val(Me.TxtMoneda9.Tag) = 1 Then
                     Me.TextBox7.Tag = sentFuncion.Validar_Tabla("C.CODCOMPRA", "COMPRAS C INNER JOIN FACTURAPAGAR FP ON FP.CODCOMPRA = C.CODCOMPRA", _
-                        " (ISNULL(FP.SALDOCUOTA,1) > 0 AND C.MODALIDADPAGO = 1 AND (FP.IMPORTECUOTA - ISNULL((SELECT SUM(R.IMPMONEDACOMPRA) FROM PAGORETENFACTURA R WHERE R.CODCOMPRA = FP.CODCOMPRA AND FP.NUMEROCUOTA = R.CUOTA),0)) > 0) AND FP.NUMEROCUOTA = " & Val(TxtMoneda9.Text) & " AND C.CODPROVEEDOR = " & Val(TextBox10.Tag) & " AND C.CODEMPRESA = " & EmpCodigo & " AND C.NUMCOMPRA ", Me.TextBox7.Text.Trim.Replace("'", "''") & "' ---", EmpCodigo)
+                        " (ISNULL(FP.SALDOCUOTA,1) > 0 AND C.MODALIDADPAGO = 1 AND (FP.IMPORTECUOTA - ISNULL((SELECT SUM(R.IMPMONEDACOMPRA) FROM PAGORETENFACTURA R WHERE R.CODCOMPRA = FP.CODCOMPRA AND FP.NUMEROCUOTA = R.CUOTA),0)) > 0) AND FP.NUMEROCUOTA = " & Val(TxtMoneda9.Text) & " AND C.CODPROVEEDOR = " & Val(TextBox10.Tag) & " AND C.CODEMPRESA = " & EmpCodigo & " AND C.NUMCOMPRA ", Me.TextBox7.Text.Trim)
                     If Val(Me.TextBox7.Tag) = 0 Then
                         agregarNuevoDetalle()
                         Mensaje("Código no existe")
