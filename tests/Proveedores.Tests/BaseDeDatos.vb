@@ -19,7 +19,7 @@ Public Class BaseDeDatos
     Public ReadOnly Property Conexion As String
 
     Public Sub New()
-        Dim raiz As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        Dim raiz As New DirectoryInfo(Path.GetDirectoryName(GetType(BaseDeDatos).Assembly.Location))
         Do Until Directory.Exists(Path.Combine(raiz.FullName, "stubs", "SqlServer"))
             raiz = raiz.Parent
         Loop

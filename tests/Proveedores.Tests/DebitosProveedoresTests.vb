@@ -45,13 +45,15 @@ Public MustInherit Class PruebaDePantalla
         GetType(Control).GetMethod("OnKeyPress", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(caja, {New KeyPressEventArgs(tecla)})
     End Sub
 
-    ''' <summary>Runs the action; when a window of type T opens, hands it to the user's steps.</summary>
+    ''' <summary>Runs the action; when a window of type T opens, hands it to the user's steps (disposed after the action).</summary>
     Protected Shared Sub ConVentana(Of T As Form)(ByVal accion As Action, ByVal pasos As Action(Of T))
         Dim reloj As New Timer With {.Interval = 50}
+        Dim ventana As T = Nothing
         AddHandler reloj.Tick, Sub()
                                    Dim f As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
                                    If f Is Nothing OrElse Not f.Visible Then Exit Sub
                                    reloj.Stop()
+                                   ventana = f
                                    pasos(f)
                                End Sub
         reloj.Start()
@@ -60,6 +62,7 @@ Public MustInherit Class PruebaDePantalla
         Finally
             reloj.Stop()
             reloj.Dispose()
+            If ventana IsNot Nothing Then ventana.Dispose()
         End Try
     End Sub
 

@@ -17,16 +17,19 @@ Public Module Pantallas
 
     ''' <summary>
     ''' Runs the action; each modal window that opens meanwhile is answered with the given result and
-    ''' closed. Returns what those windows said (a message box's text, or a form's caption and labels).
+    ''' closed, and disposed once the action is over (a closed modal window is not, and its finalizer would
+    ''' lay out its disposed owner). Returns what those windows said (a message box's text, or a form's caption and labels).
     ''' </summary>
     Public Function Dialogos(ByVal accion As Action, Optional ByVal respuesta As DialogResult = DialogResult.OK) As List(Of String)
         Dim dichos As New List(Of String)
         Dim abiertas As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form)())
+        Dim respondidas As New HashSet(Of Form)
         Dim reloj As New Timer With {.Interval = 50}
         AddHandler reloj.Tick, Sub()
                                    For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
                                        If abiertas.Contains(f) OrElse Not f.Modal Then Continue For
                                        dichos.Add(TextoDe(f))
+                                       respondidas.Add(f)
                                        f.DialogResult = respuesta
                                    Next
                                End Sub
@@ -36,6 +39,9 @@ Public Module Pantallas
         Finally
             reloj.Stop()
             reloj.Dispose()
+            For Each f As Form In respondidas
+                f.Dispose()
+            Next
         End Try
         Return dichos
     End Function
