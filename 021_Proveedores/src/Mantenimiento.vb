@@ -305,7 +305,12 @@ Public Class Mantenimiento
 
     ''' <summary>The value a field holds: a number, 1/0 for a check, the chosen key (DBNull for none) or the text.</summary>
     Protected Shared Function Valor(ByVal control As Control) As Object
-        If TypeOf control Is NumericUpDown Then Return CType(control, NumericUpDown).Value
+        If TypeOf control Is NumericUpDown Then
+            ' Under Mono, Value can keep the number shown before the one typed: the box takes its text first.
+            Dim tecleado As Decimal
+            If Decimal.TryParse(control.Text, tecleado) Then CType(control, NumericUpDown).Value = tecleado
+            Return CType(control, NumericUpDown).Value
+        End If
         If TypeOf control Is CheckBox Then Return If(CType(control, CheckBox).Checked, 1, 0)
         If TypeOf control Is ComboBox Then
             Dim elegido As Object = CType(control, ComboBox).SelectedValue

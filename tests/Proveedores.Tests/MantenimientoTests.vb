@@ -141,6 +141,21 @@ Public Class MantenimientoTests
     End Sub
 
     <Fact>
+    Public Sub Monedas_graba_los_decimales_tecleados()
+        Const consulta As String = "SELECT DECIMALES FROM MONEDA WHERE NUMMONEDA = 'DL'"
+        Using frm As New Monedas
+            frm.Show()
+            Clic(frm.cmdUltimo)
+            For Each decimales As Integer In {3, 2}
+                Clic(frm.cmdModificar)
+                TeclearNumero(frm.nudDecimales, decimales.ToString)
+                Assert.Equal({"Registro grabado"}, Clic(frm.cmdGrabar))
+                Assert.Equal(decimales, CInt(Filas(consulta)(0)(0)))
+            Next
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Cotizacion_por_SentCotizacionSET()
         Const consulta As String = "SELECT FACTORCOBRO, FACTORVENTA FROM COTIZACIONSET WHERE CODMONEDA = 2 AND FECHAMOVIMIENTO = '20250315'"
         Using frm As New Cotizacion

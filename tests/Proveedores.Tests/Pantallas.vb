@@ -46,6 +46,20 @@ Public Module Pantallas
         Return dichos
     End Function
 
+    ''' <summary>
+    ''' Types a number into the NumericUpDown as the keyboard does: its box's text is selected, each character
+    ''' reaches the box as a WM_CHAR message (its KeyPress filter runs), then the focus moves on as Tab does.
+    ''' </summary>
+    Public Sub TeclearNumero(ByVal numero As NumericUpDown, ByVal texto As String)
+        Dim caja As TextBox = numero.Controls.OfType(Of TextBox)().First()
+        caja.SelectAll()
+        Dim wndProc As MethodInfo = caja.GetType().GetMethod("WndProc", BindingFlags.Instance Or BindingFlags.NonPublic)
+        For Each c As Char In texto
+            wndProc.Invoke(caja, {Message.Create(caja.Handle, &H102, New IntPtr(AscW(c)), IntPtr.Zero)})
+        Next
+        numero.FindForm().SelectNextControl(numero, True, True, True, True)
+    End Sub
+
     Private Function TextoDe(ByVal f As Form) As String
         Dim campo As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
         If campo IsNot Nothing Then Return CStr(campo.GetValue(f))
