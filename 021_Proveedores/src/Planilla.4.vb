@@ -370,7 +370,7 @@ Partial Public Class Planilla
             Dim importe As Decimal = CDec(linea("ImporteCuota"))
             Dim iva As Decimal = sentDesmarcar.DatosCompra(CLng(compra), CLng(Val(linea("Cuota").ToString)), importe, CInt(Val(TxtMoneda4.TxtMonedaDecimales)))
             Dim total As String = sentFuncion.Descripcion_Tabla("ISNULL(TOTALCOMPRA,0)", "COMPRAS", "CODCOMPRA", compra, EmpCodigo)
-            detalle.Rows.Add(compra, CStr(Val(linea("Cuota").ToString)), CStr(Val(TextBox2.Tag)), linea("ImporteCuota"), linea("ImporteRetencion"), linea("Saldo"),
+            detalle.Rows.Add(compra, CStr(Val(linea("Cuota").ToString)), sentFuncion.Descripcion_Tabla("CODPROVEEDOR", "COMPRAS", "CODCOMPRA", compra, EmpCodigo), linea("ImporteCuota"), linea("ImporteRetencion"), linea("Saldo"),
                              CStr(CDec(linea("Reten"))), sentFuncion.Descripcion_Tabla("CONVERT(VARCHAR(10),FECHACOMPRA,103)", "COMPRAS", "CODCOMPRA", compra, EmpCodigo),
                              Formato(CDec(Val(total))), Formato(iva),
                              sentFuncion.Descripcion_Tabla("ISNULL(TOTALGRAVADA,0)", "COMPRAS", "CODCOMPRA", compra, EmpCodigo),
@@ -380,9 +380,12 @@ Partial Public Class Planilla
         Return detalle
     End Function
 
+    ''' <summary>Shows the lines; with none the grid stays unbound and takes no focus (Mono's DataGrid
+    ''' fails on losing the focus with no data source).</summary>
     Private Sub MostrarDetalle()
         MakeDataStyle()
         dgDetalle.DataSource = Nothing
+        dgDetalle.Enabled = detPlanilla.Rows.Count > 0
         If detPlanilla.Rows.Count > 0 Then dgDetalle.DataSource = detPlanilla
     End Sub
 

@@ -272,7 +272,7 @@ Partial Public Class Planilla
 
     ''' <summary>
     ''' detPlanilla must already exist, or Rows.Clear fails. The grid is unbound before its rows are
-    ''' cleared.
+    ''' cleared, and disabled while it has none (see MostrarDetalle).
     ''' </summary>
     Public Sub limpiar()
         actualizaDetalle = True
@@ -292,6 +292,7 @@ Partial Public Class Planilla
 
         dgDetalle.TableStyles.Clear()
         dgDetalle.DataSource = Nothing
+        dgDetalle.Enabled = False
         detPlanilla.Rows.Clear()
 
 

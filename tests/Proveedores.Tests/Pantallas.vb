@@ -46,6 +46,12 @@ Public Module Pantallas
         Return dichos
     End Function
 
+    ''' <summary>Presses Tab in the form's active control, as the user does: the form moves the focus on.</summary>
+    Public Sub Tabular(ByVal pantalla As Form)
+        Dim activo As Control = pantalla.ActiveControl
+        activo.GetType().GetMethod("ProcessDialogKey", BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {GetType(Keys)}, Nothing).Invoke(activo, {Keys.Tab})
+    End Sub
+
     Private Function TextoDe(ByVal f As Form) As String
         Dim campo As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
         If campo IsNot Nothing Then Return CStr(campo.GetValue(f))

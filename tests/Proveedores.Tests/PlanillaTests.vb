@@ -71,9 +71,10 @@ Public Class PlanillaTests
     End Sub
 
     <Fact>
-    Public Sub Carga_de_planilla_graba_las_cuotas_tecleadas_con_la_retencion_del_proveedor_y_la_elimina()
-        Dim proveedor As Integer
+    Public Sub Carga_de_planilla_graba_las_cuotas_tecleadas_de_dos_proveedores_con_su_retencion_y_la_elimina()
+        Dim proveedor, otro As Integer
         Dim compra As Long = Proveedor_con_factura(proveedor, "55.000", "55.000", retencionIva:=True)
+        Dim compraOtro As Long = Proveedor_con_factura(otro, "40.000", "40.000")
         If CInt(Valor("SELECT COUNT(*) FROM PROVEEDORESCONFIG WHERE CODMONEDA = 1")) = 0 Then
             Ejecutar("INSERT INTO PROVEEDORESCONFIG (CODCONFIG, CODEMPRESA, CODMONEDA, PORCENTAJERETEN, IMPORTEMINRETEN) SELECT ISNULL(MAX(CODCONFIG), 0) + 1, 1, 1, 30, 0 FROM PROVEEDORESCONFIG")
         End If
@@ -83,6 +84,10 @@ Public Class PlanillaTests
             Sin(EnModal(Of Planilla)(Sub() Clic(mdi.CargaDePlanillaToolStripMenuItem),
                                      Sub(planilla)
                                          Clic(planilla.cmdNuevo)
+                                         ' Tab from the voucher type passes the empty grid of lines by.
+                                         planilla.TextBox3.Focus()
+                                         Tabular(planilla)
+                                         Assert.Same(planilla.TextBox6, planilla.ActiveControl)
                                          Elegir(planilla.TextBox2, CStr(proveedor))
                                          Clic(planilla.cmdGrabar)
                                          Assert.Equal("Ingrese al menos una factura", planilla.WinPopup1.WinPopupMensaje)
@@ -91,17 +96,22 @@ Public Class PlanillaTests
                                          Assert.Equal("55.000", planilla.TxtMoneda4.Text)
                                          Assert.Equal("3.000", planilla.TxtMoneda6.Text)
                                          Clic(planilla.Volcar2)
+                                         Elegir(planilla.TextBox2, CStr(otro))
+                                         Elegir(planilla.TextBox9, Factura(otro))
+                                         Elegir(planilla.TxtMoneda3, "1")
+                                         Clic(planilla.Volcar2)
                                          Clic(planilla.cmdGrabar)
                                          Assert.Equal("Registro guardado correctamente", planilla.WinPopup1.WinPopupMensaje)
                                          numero = planilla.Textbox4.Text
-                                         Assert.Equal("52.000", planilla.TxtMoneda9.Text)
+                                         Assert.Equal("92.000", planilla.TxtMoneda9.Text)
                                      End Sub))
         End Using
         Dim codigo As Long = CLng(Valor("SELECT MAX(CODPLANILLA) FROM PLANILLADETALLE WHERE CODCOMPRA = " & compra))
         Assert.Equal(numero, CStr(Valor("SELECT NUMPLANILLA FROM PLANILLA WHERE CODPLANILLA = " & codigo)))
-        Assert.Equal(52000D, CDec(Valor("SELECT SALDO FROM PLANILLADETALLE WHERE CODPLANILLA = " & codigo & " AND NUMEROCUOTA = 1")))
-        Assert.Equal(3000D, CDec(Valor("SELECT IMPORTERETENCION FROM PLANILLADETALLE WHERE CODPLANILLA = " & codigo)))
-        Assert.Equal(proveedor, CInt(Valor("SELECT CODPROVEEDOR FROM PLANILLADETALLE WHERE CODPLANILLA = " & codigo)))
+        Assert.Equal(52000D, CDec(Valor("SELECT SALDO FROM PLANILLADETALLE WHERE CODPLANILLA = " & codigo & " AND CODCOMPRA = " & compra)))
+        Assert.Equal(3000D, CDec(Valor("SELECT SUM(IMPORTERETENCION) FROM PLANILLADETALLE WHERE CODPLANILLA = " & codigo)))
+        Assert.Equal(proveedor, CInt(Valor("SELECT CODPROVEEDOR FROM PLANILLADETALLE WHERE CODPLANILLA = " & codigo & " AND CODCOMPRA = " & compra)))
+        Assert.Equal(otro, CInt(Valor("SELECT CODPROVEEDOR FROM PLANILLADETALLE WHERE CODPLANILLA = " & codigo & " AND CODCOMPRA = " & compraOtro)))
         Assert.Equal(2, CInt(Valor("SELECT RET FROM FACTURAPAGAR WHERE CODCOMPRA = " & compra & " AND NUMEROCUOTA = 1")))
         Assert.Equal(3000D, CDec(Valor("SELECT SUM(IMPORTE) FROM PAGORETENCION WHERE CODPROVEEDOR = " & proveedor)))
 
