@@ -80,6 +80,9 @@ Partial Public Class AplicacionPagoAvance
             Next
         End If
         bsRecibos.DataSource = recibos
+        ' Mono's grids map their columns to the fields only when they are bound, so each is bound again to its new table.
+        dgRecibos.DataSource = Nothing
+        dgRecibos.DataSource = bsRecibos
         bsRecibos.Position = posicion
         cargandoRecibos = False
         CargarDetalle()
@@ -101,6 +104,10 @@ Partial Public Class AplicacionPagoAvance
         End If
         bsCuotas.DataSource = cuotas
         bsAplicaciones.DataSource = aplicaciones
+        dgCuotas.DataSource = Nothing
+        dgCuotas.DataSource = bsCuotas
+        dgAplicaciones.DataSource = Nothing
+        dgAplicaciones.DataSource = bsAplicaciones
     End Sub
 
     Private Shared Sub Leer(ByVal tabla As DataTable, ByVal lector As SqlDataReader)

@@ -84,6 +84,9 @@ Partial Public Class PagoAutomaticoProveedor
         End If
         AddHandler cuotas.ColumnChanged, Sub() Totalizar()
         bsCuotas.DataSource = cuotas
+        ' Mono's grid maps its columns to the fields only when it is bound, so it is bound again to the new table.
+        dgCuotas.DataSource = Nothing
+        dgCuotas.DataSource = bsCuotas
         Totalizar()
     End Sub
 

@@ -41,11 +41,13 @@ Public Class PagosProveedorTests
                                       pantalla.txtNumero.Text = "1603"
                                   End Sub))
             Assert.Equal(2, pantalla.bsCuotas.Count)
+            Assert.Equal("001-001-1603", pantalla.dgCuotas.Rows(0).Cells(2).FormattedValue)
 
             Assert.Equal({"Seleccione las cuotas a pagar"}, Dialogos(Sub() Clic(pantalla.cmdGrabar)))
             Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM RALTETIX WHERE CODPROVEEDOR = 1603")))
 
-            CType(pantalla.bsCuotas(0), DataRowView)("PAGAR") = True
+            ClicCelda(pantalla.dgCuotas, 0, 0)
+            pantalla.cmdGrabar.Focus()
             Assert.Equal({"Registro guardado correctamente"}, Dialogos(Sub() Clic(pantalla.cmdGrabar)))
             Assert.Equal(0D, Saldo(compra, 1))
             Assert.Equal(150000D, Saldo(compra, 2))
@@ -76,18 +78,22 @@ Public Class PagosProveedorTests
                                       Elegir(pantalla.txtProveedor, "1604")
                                   End Sub))
             Assert.Equal(1, pantalla.bsRecibos.Count)
+            Assert.Equal("1604", pantalla.dgRecibos.Rows(0).Cells(1).FormattedValue)
             Assert.Equal(2, pantalla.bsCuotas.Count)
+            Assert.Equal("001-001-1604", pantalla.dgCuotas.Rows(0).Cells(2).FormattedValue)
 
             Assert.Equal({"Seleccione las cuotas a aplicar"}, Dialogos(Sub() Clic(pantalla.cmdGrabar)))
             Assert.Equal(400000D, SaldoRecibo(anticipo))
 
-            CType(pantalla.bsCuotas(0), DataRowView)("APLICAR") = True
-            CType(pantalla.bsCuotas(1), DataRowView)("APLICAR") = True
+            ClicCelda(pantalla.dgCuotas, 0, 0)
+            ClicCelda(pantalla.dgCuotas, 1, 0)
+            pantalla.cmdGrabar.Focus()
             Assert.Equal({"Registro guardado correctamente"}, Dialogos(Sub() Clic(pantalla.cmdGrabar)))
             Assert.Equal(0D, Saldo(compra, 1))
             Assert.Equal(100000D, Saldo(compra, 2))
             Assert.Equal(0D, SaldoRecibo(anticipo))
             Assert.Equal(2, pantalla.bsAplicaciones.Count)
+            Assert.Equal("001-001-1604", pantalla.dgAplicaciones.Rows(0).Cells(2).FormattedValue)
 
             Assert.Contains("Registro eliminado correctamente", Dialogos(Sub() Clic(pantalla.cmdEliminar), DialogResult.Yes))
             Assert.Equal(300000D, Saldo(compra, 1))

@@ -46,6 +46,20 @@ Public Module Pantallas
         Return dichos
     End Function
 
+    ''' <summary>
+    ''' A mouse click of the user on the middle of a grid's cell: the grid takes the focus, then gets the
+    ''' button down, up and the click there (a check cell ticks). The tick is kept when the grid ends the
+    ''' edit: at the next click in it or when the focus leaves it.
+    ''' </summary>
+    Public Sub ClicCelda(ByVal grilla As DataGridView, ByVal fila As Integer, ByVal columna As Integer)
+        Dim celda As Rectangle = grilla.GetCellDisplayRectangle(columna, fila, False)
+        Dim e As New MouseEventArgs(MouseButtons.Left, 1, celda.X + celda.Width \ 2, celda.Y + celda.Height \ 2, 0)
+        grilla.Focus()
+        For Each paso As String In {"OnMouseDown", "OnMouseUp", "OnMouseClick"}
+            GetType(DataGridView).GetMethod(paso, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(grilla, {e})
+        Next
+    End Sub
+
     Private Function TextoDe(ByVal f As Form) As String
         Dim campo As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
         If campo IsNot Nothing Then Return CStr(campo.GetValue(f))
