@@ -116,8 +116,9 @@ sealed class Traductor(Catalogo catalogo, Func<string, T> tipoVariable)
             case QueryParenthesisExpression p when p.OrderByClause == null:
                 return Consulta(p.QueryExpression, padre, out cols, destino);
             case BinaryQueryExpression b:
-                var a = Consulta(b.FirstQueryExpression, padre, out cols, destino);
-                var c = Consulta(b.SecondQueryExpression, padre, out _, destino ?? cols.Select(x => x.Tipo).ToList());
+                var tipos = destino ?? Tipos(b, padre);
+                var a = Consulta(b.FirstQueryExpression, padre, out cols, tipos);
+                var c = Consulta(b.SecondQueryExpression, padre, out _, tipos);
                 var op = b.BinaryQueryExpressionType switch
                 {
                     BinaryQueryExpressionType.Union => b.All ? "UNION ALL" : "UNION",
@@ -128,6 +129,16 @@ sealed class Traductor(Catalogo catalogo, Func<string, T> tipoVariable)
             default:
                 throw NoSoportado(q);
         }
+    }
+
+    /// <summary>The types of a query's columns; those of a UNION, EXCEPT or INTERSECT from all its branches, as
+    /// SQL Server types them (the type of higher precedence, the greatest length, precision and scale).</summary>
+    List<T> Tipos(QueryExpression q, Ambito padre)
+    {
+        if (q is BinaryQueryExpression b)
+            return Tipos(b.FirstQueryExpression, padre).Zip(Tipos(b.SecondQueryExpression, padre), T.Mayor).ToList();
+        Consulta(q, padre, out var cols, null);
+        return cols.Select(x => x.Tipo).ToList();
     }
 
     string Especificacion(QuerySpecification qs, Ambito padre, out List<Col> cols, IList<T> destino)

@@ -97,14 +97,17 @@ Public Class PagosTests
     End Sub
 
     <Fact>
-    Public Sub Pago_de_planilla_salda_sus_cuotas_en_efectivo_con_la_caja_y_el_concepto_de_la_planilla()
+    Public Sub Pago_de_planilla_salda_sus_cuotas_en_efectivo_y_cheque_con_la_caja_y_el_concepto_de_la_planilla()
         Dim compra As Long = Proveedor_con_factura(1704, "100.000", "150.000")
         Ejecutar("INSERT INTO PLANILLA (CODPLANILLA, CODEMPRESA, CODSUCURSAL, CODMONEDA, CODUSUARIO, COTIZACION1, COTIZACION2, NUMPLANILLA, FECHAPLANILLA, FECGRA) " &
                  "VALUES (1704, 1, 1, 1, 1, 1, 1, 1704, '20250310', '20250310')")
         Ejecutar("INSERT INTO PLANILLADETALLE (CODPLANILLADET, CODPLANILLA, CODCOMPRA, CODPROVEEDOR, NUMEROCUOTA, IMPORTE, SALDO, IMPORTERETENCION) " &
                  "VALUES (1704, 1704, " & compra & ", 1704, 1, 100000, 100000, 0)")
         Ejecutar("INSERT INTO PLANILLAFORMAPAGO (CODEMPRESA, CODPLANILLA, CODPROVEEDOR, CODTIPOEGRESO, CODTIPOPAGO, CODUSUARIO, FECGRA, IMPORTE, MODALIDADPAGO, NUMCAJA) " &
-                 "VALUES (1, 1704, 1704, 1, 1, 1, '20250310', 100000, 1, 1)")
+                 "VALUES (1, 1704, 1704, 1, 1, 1, '20250310', 60000, 1, 1)")
+        Ejecutar("INSERT INTO CUENTABANCARIA (CODBANCO, CODEMPRESA, CODMONEDA, DESCRIPCION, NUMCUENTA) VALUES (1, 1, 1, 'CUENTA 1704', '1704')")
+        Ejecutar("INSERT INTO DEBITOS (CODDEBITO, ANULADO, CODBANCO, CODEMPRESA, CODPLANILLA, CODPROVEEDOR, FECHA, FECHAVENCIMIENTO, IMPORTE, NOMBREBENE, NUMBOLETA, NUMCUENTA) " &
+                 "VALUES (1704, 0, 1, 1, 1704, 1704, '20250310', '20250320', 40000, 'PROVEEDOR DE PRUEBA', 9704, '1704')")
         Using pantalla As New RaltetixPlanilla
             Assert.Empty(Dialogos(Sub()
                                       pantalla.Show()
@@ -117,7 +120,10 @@ Public Class PagosTests
         Dim recibo As Long = CLng(Valor("SELECT CODRALTETIX FROM RALTETIX WHERE CODPROVEEDOR = 1704 AND CODPLANILLA = 1704 AND IMPORTERECIBO = 100000"))
         Assert.Equal(0D, Saldo(compra, 1))
         Assert.Equal(150000D, Saldo(compra, 2))
-        Assert.Equal(100000D, CDec(Valor("SELECT IMPORTE FROM CAJAEGRESOS WHERE CODRALTETIX = " & recibo & " AND NUMCAJA = 1 AND CODTIPOEGRESO = 1")))
+        Assert.Equal(60000D, CDec(Valor("SELECT IMPORTE FROM CAJAEGRESOS WHERE CODRALTETIX = " & recibo & " AND NUMCAJA = 1 AND CODTIPOEGRESO = 1")))
+        Assert.Equal(100000D, CDec(Valor("SELECT IMPORTE FROM FACTURAPAGOAFECTADA WHERE CODRALTETIX = " & recibo & " AND CODCOMPRA = " & compra & " AND NUMEROCUOTA = 1")))
+        Assert.Equal(40000D, CDec(Valor("SELECT IMPORTE FROM RALTETIX WHERE CODRALTETIX = " & recibo & " AND CODTIPOPAGO = 2")))
+        Assert.Equal("20/03/2025", CStr(Valor("SELECT CONVERT(VARCHAR(10), FECHAVCTO, 103) FROM CHEQUEEMITIDO WHERE CODRALTETIX = " & recibo & " AND NUMEROCHEQUE = 9704 AND CODBANCO = 1 AND BENEFICIARIO = 'PROVEEDOR DE PRUEBA'")))
     End Sub
 
     <Fact>
