@@ -43,8 +43,8 @@ Public Module Principal
     Public TAMANO2 As Single = 8
     Public TAMANO3 As Single = 8
     Public TAMANO4 As Single = 8
-    ''' <summary>The keys the amount and code boxes accept: digits, separators, "*" (search), Backspace and Enter.</summary>
-    Public StringCadena As String = "0123456789,.-*" & ChrW(8) & ChrW(13)
+    ''' <summary>The keys the text and code boxes accept: letters (with ñ and accents), digits, space, the punctuation of names, addresses and dates, "*" (search), Backspace and Enter.</summary>
+    Public StringCadena As String = "abcdefghijklmnñopqrstuvwxyzABCDEFGHIJKLMNÑOPQRSTUVWXYZáéíóúüÁÉÍÓÚÜ0123456789 .,-/()&'""#°@*" & ChrW(8) & ChrW(13)
     ''' <summary>The keys the number boxes accept: digits, Backspace and Enter.</summary>
     Public StringNumero As String = "0123456789" & ChrW(8) & ChrW(13)
 #End Region

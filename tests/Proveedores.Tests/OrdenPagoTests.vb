@@ -70,12 +70,12 @@ Public Class OrdenPagoTests
                  End Sub)
     End Sub
 
-    ''' <summary>A new order in guaranies of the supplier for the purchases, through the screen; returns its number.</summary>
+    ''' <summary>A new order in guaranies of the supplier for the purchases, through the screen (the concept typed key by key); returns its number.</summary>
     Private Shared Function NuevaOrden(ByVal f As OrdenPago, ByVal proveedor As String, ByVal concepto As String, ByVal ParamArray compras() As Integer) As Long
         Clic(f.cmdNuevo)
         f.TextBox8.Text = "GS"
         Validar(f.TextBox8)
-        f.TextBox9.Text = concepto
+        TeclearCaracteres(f.TextBox9, concepto)
         f.TextBox17.Text = proveedor
         Validar(f.TextBox17)
         For Each codigo As Integer In compras
@@ -98,13 +98,13 @@ Public Class OrdenPagoTests
         Compra(9802, 2, 300000)
         Using f As New OrdenPago
             f.Show()
-            Dim numero = NuevaOrden(f, "2", "PAGO A IMPORTADORA", 9801, 9802)
+            Dim numero = NuevaOrden(f, "2", "Pago cuotas 1/2 FAC 101 (Ñandú & Cía.)", 9801, 9802)
 
             Dim orden As DataRow = Consultar("SELECT * FROM ORDENPAGO WHERE NROORDEN = " & numero).Rows.Cast(Of DataRow)().Single()
             Assert.Equal(2, CInt(orden("CODPROVEEDOR")))
             Assert.Equal(1, CInt(orden("CODMONEDA")))
             Assert.Equal(800000D, CDec(orden("IMPORTE")))
-            Assert.Equal("PAGO A IMPORTADORA", orden("CONCEPTO"))
+            Assert.Equal("Pago cuotas 1/2 FAC 101 (Ñandú & Cía.)", orden("CONCEPTO"))
             Assert.Equal(1, CInt(orden("ESTADO")))
             Assert.Equal({"9801=500000,00", "9802=300000,00"}, Detalle(numero))
             Assert.Equal({numero, numero}, Consultar("SELECT NROORDEN FROM COMPRAS WHERE CODCOMPRA IN (9801, 9802)").Rows.Cast(Of DataRow)().Select(Function(r) CLng(r(0))))

@@ -46,6 +46,17 @@ Public Module Pantallas
         Return dichos
     End Function
 
+    ''' <summary>
+    ''' Types the text into the box key by key as the keyboard does: each character reaches the box as a
+    ''' WM_CHAR message, so its KeyPress handlers run and the box itself keeps what they let through.
+    ''' </summary>
+    Public Sub TeclearCaracteres(ByVal caja As Control, ByVal texto As String)
+        Dim wndProc As MethodInfo = caja.GetType().GetMethod("WndProc", BindingFlags.Instance Or BindingFlags.NonPublic)
+        For Each c As Char In texto
+            wndProc.Invoke(caja, {Message.Create(caja.Handle, &H102, New IntPtr(AscW(c)), IntPtr.Zero)})
+        Next
+    End Sub
+
     Private Function TextoDe(ByVal f As Form) As String
         Dim campo As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
         If campo IsNot Nothing Then Return CStr(campo.GetValue(f))
