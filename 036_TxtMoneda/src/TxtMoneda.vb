@@ -53,6 +53,15 @@ Public Class TxtMoneda
         MyBase.OnTextChanged(e)
     End Sub
 
+    ''' <summary>
+    ''' The box keeps an amount: after the screen's KeyPress handlers, a typed key that is no part of one
+    ''' (a digit, "," "." "-", the "*" of the searches) is dropped; control keys pass.
+    ''' </summary>
+    Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
+        MyBase.OnKeyPress(e)
+        If Not Char.IsControl(e.KeyChar) AndAlso "0123456789,.-*".IndexOf(e.KeyChar) < 0 Then e.Handled = True
+    End Sub
+
     Private Shared Function Leer(ByVal valor As Object) As Decimal
         If valor Is Nothing OrElse IsDBNull(valor) Then Return 0
         If Not TypeOf valor Is String Then Return Convert.ToDecimal(valor)

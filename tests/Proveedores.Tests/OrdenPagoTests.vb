@@ -112,6 +112,11 @@ Public Class OrdenPagoTests
             Assert.Equal(CStr(numero), f.TextBox1.Text)
             Assert.Equal("800.000", f.TxtMoneda3.Text)
             Assert.Equal(2, CType(f.dgCompras.DataSource, DataTable).Rows.Count)
+
+            ' An amount box keeps an amount: the keys of a text that are no part of one are dropped.
+            Clic(f.cmdNuevo)
+            TeclearCaracteres(f.TxtMoneda4, "12a 5/0,5")
+            Assert.Equal("1250,5", f.TxtMoneda4.Text)
         End Using
     End Sub
 
