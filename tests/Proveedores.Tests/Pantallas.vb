@@ -47,16 +47,24 @@ Public Module Pantallas
     End Function
 
     ''' <summary>
-    ''' Types a number into the NumericUpDown as the keyboard does: its box's text is selected, each character
-    ''' reaches the box as a WM_CHAR message (its KeyPress filter runs), then the focus moves on as Tab does.
+    ''' Types the text into the box key by key as the keyboard does: each character reaches the box as a
+    ''' WM_CHAR message, so its KeyPress handlers run and the box itself keeps what they let through.
     ''' </summary>
-    Public Sub TeclearNumero(ByVal numero As NumericUpDown, ByVal texto As String)
-        Dim caja As TextBox = numero.Controls.OfType(Of TextBox)().First()
-        caja.SelectAll()
+    Public Sub TeclearCaracteres(ByVal caja As Control, ByVal texto As String)
         Dim wndProc As MethodInfo = caja.GetType().GetMethod("WndProc", BindingFlags.Instance Or BindingFlags.NonPublic)
         For Each c As Char In texto
             wndProc.Invoke(caja, {Message.Create(caja.Handle, &H102, New IntPtr(AscW(c)), IntPtr.Zero)})
         Next
+    End Sub
+
+    ''' <summary>
+    ''' Types a number into the NumericUpDown as the keyboard does: its box's text is selected, the characters
+    ''' are typed into it (TeclearCaracteres), then the focus moves on as Tab does.
+    ''' </summary>
+    Public Sub TeclearNumero(ByVal numero As NumericUpDown, ByVal texto As String)
+        Dim caja As TextBox = numero.Controls.OfType(Of TextBox)().First()
+        caja.SelectAll()
+        TeclearCaracteres(caja, texto)
         numero.FindForm().SelectNextControl(numero, True, True, True, True)
     End Sub
 
