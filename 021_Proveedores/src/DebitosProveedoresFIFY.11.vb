@@ -313,8 +313,7 @@ Partial Public Class DebitosProveedores
                     If IsDate(TextBox22.Text) = False Then
                         Mensaje("No ha ingresado una fecha correcta", WinPopup1)
                         TextBox22.Focus()
-                    End If
-                    If cmdGrabar.Enabled = True Then
+                    ElseIf cmdGrabar.Enabled = True Then
                         GeneraCuotas()
                     End If
 

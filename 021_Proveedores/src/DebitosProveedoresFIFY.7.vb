@@ -346,6 +346,11 @@ Partial Public Class DebitosProveedores
         ' Datos de Forma de pago
         Call CargarFormaDePago()
 
+        ' Under Mono a binding cleared from a control still takes the control's text into its row when
+        ' the control is left, and keeps the focus there when the text does not fit the column (an
+        ' amount shown as 1.100.000): with no rows left it takes nothing.
+        dsMoverVentas.Clear()
+
         ' Focus moves to cmdNuevo after loading.
         cmdNuevo.Focus()
 

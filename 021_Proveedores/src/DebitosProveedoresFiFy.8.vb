@@ -283,7 +283,8 @@ Partial Public Class DebitosProveedores
 
         CargarTipoGasto()
         CargarFormaDePago()
-
+        ' No rows left for the bindings cleared above, which Mono keeps taking the boxes' text into.
+        dsMoverVentas.Clear()
 
         Me.cmdNuevo.Focus()
         Exit Sub

@@ -1,8 +1,8 @@
 ''' <summary>
 ''' The amount of a document split by VAT rate: one line per rate of the IVA table, where the
 ''' amount (VAT included) is typed and its VAT worked out (amount × rate / (100 + rate), rounded
-''' to the decimals passed in Tag). mIva brings the split already typed; OK gives the totals and
-''' the split back in ImporteTotal.
+''' to the decimals passed in Tag). mIva brings the split already typed; OK gives back in
+''' ImporteTotal the amount net of VAT (TotalGrabada), the VAT and the split.
 ''' </summary>
 Public Class frmmagicIVA
     Inherits Form
@@ -84,7 +84,7 @@ Public Class frmmagicIVA
         fila("Impuesto") = Math.Round(importe * porcentaje / (100 + porcentaje), Decimales)
     End Sub
 
-    ''' <summary>The totals of the split (amounts and VAT) and the split itself.</summary>
+    ''' <summary>The totals of the split (the amounts net of VAT, and the VAT) and the split itself.</summary>
     Public ReadOnly Property ImporteTotal() As Parametros
         Get
             Dim total As New Parametros
@@ -94,6 +94,7 @@ Public Class frmmagicIVA
                     If Not IsDBNull(fila("Importe")) Then total.TotalGrabada += CDec(fila("Importe"))
                     If Not IsDBNull(fila("Impuesto")) Then total.TotalImpuesto += CDec(fila("Impuesto"))
                 Next
+                total.TotalGrabada -= total.TotalImpuesto
             End If
             Return total
         End Get

@@ -45,6 +45,20 @@ Public MustInherit Class PruebaDePantalla
         GetType(Control).GetMethod("OnKeyPress", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(caja, {New KeyPressEventArgs(tecla)})
     End Sub
 
+    ''' <summary>"*" in the taxed-amount box opens the VAT dialog (frmmagicIVA): types the amount, VAT included, on its 10% line and accepts.</summary>
+    Protected Shared Sub DiscriminarIVA(ByVal caja As Control, ByVal importe10 As String)
+        ConVentana(Of frmmagicIVA)(Sub()
+                                       caja.Focus()
+                                       Tecla(caja, "*"c)
+                                   End Sub,
+            Sub(f)
+                f.dgIva.CurrentCell = f.dgIva.Rows(2).Cells("Importe")
+                f.dgIva.BeginEdit(True)
+                f.dgIva.EditingControl.Text = importe10
+                Pantallas.Clic(f.cmdAceptar)
+            End Sub)
+    End Sub
+
     ''' <summary>Runs the action; when a window of type T opens, hands it to the user's steps (disposed after the action).</summary>
     Protected Shared Sub ConVentana(Of T As Form)(ByVal accion As Action, ByVal pasos As Action(Of T))
         Dim reloj As New Timer With {.Interval = 50}
@@ -70,7 +84,8 @@ End Class
 
 ''' <summary>
 ''' Facturas a Pagar (DebitosProveedores) driven through its buttons and fields: a cash invoice with its
-''' payment forms (cash and withholding), a credit invoice with its instalments, its change and its deletion.
+''' payment forms (cash and withholding), a credit invoice with its instalments, its change and its deletion;
+''' the amounts through the VAT dialog, the responsable the seeded one.
 ''' </summary>
 <Collection("BaseDeDatos")>
 Public Class DebitosProveedoresTests
@@ -78,20 +93,15 @@ Public Class DebitosProveedoresTests
 
     Public Sub New(base As BaseDeDatos)
         MyBase.New(base)
-        Ejecutar("IF NOT EXISTS (SELECT * FROM RESPONSABLE WHERE NUMRESPONSABLE = 'FAP') " &
-                 "INSERT INTO RESPONSABLE (CODEMPRESA, CODUSUARIO, DESRESPONSABLE, NUMRESPONSABLE) VALUES (1, 1, 'COMPRAS', 'FAP')")
     End Sub
 
     Private Sub Cabecera(ByVal frm As DebitosProveedores, ByVal numero As String)
         Escribir(frm.TextBox2, "1")
         Escribir(frm.TextBox3, "FAC")
         Escribir(frm.TextBox6, numero)
-        Escribir(frm.TextBox5, "FAP")
+        Escribir(frm.TextBox5, "01")
         Escribir(frm.TextBox14, "01")
-        frm.TxtMoneda6.Text = "0"
-        frm.TxtMoneda9.Text = "100.000"
-        frm.TxtMoneda8.Text = "10.000"
-        Tecla(frm.TxtMoneda8, ChrW(13))
+        frm.TxtMoneda6.Text = "50.000"
     End Sub
 
     <Fact>
@@ -100,13 +110,14 @@ Public Class DebitosProveedoresTests
             Dialogos(Sub() frm.Show())
             Dialogos(Sub() Pantallas.Clic(frm.cmdNuevo))
             Dialogos(Sub() Cabecera(frm, "001-001-0000101"))
-            Assert.Equal("110.000", frm.TxtMoneda7.Text)
+            DiscriminarIVA(frm.TxtMoneda9, "110000")
+            Assert.Equal("160.000", frm.TxtMoneda7.Text)
             ConVentana(Of ComprasFormaPagoCONRETENCION)(Sub() Pantallas.Clic(frm.LinkLabel2),
                 Sub(fp)
                     fp.txtTipoPago.Text = "EFE"
                     fp.txtCaja.Text = "01"
                     fp.txtConcepto.Text = "01"
-                    fp.TxtImporte.Text = "107.000"
+                    fp.TxtImporte.Text = "157.000"
                     Pantallas.Clic(fp.cmdAgregar)
                     Pantallas.Clic(fp.cmdAceptar)
                     Assert.Equal("El total de Forma de Pago ingresado no coincide con el total de la Factura", fp.WinPopup1.WinPopupMensaje)
@@ -118,19 +129,26 @@ Public Class DebitosProveedoresTests
                 End Sub)
             Assert.Equal({"ElriVo: Desea Imprimir el Comprobante.?"}, Dialogos(Sub() Pantallas.Clic(frm.cmdGrabar), DialogResult.No))
             Dim compra As DataRow = Filas("SELECT * FROM COMPRAS WHERE NUMCOMPRA = '001-001-0000101'")(0)
-            Assert.Equal(110000D, CDec(compra("TOTALCOMPRA")))
+            Assert.Equal({50000D, 100000D, 10000D, 160000D}, {"TOTALEXENTA", "TOTALGRAVADA", "TOTALIVA", "TOTALCOMPRA"}.Select(Function(c) CDec(compra(c))))
             Assert.Equal(3000D, CDec(compra("IMPORTERETENCION")))
             Assert.Equal(1, CInt(compra("CODGASTO")))
             Dim codigo As Long = CLng(compra("CODCOMPRA"))
             Dim pagos = Filas("SELECT F.IMPORTE, T.NUMTIPOPAGO, E.NUMCAJA FROM COMPRASFORMAPAGO F INNER JOIN TIPOPAGO T ON F.CODTIPOPAGO = T.CODTIPOPAGO " &
                               "LEFT JOIN CAJAEGRESOS E ON F.CODEGRESO = E.CODEGRESO WHERE F.CODCOMPRA = " & codigo & " ORDER BY F.CODPAGO")
-            Assert.Equal({"EFE 107000 1", "RET 3000 "}, pagos.Cast(Of DataRow).Select(Function(r) r(1).ToString.Trim & " " & CDec(r(0)).ToString("0") & " " & r(2).ToString))
+            Assert.Equal({"EFE 157000 1", "RET 3000 "}, pagos.Cast(Of DataRow).Select(Function(r) r(1).ToString.Trim & " " & CDec(r(0)).ToString("0") & " " & r(2).ToString))
             Assert.Equal(3000D, CDec(Filas("SELECT P.IMPORTE FROM COMPRASRETENCION C INNER JOIN PAGORETENCION P ON C.CODRETEN = P.CODRETEN " &
                                            "WHERE C.CODCOMPRA = " & codigo & " AND P.NUMRETEN = '001-001-0000055'")(0)(0)))
             Assert.Single(Filas("SELECT * FROM ORDENPAGO WHERE CODCOMPRA = " & codigo))
             ' The screen moves to the invoice just saved and shows it back.
             Assert.Equal("001-001-0000101", frm.TextBox6.Text)
             Assert.Equal("MERCADERIAS", frm.Label36.Text)
+
+            ' A second invoice: after the VAT dialog the focus leaves Total Gravadas.
+            Dialogos(Sub() Pantallas.Clic(frm.cmdNuevo))
+            Dialogos(Sub() Cabecera(frm, "001-001-0000104"))
+            DiscriminarIVA(frm.TxtMoneda9, "110000")
+            frm.TextBox6.Focus()
+            Assert.Same(frm.TextBox6, frm.ActiveControl)
         End Using
     End Sub
 
@@ -143,13 +161,16 @@ Public Class DebitosProveedoresTests
             Assert.Equal("No ha seleccionado un Proveedor", frm.WinPopup1.WinPopupMensaje)
 
             Dialogos(Sub() Cabecera(frm, "001-001-0000102"))
+            DiscriminarIVA(frm.TxtMoneda9, "110000")
             frm.RadioButton2.Checked = True
             frm.NumericUpDown1.Value = 2
+            Escribir(frm.TextBox22, "15/13/2027")
+            Assert.Equal("No ha ingresado una fecha correcta", frm.WinPopup1.WinPopupMensaje)
             Escribir(frm.TextBox22, "15/01/2027")
-            Assert.Equal("110.000", frm.TxtMoneda14.Text)
+            Assert.Equal("160.000", frm.TxtMoneda14.Text)
             Dialogos(Sub() Pantallas.Clic(frm.cmdGrabar), DialogResult.No)
             Dim codigo As Long = CLng(Filas("SELECT CODCOMPRA FROM COMPRAS WHERE NUMCOMPRA = '001-001-0000102'")(0)(0))
-            Assert.Equal({"1 15/01/2027 55000", "2 15/02/2027 55000"},
+            Assert.Equal({"1 15/01/2027 80000", "2 15/02/2027 80000"},
                          Filas("SELECT NUMEROCUOTA, CONVERT(VARCHAR(10), FECHAVCTO, 103), SALDOCUOTA FROM FACTURAPAGAR WHERE CODCOMPRA = " & codigo &
                                " ORDER BY NUMEROCUOTA").Cast(Of DataRow).Select(Function(r) r(0).ToString & " " & r(1).ToString & " " & CDec(r(2)).ToString("0")))
             Assert.Empty(Filas("SELECT * FROM COMPRASFORMAPAGO WHERE CODCOMPRA = " & codigo))
