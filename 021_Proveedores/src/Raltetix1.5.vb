@@ -374,9 +374,10 @@ Partial Public Class Raltetix
         TextBox12.DataBindings.Add(New Binding("Text", myDataSet, "Table.TIPPAGO"))
         TxtMoneda3.DataBindings.Add(New Binding("Text", myDataSet, "Table.SALDOMONEDARECIBO"))
 
-        ' The amounts were bound only so the current row's values land in Text. Clearing the
-        ' bindings leaves those values detached from the dataset before TextoSQL reformats them,
-        ' so keep Add before Clear.
+        ' The boxes were bound only so the current row's values land in Text and Tag. The
+        ' bindings stop here (Mono keeps cleared bindings writing back when a box is left, and a
+        ' new receipt's "" in a Tag or "50.000" could not be written), so keep Add before this.
+        Me.BindingContext(myDataSet, "Table").SuspendBinding()
         TxtMoneda1.DataBindings.Clear()
         TxtMoneda2.DataBindings.Clear()
         TxtMoneda3.DataBindings.Clear()
@@ -459,6 +460,7 @@ Partial Public Class Raltetix
 
         TxtMoneda3.DataBindings.Add(New Binding("Text", myDataSet, "Table.SALDOMONEDARECIBO"))
 
+        Me.BindingContext(myDataSet, "Table").SuspendBinding()
         TxtMoneda1.DataBindings.Clear()
         TxtMoneda2.DataBindings.Clear()
         TxtMoneda3.DataBindings.Clear()

@@ -151,8 +151,9 @@ Partial Public Class Raltetix
             TxtMoneda6.DataBindings.Clear()
             TxtMoneda5.DataBindings.Add(New Binding("Text", dsCotizacion, "Table.Cotizacion1Venta"))
             TxtMoneda6.DataBindings.Add(New Binding("Text", dsCotizacion, "Table.Cotizacion2Venta"))
-            ' Both rates are read back right after binding so the amount controls receive the
-            ' loaded values.
+            ' Both rates are read once: the bindings stop here, or leaving the box would write the
+            ' rate as TextoSQL shows it ("7.350") back to the Decimal column, and fail.
+            Me.BindingContext(dsCotizacion, "Table").SuspendBinding()
             TxtMoneda5.TextoSQL(TxtMoneda5.Text)
             TxtMoneda6.TextoSQL(TxtMoneda6.Text)
         Catch

@@ -77,22 +77,25 @@ Public Class PagosTests
     End Sub
 
     <Fact>
-    Public Sub Recibo_a_cuenta_queda_con_todo_su_importe_por_aplicar()
+    Public Sub Recibo_a_cuenta_tecleado_queda_con_todo_su_importe_por_aplicar_y_tras_recorrerlo_se_teclea_otro()
         Proveedor_con_factura(1702, "80.000", "80.000")
         Using pantalla As New Raltetix
             Assert.Empty(Dialogos(Sub()
                                       pantalla.Show()
-                                      Cabecera(pantalla, "1702", "50.000")
-                                      pantalla.CheckedListBox1.SelectedIndex = 1
-                                      Elegir(pantalla.TextBox51, "TRF")
-                                      Elegir(pantalla.TextBox50, "GS")
-                                      Clic(pantalla.CmdGrabar2)
-                                      Clic(pantalla.cmdGrabar)
+                                      Tecleado(pantalla, "17021")
                                   End Sub))
             Assert.Equal("Registro guardado correctamente", pantalla.WinPopup1.WinPopupMensaje)
             Assert.Equal(0, CInt(Valor("SELECT TIPPAGO FROM RALTETIX WHERE CODPROVEEDOR = 1702")))
             Assert.Equal(50000D, CDec(Valor("SELECT SALDORECIBO FROM RALTETIX WHERE CODPROVEEDOR = 1702")))
             Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM FACTURAPAGOAFECTADA F INNER JOIN RALTETIX R ON R.CODRALTETIX = F.CODRALTETIX WHERE R.CODPROVEEDOR = 1702")))
+
+            Assert.Empty(Dialogos(Sub()
+                                      Clic(pantalla.cmdUltimo)
+                                      Clic(pantalla.cmdNuevo)
+                                      Tecleado(pantalla, "17022")
+                                  End Sub))
+            Assert.Equal("Registro guardado correctamente", pantalla.WinPopup1.WinPopupMensaje)
+            Assert.Equal(2, CInt(Valor("SELECT COUNT(*) FROM RALTETIX WHERE CODPROVEEDOR = 1702 AND COTIZACION2 = 7350")))
         End Using
     End Sub
 
@@ -178,6 +181,25 @@ Public Class PagosTests
         Elegir(pantalla.TextBox4, "REC")
         Elegir(pantalla.TextBox5, proveedor)
         pantalla.TxtMoneda1.Text = importe
+    End Sub
+
+    ''' <summary>
+    ''' A receipt on account of supplier 1702 for 50.000, typed box by box with Enter, with a transfer
+    ''' line in guaraníes at the rates shown, saved.
+    ''' </summary>
+    Private Shared Sub Tecleado(ByVal pantalla As Raltetix, ByVal numero As String)
+        Intro(pantalla.TextBox3, "1702")
+        Intro(pantalla.TextBox4, "REC")
+        Intro(pantalla.TextBox5, numero)
+        Intro(pantalla.TxtMoneda1, "50.000")
+        pantalla.CheckedListBox1.SelectedIndex = 1
+        Intro(pantalla.TextBox51, "TRF")
+        Intro(pantalla.TextBox50, "GS")
+        Intro(pantalla.TxtMoneda5)
+        Intro(pantalla.TxtMoneda6)
+        Intro(pantalla.TxtMoneda4)
+        Clic(pantalla.CmdGrabar2)
+        Clic(pantalla.cmdGrabar)
     End Sub
 
     ''' <summary>A supplier with one purchase on credit of two instalments; returns the purchase's code.</summary>

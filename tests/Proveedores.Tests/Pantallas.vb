@@ -46,6 +46,17 @@ Public Module Pantallas
         Return dichos
     End Function
 
+    ''' <summary>
+    ''' The user's Enter in a box: the box takes the focus (the box left is validated, and keeps the
+    ''' focus when its validation is cancelled: then this fails, naming it), gets the text if one
+    ''' is given, and its KeyPress gets the Enter, on which the screens move the focus on.
+    ''' </summary>
+    Public Sub Intro(ByVal caja As Control, Optional ByVal texto As String = Nothing)
+        If Not caja.Focus() Then Throw New InvalidOperationException("El foco queda en " & caja.FindForm().ActiveControl.Name)
+        If texto IsNot Nothing Then caja.Text = texto
+        caja.GetType().GetMethod("OnKeyPress", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(caja, {New KeyPressEventArgs(ChrW(13))})
+    End Sub
+
     Private Function TextoDe(ByVal f As Form) As String
         Dim campo As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
         If campo IsNot Nothing Then Return CStr(campo.GetValue(f))
