@@ -511,6 +511,11 @@ Partial Public Class ComprobanteRetencion
     End Sub
 
     Private Sub LimpiarDatabinds()
+        ' Under Mono a cleared binding still writes its box back when the box is left (the type search's
+        ' text in TextBox17.Tag, which CODCOMPROBANTE can't take, kept the focus there): they write nothing.
+        For Each enlace As Binding In Me.BindingContext(dtDescripcion).Bindings
+            enlace.DataSourceUpdateMode = DataSourceUpdateMode.Never
+        Next
 
         TextBox6.DataBindings.Clear()
         Label43.DataBindings.Clear()
