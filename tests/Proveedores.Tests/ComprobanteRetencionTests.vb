@@ -4,8 +4,9 @@ Imports Xunit
 
 ''' <summary>
 ''' The withholding voucher (Movimientos > Retencion, ComprobanteRetencion) opened from the main window:
-''' one voucher for an instalment of a supplier's credit invoice, saved through RentencionNuevo, printed,
-''' found again, renumbered and deleted; a voucher without supplier is refused.
+''' two vouchers in a row for the instalments of a supplier's credit invoice (the type picked with "*" and left
+''' for the number), saved through RentencionNuevo and printed with the invoice's amount, VAT and withholding;
+''' the second found again, renumbered and deleted; a voucher without supplier is refused.
 ''' </summary>
 <Collection("BaseDeDatos")>
 Public Class ComprobanteRetencionTests
@@ -51,7 +52,8 @@ Public Class ComprobanteRetencionTests
             Dim frm As ComprobanteRetencion = mdi.MdiChildren.OfType(Of ComprobanteRetencion)().Single()
 
             Clic(frm.cmdNuevo)
-            Escribir(frm.TextBox17, "RET")
+            BuscarConAsterisco(frm.TextBox17, "RET")
+            frm.TextBox5.Focus()
             Assert.Equal("0010020000301", frm.TextBox5.Text)
             Clic(frm.cmdGrabar)
             Assert.Equal("Ingrese el Proveedor", frm.WinPopup1.WinPopupMensaje)
@@ -96,6 +98,24 @@ Public Class ComprobanteRetencionTests
             Assert.Equal(1500D, CDec(linea("IMPORTEIVA")))
             Assert.Equal(55000D, CDec(linea("IMPMONEDACOMPRA")))
             Assert.Equal(301, CInt(Filas("SELECT ULTIMO FROM DETPC WHERE IP = '" & Maquina & "'")(0)(0)))
+            Assert.Equal({"1", "55000,00", "5000,00", "1500,00"}, UltimoImpreso("DETALLE", "CUOTA", "IMPORTECOMPRA", "IVACOMPRA", "RETENCION"))
+
+            ' A second voucher in a row, with the first one shown: the type picked with "*" gives the next number when left.
+            Clic(frm.cmdNuevo)
+            BuscarConAsterisco(frm.TextBox17, "RET")
+            frm.TextBox5.Focus()
+            Assert.Equal("0010020000302", frm.TextBox5.Text)
+            Escribir(frm.TextBox10, "R" & proveedor)
+            frm.TextBox13.Text = "CONTADOR"
+            frm.TextBox14.Text = "1234567-8"
+            Dialogos(Sub() Escribir(frm.TextBox7, "002002" & proveedor.ToString("0000000")), DialogResult.No)
+            Escribir(frm.TxtMoneda9, "2")
+            Escribir(frm.TxtMoneda19, "30")
+            frm.TxtMoneda11.Focus()
+            Clic(frm.Volcar1)
+            Dialogos(Sub() Clic(frm.cmdGrabar), DialogResult.Yes)
+            Assert.Equal({"2", "55000,00", "5000,00", "1500,00"}, UltimoImpreso("DETALLE", "CUOTA", "IMPORTECOMPRA", "IVACOMPRA", "RETENCION"))
+            codigo = CLng(frm.TextBox5.Tag)
 
             ' Shown on screen through the report stand-in.
             Dialogos(Sub() Clic(frm.Button1), DialogResult.No)

@@ -46,6 +46,41 @@ Public Module Pantallas
         Return dichos
     End Function
 
+    ''' <summary>
+    ''' The "*" search of a box as the user makes it: the box takes the focus and gets the key, and in the
+    ''' search window that opens the text is typed in its filter and Enter picks the row found.
+    ''' </summary>
+    Public Sub BuscarConAsterisco(ByVal caja As Control, ByVal texto As String)
+        caja.Focus()
+        Dim reloj As New Timer With {.Interval = 50}
+        AddHandler reloj.Tick, Sub()
+                                   Dim busqueda As Buscador = Application.OpenForms.OfType(Of Buscador)().FirstOrDefault(Function(f) f.Visible)
+                                   If busqueda Is Nothing Then Exit Sub
+                                   reloj.Stop()
+                                   busqueda.Controls.OfType(Of TextBox)().Single().Text = texto
+                                   GetType(Buscador).GetMethod("ProcessCmdKey", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(busqueda, {New Message(), Keys.Enter})
+                               End Sub
+        reloj.Start()
+        Try
+            caja.GetType().GetMethod("OnKeyPress", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(caja, {New KeyPressEventArgs("*"c)})
+        Finally
+            reloj.Stop()
+            reloj.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The named columns of the first row of a table in the last report the printer stand-in printed
+    ''' (Impresora.txt beside the tests: "--- TABLE", a heading line, then its rows, tab-separated).
+    ''' </summary>
+    Public Function UltimoImpreso(ByVal tabla As String, ByVal ParamArray columnas() As String) As String()
+        Dim lineas() As String = IO.File.ReadAllLines(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Impresora.txt"))
+        Dim i As Integer = Array.LastIndexOf(lineas, "--- " & tabla)
+        Dim cabecera() As String = lineas(i + 1).Split(ControlChars.Tab)
+        Dim fila() As String = lineas(i + 2).Split(ControlChars.Tab)
+        Return columnas.Select(Function(c) fila(Array.IndexOf(cabecera, c))).ToArray()
+    End Function
+
     Private Function TextoDe(ByVal f As Form) As String
         Dim campo As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
         If campo IsNot Nothing Then Return CStr(campo.GetValue(f))

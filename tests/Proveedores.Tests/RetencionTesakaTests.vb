@@ -4,7 +4,8 @@ Imports Xunit
 ''' <summary>
 ''' The withholding vouchers of ComprobanteRetencionTesaka (Movimientos > Retencion) and of
 ''' ComprobanteRetencionTesakaRenta (which nothing opens): a voucher for the instalment of a supplier's
-''' credit invoice is saved and printed, written to its Tesaka file, voided and deleted; the Renta one
+''' credit invoice is saved and printed (its invoice's amount, VAT and withholding), written to its Tesaka file,
+''' followed by a second one, voided and deleted; the Renta one
 ''' also withholds income tax.
 ''' </summary>
 <Collection("BaseDeDatos")>
@@ -83,6 +84,7 @@ Public Class RetencionTesakaTests
     Public Sub Comprobante_del_menu_se_graba_se_imprime_y_genera_el_archivo_para_Tesaka()
         Comprobante(961, "RTK")
         Factura(9361, "0010019361001")
+        Factura(9364, "0010019364001")
         DesdeElMenu(Sub(frm)
                         Cabecera(frm, "RTK", "9361")
                         Assert.Equal("0010010000041", frm.TextBox5.Text)
@@ -103,6 +105,7 @@ Public Class RetencionTesakaTests
                         Dim impreso As String = File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Impresora.txt"))
                         Assert.Contains("Informe: impRetencionCompraNF", impreso)
                         Assert.Contains("0010010000041", impreso)
+                        Assert.Equal({"0010019361001", "110000,00", "10000,00", "3000,00"}, UltimoImpreso("DETALLE", "NUMCOMPRA", "IMPORTECOMPRA", "IVACOMPRA", "RETENCION"))
                         ' The screen shows the voucher just saved.
                         Assert.Equal({"0010010000041", "1"}, {frm.TextBox5.Text, frm.dtCompras.Rows.Count.ToString})
 
@@ -115,6 +118,18 @@ Public Class RetencionTesakaTests
                                                      """condicionCompra"":""CREDITO"",""cuotas"":1", """numeroComprobanteVenta"":""001-001-9361001"",""fecha"":""2025-03-10"",""numeroTimbrado"":""12345678"""}
                             Assert.Contains(parte, tesaka)
                         Next
+
+                        ' A second voucher in a row, with the first one shown: its type picked with "*" gives the next number when left.
+                        Dialogos(Sub() Pantallas.Clic(frm.cmdNuevo))
+                        BuscarConAsterisco(frm.TextBox17, "RTK")
+                        Dialogos(Sub() frm.TextBox5.Focus())
+                        Assert.Equal("0010010000042", frm.TextBox5.Text)
+                        Dialogos(Sub() Escribir(frm.TextBox10, "9364"))
+                        frm.TextBox13.Text = "JUAN PEREZ"
+                        frm.TextBox14.Text = "1234567"
+                        Cuota(frm, "0010019364001", "")
+                        Dialogos(Sub() Pantallas.Clic(frm.cmdGrabar), DialogResult.Yes)
+                        Assert.Equal({"0010019364001", "110000,00", "10000,00", "3000,00"}, UltimoImpreso("DETALLE", "NUMCOMPRA", "IMPORTECOMPRA", "IVACOMPRA", "RETENCION"))
                     End Sub)
     End Sub
 
