@@ -65,7 +65,7 @@ namespace SentOrdenCompraResponsable
             if (codResponsable == 0 ) codResponsable =1;
             // Round-trips the current time through text using the es-PY culture; the value is kept
             // in strFecha, while the row itself gets GETDATE() from the server.
-            b = System.DateTime.Parse(DateAndTime.Now.ToString(), formato);
+            b = System.DateTime.Parse(DateAndTime.Now.ToString(formato), formato);
             strFecha = b.ToString() ; 
             myTrans = cnn.BeginTransaction(IsolationLevel.ReadCommitted, "OrdenCompraResponsableInsertar");
             cmdTemporal.Connection = cnn;

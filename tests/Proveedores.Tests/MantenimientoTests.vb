@@ -1,4 +1,6 @@
 Imports System.Data.SqlClient
+Imports System.Globalization
+Imports System.Threading
 Imports Xunit
 
 ''' <summary>
@@ -106,6 +108,18 @@ Public Class MantenimientoTests
     Public Sub ResponsableOrdenCompra_por_SentOrdenCompraResponsable()
         Using frm As New ResponsableOrdenCompra
             AltaCambioYBaja(frm, "JPE", "SELECT DESCRIPCION FROM ORDENCOMPRARESPONSABLE WHERE NUMRESPONSABLE = 'JPE' AND CODEMPRESA = 1")
+            ' On a machine that writes dates month first, after the 12th of a month, saving threw.
+            Dim cultura As CultureInfo = Thread.CurrentThread.CurrentCulture
+            Thread.CurrentThread.CurrentCulture = New CultureInfo("en-US")
+            Try
+                Clic(frm.cmdNuevo)
+                frm.txtNumero.Text = "MES"
+                frm.txtDescripcion.Text = "MES PRIMERO"
+                Assert.Equal({"Registro grabado"}, Clic(frm.cmdGrabar))
+            Finally
+                Thread.CurrentThread.CurrentCulture = cultura
+            End Try
+            Assert.Single(Filas("SELECT * FROM ORDENCOMPRARESPONSABLE WHERE NUMRESPONSABLE = 'MES'"))
         End Using
     End Sub
 
