@@ -46,10 +46,10 @@ public class OrdenCompraProveedor
 			//*********Association between the command and transaction************//
             SqlCmd.Connection = cnn;
 			SqlCmd.Transaction = myTrans;
-			// The internal key is taken as the current maximum plus one before the transaction
-			// does any work, so two saves running at the same time can read the same maximum; the
-			// key is also concatenated into the header and every detail insert.
-			long numero = sentfuncion.Maximo("CODORDENCOMPRA", "ORDENCOMPRAPROVEEDOR") + 1;
+			// The internal key is taken as the current maximum plus one inside the transaction,
+			// with the read range locked until commit, so two saves running at the same time wait
+			// for each other; the key is also concatenated into the header and every detail insert.
+			long numero = MaximoCodigoOrden(SqlCmd) + 1;
 
             // A maximum of -1 would give zero here; zero is never used as a key because the method
             // returns zero to mean failure.
@@ -199,6 +199,19 @@ public class OrdenCompraProveedor
 				ser.Cerrar(ref cnn);
 			}
 			return numeroautogenerado;
+		}
+
+		private long MaximoCodigoOrden(SqlCommand SqlCmd)
+		{
+			try
+			{
+				SqlCmd.CommandText = "SELECT ISNULL(MAX(CODORDENCOMPRA),0) FROM ORDENCOMPRAPROVEEDOR WITH (UPDLOCK, HOLDLOCK)";
+				return Convert.ToInt64(SqlCmd.ExecuteScalar());
+			}
+			catch (SqlException)
+			{
+				return -1;
+			}
 		}
 
 		/// <summary>
