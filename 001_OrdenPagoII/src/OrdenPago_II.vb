@@ -38,7 +38,7 @@ Public Class OrdenPago_II
         cnn = abd.Abrir
 
         Dim cmd As SqlCommand = cnn.CreateCommand
-        b = Date.Parse(Now, formato)
+        b = Date.Parse(Now.ToString(formato), formato)
         strFecha = b
         myTrans = cnn.BeginTransaction(IsolationLevel.ReadCommitted, "OrdenPagoInsertar")
         cmd.Connection = cnn
@@ -137,7 +137,7 @@ Public Class OrdenPago_II
         cnn = abd.Abrir
 
         Dim cmd As SqlCommand = cnn.CreateCommand
-        b = Date.Parse(Now, formato)
+        b = Date.Parse(Now.ToString(formato), formato)
         strFecha = b
         myTrans = cnn.BeginTransaction(IsolationLevel.ReadCommitted, "OrdenPagoInsertar")
         cmd.Connection = cnn
@@ -265,7 +265,7 @@ Public Class OrdenPago_II
         Dim abd As New BD.ABD
         cnn = abd.Abrir
         Dim cmd As SqlCommand = cnn.CreateCommand
-        b = Date.Parse(Now, formato)
+        b = Date.Parse(Now.ToString(formato), formato)
         strFecha = b
         myTrans = cnn.BeginTransaction(IsolationLevel.ReadCommitted, "OrdenPagoEliminar")
         cmd.Connection = cnn
@@ -344,7 +344,7 @@ Public Class OrdenPago_II
         cnn = abd.Abrir
 
         Dim cmd As SqlCommand = cnn.CreateCommand
-        b = Date.Parse(Now, formato)
+        b = Date.Parse(Now.ToString(formato), formato)
         strFecha = b
         myTrans = cnn.BeginTransaction(IsolationLevel.ReadCommitted, "OrdenPagoModificar")
         cmd.Connection = cnn
@@ -612,7 +612,7 @@ Public Class OrdenPago_II
         Cotizacion1 = Cotizacion1.Replace(",", ".")
         cotizacion2 = cotizacion2.Replace(".", "")
         cotizacion2 = cotizacion2.Replace(",", ".")
-        b = Date.Parse(Now, formato)
+        b = Date.Parse(Now.ToString(formato), formato)
         strFecha = b
         myTrans = cnn.BeginTransaction(IsolationLevel.ReadCommitted, "OrdenPagoModificar")
         cmd.Connection = cnn
@@ -712,7 +712,7 @@ Public Class OrdenPago_II
         Dim abd As New BD.ABD
         cnn = abd.Abrir
         Dim cmd As SqlCommand = cnn.CreateCommand
-        b = Date.Parse(Now, formato)
+        b = Date.Parse(Now.ToString(formato), formato)
         strFecha = b
         myTrans = cnn.BeginTransaction(IsolationLevel.ReadCommitted, "OrdenPagoEliminar")
         cmd.Connection = cnn

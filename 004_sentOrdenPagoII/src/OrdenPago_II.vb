@@ -34,7 +34,7 @@ Public Class OrdenPago_II
         cnn = AbrirConexcion.Abrir
         Dim cmd As SqlCommand = cnn.CreateCommand
 
-        b = Date.Parse(Now, formato)
+        b = Date.Parse(Now.ToString(formato), formato)
         strFecha = b
 
         'inicia transaccion
@@ -124,7 +124,7 @@ Public Class OrdenPago_II
         cnn = AbrirConexcion.Abrir
         Dim cmd As SqlCommand = cnn.CreateCommand()
 
-        b = Date.Parse(Now, formato)
+        b = Date.Parse(Now.ToString(formato), formato)
         strFecha = b
 
         'inicia transaccion
@@ -259,7 +259,7 @@ Public Class OrdenPago_II
         cnn = AbrirConexcion.Abrir
         Dim cmd As SqlCommand = cnn.CreateCommand()
 
-        b = Date.Parse(Now, formato)
+        b = Date.Parse(Now.ToString(formato), formato)
         strFecha = b
 
         'inicia transaccion
@@ -354,7 +354,7 @@ Public Class OrdenPago_II
         cnn = AbrirConexcion.Abrir
         Dim cmd As SqlCommand = cnn.CreateCommand()
 
-        b = Date.Parse(Now, formato)
+        b = Date.Parse(Now.ToString(formato), formato)
         strFecha = b
 
         'inicia transaccion
@@ -626,7 +626,7 @@ Public Class OrdenPago_II
         cotizacion2 = cotizacion2.Replace(".", "").Replace(",", ".")
         Total_Compra = Total_Compra.Replace(".", "").Replace(",", ".")
 
-        b = Date.Parse(Now, formato)
+        b = Date.Parse(Now.ToString(formato), formato)
         strFecha = b
 
         'inicia transaccion
@@ -747,7 +747,7 @@ Public Class OrdenPago_II
         cnn = AbrirConexcion.Abrir
         Dim cmd As SqlCommand = cnn.CreateCommand()
 
-        b = Date.Parse(Now, formato)
+        b = Date.Parse(Now.ToString(formato), formato)
         strFecha = b
 
         'inicia transaccion

@@ -46,7 +46,7 @@ Public Class OrdenCompraOrigen
             codOrigen = 1
         End If
 
-        b = Date.Parse(Now(), formato)
+        b = Date.Parse(Now().ToString(formato), formato)
         strFecha = b
 
         myTrans = cnn.BeginTransaction(IsolationLevel.ReadCommitted, "OrdenCompraOrigenInsertar")

@@ -54,7 +54,7 @@ Public Class ordenpagoCOPIA
         cnn = ser.Abrir()
         Dim cmd As SqlCommand = cnn.CreateCommand()
 
-        b = Date.Parse(Now, formato)
+        b = Date.Parse(Now.ToString(formato), formato)
         strFecha = b
         ' The transaction name must match the one passed to Rollback below.
         myTrans = cnn.BeginTransaction(IsolationLevel.ReadCommitted, "OrdenPagoInsertar")
@@ -169,7 +169,7 @@ Public Class ordenpagoCOPIA
         cnn = ser.Abrir()
         Dim cmd As SqlCommand = cnn.CreateCommand()
 
-        b = Date.Parse(Now, formato)
+        b = Date.Parse(Now.ToString(formato), formato)
         strFecha = b
         myTrans = cnn.BeginTransaction(IsolationLevel.ReadCommitted, "OrdenPagoEliminar")
         cmd.Connection = cnn
@@ -265,7 +265,7 @@ Public Class ordenpagoCOPIA
         cnn = ser.Abrir()
         Dim cmd As SqlCommand = cnn.CreateCommand()
 
-        b = Date.Parse(Now, formato)
+        b = Date.Parse(Now.ToString(formato), formato)
         strFecha = b
         myTrans = cnn.BeginTransaction(IsolationLevel.ReadCommitted, "OrdenPagoModificar")
         cmd.Connection = cnn
@@ -614,7 +614,7 @@ Public Class ordenpagoCOPIA
         cotizacion2 = cotizacion2.Replace(",", ".")
 
 
-        b = Date.Parse(Now, formato)
+        b = Date.Parse(Now.ToString(formato), formato)
         strFecha = b
         myTrans = cnn.BeginTransaction(IsolationLevel.ReadCommitted, "OrdenPagoModificar")
         cmd.Connection = cnn
@@ -734,7 +734,7 @@ Public Class ordenpagoCOPIA
         cnn = ser.Abrir()
         Dim cmd As SqlCommand = cnn.CreateCommand()
 
-        b = Date.Parse(Now, formato)
+        b = Date.Parse(Now.ToString(formato), formato)
         strFecha = b
         myTrans = cnn.BeginTransaction(IsolationLevel.ReadCommitted, "OrdenPagoEliminar")
         cmd.Connection = cnn
@@ -803,7 +803,7 @@ Public Class ordenpagoCOPIA
         cnn = ser.Abrir()
         Dim cmd As SqlCommand = cnn.CreateCommand()
 
-        b = Date.Parse(Now, formato)
+        b = Date.Parse(Now.ToString(formato), formato)
         strFecha = b
         myTrans = cnn.BeginTransaction(IsolationLevel.ReadCommitted, "OrdenPagoInsertar")
         cmd.Connection = cnn

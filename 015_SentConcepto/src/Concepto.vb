@@ -31,7 +31,7 @@ Public Class Concepto
             codConcepto = 1
         End If
 
-        b = Date.Parse(Now, formato)
+        b = Date.Parse(Now.ToString(formato), formato)
         strFecha = CStr(b)
 
         Try
@@ -104,7 +104,7 @@ Public Class Concepto
         cnn = New SqlConnection
         cnn = ser.Abrir()
 
-        b = Date.Parse(Now, formato)
+        b = Date.Parse(Now.ToString(formato), formato)
         strFecha = CStr(b)
 
         Try

@@ -52,7 +52,7 @@ Partial Public Class Funcion
         ser = New BD.ABD
         cnn = ser.Abrir
 
-        b = Date.Parse(Now, formato)
+        b = Date.Parse(Now.ToString(formato), formato)
         strFecha = b
         Try
             sql = ""
@@ -179,7 +179,7 @@ Partial Public Class Funcion
         cnn = ser.Abrir()
 
         If fecha = "no hay" Then
-            b = Date.Parse(Now, formato)
+            b = Date.Parse(Now.ToString(formato), formato)
             strFecha = b
             fecha = strFecha
         End If
@@ -452,7 +452,7 @@ Partial Public Class Funcion
         cnn = New SqlConnection
         cnn = ser.Abrir
         Dim command As SqlCommand = cnn.CreateCommand()
-        b = Date.Parse(Now, formato)
+        b = Date.Parse(Now.ToString(formato), formato)
         strFecha = b
         Dim transaction As SqlTransaction = cnn.BeginTransaction(IsolationLevel.ReadCommitted, "UpdateModulo")
         command.Connection = cnn

@@ -42,7 +42,7 @@ Partial Public Class Funcion
         cnn = New SqlConnection
         cnn = ser.Abrir
         Dim cmd As SqlCommand = cnn.CreateCommand
-        b = DateTime.Parse(Now, formato)
+        b = DateTime.Parse(Now.ToString(formato), formato)
         strFecha = b
 
         Dim trans As SqlTransaction

@@ -121,11 +121,9 @@ Public Class ActivoFijo
             CodPiso = "NULL"
         End If
 
-        ' Now is turned into text with the current culture and parsed back with es-PY. The current
-        ' culture's date text must therefore be readable in es-PY, or Date.Parse throws
-        ' FormatException here, before the Try and before any transaction. strFecha then holds the
+        ' Now is turned into text with es-PY and parsed back with es-PY. strFecha then holds the
         ' current culture's text of that date.
-        b = Date.Parse(Now, formato)
+        b = Date.Parse(Now.ToString(formato), formato)
         strFecha = b
 
         ' This name must match the one passed to Rollback below. Rollback with a name that matches
@@ -259,7 +257,7 @@ Public Class ActivoFijo
         cnn = cm.Abrir
         Dim cmd As SqlCommand = cnn.CreateCommand
 
-        b = Date.Parse(Now, formato)
+        b = Date.Parse(Now.ToString(formato), formato)
         strFecha = b
 
         ' As in Insertar, this name must match the one given to Rollback, and the command must
@@ -319,7 +317,7 @@ Public Class ActivoFijo
         cnn = cm.Abrir
         Dim cmd As SqlCommand = cnn.CreateCommand
 
-        b = Date.Parse(Now, formato)
+        b = Date.Parse(Now.ToString(formato), formato)
         strFecha = b
 
         myTrans = cnn.BeginTransaction(IsolationLevel.ReadCommitted, "ActivoFijoModificar")

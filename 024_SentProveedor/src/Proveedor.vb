@@ -29,10 +29,10 @@ Public Class Proveedor
         codProveedor = max.MaximoMas1("CODPROVEEDOR", "PROVEEDOR", cnn)
         ' This keeps a successful return nonzero, so 0 can only mean failure.
         If codProveedor = 0 Then codProveedor = 1
-        ' Now is turned to text and parsed back with es-PY. strFecha then holds that date as text
+        ' Now is turned to text with es-PY and parsed back with es-PY. strFecha then holds that date as text
         ' in the current culture. It goes into the SQL as a literal, so the server's date format
         ' must accept that text.
-        fechaGrabacion = Date.Parse(Now, formato)
+        fechaGrabacion = Date.Parse(Now.ToString(formato), formato)
         strFecha = fechaGrabacion
         ' codCuenta is compared as a number, so it must hold numeric text. "0" becomes the "NULL"
         ' marker, which is written as DB NULL below.
@@ -161,7 +161,7 @@ Public Class Proveedor
     Function Modificar(ByVal codProveedor As Integer, ByVal codUsuario As Integer, ByVal codEmpresa As String, ByVal numProveedor As String, ByVal Apellido As String, ByVal Nombre As String, ByVal NumCedula As String, ByVal Ruc As String, ByVal Direccion As String, ByVal Telefono As String, ByVal Celular As String, ByVal Fax As String, ByVal Email As String, ByVal Web As String, ByVal observacion As String, ByVal codZona As String, ByVal codCuenta As String, ByVal timbrado As String, ByVal validez As String, ByVal beneficiario As String, ByVal exento As Integer, ByVal NOINTEGRARPAGOSANI As Integer) As Boolean
         cnn = New SqlConnection()
         cnn = ser.Abrir()
-        fechaGrabacion = Date.Parse(Now, formato)
+        fechaGrabacion = Date.Parse(Now.ToString(formato), formato)
         strFecha = fechaGrabacion
         ' This uses the same 0-to-NULL account mapping as Insertar, so a read-back 0 survives an
         ' edit unchanged.

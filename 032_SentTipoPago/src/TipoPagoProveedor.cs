@@ -55,7 +55,7 @@ namespace SentTipoPago
 			if (Conversion.Val (codplancuenta) == 0) {
 				codplancuenta = "NULL";
 			}
-			b = DateTime.Parse (DateAndTime.Now.ToString (), formato);
+			b = DateTime.Parse (DateAndTime.Now.ToString (formato), formato);
 			strFecha = b.ToString ();
 
 			myTrans = cnn.BeginTransaction (IsolationLevel.ReadCommitted, "TIPOPAGOInsertar");
@@ -125,7 +125,7 @@ namespace SentTipoPago
 			if (Conversion.Val (codplancuenta) == 0) {
 				codplancuenta = "NULL";
 			}
-			b = DateTime.Parse (DateAndTime.Now.ToString (), formato);
+			b = DateTime.Parse (DateAndTime.Now.ToString (formato), formato);
 			strFecha = b.ToString ();
 
 			myTrans = cnn.BeginTransaction (IsolationLevel.ReadCommitted, "TIPOPAGOInsertar");
@@ -178,7 +178,7 @@ namespace SentTipoPago
 			ABD con = new ABD();
 			cnn = con.Abrir ();
 			SqlCommand cmd = cnn.CreateCommand ();
-			b = DateTime.Parse (DateAndTime.Now.ToString (), formato);
+			b = DateTime.Parse (DateAndTime.Now.ToString (formato), formato);
 			strFecha = b.ToString ();
 
 			myTrans = cnn.BeginTransaction (IsolationLevel.ReadCommitted, "TipoPagoEliminar");
@@ -226,7 +226,7 @@ namespace SentTipoPago
 			if (Conversion.Val (codForCobro) == 0) {
 				codForCobro = "NULL";
 			}
-			b = DateTime.Parse (DateAndTime.Now.ToString (), formato);
+			b = DateTime.Parse (DateAndTime.Now.ToString (formato), formato);
 			strFecha = b.ToString ();
 
 			myTrans = cnn.BeginTransaction (IsolationLevel.ReadCommitted, "TipoPagoModificar");
@@ -287,7 +287,7 @@ namespace SentTipoPago
 			ABD con = new ABD();
 			cnn = con.Abrir ();
 			SqlCommand cmd = cnn.CreateCommand ();
-			b = DateTime.Parse (DateAndTime.Now.ToString (), formato);
+			b = DateTime.Parse (DateAndTime.Now.ToString (formato), formato);
 			strFecha = b.ToString ();
 
 			myTrans = cnn.BeginTransaction (IsolationLevel.ReadCommitted, "TipoPagoModificar");
@@ -399,7 +399,7 @@ namespace SentTipoPago
 			bool result;
 			ABD con = new ABD();
 			cnn = con.Abrir ();
-			b = DateTime.Parse (DateAndTime.Now.ToString (), formato);
+			b = DateTime.Parse (DateAndTime.Now.ToString (formato), formato);
 			strFecha = b.ToString ();
 			string prioUsu, otroUsu;
 			prioUsu = "0";
