@@ -1,3 +1,5 @@
+Imports System.Globalization
+Imports System.Threading
 Imports Xunit
 
 <Collection("BaseDeDatos")>
@@ -18,6 +20,16 @@ Public Class ConceptoTests
 
         Assert.True(concepto.Eliminar(CStr(codigo), "PRU2", "CONCEPTO CAMBIADO", 1, 1))
         Assert.Equal(0, concepto.DsRecorrerDescripcion(codigo, 1).Tables(0).Rows.Count)
+
+        ' On a machine that writes dates month first, after the 12th of a month, inserting threw.
+        Dim cultura As CultureInfo = Thread.CurrentThread.CurrentCulture
+        Thread.CurrentThread.CurrentCulture = New CultureInfo("en-US")
+        Try
+            codigo = concepto.Insertar(0, 1, "1", "MES", "MES PRIMERO")
+        Finally
+            Thread.CurrentThread.CurrentCulture = cultura
+        End Try
+        Assert.Equal("MES", concepto.DsRecorrerDescripcion(codigo, 1).Tables(0).Rows(0)("NUMCONCEPTO"))
     End Sub
 
 End Class
