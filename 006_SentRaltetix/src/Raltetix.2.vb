@@ -103,7 +103,7 @@ Partial Public Class Raltetix
     ''' <summary>
     ''' Applies the amount of each payment method in detFormaCobro to the instalments in DetFactura,
     ''' in row order. It lowers RALTETIX.SALDO and the instalment balances and records each link. A
-    ''' failure in any row rolls back every row.
+    ''' failure in any row rolls back every row. DetFactura's Importe is lowered in place.
     ''' </summary>
     Public Function Modificar(ByVal CodCobranza As Long, ByVal CodUsuario As Long, ByVal CodSucursal As Long, ByVal CodEmpresa As Long, ByVal CodComprobante As Long, ByVal NumComprobante As String, ByVal TipoCobro As String, ByVal FechaCobro As String, ByVal TotalDescuento As Decimal, ByVal CodMonedaCobro As Long, ByVal Cotizacion1MR As String, ByVal Cotizacion2MR As String, ByVal CodCliente As Long, ByVal detFormaCobro As DataTable, ByVal DetFactura As DataTable, ByVal DetCheque As DataTable, ByVal DetTarjeta As DataTable, ByVal DetNCredito As DataTable, ByVal DetDefinido As DataTable, ByVal canDecimalRecibo As Integer, ByVal Vuelto As Decimal) As Boolean
         cnn = New SqlConnection
@@ -293,6 +293,9 @@ Partial Public Class Raltetix
                                     cmd.Parameters.AddWithValue("@Cuota", DetFactura.Rows(m)("Cuota"))
                                     cmd.ExecuteNonQuery()
                                     cmd.Parameters.Clear()
+                                    ' Lowering Importe in memory lets the next payment method see
+                                    ' only what this instalment still owes.
+                                    DetFactura.Rows(m)("Importe") = DetFactura.Rows(m)("Importe") - ImporteAFuncion
 
 
                                     sql = ""
