@@ -281,9 +281,10 @@ Partial Public Class Raltetix
                             cmd.ExecuteNonQuery()
                             cmd.Parameters.Clear()
 
-                            ' An application date of 01/01/1900 or empty counts as not set.
+                            ' An application date of 01/01/1900 or empty counts as not set and
+                            ' becomes today's date.
                             If DetFactura.Rows(i).Item("fechaaplicacion") = "01/01/1900" Or DetFactura.Rows(i).Item("fechaaplicacion") = "" Then
-                                DetFactura.Rows(i).Item("fechaaplicacion") = "GETDATE()"
+                                DetFactura.Rows(i).Item("fechaaplicacion") = Now.ToString("dd/MM/yyyy")
                             End If
                             sql = ""
                             ' Every row written by one call shares CodAplicacion and points to its
