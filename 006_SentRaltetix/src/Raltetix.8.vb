@@ -189,9 +189,9 @@ UNION
         cnn = ser.Abrir
         sql = " "
         ' The first branch keeps only MODALIDADPAGO = 1 forms whose IMPORTE differs from the
-        ' summed SALDO of the sheet's detail lines on MODALIDADPAGO = 0 purchases. For example,
+        ' summed SALDO of the supplier's detail lines on MODALIDADPAGO = 0 purchases. For example,
         ' lines of 300 and 200 sum to 500, so a 500 form is dropped and a 450 form is kept. That
-        ' sum spans every supplier on the sheet, and a NULL IMPORTE never passes the <> test. The
+        ' sum leaves out other suppliers on the sheet, and a NULL IMPORTE never passes the <> test. The
         ' second branch has aggregates but no GROUP BY, so it always yields exactly one row, even
         ' for an unknown sheet, with IMPORTE 0 and CODPLANILLA 0. Callers have to skip that row.
         ' UNION also merges identical rows across the branches.
@@ -215,7 +215,7 @@ UNION
  WHERE NUMPLANILLA = @numplanilla  AND PLP.CODPROVEEDOR =@codproveedor
  AND PL.CODSUCURSAL = @codsucursal
   AND PLP.IMPORTE <>
- ISNULL(( SELECT  SUM(SALDO) FROM  PLANILLADETALLE PD  WHERE PD.CODPLANILLA=PLP.CODPLANILLA AND (SELECT COUNT(CODCOMPRA) FROM COMPRAS WHERE CODCOMPRA = Pd.CODCOMPRA AND MODALIDADPAGO =0 )>0),0)
+ ISNULL(( SELECT  SUM(SALDO) FROM  PLANILLADETALLE PD  WHERE PD.CODPLANILLA=PLP.CODPLANILLA AND PD.CODPROVEEDOR = PLP.CODPROVEEDOR AND (SELECT COUNT(CODCOMPRA) FROM COMPRAS WHERE CODCOMPRA = Pd.CODCOMPRA AND MODALIDADPAGO =0 )>0),0)
  AND PLP.MODALIDADPAGO = 1
 UNION 
  SELECT MAX(TP.CODTIPOPAGO) AS CODTIPOPAGO, ISNULL(MAX(TP.NUMTIPOPAGO),'') AS NUMTIPOPAGO,   
