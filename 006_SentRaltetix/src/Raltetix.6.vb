@@ -307,6 +307,8 @@ Partial Public Class Raltetix
                         tempCOD_FP = tempCOD_FP.Replace(",", ".")
                         Dim temp_cotizacion1 As String = DetCheque.Rows(I)("cotizacion1")
                         Dim temp_cotizacion2 As String = DetCheque.Rows(I)("cotizacion2")
+                        temp_cotizacion1 = temp_cotizacion1.Replace(".", "")
+                        temp_cotizacion2 = temp_cotizacion2.Replace(".", "")
                         sql = ""
                         sql =
                             "INSERT INTO CHEQUEEMITIDO(CODEMPRESA, NUMEROCHEQUE, CODUSUARIO, CODMONEDA, " & " CODSUCURSAL, CODRALTETIX, PAG_CODMONEDA, " &

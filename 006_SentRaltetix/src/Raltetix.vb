@@ -339,6 +339,8 @@ Partial Public Class Raltetix
                     strImporte = strImporte.Replace(",", ".")
                     strCotiza1 = DetCheque.Rows(i)("cotizacion1")
                     strCotiza2 = DetCheque.Rows(i)("cotizacion2")
+                    strCotiza1 = strCotiza1.Replace(".", "")
+                    strCotiza2 = strCotiza2.Replace(".", "")
                     sql = ""
                     sql = "INSERT INTO CHEQUEEMITIDO(CODEMPRESA, NUMEROCHEQUE, CODUSUARIO, CODMONEDA, " & _
                           " CODSUCURSAL, CODRALTETIX, PAG_CODMONEDA, CODTIPOPAGO, CODBANCO, " & _
