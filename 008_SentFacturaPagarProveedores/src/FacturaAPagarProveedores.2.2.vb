@@ -13,7 +13,7 @@ Partial Public Class FacturaAPagarProveedores
     ''' Stores a supplier invoice and everything attached to it in one transaction: the purchase,
     ''' installments when ModalidadPago is 1, the payment order, expense lines, payment methods
     ''' (cash, cheques, cards, credit notes, withholdings), the IVA detail and an audit entry.
-    ''' Returns the new purchase code, or 0 after an exception.
+    ''' Returns the new purchase code, or 0 when the IVA detail fails or after an exception.
     ''' </summary>
     Public Function insertar(ByVal codcentrocosto As Long,
          ByVal codcompras As Long, ByVal codigo_moneda As Long, ByVal codigo_usuario As Long,
@@ -610,7 +610,7 @@ Partial Public Class FacturaAPagarProveedores
 
             ' The parameters are cleared so that InsertardetalleMIVA gets the same command and
             ' transaction with no leftover parameters. Commit happens only if it returns True; on
-            ' False the named transaction is rolled back.
+            ' False the named transaction is rolled back and 0 is returned.
             cmd.Parameters.Clear()
             If (InsertardetalleMIVA(detalle_tabla_iva, trans, cnn, cmd, "", "", codcompras)) Then
 
@@ -637,7 +637,7 @@ Partial Public Class FacturaAPagarProveedores
                 trans.Commit()
             Else
                 trans.Rollback("ComprobanteCompras")
-
+                Return 0
             End If
 
             Return codcompras
