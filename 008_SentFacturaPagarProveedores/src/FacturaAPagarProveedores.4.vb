@@ -9,7 +9,7 @@ Partial Public Class FacturaAPagarProveedores
     ''' This rewrites a supplier purchase, its payment order, its instalments or expense lines, and
     ''' optionally its payment details, then rebuilds the IVA detail and the audit entry. All of
     ''' this runs in one transaction. It returns False when the order number does not parse, is not
-    ''' found for the company, or any statement throws.
+    ''' found for the company, the IVA detail fails, or any statement throws.
     ''' </summary>
     Function Modificar(ByVal codcentrocosto As Long, ByVal cod_compra As Long, ByVal codigo_moneda As Long, _
                        ByVal codigo_usuario As Long, ByVal codigo_empresa As Long, ByVal codigo_sucursal As Integer, _
@@ -82,6 +82,7 @@ Partial Public Class FacturaAPagarProveedores
         cmd.Parameters.AddWithValue("@P_FECHAPROCESO", ValorSql(fechaProceso))
         cmd.Parameters.AddWithValue("@P_PORCENTAJERET", ValorSql(porcentajeRet))
         cmd.Parameters.AddWithValue("@P_IPMAQUINA", If(IpMaquina, ""))
+        cmd.Parameters.AddWithValue("@P_FECHACOMPRA", fecha_compra)
 
         Dim nroOrdenPago As Long
         ' The order number must parse as a Long; otherwise the function returns False before any
@@ -111,7 +112,7 @@ Partial Public Class FacturaAPagarProveedores
                  " WHERE NROORDEN = " & numOrdenPago & "  AND CODEMPRESA = " & codigo_empresa & " " & vbCrLf & _
                  "UPDATE COMPRAS SET CODMONEDA = " & codigo_moneda & ", CODUSUARIO = " & codigo_usuario & ", CODSUCURSAL = " & codigo_sucursal & ", " & _
                  "CODPROVEEDOR = " & codigo_proveedor & ", CODCOMPROBANTE = " & codigo_comprobante & ", NUMCOMPRA = @NUMCOMPRA, " & _
-                 "FECHACOMPRA = '" & fecha_compra & "', COTIZACION1 = @P_COTIZACION1, COTIZACION2 = @P_COTIZACION2, " & _
+                 "FECHACOMPRA = @P_FECHACOMPRA, COTIZACION1 = @P_COTIZACION1, COTIZACION2 = @P_COTIZACION2, " & _
                  "TOTALEXENTA = @P_TOTALEXENTA, TOTALGRAVADA = @P_TOTALGRAVADA, TOTALIVA = @P_TOTALIVA, " & _
                  "TOTALCOMPRA = @P_TOTALCOMPRA, " & _
                  " MODALIDADPAGO = @P_MODALIDADPAGO, " & _
@@ -133,7 +134,7 @@ Partial Public Class FacturaAPagarProveedores
                  "IF @ESTADOOP = 0 " & vbCrLf & _
                  "BEGIN " & vbCrLf & _
                  "UPDATE ORDENPAGO SET CODSUCURSAL = " & codigo_sucursal & ", CODPROVEEDOR = " & codigo_proveedor & ", " & _
-                 " FECORDEN = '" & fecha_compra & "', " & _
+                 " FECORDEN = @P_FECHACOMPRA, " & _
                  "CODMONEDA = " & codigo_moneda & ", COTIZACION1 = @P_COTIZACION1, COTIZACION2 = @P_COTIZACION2, " & _
                  " IMPORTE = @P_TOTALCOMPRA, " & _
                  "SALDO = 0, " & _
@@ -990,6 +991,8 @@ Partial Public Class FacturaAPagarProveedores
                 MiTrans.Commit()
             Else
                 MiTrans.Rollback("ComprobanteCompras")
+                Modificar = False
+                Exit Function
             End If
 
             Modificar = True
