@@ -54,13 +54,14 @@ Partial Public Class FacturaAPagarProveedores
                 "CODSUCURSAL = " & codigo_sucursal & ", " & _
                 "CODCOMPROBANTE = " & codigo_comprobante & ", " & _
                 "NUMCOMPRA = @NUMCOMPRA, " & _
-                "FECHACOMPRA = '" & fecha_compra & "', " & _
+                "FECHACOMPRA = @FECHACOMPRA, " & _
                 "CODCENTRO = " & codcentrocosto & ", " & _
                 "FECGRA = GETDATE(), CODPLANCUENTADEBE = @CODPLANCUENTADEBE, CODPLANCUENTAHABER = @CODPLANCUENTAHABER, OBSERVACION = @OBSERVACION, NROTIMBRADO = @NROTIMBRADO WHERE CODCOMPRA = " & cod_compra & ""
 
             comando.CommandText = sql
             comando.Parameters.Clear()
             comando.Parameters.AddWithValue("@NUMCOMPRA", If(numero_compra Is Nothing, CObj(DBNull.Value), numero_compra))
+            comando.Parameters.AddWithValue("@FECHACOMPRA", fecha_compra)
             comando.Parameters.AddWithValue("@CODPLANCUENTADEBE", If(debe Is Nothing OrElse debe = "NULL", CObj(DBNull.Value), debe))
             comando.Parameters.AddWithValue("@CODPLANCUENTAHABER", If(haber Is Nothing OrElse haber = "NULL", CObj(DBNull.Value), haber))
             comando.Parameters.AddWithValue("@OBSERVACION", If(observacion Is Nothing, CObj(DBNull.Value), observacion))
