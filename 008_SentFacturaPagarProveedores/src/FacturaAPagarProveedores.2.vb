@@ -125,6 +125,7 @@ Partial Public Class FacturaAPagarProveedores
                 "CAST(@FECHAMOVIMIENTO AS DATETIME) AND CC.NUMCAJA = " & numCaja & _
                 " AND CC.CODEMPRESA = " & codEmpresa & " "
 
+        cmd = New SqlCommand
         cmd.Connection = cnn
         cmd.CommandText = sql
         cmd.Parameters.Clear()
@@ -337,7 +338,7 @@ Partial Public Class FacturaAPagarProveedores
                 " ISNULL(C.CODTIPOGASTODET,0) AS CODTIPOGASTODET, " & _
                 " RTRIM(P.NUMPROVEEDOR) AS NUMPROVEEDOR, (RTRIM(P.APELLIDO)+ ' ' + RTRIM(P.NOMBRE)) AS NOMBREPROVEEDOR, " & _
                 " RTRIM(M.NUMMONEDA) AS NUMMONEDA, RTRIM(M.DESMONEDA) AS DESMONEDA, RTRIM(S.NUMSUCURSAL) AS NUMSUCURSAL, " & _
-                " ISNULL(RTRIM(TG.NUMTIPOGASTODET),'') AS NUMTIPOGASTODET, ISNULL(RTRIM(TG.DESTIPOGASTODET),'') AS NUMTIPOGASTODET, " & _
+                " ISNULL(RTRIM(TG.NUMTIPOGASTODET),'') AS NUMTIPOGASTODET, ISNULL(RTRIM(TG.DESTIPOGASTODET),'') AS DESTIPOGASTODET, " & _
                 " C.NROORDEN AS NUMORDENPAGO, " & _
                 " ISNULL((SELECT OP.IMPORTE FROM ORDENPAGO OP WHERE C.NROORDEN = OP.NROORDEN AND OP.CODEMPRESA = " & _
                 " @CODEMPRESA ),0) AS IMPORTEORDENPAGO, " & _
