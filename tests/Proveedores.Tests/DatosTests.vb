@@ -123,6 +123,79 @@ Public Class FacturaAPagarProveedoresTests
         Assert.Equal(73000D, CDec(fila("TOTALGRAVADAOTRAMONEDA")))
     End Sub
 
+    ''' <summary>A cash purchase of the supplier as Facturas a Pagar saves it (expense type 02, responsable 01); gives back its code.</summary>
+    Private Shared Function Grabar(ByVal proveedor As Integer, ByVal numero As String, ByVal iva As DataTable) As Long
+        Dim compra As Long
+        Dialogos(Sub() compra = New SentFacturaPagarProveedores.FacturaAPagarProveedores().insertarCOPIACONRETENCION(1, 0, 1, 1, 1, 1, proveedor,
+            1, numero, #3/5/2025#, "1", "1", "0", "136364", "13636", "150000", "0", "01", "1", New DataTable, 2, "0", iva, "", "0", "0", "",
+            New DataTable, New DataTable, New DataTable, New DataTable, "05/03/2025", New DataTable, "", "", "", "0", "0", 1, "", 0, False, 0, 0))
+        Return compra
+    End Function
+
+    Private Shared Function Iva(ByVal importe As String) As DataTable
+        Dim dt As New DataTable
+        dt.Columns.Add("Codigo")
+        dt.Columns.Add("Importe")
+        dt.Columns.Add("Impuesto")
+        dt.Rows.Add(3, importe, importe)
+        Return dt
+    End Function
+
+    Private Shared Function Modificar(ByVal datos As SentFacturaPagarProveedores.FacturaAPagarProveedores, ByVal compra As Long,
+                                      ByVal proveedor As Integer, ByVal fecha As Date, ByVal iva As DataTable) As Boolean
+        Dim orden As String = CStr(Valor("SELECT NROORDEN FROM COMPRAS WHERE CODCOMPRA = @p0", compra))
+        Dim modificado As Boolean
+        Dialogos(Sub() modificado = datos.ModificarCONRETENCION(1, compra, 1, 1, 1, 1, proveedor, 1, "001-001-" & proveedor, fecha, "1", "1", "0",
+            "136364", "13636", "150000", "0", "01", New DataTable, 2, "0", iva, "", "0", "0", New DataTable, New DataTable, New DataTable,
+            New DataTable, 0, orden, "05/03/2025", New DataTable, 0, False, 0, "", 0))
+        Return modificado
+    End Function
+
+    <Fact>
+    Public Sub Un_IVA_que_no_se_graba_deshace_insertar_y_Modificar_y_no_se_da_por_grabado()
+        Dim proveedor As Integer = NuevoProveedor(1880)
+        Assert.Equal(0L, Grabar(proveedor, "001-001-1880", Iva("")))
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM COMPRAS WHERE CODPROVEEDOR = @p0", proveedor)))
+
+        Dim compra As Long = Grabar(proveedor, "001-001-1880", Iva("13.636"))
+        Assert.NotEqual(0L, compra)
+        Assert.False(Modificar(New SentFacturaPagarProveedores.FacturaAPagarProveedores, compra, proveedor, #3/5/2025#, Iva("")))
+        Assert.Equal(13636D, CDec(Valor("SELECT IMPORTE FROM MAGICIVA WHERE CODCOMPRA = @p0", compra)))
+    End Sub
+
+    <Fact>
+    Public Sub DsRecorrerDatosCompra_y_DsRecorrerDescripcion_dan_la_descripcion_del_tipo_de_gasto()
+        Dim compra As Long = Grabar(NuevoProveedor(1881), "001-001-1881", Iva("13.636"))
+        Dim datos As New SentFacturaPagarProveedores.FacturaAPagarProveedores
+        Dim fila As DataRow = datos.DsRecorrerDatosCompra(compra, 1).Rows(0)
+        Assert.Equal({"02", "GASTOS GENERALES"}, {fila("NUMTIPOGASTODET").ToString, fila("DESTIPOGASTODET").ToString})
+        fila = datos.DsRecorrerDescripcion(compra, 1).Tables(0).Rows(0)
+        Assert.Equal({"02", "GASTOS GENERALES"}, {fila("NUMTIPOGASTODET").ToString, fila("DESTIPOGASTODET").ToString})
+    End Sub
+
+    <Fact>
+    Public Sub Modificar_graba_la_fecha_de_compra_con_otro_formato_regional()
+        Dim proveedor As Integer = NuevoProveedor(1882)
+        Dim compra As Long = Grabar(proveedor, "001-001-1882", Iva("13.636"))
+        Dim datos As New SentFacturaPagarProveedores.FacturaAPagarProveedores
+        Thread.CurrentThread.CurrentCulture = New CultureInfo("en-US")
+
+        Assert.True(Modificar(datos, compra, proveedor, #3/15/2025#, Iva("13636")))
+        Assert.Equal({"15/03/2025", "15/03/2025"}, {CStr(Valor("SELECT CONVERT(VARCHAR(10), FECHACOMPRA, 103) FROM COMPRAS WHERE CODCOMPRA = @p0", compra)),
+                                                   CStr(Valor("SELECT CONVERT(VARCHAR(10), FECORDEN, 103) FROM ORDENPAGO WHERE CODCOMPRA = @p0", compra))})
+        Assert.True(datos.ModificarTipoGasto(1, compra, 1, 1, 1, 1, proveedor, 1, "001-001-1882", #3/4/2025#, "1", "1", "0", "136364", "13636",
+            "150000", "0", "01", New DataTable, 2, "0", New DataTable, "", "0", "0", "", New DataTable, "0", New DataTable, New DataTable,
+            New DataTable, New DataTable, 0, "", "05/03/2025", ""))
+        Assert.Equal("04/03/2025", CStr(Valor("SELECT CONVERT(VARCHAR(10), FECHACOMPRA, 103) FROM COMPRAS WHERE CODCOMPRA = @p0", compra)))
+    End Sub
+
+    <Fact>
+    Public Sub ExisteCierre_en_una_instancia_nueva_busca_el_cierre_de_la_caja()
+        Valor("INSERT INTO CAJACIERRE (CODEMPRESA, FECCIERRE, NUMCAJA, NUMCIERRE) VALUES (1, '07/03/2025', 883, 1)")
+        Assert.True(New SentFacturaPagarProveedores.FacturaAPagarProveedores().ExisteCierre(883, 1, "07/03/2025", 2))
+        Assert.False(New SentFacturaPagarProveedores.FacturaAPagarProveedores().ExisteCierre(883, 1, "08/03/2025", 2))
+    End Sub
+
 End Class
 
 <Collection("BaseDeDatos")>
