@@ -164,9 +164,7 @@ Partial Public Class MDIProveedores
     Private Sub ResumenPorTipoDeGastoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResumenPorTipoDeGastoToolStripMenuItem.Click
         Dim Salir As New RangoFacturasTipoGasto
 
-        ' Both access and permissions are looked up under this module code, so a user's rights for
-        ' it apply to this form.
-        Principal.ModuloCodigo = "Resumen de Facturas por Fecha"
+        Principal.ModuloCodigo = "Resumen de Facturas por Tipo de Gasto"
         If sentfuncion.Entrar_OpciondeMenu(Principal.UsuCodigo, ModuloCodigo, Principal.EmpCodigo, Principal.NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
         Else

@@ -82,4 +82,20 @@ Public Class MenuTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub El_resumen_por_tipo_de_gasto_sigue_los_derechos_de_su_modulo_y_no_los_del_resumen_por_fecha()
+        UsuCodigo = 2
+        Using mdi As New MDIProveedores
+            mdi.Show()
+            ConModulo("Resumen de Facturas por Fecha", 1, 1, Sub()
+                                                                 Assert.Equal({"Acceso Denegado"}, Dialogos(Sub() Clic(mdi.ResumenPorTipoDeGastoToolStripMenuItem)))
+                                                                 Assert.Empty(mdi.MdiChildren)
+                                                             End Sub)
+            ConModulo("Resumen de Facturas por Tipo de Gasto", 1, 1, Sub()
+                                                                         Assert.Empty(Dialogos(Sub() Clic(mdi.ResumenPorTipoDeGastoToolStripMenuItem)))
+                                                                         Assert.True(mdi.MdiChildren.OfType(Of RangoFacturasTipoGasto)().Single().cmdMostrar.Enabled)
+                                                                     End Sub)
+        End Using
+    End Sub
+
 End Class
