@@ -255,9 +255,9 @@ Partial Public Class ActivoFijo
         End If
 
         ' The slash is appended before the typed character is inserted, so typing 1 2 3 4 5 6
-        ' gives 12/34/56. Any key but backspace triggers it at length 2 or 5, including Enter and
-        ' rejected keys.
-        If key <> 8 And (TextBox24.Text.Length = 2 Or TextBox24.Text.Length = 5) Then
+        ' gives 12/34/56. Backspace, a typed slash, Enter and rejected keys add none at length
+        ' 2 or 5.
+        If key <> 8 And key <> 47 And key <> 13 And key <> 0 And (TextBox24.Text.Length = 2 Or TextBox24.Text.Length = 5) Then
             TextBox24.AppendText("/")
         End If
         ' Enter passes the date on to TextBox20; the slash step above has already run by this

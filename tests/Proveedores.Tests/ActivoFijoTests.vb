@@ -73,4 +73,15 @@ Public Class ActivoFijoTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub La_fecha_de_inventario_tecleada_con_sus_barras_o_cerrada_con_Enter_no_duplica_la_barra()
+        Using frm As New ActivoFijo
+            frm.Show()
+            TeclearCaracteres(frm.TextBox24, "20/01/2025")
+            Assert.Equal("20/01/2025", frm.TextBox24.Text)
+            Intro(frm.TextBox24, "20/01")
+            Assert.Equal("20/01", frm.TextBox24.Text)
+        End Using
+    End Sub
+
 End Class
