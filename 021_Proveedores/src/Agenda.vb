@@ -726,8 +726,9 @@ Public Class Agenda
         If (e.CloseReason = CloseReason.UserClosing And aceptado = False) Then
             If MessageBox.Show("¿Desea guardar los cambios?", "", MessageBoxButtons.YesNo) = DialogResult.Yes Then
                 ' The accept path runs with no sender or event args; cmdretencion_Click does not
-                ' read them. e.Cancel is left unset here whatever that path decides.
+                ' read them. When it refuses (aceptado stays False) the close is cancelled.
                 cmdretencion_Click(Nothing, Nothing)
+                e.Cancel = Not aceptado
             End If
         End If
 

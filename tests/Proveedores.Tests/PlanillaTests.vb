@@ -327,6 +327,28 @@ Public Class PlanillaTests
         Assert.Equal(55000D, CDec(Valor("SELECT IMPORTE FROM PLANILLAFORMAPAGO WHERE CODPLANILLA = " & codigo & " AND CODTIPOPAGO = 1 AND NUMCAJA = 1 AND CODTIPOEGRESO = 1")))
     End Sub
 
+    <Fact>
+    Public Sub Cerrar_Agenda_pidiendo_guardar_sin_concepto_la_deja_abierta()
+        Dim proveedor As Integer
+        Dim compra As Long = Proveedor_con_factura(proveedor, "55.000", "55.000")
+        Planilla_tecleada(CStr(proveedor), compra, 1)
+        Using pantalla As New PlanillaFormaPagoFinal
+            Sin(Dialogos(Sub()
+                             pantalla.Show()
+                             Clic(pantalla.cmdUltimo)
+                             Clic(pantalla.cmdModificar)
+                         End Sub))
+            ' The user closes it and answers Yes to save: with no concept it stays open, saying so.
+            EnModal(Of Agenda)(Sub() Enlace(pantalla.LinkLabel1),
+                               Sub(agenda)
+                                   agenda.Close()
+                                   Assert.True(agenda.Visible)
+                                   Assert.Equal("Ingrese un Concepto", agenda.WinPopup1.WinPopupMensaje)
+                                   Elegir(agenda.txtConcepto, "01")
+                               End Sub, DialogResult.Yes)
+        End Using
+    End Sub
+
     ''' <summary>A sheet typed on Carga de Planilla with the purchase's first instalments of the supplier; returns its code.</summary>
     Private Function Planilla_tecleada(ByVal proveedor As String, ByVal compra As Long, ByVal cuotas As Integer) As Long
         Using planilla As New Planilla
