@@ -353,7 +353,8 @@ Public Class AnularRetencion
 
     ''' <summary>
     ''' The helper needs a label, but the voucher description is not shown. This throwaway one
-    ''' receives it. The "ESTADO = 0" filter accepts only vouchers not yet voided.
+    ''' receives it. The filter accepts only vouchers not yet voided (ESTADO = 0) of the type
+    ''' entered in TextBox3.
     ''' </summary>
     Private Sub TextBox4_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox4.Validated
         Dim descripcion As New Label
@@ -361,7 +362,7 @@ Public Class AnularRetencion
 
         popup = Nothing
 
-        Mensaje(sentFuncion.validacion_codigo_tabla_dependiente(Me.cmdAnular, Me.TextBox4, descripcion, "CODRETEN", "PAGORETENCION", "NUMRETEN", "ESTADO = 0 AND NUMRETEN", EmpCodigo), popup)
+        Mensaje(sentFuncion.validacion_codigo_tabla_dependiente(Me.cmdAnular, Me.TextBox4, descripcion, "CODRETEN", "PAGORETENCION", "NUMRETEN", "ESTADO = 0 AND CODCOMPROBANTE = " & Val(TextBox3.Tag) & " AND NUMRETEN", EmpCodigo), popup)
         ' An empty number resets the whole form, including the voucher type.
         If TextBox4.Text <> "" Then
             codSucursal = sentFuncion.Validar_Tabla("CODSUCURSAL", "PAGORETENCION", "CODRETEN", Val(TextBox4.Tag), EmpCodigo)

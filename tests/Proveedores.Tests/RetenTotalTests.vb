@@ -124,6 +124,25 @@ Public Class RetenTotalTests
     End Sub
 
     <Fact>
+    Public Sub Anular_Retencion_busca_el_numero_en_el_tipo_elegido()
+        Ejecutar("INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, CODEMPRESA, NUMTIPOCOMPRO, DESCOMPROBANTE, PAGOS, NCREDITO, COMPRAS) VALUES (964, 1, 'RTS', 'RETENCION SUCURSAL', 0, 0, 0)")
+        ' Two open vouchers numbered 19303: one of type RET (30.000), a later one of the other type (45.000).
+        Ejecutar("INSERT INTO PAGORETENCION (CODRETEN, CODEMPRESA, CODSUCURSAL, CODUSUARIO, CODCOMPROBANTE, CODPROVEEDOR, CODMONEDA, COTIZACION1, COTIZACION2, " &
+                 "NUMRETEN, FECHA, ESTADO, IMPORTE, MONTOIVA, MONTORENTA) VALUES (7303, 1, 1, 1, 3, 930, 1, 1, 1, '19303', '20250301', 0, 30000, 30000, 0)")
+        Ejecutar("INSERT INTO PAGORETENCION (CODRETEN, CODEMPRESA, CODSUCURSAL, CODUSUARIO, CODCOMPROBANTE, CODPROVEEDOR, CODMONEDA, COTIZACION1, COTIZACION2, " &
+                 "NUMRETEN, FECHA, ESTADO, IMPORTE, MONTOIVA, MONTORENTA) VALUES (7313, 1, 1, 1, 964, 930, 1, 1, 1, '19303', '20250301', 0, 45000, 45000, 0)")
+        Using frm As New AnularRetencion
+            Dialogos(Sub() frm.Show())
+            Dialogos(Sub()
+                         Escribir(frm.TextBox3, "RET")
+                         Escribir(frm.TextBox4, "19303")
+                     End Sub)
+            Assert.Equal(7303L, CLng(frm.TextBox4.Tag))
+            Assert.Equal("30.000", frm.TxtMoneda4.Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Proveedores_IRP_carga_muestra_y_genera_el_archivo()
         Ejecutar("INSERT INTO PROVEEDOR (CODPROVEEDOR, CODEMPRESA, CODUSUARIO, NUMPROVEEDOR, NOMBRE, APELLIDO, RUC, IRP) VALUES (931, 1, 1, 'RT931', 'LUIS', 'PAEZ', '3456789-1', 1)")
         Ejecutar("INSERT INTO COMPRAS (CODCOMPRA, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODCOMPROBANTE, CODMONEDA, COTIZACION1, COTIZACION2, NUMCOMPRA, " &
