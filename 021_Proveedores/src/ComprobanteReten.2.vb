@@ -429,7 +429,8 @@ Partial Public Class ComprobanteReten
             drr = sentRetencion.DsObtenerCodNotaCredito(TextBox7.Tag, EmpCodigo)
 
             Try
-                While drr.Read
+                ' A purchase already withheld or not found is refused below: its credit notes add no row.
+                While CodRetencion = 0 AndAlso Val(TextBox7.Tag) <> 0 AndAlso drr.Read
                     CodNotaCredito = drr("CODIGO")
 
                     MakeDatasetPagoRetenNc()

@@ -273,4 +273,39 @@ Public Class RetenTotalTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Comprobante_de_retencion_no_graba_las_notas_de_credito_de_una_compra_ya_retenida()
+        Compra(7306)
+        Compra(7307)
+        Ejecutar("INSERT INTO PAGORETENCION (CODRETEN, CODEMPRESA, CODSUCURSAL, CODUSUARIO, CODCOMPROBANTE, CODPROVEEDOR, CODMONEDA, COTIZACION1, COTIZACION2, " &
+                 "NUMRETEN, FECHA, ESTADO, IMPORTE, MONTOIVA, MONTORENTA) VALUES (7316, 1, 1, 1, 3, 930, 1, 1, 1, '19306', '20250301', 0, 30000, 30000, 0)")
+        Ejecutar("INSERT INTO PAGORETENFACTURA (CODRETEN, CODTIPORETEN, CODCOMPRA, IMPMONEDACOMPRA, CODMONEDA, COTIZACION1, COTIZACION2) VALUES (7316, 1, 7306, 30000, 1, 1, 1)")
+        Ejecutar("INSERT INTO PAGONOTACREDITO (CODNCREDITO, CODEMPRESA, CODCOMPRA, CODPROVEEDOR, CODCOMPROBANTE, NUMCOMPROBANTE, TOTALCOMPROBANTE, ESTADO) VALUES (7306, 1, 7306, 930, 2, 7306, 10000, 0)")
+        Using frm As New ComprobanteReten
+            Dialogos(Sub() frm.Show())
+            Dialogos(Sub() Pantallas.Clic(frm.cmdNuevo))
+            Dialogos(Sub()
+                         Escribir(frm.TextBox17, "RET")
+                         Escribir(frm.TextBox5, "9999306")
+                         Escribir(frm.TextBox11, "01/03/2025")
+                         Escribir(frm.TextBox10, "RT930")
+                         frm.FlatCheckBox2.Checked = True
+                         Foco(frm.TxtMoneda10)
+                         Escribir(frm.TextBox6, "FAC")
+                         Escribir(frm.TextBox7, "001-001-0007306")
+                     End Sub)
+            Assert.Equal("Compra retenida en el comprobante Nº 19306 ", frm.WinPopup1.WinPopupMensaje)
+            Dialogos(Sub()
+                         Escribir(frm.TextBox6, "FAC")
+                         frm.TxtMoneda11.Text = "30.000"
+                         Escribir(frm.TextBox7, "001-001-0007307")
+                     End Sub)
+            Assert.Empty(Dialogos(Sub() Pantallas.Clic(frm.cmdGrabar)))
+            Assert.Equal("Registro guardado correctamente", frm.WinPopup1.WinPopupMensaje)
+        End Using
+        Dim codigo As Long = CLng(Filas("SELECT CODRETEN FROM PAGORETENCION WHERE NUMRETEN = '9999306'")(0)(0))
+        Assert.Equal("1 7307 30000", Lineas(codigo))
+        Assert.Empty(Filas("SELECT * FROM PAGORETENNC WHERE CODRETEN = " & codigo))
+    End Sub
+
 End Class
