@@ -531,7 +531,7 @@ Public Class OrdenPago_II
         & "        O.IMPORTE " & vbCrLf _
         & "   END " & vbCrLf _
         & "FROM ORDENPAGO O " & vbCrLf _
-        & "LEFT OUTER JOIN ORDENPAGODETALLE OD ON O.NROORDEN = OD.NROORDEN " & vbCrLf _
+        & "LEFT OUTER JOIN ORDENPAGODETALLE OD ON O.NROORDEN = OD.NROORDEN AND OD.CODCOMPRA IN (SELECT CODCOMPRA FROM COMPRAS WHERE CODEMPRESA = O.CODEMPRESA) " & vbCrLf _
         & "LEFT OUTER JOIN COMPRAS C1 ON OD.CODCOMPRA = C1.CODCOMPRA " & vbCrLf _
         & "LEFT OUTER JOIN COMPRAS C ON O.CODCOMPRA = C.CODCOMPRA " & vbCrLf _
         & "LEFT OUTER JOIN PROVEEDOR P ON O.CODPROVEEDOR = P.CODPROVEEDOR " & vbCrLf _
@@ -576,7 +576,7 @@ Public Class OrdenPago_II
         & " ,ISNULL(OD.IMPORTE,O.IMPORTE) AS TOTALCOMPRAIMPORTE, " & vbCrLf _
         & " ISNULL(F.NUMEROCUOTA,0) AS CUOTA " & vbCrLf _
         & " FROM ORDENPAGO O " & vbCrLf _
-        & " LEFT OUTER JOIN ORDENPAGODETALLE OD ON O.NROORDEN = OD.NROORDEN " & vbCrLf _
+        & " LEFT OUTER JOIN ORDENPAGODETALLE OD ON O.NROORDEN = OD.NROORDEN AND OD.CODCOMPRA IN (SELECT CODCOMPRA FROM COMPRAS WHERE CODEMPRESA = O.CODEMPRESA) " & vbCrLf _
         & " LEFT OUTER JOIN COMPRAS C ON OD.CODCOMPRA = C.CODCOMPRA " & vbCrLf _
         & " LEFT OUTER JOIN COMPRAS C1 ON O.CODCOMPRA = C1.CODCOMPRA " & vbCrLf _
         & " INNER JOIN PROVEEDOR P ON O.CODPROVEEDOR = P.CODPROVEEDOR " & vbCrLf _
@@ -640,12 +640,12 @@ Public Class OrdenPago_II
             ' leaves the order with no lines.
             sql = ""
             sql = " UPDATE COMPRAS SET NROORDEN =  NULL " & vbCrLf _
-            & "WHERE NROORDEN =  " & NroOrden & "  " & vbCrLf
+            & "WHERE NROORDEN =  " & NroOrden & " AND CODEMPRESA = " & Codigo_Empresa & "  " & vbCrLf
             cmd.CommandText = sql
             cmd.ExecuteNonQuery()
             sql = ""
             sql = " DELETE FROM ORDENPAGODETALLE " & vbCrLf _
-            & " WHERE NROORDEN =  " & NroOrden & "  " & vbCrLf
+            & " WHERE NROORDEN =  " & NroOrden & " AND CODCOMPRA IN (SELECT CODCOMPRA FROM COMPRAS WHERE CODEMPRESA = " & Codigo_Empresa & ")  " & vbCrLf
             cmd.CommandText = sql
             cmd.ExecuteNonQuery()
 
@@ -723,7 +723,7 @@ Public Class OrdenPago_II
             ' Detail lines go first so that no ORDENPAGODETALLE row is left pointing at a header
             ' that has already been deleted.
             sql = ""
-            sql = "DELETE FROM ORDENPAGODETALLE WHERE NROORDEN = " & valor_de_la_clave_primaria & " "
+            sql = "DELETE FROM ORDENPAGODETALLE WHERE NROORDEN = " & valor_de_la_clave_primaria & " AND CODCOMPRA IN (SELECT CODCOMPRA FROM COMPRAS WHERE CODEMPRESA = " & codigo_empresa & ") "
             cmd.CommandText = sql
             cmd.ExecuteNonQuery()
 
