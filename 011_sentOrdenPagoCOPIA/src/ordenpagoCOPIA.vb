@@ -475,7 +475,7 @@ Public Class ordenpagoCOPIA
               "        O.IMPORTE " & vbCrLf & _
               "   END " & vbCrLf & _
               "FROM ORDENPAGO O " & vbCrLf & _
-              "LEFT OUTER JOIN ORDENPAGODETALLE OD ON O.NROORDEN = OD.NROORDEN " & vbCrLf & _
+              "LEFT OUTER JOIN ORDENPAGODETALLE OD ON O.NROORDEN = OD.NROORDEN AND OD.CODCOMPRA IN (SELECT CODCOMPRA FROM COMPRAS WHERE CODEMPRESA = O.CODEMPRESA) " & vbCrLf & _
               "LEFT OUTER JOIN COMPRAS C1 ON OD.CODCOMPRA = C1.CODCOMPRA " & vbCrLf & _
               "LEFT OUTER JOIN COMPRAS C ON O.CODCOMPRA = C.CODCOMPRA " & vbCrLf & _
               "LEFT OUTER JOIN PROVEEDOR P ON O.CODPROVEEDOR = P.CODPROVEEDOR " & vbCrLf & _
@@ -527,7 +527,7 @@ Public Class ordenpagoCOPIA
               " ,ISNULL(OD.IMPORTE,O.IMPORTE) AS TOTALCOMPRAIMPORTE, " & vbCrLf & _
               " ISNULL(F.NUMEROCUOTA,0) AS CUOTA " & vbCrLf & _
               " FROM ORDENPAGO O " & vbCrLf & _
-              " LEFT OUTER JOIN ORDENPAGODETALLE OD ON O.NROORDEN = OD.NROORDEN " & vbCrLf & _
+              " LEFT OUTER JOIN ORDENPAGODETALLE OD ON O.NROORDEN = OD.NROORDEN AND OD.CODCOMPRA IN (SELECT CODCOMPRA FROM COMPRAS WHERE CODEMPRESA = O.CODEMPRESA) " & vbCrLf & _
               " LEFT OUTER JOIN COMPRAS C ON OD.CODCOMPRA = C.CODCOMPRA " & vbCrLf & _
               " LEFT OUTER JOIN COMPRAS C1 ON O.CODCOMPRA = C1.CODCOMPRA " & vbCrLf & _
               " INNER JOIN PROVEEDOR P ON O.CODPROVEEDOR = P.CODPROVEEDOR " & vbCrLf & _
@@ -644,13 +644,13 @@ Public Class ordenpagoCOPIA
             ' The detail set is rebuilt from dtDetalle. Every purchase linked to this order is
             ' unlinked and every detail line deleted before the rows are inserted again. An
             ' empty dtDetalle leaves the order with no lines and no linked purchases.
-            sql = " UPDATE COMPRAS SET NROORDEN =  NULL " & vbCrLf & "WHERE NROORDEN =  " & NroOrden & "  " & vbCrLf
+            sql = " UPDATE COMPRAS SET NROORDEN =  NULL " & vbCrLf & "WHERE NROORDEN =  " & NroOrden & " AND CODEMPRESA = " & Codigo_Empresa & "  " & vbCrLf
 
             cmd.CommandText = sql
             cmd.ExecuteNonQuery()
 
             sql = ""
-            sql = " DELETE FROM ORDENPAGODETALLE " & vbCrLf & " WHERE NROORDEN =  " & NroOrden & "  " & vbCrLf
+            sql = " DELETE FROM ORDENPAGODETALLE " & vbCrLf & " WHERE NROORDEN =  " & NroOrden & " AND CODCOMPRA IN (SELECT CODCOMPRA FROM COMPRAS WHERE CODEMPRESA = " & Codigo_Empresa & ")  " & vbCrLf
             cmd.CommandText = sql
             cmd.ExecuteNonQuery()
 
@@ -746,7 +746,7 @@ Public Class ordenpagoCOPIA
             ' Unlike Eliminar, this removes all detail lines and then the header, and does not
             ' touch COMPRAS, so purchases linked to the order keep its NROORDEN. Both
             ' statements share one transaction.
-            sql = "DELETE FROM ORDENPAGODETALLE WHERE NROORDEN = " & valor_de_la_clave_primaria & " "
+            sql = "DELETE FROM ORDENPAGODETALLE WHERE NROORDEN = " & valor_de_la_clave_primaria & " AND CODCOMPRA IN (SELECT CODCOMPRA FROM COMPRAS WHERE CODEMPRESA = " & codigo_empresa & ") "
 
             cmd.CommandText = sql
             cmd.ExecuteNonQuery()
