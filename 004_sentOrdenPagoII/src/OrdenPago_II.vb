@@ -554,7 +554,7 @@ Public Class OrdenPago_II
                 "        O.IMPORTE " & vbCrLf & _
                 "   END " & vbCrLf & _
                 "FROM ORDENPAGO O " & vbCrLf & _
-                "LEFT OUTER JOIN ORDENPAGODETALLE OD ON O.NROORDEN = OD.NROORDEN " & vbCrLf & _
+                "LEFT OUTER JOIN ORDENPAGODETALLE OD ON O.NROORDEN = OD.NROORDEN AND OD.CODCOMPRA IN (SELECT CODCOMPRA FROM COMPRAS WHERE CODEMPRESA = O.CODEMPRESA) " & vbCrLf & _
                 "LEFT OUTER JOIN COMPRAS C1 ON OD.CODCOMPRA = C1.CODCOMPRA " & vbCrLf & _
                 "LEFT OUTER JOIN COMPRAS C ON O.CODCOMPRA = C.CODCOMPRA " & vbCrLf & _
                 "LEFT OUTER JOIN PROVEEDOR P ON O.CODPROVEEDOR = P.CODPROVEEDOR " & vbCrLf & _
@@ -596,7 +596,7 @@ Public Class OrdenPago_II
               " isnull(OD.IMPORTE, O.IMPORTE) as TOTALCOMPRAIMPORTE, " & vbCrLf & _
               " isnull(F.NUMEROCUOTA, 0) as CUOTA " & vbCrLf & _
               " from ORDENPAGO O " & vbCrLf & _
-              " left outer join ORDENPAGODETALLE OD on O.NROORDEN = OD.NROORDEN " & vbCrLf & _
+              " left outer join ORDENPAGODETALLE OD on O.NROORDEN = OD.NROORDEN and OD.CODCOMPRA in (select CODCOMPRA from COMPRAS where CODEMPRESA = O.CODEMPRESA) " & vbCrLf & _
               " left outer join COMPRAS C on OD.CODCOMPRA = C.CODCOMPRA " & vbCrLf & _
               " left outer join COMPRAS C1 on O.CODCOMPRA = C1.CODCOMPRA " & vbCrLf & _
               " inner join PROVEEDOR P on O.CODPROVEEDOR = P.CODPROVEEDOR " & vbCrLf & _
@@ -655,12 +655,12 @@ Public Class OrdenPago_II
 
 
             sql = ""
-            sql = " update COMPRAS set NROORDEN = NULL where NROORDEN =  " & NroOrden & vbCrLf
+            sql = " update COMPRAS set NROORDEN = NULL where NROORDEN =  " & NroOrden & " and CODEMPRESA = " & Codigo_Empresa & vbCrLf
             cmd.CommandText = sql
             cmd.ExecuteNonQuery()
 
             sql = ""
-            sql = " delete from ORDENPAGODETALLE where NROORDEN =  " & NroOrden & vbCrLf
+            sql = " delete from ORDENPAGODETALLE where NROORDEN =  " & NroOrden & " and CODCOMPRA in (select CODCOMPRA from COMPRAS where CODEMPRESA = " & Codigo_Empresa & ")" & vbCrLf
             cmd.CommandText = sql
             cmd.ExecuteNonQuery()
 
@@ -758,7 +758,7 @@ Public Class OrdenPago_II
         Try
 
             sql = ""
-            sql = "DELETE FROM ORDENPAGODETALLE WHERE NROORDEN = " & valor_de_la_clave_primaria & " "
+            sql = "DELETE FROM ORDENPAGODETALLE WHERE NROORDEN = " & valor_de_la_clave_primaria & " AND CODCOMPRA IN (SELECT CODCOMPRA FROM COMPRAS WHERE CODEMPRESA = " & codigo_empresa & ") "
             cmd.CommandText = sql
             cmd.ExecuteNonQuery()
 

@@ -160,6 +160,79 @@ Public Class OrdenPagoTests
         End Using
     End Sub
 
+    ''' <summary>Company 2, which numbers its orders on its own, with an order of the same number and its purchase on it.</summary>
+    Private Sub Orden_de_otra_empresa(ByVal numero As Long, ByVal compra As Integer)
+        If Consultar("SELECT CODEMPRESA FROM EMPRESA WHERE CODEMPRESA = 2").Rows.Count = 0 Then
+            Ejecutar("INSERT INTO EMPRESA (CODEMPRESA, NOMCONTRIBUYENTE, NOMFANTASIA) VALUES (2, 'OTRA EMPRESA S.A.', 'OTRA EMPRESA')")
+        End If
+        Ejecutar("INSERT INTO COMPRAS (CODCOMPRA, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODCOMPROBANTE, CODMONEDA, NUMCOMPRA, FECHACOMPRA, COTIZACION1, COTIZACION2, MODALIDADPAGO, TOTALCOMPRA, NROORDEN) " &
+                 "VALUES (" & compra & ", 2, 1, 1, 1, 1, '002-001-000" & compra & "', '10/03/2025', 1, 1, 0, 70000, " & numero & ")",
+                 "INSERT INTO ORDENPAGO (NROORDEN, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODMONEDA, FECORDEN, CONCEPTO, IMPORTE, COTIZACION1, COTIZACION2, ESTADO) " &
+                 "VALUES (" & numero & ", 2, 1, 1, 1, '10/03/2025', 'OTRA EMPRESA', 70000, 1, 1, 1)",
+                 "INSERT INTO ORDENPAGODETALLE (NROORDEN, CODCOMPRA, IMPORTE, SALDO, NROCUOTA) VALUES (" & numero & ", " & compra & ", 70000, 0, 0)")
+    End Sub
+
+    ''' <summary>Takes company 2's orders and the purchases away again, so that no later order meets their numbers.</summary>
+    Private Sub Quitar_otra_empresa(ByVal ParamArray compras() As Integer)
+        Dim lista As String = String.Join(", ", compras)
+        Ejecutar("DELETE FROM ORDENPAGODETALLE WHERE CODCOMPRA IN (" & lista & ")", "DELETE FROM COMPRAS WHERE CODCOMPRA IN (" & lista & ")", "DELETE FROM ORDENPAGO WHERE CODEMPRESA = 2")
+    End Sub
+
+    <Fact>
+    Public Sub Modificar_una_orden_deja_la_del_mismo_numero_de_otra_empresa()
+        Compra(9881, 1, 100000)
+        Using f As New OrdenPago
+            f.Show()
+            Dim numero = NuevaOrden(f, "1", "EMPRESA 1", 9881)
+            Orden_de_otra_empresa(numero, 9882)
+            Try
+                Dialogos(Sub() Clic(f.cmdUltimo))
+                Assert.Equal(1, CType(f.dgCompras.DataSource, DataTable).Rows.Count)
+                Assert.Empty(Dialogos(Sub() Clic(f.cmdModificar)))
+                Assert.Equal("Registro Modificado", Dialogos(Sub() Clic(f.cmdGrabar)).First())
+
+                Assert.Equal({"9881=100000,00", "9882=70000,00"}, Detalle(numero))
+                Assert.Equal(numero, CLng(Consultar("SELECT NROORDEN FROM COMPRAS WHERE CODCOMPRA = 9882").Rows(0)(0)))
+            Finally
+                Quitar_otra_empresa(9882)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Las_versiones_de_la_clase_de_ordenes_dejan_la_del_mismo_numero_de_otra_empresa()
+        Dim versiones As Object() = {New OrdenPago_II.OrdenPago_II, New sentOrdenPago_II.OrdenPago_II, New sentOrdenPagoCOPIA.ordenpagoCOPIA}
+        For i As Integer = 0 To versiones.Length - 1
+            Dim datos As Object = versiones(i)
+            Dim propia As Integer = 9883 + 2 * i, otra As Integer = propia + 1
+            Compra(propia, 1, 100000)
+            Dim numero = Orden(1, "10/03/2025", 100000)
+            Ejecutar("INSERT INTO ORDENPAGODETALLE (NROORDEN, CODCOMPRA, IMPORTE, SALDO, NROCUOTA) VALUES (" & numero & ", " & propia & ", 100000, 0, 0)",
+                     "UPDATE COMPRAS SET NROORDEN = " & numero & " WHERE CODCOMPRA = " & propia)
+            Orden_de_otra_empresa(numero, otra)
+            Try
+                For Each lectura As String In {"BUSCARDETALLEORDENPAGO", If(i = 1, "BUSCARDETALLEORDENPAGO_ANTERIOR", "BUSCARDETALLEORDENPAGOTAKA")}
+                    Dim filas As DataTable = Nothing
+                    Assert.Empty(Dialogos(Sub() filas = CallByName(datos, lectura, CallType.Method, 1L, numero)))
+                    Assert.Equal({propia}, filas.Rows.Cast(Of DataRow)().Select(Function(r) CInt(r("CODCOMPRA"))))
+                Next
+                Dim lineas As New DataTable
+                lineas.Columns.Add("CODCOMPRA", GetType(Integer))
+                lineas.Columns.Add("TOTALMONEDACOMPRA")
+                lineas.Columns.Add("DIFERENCIA")
+                lineas.Columns.Add("CUOTA", GetType(Integer))
+                lineas.Rows.Add(propia, "100.000", "0", 0)
+
+                Assert.True(datos.ModificarCOPIA(numero, 1L, 1L, 1L, 1L, 1L, "1", "1", "10/03/2025", "100000", "", "EMPRESA 1", lineas, "10/03/2025"))
+                Assert.Equal(numero, CLng(Consultar("SELECT NROORDEN FROM COMPRAS WHERE CODCOMPRA = " & otra).Rows(0)(0)))
+                Assert.True(datos.EliminarCOPIA(numero, 1L, 1L, "10/03/2025", 1L, "1", "1", "100000", "EMPRESA 1", 1L, 1L))
+                Assert.Equal({otra & "=70000,00"}, Detalle(numero))
+            Finally
+                Quitar_otra_empresa(propia, otra)
+            End Try
+        Next
+    End Sub
+
     <Fact>
     Public Sub Una_orden_sin_moneda_no_se_graba_y_una_de_compras_no_se_modifica_ni_elimina()
         ' An order the purchase screen made (ESTADO 0).
