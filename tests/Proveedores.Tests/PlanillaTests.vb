@@ -287,6 +287,8 @@ Public Class PlanillaTests
                              Assert.Equal("Registro guardado correctamente", menu.WinPopup1.WinPopupMensaje)
                          End Sub))
             Dim codigo As Long = CLng(menu.Tag)
+            ' One header, whatever the number of suppliers.
+            Assert.Single(New Global.SentPlanilla1.SentPlanilla1().DsRecorrerDescripcion(codigo).Rows)
             Assert.Equal(55000D, CDec(Valor("SELECT IMPORTE FROM PLANILLADETALLE WHERE CODPLANILLA = " & codigo & " AND CODCOMPRA = " & compra & " AND NUMEROCUOTA = 2")))
             Ejecutar("UPDATE PLANILLA SET TOTALPLANILLA = 0 WHERE CODPLANILLA = " & codigo)
             Sin(Dialogos(Sub()
