@@ -640,14 +640,16 @@ Public Class OrdenPago_II
             ' leaves the order with no lines.
             sql = ""
             sql = " UPDATE COMPRAS SET NROORDEN =  NULL " & vbCrLf _
-            & "WHERE NROORDEN =  " & NroOrden & " AND CODEMPRESA = " & Codigo_Empresa & "  " & vbCrLf
+            & "WHERE NROORDEN =  " & NroOrden & " AND CODEMPRESA = @CODEMPRESA  " & vbCrLf
             cmd.CommandText = sql
+            cmd.Parameters.Add(New SqlParameter("@CODEMPRESA", Codigo_Empresa))
             cmd.ExecuteNonQuery()
             sql = ""
             sql = " DELETE FROM ORDENPAGODETALLE " & vbCrLf _
-            & " WHERE NROORDEN =  " & NroOrden & " AND CODCOMPRA IN (SELECT CODCOMPRA FROM COMPRAS WHERE CODEMPRESA = " & Codigo_Empresa & ")  " & vbCrLf
+            & " WHERE NROORDEN =  " & NroOrden & " AND CODCOMPRA IN (SELECT CODCOMPRA FROM COMPRAS WHERE CODEMPRESA = @CODEMPRESA)  " & vbCrLf
             cmd.CommandText = sql
             cmd.ExecuteNonQuery()
+            cmd.Parameters.Clear()
 
             'Inserta Detalle
             For j As Integer = 0 To dtDetalle.Rows.Count - 1
@@ -723,9 +725,11 @@ Public Class OrdenPago_II
             ' Detail lines go first so that no ORDENPAGODETALLE row is left pointing at a header
             ' that has already been deleted.
             sql = ""
-            sql = "DELETE FROM ORDENPAGODETALLE WHERE NROORDEN = " & valor_de_la_clave_primaria & " AND CODCOMPRA IN (SELECT CODCOMPRA FROM COMPRAS WHERE CODEMPRESA = " & codigo_empresa & ") "
+            sql = "DELETE FROM ORDENPAGODETALLE WHERE NROORDEN = " & valor_de_la_clave_primaria & " AND CODCOMPRA IN (SELECT CODCOMPRA FROM COMPRAS WHERE CODEMPRESA = @CODEMPRESA) "
             cmd.CommandText = sql
+            cmd.Parameters.Add(New SqlParameter("@CODEMPRESA", codigo_empresa))
             cmd.ExecuteNonQuery()
+            cmd.Parameters.Clear()
 
             sql = ""
             sql = "DELETE FROM ORDENPAGO WHERE NROORDEN = " & valor_de_la_clave_primaria & " AND CODEMPRESA = " & codigo_empresa & " "
