@@ -655,14 +655,16 @@ Public Class OrdenPago_II
 
 
             sql = ""
-            sql = " update COMPRAS set NROORDEN = NULL where NROORDEN =  " & NroOrden & " and CODEMPRESA = " & Codigo_Empresa & vbCrLf
+            sql = " update COMPRAS set NROORDEN = NULL where NROORDEN =  " & NroOrden & " and CODEMPRESA = @CODEMPRESA" & vbCrLf
             cmd.CommandText = sql
+            cmd.Parameters.AddWithValue("@CODEMPRESA", Codigo_Empresa)
             cmd.ExecuteNonQuery()
 
             sql = ""
-            sql = " delete from ORDENPAGODETALLE where NROORDEN =  " & NroOrden & " and CODCOMPRA in (select CODCOMPRA from COMPRAS where CODEMPRESA = " & Codigo_Empresa & ")" & vbCrLf
+            sql = " delete from ORDENPAGODETALLE where NROORDEN =  " & NroOrden & " and CODCOMPRA in (select CODCOMPRA from COMPRAS where CODEMPRESA = @CODEMPRESA)" & vbCrLf
             cmd.CommandText = sql
             cmd.ExecuteNonQuery()
+            cmd.Parameters.Clear()
 
 
             If dtDetalle.Rows.Count > 0 Then
@@ -758,9 +760,11 @@ Public Class OrdenPago_II
         Try
 
             sql = ""
-            sql = "DELETE FROM ORDENPAGODETALLE WHERE NROORDEN = " & valor_de_la_clave_primaria & " AND CODCOMPRA IN (SELECT CODCOMPRA FROM COMPRAS WHERE CODEMPRESA = " & codigo_empresa & ") "
+            sql = "DELETE FROM ORDENPAGODETALLE WHERE NROORDEN = " & valor_de_la_clave_primaria & " AND CODCOMPRA IN (SELECT CODCOMPRA FROM COMPRAS WHERE CODEMPRESA = @CODEMPRESA) "
             cmd.CommandText = sql
+            cmd.Parameters.AddWithValue("@CODEMPRESA", codigo_empresa)
             cmd.ExecuteNonQuery()
+            cmd.Parameters.Clear()
 
             sql = ""
             sql = "DELETE FROM ORDENPAGO WHERE NROORDEN = " & valor_de_la_clave_primaria & "" & _
