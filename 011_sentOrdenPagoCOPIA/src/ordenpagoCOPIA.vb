@@ -644,15 +644,17 @@ Public Class ordenpagoCOPIA
             ' The detail set is rebuilt from dtDetalle. Every purchase linked to this order is
             ' unlinked and every detail line deleted before the rows are inserted again. An
             ' empty dtDetalle leaves the order with no lines and no linked purchases.
-            sql = " UPDATE COMPRAS SET NROORDEN =  NULL " & vbCrLf & "WHERE NROORDEN =  " & NroOrden & " AND CODEMPRESA = " & Codigo_Empresa & "  " & vbCrLf
+            sql = " UPDATE COMPRAS SET NROORDEN =  NULL " & vbCrLf & "WHERE NROORDEN =  " & NroOrden & " AND CODEMPRESA = @CODEMPRESA  " & vbCrLf
 
             cmd.CommandText = sql
+            cmd.Parameters.AddWithValue("@CODEMPRESA", Codigo_Empresa)
             cmd.ExecuteNonQuery()
 
             sql = ""
-            sql = " DELETE FROM ORDENPAGODETALLE " & vbCrLf & " WHERE NROORDEN =  " & NroOrden & " AND CODCOMPRA IN (SELECT CODCOMPRA FROM COMPRAS WHERE CODEMPRESA = " & Codigo_Empresa & ")  " & vbCrLf
+            sql = " DELETE FROM ORDENPAGODETALLE " & vbCrLf & " WHERE NROORDEN =  " & NroOrden & " AND CODCOMPRA IN (SELECT CODCOMPRA FROM COMPRAS WHERE CODEMPRESA = @CODEMPRESA)  " & vbCrLf
             cmd.CommandText = sql
             cmd.ExecuteNonQuery()
+            cmd.Parameters.Clear()
 
             Dim TotalLocal As String
             Dim TotalLocalDiferencia As String
@@ -746,10 +748,12 @@ Public Class ordenpagoCOPIA
             ' Unlike Eliminar, this removes all detail lines and then the header, and does not
             ' touch COMPRAS, so purchases linked to the order keep its NROORDEN. Both
             ' statements share one transaction.
-            sql = "DELETE FROM ORDENPAGODETALLE WHERE NROORDEN = " & valor_de_la_clave_primaria & " AND CODCOMPRA IN (SELECT CODCOMPRA FROM COMPRAS WHERE CODEMPRESA = " & codigo_empresa & ") "
+            sql = "DELETE FROM ORDENPAGODETALLE WHERE NROORDEN = " & valor_de_la_clave_primaria & " AND CODCOMPRA IN (SELECT CODCOMPRA FROM COMPRAS WHERE CODEMPRESA = @CODEMPRESA) "
 
             cmd.CommandText = sql
+            cmd.Parameters.AddWithValue("@CODEMPRESA", codigo_empresa)
             cmd.ExecuteNonQuery()
+            cmd.Parameters.Clear()
 
             sql = ""
 
