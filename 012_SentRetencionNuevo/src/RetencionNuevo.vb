@@ -465,10 +465,10 @@ Public Class RetencionNuevo
                 IMPFACTURA = IMPFACTURA.Replace(".", "") 'eliminar los puntos
                 IMPFACTURA = IMPFACTURA.Replace(",", ".")
 
-                MCSTR = DTCOMPRAS.Rows(lon - 1).Item("MonedaCompra")
+                MCSTR = DTCOMPRAS.Rows(J - 1).Item("MonedaCompra")
                 MC = sentFuncion.Descripcion_Tabla("CODMONEDA", "MONEDA", "NUMMONEDA", MCSTR, CodEmpresa)
-                C1 = DTCOMPRAS.Rows(lon - 1).Item("Cot1Compra")
-                C2 = DTCOMPRAS.Rows(lon - 1).Item("Cot2Compra")
+                C1 = DTCOMPRAS.Rows(J - 1).Item("Cot1Compra")
+                C2 = DTCOMPRAS.Rows(J - 1).Item("Cot2Compra")
 
                 sql = ""
                 sql = "INSERT INTO PAGORETENFACTURA (CODRETEN,CODTIPORETEN,CODCOMPRA,IMPMONEDACOMPRA,CODMONEDA,COTIZACION1,COTIZACION2) VALUES ( " & Codretencion & ", " & TIPORETEN & ",  @CODCOMPRA, @IMPFACTURA," & MC & "," & C1 & "," & C2 & " )"
