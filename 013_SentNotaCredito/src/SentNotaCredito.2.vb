@@ -303,6 +303,7 @@ Public Class SentNotaCredito
                 transaccion.Commit()
             Else
                 transaccion.Rollback("NotaCredito")
+                Return 0
             End If
             Return maxcod
         Catch ex As Exception
