@@ -222,6 +222,7 @@ Public Class FacturaAPagar
         ' The rollback names the savepoint given to BeginTransaction. The same name is used in
         ' every method of this class.
         myTrans.Rollback("ComprobanteCompras")
+        Return 0
       End If
 
       insertar = codcompras
@@ -448,6 +449,7 @@ Public Class FacturaAPagar
         myTrans.Commit()
       Else
         myTrans.Rollback("ComprobanteCompras")
+        Return False
       End If
 
       Modificar = True
