@@ -42,7 +42,7 @@ Public MustInherit Class PruebaDeDatos
                                      ByVal cotizacion As Decimal, ByVal gravada As Decimal, Optional ByVal cuota As Decimal = 0) As Long
         Dim codigo As Long = CLng(Valor("SELECT ISNULL(MAX(CODCOMPRA), 0) + 1 FROM COMPRAS"))
         Valor("INSERT INTO COMPRAS (CODCOMPRA, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODCOMPROBANTE, CODMONEDA, NUMCOMPRA, FECHACOMPRA, " &
-              "MODALIDADPAGO, COTIZACION1, TOTALGRAVADA, TOTALCOMPRA) VALUES (@p0, 1, 1, @p1, 1, @p2, @p3, @p4, @p5, @p6, @p7, @p7)",
+              "MODALIDADPAGO, COTIZACION1, COTIZACION2, TOTALEXENTA, TOTALGRAVADA, TOTALIVA, TOTALDESCUENTO, TOTALCOMPRA) VALUES (@p0, 1, 1, @p1, 1, @p2, @p3, @p4, @p5, @p6, @p6, 0, @p7, 0, 0, @p7)",
               codigo, proveedor, moneda, "001-001-" & codigo, fecha, modalidad, cotizacion, gravada)
         If cuota > 0 Then
             Valor("INSERT INTO FACTURAPAGAR (CODCOMPRA, CODEMPRESA, NUMEROCUOTA, FECHAVCTO, IMPORTECUOTA, SALDOCUOTA) VALUES (@p0, 1, 1, @p1, @p2, @p2)", codigo, fecha, cuota)
@@ -59,6 +59,27 @@ Public MustInherit Class PruebaDeDatos
         Next
         dt.Rows.Add(compra, 1, 1, "1", "1", "13.579,50", "13.579,50", "1.234,50", "12.345,00", "0", "30", "370,35", "0", "0")
         Return dt
+    End Function
+
+    ''' <summary>A withholding by type (IVA 30%) of the supplier as Insertar saves it, with no purchase yet; gives back its code.</summary>
+    Protected Shared Function NuevaRetencion(ByVal proveedor As Integer, ByVal numero As String) As Long
+        Dim codigo As Long = CLng(Valor("SELECT ISNULL(MAX(CODRETEN), 0) + 1 FROM PAGORETENCION"))
+        Valor("INSERT INTO PAGORETENCION (CODRETEN, CODEMPRESA, CODSUCURSAL, CODUSUARIO, CODCOMPROBANTE, CODPROVEEDOR, CODMONEDA, COTIZACION1, COTIZACION2, " &
+              "NUMRETEN, FECHA, ESTADO, VALORIVA, MONTO, BASE, IMPORTE, MONTOIVA, MONTORENTA) VALUES (@p0, 1, 1, 1, 3, @p1, 1, 1, 1, @p2, '10/03/2025', 0, " &
+              "2727, 30000, 27273, 24690, 24690, 0)", codigo, proveedor, numero)
+        Valor("INSERT INTO PAGOTIPORETEN (CODRETEN, CODEMPRESA, CODUSUARIO, CODTIPORETEN, IMPORTE, PORCENTAJE) VALUES (@p0, 1, 1, 1, 24690, 30)", codigo)
+        Return codigo
+    End Function
+
+    ''' <summary>The purchases of a withholding by type as ComprobanteReten lists them: one in guaranies, then one in dollars.</summary>
+    Protected Shared Function ComprasEnDosMonedas(ByVal enGuaranies As Long, ByVal enDolares As Long) As DataTable
+        Dim compras As New DataTable
+        For Each columna As String In {"CODCOMPRA", "RetenCompra", "MonedaCompra", "Cot1Compra", "Cot2Compra"}
+            compras.Columns.Add(columna)
+        Next
+        compras.Rows.Add(enGuaranies, "600", "GS", "1", "1")
+        compras.Rows.Add(enDolares, "3,30", "DL", "7.300", "7.350")
+        Return compras
     End Function
 
 End Class
@@ -159,6 +180,23 @@ Public Class RentencionNuevoTests
         Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM PAGORETENFACTURA WHERE CODRETEN = @p0", codigo)))
     End Sub
 
+    <Fact>
+    Public Sub Modificar_de_RetencionNuevo_guarda_cada_compra_con_su_moneda_y_cotizacion()
+        Dim proveedor As Integer = NuevoProveedor(3315)
+        Dim enGuaranies As Long = NuevaCompra(proveedor, "05/03/2025", 1, 1, 1, 20000)
+        Dim enDolares As Long = NuevaCompra(proveedor, "06/03/2025", 1, 2, 7300, 10)
+        Dim codigo As Long = NuevaRetencion(proveedor, "0003315")
+        Dim grabada As Boolean
+        Assert.Empty(Dialogos(Sub() grabada = New SentRetencionNuevo.RetencionNuevo().Modificar(codigo, "0003315", #3/10/2025#, "RETENCION", "2.727", "30.000",
+            "27.273", proveedor, "24.690", 30, 1, ComprasEnDosMonedas(enGuaranies, enDolares), New DataTable, "11", "ADMIN", "80023456-1", "0", "0", 1, 1, 1, 1, 1, 1)))
+
+        Assert.True(grabada)
+        Assert.Equal(1, CInt(Valor("SELECT CODMONEDA FROM PAGORETENFACTURA WHERE CODRETEN = @p0 AND CODCOMPRA = @p1", codigo, enGuaranies)))
+        Assert.Equal(1D, CDec(Valor("SELECT COTIZACION1 FROM PAGORETENFACTURA WHERE CODRETEN = @p0 AND CODCOMPRA = @p1", codigo, enGuaranies)))
+        Assert.Equal(2, CInt(Valor("SELECT CODMONEDA FROM PAGORETENFACTURA WHERE CODRETEN = @p0 AND CODCOMPRA = @p1", codigo, enDolares)))
+        Assert.Equal(7350D, CDec(Valor("SELECT COTIZACION2 FROM PAGORETENFACTURA WHERE CODRETEN = @p0 AND CODCOMPRA = @p1", codigo, enDolares)))
+    End Sub
+
 End Class
 
 <Collection("BaseDeDatos")>
@@ -196,6 +234,19 @@ Public Class NotaCreditoTests
         Assert.Equal(100000D, CDec(Valor("SELECT SALDOCUOTA FROM FACTURAPAGAR WHERE CODCOMPRA = @p0", compra)))
         Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM PAGONOTACREDITO WHERE CODNCREDITO = @p0", nota)))
         Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM RALTETIX WHERE CODRALTETIX = @p0", recibo)))
+    End Sub
+
+    <Fact>
+    Public Sub Insertar_con_una_tasa_de_IVA_sin_importe_deshace_la_nota_y_devuelve_cero()
+        Dim proveedor As Integer = NuevoProveedor(3316)
+        Dim iva As DataTable = New Funcion.Funcion().MakeTableMIVA(Nothing)
+        iva.Rows.Add(1, "10", "IVA 10%", DBNull.Value, DBNull.Value)
+        Dim nota As Long = -1
+        Dialogos(Sub() nota = New SentNotaCredito.SentNotaCredito().insertar(1, proveedor, 2, 1, 1, 1, 3316, "0", 1, "0", "27273", "0", "2727", "30000", "1", "1", 0,
+            "NULL", "", iva, New DataTable, "NC", False, False, "10/03/2025", New DataTable, New DataTable, 1, "0"))
+
+        Assert.Equal(0L, nota)
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM PAGONOTACREDITO WHERE CODPROVEEDOR = @p0", proveedor)))
     End Sub
 
 End Class
@@ -261,6 +312,23 @@ Public Class RetencionTests
             End While
         End Using
         Assert.Equal({enGuaranies & ":181501", enDolares & ":181502"}, vinculos)
+    End Sub
+
+    <Fact>
+    Public Sub Modificar_guarda_cada_compra_con_su_moneda_y_cotizacion()
+        Dim proveedor As Integer = NuevoProveedor(3317)
+        Dim enGuaranies As Long = NuevaCompra(proveedor, "05/03/2025", 1, 1, 1, 20000)
+        Dim enDolares As Long = NuevaCompra(proveedor, "06/03/2025", 1, 2, 7300, 10)
+        Dim codigo As Long = NuevaRetencion(proveedor, "0003317")
+        Dim grabada As Boolean
+        Assert.Empty(Dialogos(Sub() grabada = New SentRetencion.Retencion().Modificar(codigo, "0003317", #3/10/2025#, "RETENCION", "2.727", "30.000",
+            "27.273", proveedor, "24.690", 30, 1, ComprasEnDosMonedas(enGuaranies, enDolares), New DataTable, "11", "ADMIN", "80023456-1", "0", "0", 1, 1, 1, 1, 1, 1)))
+
+        Assert.True(grabada)
+        Assert.Equal(1, CInt(Valor("SELECT CODMONEDA FROM PAGORETENFACTURA WHERE CODRETEN = @p0 AND CODCOMPRA = @p1", codigo, enGuaranies)))
+        Assert.Equal(1D, CDec(Valor("SELECT COTIZACION1 FROM PAGORETENFACTURA WHERE CODRETEN = @p0 AND CODCOMPRA = @p1", codigo, enGuaranies)))
+        Assert.Equal(2, CInt(Valor("SELECT CODMONEDA FROM PAGORETENFACTURA WHERE CODRETEN = @p0 AND CODCOMPRA = @p1", codigo, enDolares)))
+        Assert.Equal(7350D, CDec(Valor("SELECT COTIZACION2 FROM PAGORETENFACTURA WHERE CODRETEN = @p0 AND CODCOMPRA = @p1", codigo, enDolares)))
     End Sub
 
 End Class
