@@ -410,9 +410,9 @@ Partial Public Class ActivoFijo_
         ' of letting it reach the box.
         If InStr(Fecha_E, Chr(ka)) = 0 Then ka = 0
         ' Adds the separator itself. When the box already holds two or five characters, any key
-        ' except Backspace first appends "/", so typing 1, 2, 3, 4 gives "12/34". This keeps the
-        ' text as two digits, slash, two digits, slash, then the rest.
-        If Not ka = 8 And (TextBox24.Text.Length = 2 Or TextBox24.Text.Length = 5) Then TextBox24.AppendText("/")
+        ' except Backspace, a typed slash, Enter or a rejected key first appends "/", so typing
+        ' 1, 2, 3, 4 gives "12/34". This keeps the text as two digits, slash, two digits, slash, then the rest.
+        If Not ka = 8 And ka <> 47 And ka <> 13 And ka <> 0 And (TextBox24.Text.Length = 2 Or TextBox24.Text.Length = 5) Then TextBox24.AppendText("/")
         If ka = 13 Then TextBox20.Focus()
         If ka = 0 Then e.Handled = True
     End Sub
