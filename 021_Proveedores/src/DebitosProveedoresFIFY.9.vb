@@ -85,7 +85,7 @@ Partial Public Class DebitosProveedores
         Dim i As Short = Asc(e.KeyChar)
         If i = 13 Then cmdGrabar.Focus()
         'formato de fecha
-        If i <> 8 And (TextBox22.Text.Length = 2 Or TextBox22.Text.Length = 5) Then TextBox22.AppendText("/") 'formato fecha
+        If i <> 8 And i <> 47 And i <> 13 And i <> 0 And (TextBox22.Text.Length = 2 Or TextBox22.Text.Length = 5) Then TextBox22.AppendText("/") 'formato fecha
         If i = 42 Then
             TextBox22.Text = funFecha()
             Mensaje("Fecha de hoy cargada como fecha Hasta", WinPopup1)
