@@ -429,9 +429,9 @@ Partial Public Class DesmarcarComprobantes
                 TxtMoneda1.Focus()
             End If
             ' Inserts the separator after day and month, before the typed digit lands. Example:
-            ' "12" plus "0" becomes "12/0", and "12/05" plus "2" becomes "12/05/2". Backspace and
-            ' a typed slash are exempt.
-            If SAscII <> 8 And Not e.KeyChar = "/" And (Fecha6.Text.Trim.Length = 2 Or Fecha6.Text.Trim.Length = 5) Then
+            ' "12" plus "0" becomes "12/0", and "12/05" plus "2" becomes "12/05/2". Backspace,
+            ' a typed slash and Enter are exempt.
+            If SAscII <> 8 And Not e.KeyChar = "/" And SAscII <> 13 And (Fecha6.Text.Trim.Length = 2 Or Fecha6.Text.Trim.Length = 5) Then
                 Fecha6.AppendText("/")
             End If
 
