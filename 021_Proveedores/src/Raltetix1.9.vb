@@ -299,7 +299,7 @@ Partial Public Class Raltetix
     ''' <summary>
     ''' Date mask. Only digits, "/", backspace, Enter and "*" pass; any other key becomes 0 and is
     ''' swallowed below. A "/" is appended after the 2nd and 5th character for every accepted key
-    ''' except backspace. Typing 0,1,0,5 gives "01/05".
+    ''' except backspace, a typed "/" and Enter. Typing 0,1,0,5 gives "01/05".
     ''' </summary>
     Private Sub TextBox13_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox13.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
@@ -308,7 +308,7 @@ Partial Public Class Raltetix
         If InStr(valida, Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         Else
-            If KeyAscii <> 8 Then
+            If KeyAscii <> 8 And KeyAscii <> 47 And KeyAscii <> 13 Then
                 If TextBox13.Text.Length = 2 Or TextBox13.Text.Length = 5 Then
                     TextBox13.AppendText("/")
                 End If
