@@ -101,9 +101,9 @@ Partial Public Class Raltetix_hasta_29112021_EB_bkp
             KeyAscii = 0
         Else
             ' Once two or five characters are typed, a slash is inserted before the next accepted
-            ' key, so typing 2,5,1,2,2,0,2,1 gives 25/12/2021. Enter and asterisk also trigger it
-            ' at those lengths, and a slash typed by hand at that point follows the inserted one.
-            If KeyAscii <> eKeyAscii.vbKeyBack And (TextBox9.Text.Length = 2 Or TextBox9.Text.Length = 5) Then
+            ' key, so typing 2,5,1,2,2,0,2,1 gives 25/12/2021. The asterisk also triggers it at
+            ' those lengths; a slash typed by hand and Enter add none.
+            If KeyAscii <> eKeyAscii.vbKeyBack And KeyAscii <> 47 And KeyAscii <> eKeyAscii.vbKeyReturn And (TextBox9.Text.Length = 2 Or TextBox9.Text.Length = 5) Then
                 TextBox9.AppendText("/")
             End If
             If KeyAscii = eKeyAscii.vbKeyReturn Then 'INTRO O ENTER
