@@ -210,9 +210,8 @@ Partial Public Class Raltetix
             KeyAscii = 0
         Else
             ' The slash is appended before the typed character. Example: with "12" in the box,
-            ' typing 0 gives "12/0". Enter at length 2 or 5 also appends a slash, before focus
-            ' moves on.
-            If Not KeyAscii = 8 And (TextBox9.Text.Length = 2 Or TextBox9.Text.Length = 5) Then
+            ' typing 0 gives "12/0". Backspace, a typed slash and Enter add none.
+            If Not KeyAscii = 8 And KeyAscii <> 47 And KeyAscii <> 13 And (TextBox9.Text.Length = 2 Or TextBox9.Text.Length = 5) Then
                 TextBox9.AppendText("/")
             End If
             If KeyAscii = 13 Then

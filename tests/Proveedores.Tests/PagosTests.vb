@@ -130,6 +130,21 @@ Public Class PagosTests
     End Sub
 
     <Fact>
+    Public Sub La_fecha_del_pago_tecleada_con_sus_barras_o_cerrada_con_Enter_no_duplica_la_barra()
+        Using pantalla As New Raltetix
+            Dialogos(Sub()
+                         pantalla.Show()
+                         Clic(pantalla.cmdNuevo)
+                     End Sub)
+            pantalla.TextBox9.Text = ""
+            TeclearCaracteres(pantalla.TextBox9, "20/01/2025")
+            Assert.Equal("20/01/2025", pantalla.TextBox9.Text)
+            Dialogos(Sub() Intro(pantalla.TextBox9, "20/01"))
+            Assert.Equal("20/01", pantalla.TextBox9.Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Sin_proveedor_o_con_fecha_anterior_al_cierre_no_se_graba()
         Using pantalla As New Raltetix
             Assert.Empty(Dialogos(Sub()
