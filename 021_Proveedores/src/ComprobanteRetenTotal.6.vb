@@ -454,7 +454,8 @@ Partial Public Class ComprobanteRetenTotal
             '--------- nota de Credito
             drr = sentRetencion.DsObtenerCodNotaCredito(TextBox7.Tag, Principal.EmpCodigo)
             Try
-                While drr.Read
+                ' A purchase refused below (already withheld, or not found) adds no credit-note row.
+                While Not (CodRetencion <> 0 And Marca <> 1) AndAlso Val(TextBox7.Tag) <> 0 AndAlso drr.Read
                     CodNotaCredito = drr("CODIGO")
                     MakeDatasetPagoRetenNc()
                     Mostrar_datagrid_Pago()
