@@ -7,7 +7,7 @@ Partial Public Class MDIProveedores
     ''' </summary>
     Private Sub ResumenDeGastosPorCajaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ResumenDeGastosPorCajaToolStripMenuItem.Click
         Dim frm As New RangoFacturasTipoGastoCaja
-        ModuloCodigo = "Resumen de Facturas por Fecha"
+        ModuloCodigo = "Resumen de Gastos por Caja"
         ' ModuloCodigo is shared state and is the only thing naming the report to both checks. Its
         ' text must match the module name the permission lookup knows. A result of 0 denies entry
         ' and any other value allows it.

@@ -83,12 +83,13 @@ Public Class MenuTests
     End Sub
 
     <Fact>
-    Public Sub El_resumen_por_tipo_de_gasto_sigue_los_derechos_de_su_modulo_y_no_los_del_resumen_por_fecha()
+    Public Sub Los_resumenes_por_tipo_de_gasto_y_de_gastos_por_caja_siguen_los_derechos_de_su_modulo_y_no_los_del_resumen_por_fecha()
         UsuCodigo = 2
         Using mdi As New MDIProveedores
             mdi.Show()
             ConModulo("Resumen de Facturas por Fecha", 1, 1, Sub()
                                                                  Assert.Equal({"Acceso Denegado"}, Dialogos(Sub() Clic(mdi.ResumenPorTipoDeGastoToolStripMenuItem)))
+                                                                 Assert.Equal({"Acceso Denegado"}, Dialogos(Sub() Clic(mdi.ResumenDeGastosPorCajaToolStripMenuItem)))
                                                                  Assert.Empty(mdi.MdiChildren)
                                                              End Sub)
             ConModulo("Resumen de Facturas por Tipo de Gasto", 1, 1, Sub()
