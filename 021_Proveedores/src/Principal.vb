@@ -178,7 +178,8 @@ Public Module Principal
         "Consulta de Planilla", "Pagos de Planilla", "PagoAutomaticoProveedor", "AplicacionPagoAvance", "Rango de Comprobantes", _
         "Configuracion", "Configuración Proveedores", "RangoProveedores", "RangoExtractoCuentasProveedor", "RangoAntiguedadSaldoProveedor", _
         "RangoFacturaCreditoProveedor", "RangoMovimientosRegistradosProveedor", "RangoRetenciones", "ResumenSaldoProveedores", _
-        "Resumen de Facturas por Fecha", "Resumen de Pagos por Fecha", "Resumen de IVA en Facturas", "Pagos por Forma de Pago", _
+        "Resumen de Facturas por Fecha", "Resumen de Facturas por Tipo de Gasto", "Resumen de Gastos por Caja", _
+        "Resumen de Pagos por Fecha", "Resumen de IVA en Facturas", "Pagos por Forma de Pago", _
         "Orden de Pago por Proveedor", "Orden de Pago por Cheque", "Orden de Pago Pendiente", "Listado de Cheques Emitidos", _
         "Listado de Cotización de Monedas", "Facturas a Pagar por Fecha", "Facturas Pendientes de Pago", "Pagos con Nota de Crédito", _
         "Pagos con Diferencia de Cambio", "Control de Facturas por Forma de Pago", "Anticipos pendientes de Aplicación", _
