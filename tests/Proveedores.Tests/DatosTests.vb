@@ -254,20 +254,25 @@ Public Class RentencionNuevoTests
     End Sub
 
     <Fact>
-    Public Sub Modificar_de_RetencionNuevo_guarda_cada_compra_con_su_moneda_y_cotizacion()
-        Dim proveedor As Integer = NuevoProveedor(3315)
-        Dim enGuaranies As Long = NuevaCompra(proveedor, "05/03/2025", 1, 1, 1, 20000)
-        Dim enDolares As Long = NuevaCompra(proveedor, "06/03/2025", 1, 2, 7300, 10)
-        Dim codigo As Long = NuevaRetencion(proveedor, "0003315")
-        Dim grabada As Boolean
-        Assert.Empty(Dialogos(Sub() grabada = New SentRetencionNuevo.RetencionNuevo().Modificar(codigo, "0003315", #3/10/2025#, "RETENCION", "2.727", "30.000",
-            "27.273", proveedor, "24.690", 30, 1, ComprasEnDosMonedas(enGuaranies, enDolares), New DataTable, "11", "ADMIN", "80023456-1", "0", "0", 1, 1, 1, 1, 1, 1)))
+    Public Sub Modificar_de_RetencionNuevo_y_de_Retencion_guarda_cada_compra_con_su_moneda_y_cotizacion()
+        Dim versiones As Object() = {New SentRetencionNuevo.RetencionNuevo, New SentRetencion.Retencion}
+        For i As Integer = 0 To versiones.Length - 1
+            Dim datos As Object = versiones(i)
+            Dim proveedor As Integer = NuevoProveedor(3315 + 2 * i)
+            Dim numero As String = "000" & (3315 + 2 * i)
+            Dim enGuaranies As Long = NuevaCompra(proveedor, "05/03/2025", 1, 1, 1, 20000)
+            Dim enDolares As Long = NuevaCompra(proveedor, "06/03/2025", 1, 2, 7300, 10)
+            Dim codigo As Long = NuevaRetencion(proveedor, numero)
+            Dim grabada As Boolean
+            Assert.Empty(Dialogos(Sub() grabada = datos.Modificar(codigo, numero, #3/10/2025#, "RETENCION", "2.727", "30.000",
+                "27.273", proveedor, "24.690", 30, 1, ComprasEnDosMonedas(enGuaranies, enDolares), New DataTable, "11", "ADMIN", "80023456-1", "0", "0", 1, 1, 1, 1, 1, 1)))
 
-        Assert.True(grabada)
-        Assert.Equal(1, CInt(Valor("SELECT CODMONEDA FROM PAGORETENFACTURA WHERE CODRETEN = @p0 AND CODCOMPRA = @p1", codigo, enGuaranies)))
-        Assert.Equal(1D, CDec(Valor("SELECT COTIZACION1 FROM PAGORETENFACTURA WHERE CODRETEN = @p0 AND CODCOMPRA = @p1", codigo, enGuaranies)))
-        Assert.Equal(2, CInt(Valor("SELECT CODMONEDA FROM PAGORETENFACTURA WHERE CODRETEN = @p0 AND CODCOMPRA = @p1", codigo, enDolares)))
-        Assert.Equal(7350D, CDec(Valor("SELECT COTIZACION2 FROM PAGORETENFACTURA WHERE CODRETEN = @p0 AND CODCOMPRA = @p1", codigo, enDolares)))
+            Assert.True(grabada)
+            Assert.Equal(1, CInt(Valor("SELECT CODMONEDA FROM PAGORETENFACTURA WHERE CODRETEN = @p0 AND CODCOMPRA = @p1", codigo, enGuaranies)))
+            Assert.Equal(1D, CDec(Valor("SELECT COTIZACION1 FROM PAGORETENFACTURA WHERE CODRETEN = @p0 AND CODCOMPRA = @p1", codigo, enGuaranies)))
+            Assert.Equal(2, CInt(Valor("SELECT CODMONEDA FROM PAGORETENFACTURA WHERE CODRETEN = @p0 AND CODCOMPRA = @p1", codigo, enDolares)))
+            Assert.Equal(7350D, CDec(Valor("SELECT COTIZACION2 FROM PAGORETENFACTURA WHERE CODRETEN = @p0 AND CODCOMPRA = @p1", codigo, enDolares)))
+        Next
     End Sub
 
 End Class
@@ -385,23 +390,6 @@ Public Class RetencionTests
             End While
         End Using
         Assert.Equal({enGuaranies & ":181501", enDolares & ":181502"}, vinculos)
-    End Sub
-
-    <Fact>
-    Public Sub Modificar_guarda_cada_compra_con_su_moneda_y_cotizacion()
-        Dim proveedor As Integer = NuevoProveedor(3317)
-        Dim enGuaranies As Long = NuevaCompra(proveedor, "05/03/2025", 1, 1, 1, 20000)
-        Dim enDolares As Long = NuevaCompra(proveedor, "06/03/2025", 1, 2, 7300, 10)
-        Dim codigo As Long = NuevaRetencion(proveedor, "0003317")
-        Dim grabada As Boolean
-        Assert.Empty(Dialogos(Sub() grabada = New SentRetencion.Retencion().Modificar(codigo, "0003317", #3/10/2025#, "RETENCION", "2.727", "30.000",
-            "27.273", proveedor, "24.690", 30, 1, ComprasEnDosMonedas(enGuaranies, enDolares), New DataTable, "11", "ADMIN", "80023456-1", "0", "0", 1, 1, 1, 1, 1, 1)))
-
-        Assert.True(grabada)
-        Assert.Equal(1, CInt(Valor("SELECT CODMONEDA FROM PAGORETENFACTURA WHERE CODRETEN = @p0 AND CODCOMPRA = @p1", codigo, enGuaranies)))
-        Assert.Equal(1D, CDec(Valor("SELECT COTIZACION1 FROM PAGORETENFACTURA WHERE CODRETEN = @p0 AND CODCOMPRA = @p1", codigo, enGuaranies)))
-        Assert.Equal(2, CInt(Valor("SELECT CODMONEDA FROM PAGORETENFACTURA WHERE CODRETEN = @p0 AND CODCOMPRA = @p1", codigo, enDolares)))
-        Assert.Equal(7350D, CDec(Valor("SELECT COTIZACION2 FROM PAGORETENFACTURA WHERE CODRETEN = @p0 AND CODCOMPRA = @p1", codigo, enDolares)))
     End Sub
 
 End Class
