@@ -3,6 +3,7 @@ Imports Xunit
 
 <Collection("BaseDeDatos")>
 Public Class RaltetixTests
+    Inherits PruebaDeDatos
 
     Private ReadOnly base As BaseDeDatos
 
@@ -37,9 +38,9 @@ Public Class RaltetixTests
     <Fact>
     Public Sub Modificar_con_dos_formas_no_vuelve_a_pagar_la_cuota_que_la_primera_salda()
         ' One instalment of 100.000; the cash line (type 1) has 150.000 and the cheque line (type 2) 50.000.
-        Ejecutar("INSERT INTO FACTURAPAGAR (CODCOMPRA, CODEMPRESA, NUMEROCUOTA, IMPORTECUOTA, SALDOCUOTA) VALUES (93304, 1, 1, 100000, 100000)")
+        Valor("INSERT INTO FACTURAPAGAR (CODCOMPRA, CODEMPRESA, NUMEROCUOTA, IMPORTECUOTA, SALDOCUOTA) VALUES (93304, 1, 1, 100000, 100000)")
         For Each tipo As String In {"1, 150000", "2, 50000"}
-            Ejecutar("INSERT INTO RALTETIX (CODRALTETIX, CODEMPRESA, CODSUCURSAL, CODMONEDA, MON_CODMONEDA, CODPROVEEDOR, COTIZACION1, CODTIPOPAGO, SALDO) VALUES (93304, 1, 1, 1, 1, 93304, 1, " & tipo & ")")
+            Valor("INSERT INTO RALTETIX (CODRALTETIX, CODEMPRESA, CODSUCURSAL, CODMONEDA, MON_CODMONEDA, CODPROVEEDOR, COTIZACION1, CODTIPOPAGO, SALDO) VALUES (93304, 1, 1, 1, 1, 93304, 1, " & tipo & ")")
         Next
         Dim formas As DataTable = Tabla("CodMoneda", "CodTipoCobro", "importe", "SaldoFC", "cotizacion1", "cotizacion2", "cotizacion1hoy", "cotizacion2hoy",
                                         "cotizacion1recibohoy", "cotizacion2recibohoy", "CantidadDecimales", "DecimalMonedaPrincipal")
@@ -56,8 +57,8 @@ Public Class RaltetixTests
 
     <Fact>
     Public Sub Modificar_Recibo_sin_fecha_de_aplicacion_la_aplica_hoy()
-        Ejecutar("INSERT INTO FACTURAPAGAR (CODCOMPRA, CODEMPRESA, NUMEROCUOTA, IMPORTECUOTA, SALDOCUOTA) VALUES (93306, 1, 1, 100000, 100000)")
-        Ejecutar("INSERT INTO RALTETIX (CODRALTETIX, CODEMPRESA, CODSUCURSAL, CODMONEDA, MON_CODMONEDA, CODPROVEEDOR, COTIZACION1, CODTIPOPAGO, SALDO, SALDORECIBO) VALUES (93306, 1, 1, 1, 1, 93306, 1, 5, 100000, 100000)")
+        Valor("INSERT INTO FACTURAPAGAR (CODCOMPRA, CODEMPRESA, NUMEROCUOTA, IMPORTECUOTA, SALDOCUOTA) VALUES (93306, 1, 1, 100000, 100000)")
+        Valor("INSERT INTO RALTETIX (CODRALTETIX, CODEMPRESA, CODSUCURSAL, CODMONEDA, MON_CODMONEDA, CODPROVEEDOR, COTIZACION1, CODTIPOPAGO, SALDO, SALDORECIBO) VALUES (93306, 1, 1, 1, 1, 93306, 1, 5, 100000, 100000)")
         Dim formas As DataTable = Tabla("CodMoneda", "CodTipoCobro", "importe", "SaldoFC", "cotizacion1", "cotizacion2", "cotizacion1hoy", "cotizacion2hoy",
                                         "cotizacion1recibohoy", "cotizacion2recibohoy", "CantidadDecimales", "DecimalMonedaPrincipal")
         formas.Rows.Add(1, 5, "100.000", 100000, 1, 1, 1, 1, 1, 1, 0, 0)
@@ -75,13 +76,13 @@ Public Class RaltetixTests
     Public Sub Formas_de_pago_de_planilla_descartan_la_del_proveedor_igual_a_sus_compras_contado()
         ' Sheet 93307 holds a cash purchase of 100.000 of supplier 93307 and one of 50.000 of supplier 93308; the first's
         ' credit form of payment is 100.000.
-        Ejecutar("INSERT INTO PLANILLA (CODPLANILLA, CODEMPRESA, CODSUCURSAL, CODMONEDA, CODUSUARIO, COTIZACION1, COTIZACION2, NUMPLANILLA) VALUES (93307, 1, 1, 1, 1, 1, 1, 93307)")
+        Valor("INSERT INTO PLANILLA (CODPLANILLA, CODEMPRESA, CODSUCURSAL, CODMONEDA, CODUSUARIO, COTIZACION1, COTIZACION2, NUMPLANILLA) VALUES (93307, 1, 1, 1, 1, 1, 1, 93307)")
         For Each linea As String() In {({"93307", "100000"}), ({"93308", "50000"})}
-            Ejecutar("INSERT INTO COMPRAS (CODCOMPRA, CODEMPRESA, CODPROVEEDOR, MODALIDADPAGO) VALUES (" & linea(0) & ", 1, " & linea(0) & ", 0)")
-            Ejecutar("INSERT INTO PLANILLADETALLE (CODPLANILLADET, CODPLANILLA, CODCOMPRA, CODPROVEEDOR, NUMEROCUOTA, IMPORTE, SALDO) VALUES (" &
+            Valor("INSERT INTO COMPRAS (CODCOMPRA, CODEMPRESA, CODPROVEEDOR, MODALIDADPAGO) VALUES (" & linea(0) & ", 1, " & linea(0) & ", 0)")
+            Valor("INSERT INTO PLANILLADETALLE (CODPLANILLADET, CODPLANILLA, CODCOMPRA, CODPROVEEDOR, NUMEROCUOTA, IMPORTE, SALDO) VALUES (" &
                      linea(0) & ", 93307, " & linea(0) & ", " & linea(0) & ", 1, " & linea(1) & ", " & linea(1) & ")")
         Next
-        Ejecutar("INSERT INTO PLANILLAFORMAPAGO (CODEMPRESA, CODPLANILLA, CODPROVEEDOR, CODTIPOEGRESO, CODTIPOPAGO, CODUSUARIO, IMPORTE, MODALIDADPAGO, NUMCAJA) VALUES (1, 93307, 93307, 1, 1, 1, 100000, 1, 1)")
+        Valor("INSERT INTO PLANILLAFORMAPAGO (CODEMPRESA, CODPLANILLA, CODPROVEEDOR, CODTIPOEGRESO, CODTIPOPAGO, CODUSUARIO, IMPORTE, MODALIDADPAGO, NUMCAJA) VALUES (1, 93307, 93307, 1, 1, 1, 100000, 1, 1)")
         Dim importes As New List(Of Decimal)
         Dim lector As SqlDataReader = New SentRaltetix.Raltetix().Raltetix_FormaPagoPlanilla(93307, "93307", 1)
         While lector.Read()
@@ -117,20 +118,6 @@ Public Class RaltetixTests
             t.Columns.Add(columna)
         Next
         Return t
-    End Function
-
-    Private Sub Ejecutar(ByVal sql As String)
-        Using cnn As New SqlConnection(base.Conexion)
-            cnn.Open()
-            Call New SqlCommand(sql, cnn).ExecuteNonQuery()
-        End Using
-    End Sub
-
-    Private Function Valor(ByVal sql As String) As Object
-        Using cnn As New SqlConnection(base.Conexion)
-            cnn.Open()
-            Return New SqlCommand(sql, cnn).ExecuteScalar()
-        End Using
     End Function
 
 End Class

@@ -43,6 +43,16 @@ Public Class RetenTotalTests
         GetType(Control).GetMethod("OnGotFocus", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(caja, {EventArgs.Empty})
     End Sub
 
+    ''' <summary>Types a ComprobanteReten voucher's header: type RET, the number, 01/03/2025, supplier RT930, IVA withheld.</summary>
+    Private Shared Sub Encabezado(ByVal frm As ComprobanteReten, ByVal numero As String)
+        Escribir(frm.TextBox17, "RET")
+        Escribir(frm.TextBox5, numero)
+        Escribir(frm.TextBox11, "01/03/2025")
+        Escribir(frm.TextBox10, "RT930")
+        frm.FlatCheckBox2.Checked = True
+        Foco(frm.TxtMoneda10)
+    End Sub
+
     <Fact>
     Public Sub Comprobante_por_total_se_graba_se_recorre_y_se_elimina()
         Compra(7301)
@@ -199,12 +209,7 @@ Public Class RetenTotalTests
             Dialogos(Sub() Escribir(frm.TextBox10, "RT999"))
             Assert.Equal("Codigo no existe...Verifique!!!", frm.WinPopup1.WinPopupMensaje)
             Dialogos(Sub()
-                         Escribir(frm.TextBox17, "RET")
-                         Escribir(frm.TextBox5, "9999304")
-                         Escribir(frm.TextBox11, "01/03/2025")
-                         Escribir(frm.TextBox10, "RT930")
-                         frm.FlatCheckBox2.Checked = True
-                         Foco(frm.TxtMoneda10)
+                         Encabezado(frm, "9999304")
                          For Each factura As String In {"001-001-0007304", "001-001-0007305"}
                              Escribir(frm.TextBox6, "FAC")
                              frm.TxtMoneda11.Text = "30.000"
@@ -285,12 +290,7 @@ Public Class RetenTotalTests
             Dialogos(Sub() frm.Show())
             Dialogos(Sub() Pantallas.Clic(frm.cmdNuevo))
             Dialogos(Sub()
-                         Escribir(frm.TextBox17, "RET")
-                         Escribir(frm.TextBox5, "9999306")
-                         Escribir(frm.TextBox11, "01/03/2025")
-                         Escribir(frm.TextBox10, "RT930")
-                         frm.FlatCheckBox2.Checked = True
-                         Foco(frm.TxtMoneda10)
+                         Encabezado(frm, "9999306")
                          Escribir(frm.TextBox6, "FAC")
                          Escribir(frm.TextBox7, "001-001-0007306")
                      End Sub)
