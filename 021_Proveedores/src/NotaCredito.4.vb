@@ -355,7 +355,7 @@ Partial Public Class NotaCredito
                 ' Setting key to 0 here makes the final check swallow the "*". The branch code,
                 ' number and description are set directly, without a binding.
                 key = 0
-                Buscar_Tabla("SUCURSAL", "CODSUCURSAL", "NUMSUCURSAL", "DESSUCURSAL", "Buscar Sucursal")
+                Buscar_Tabla("SUCURSAL", "DESSUCURSAL", "CODSUCURSAL", "NUMSUCURSAL", "Buscar Sucursal")
                 TextBox17.Tag = Val(Campo_clave_tablas)
                 TextBox17.Text = sentFuncion.Descripcion_Tabla("NUMSUCURSAL", "SUCURSAL", "CODSUCURSAL", Campo_clave_tablas, EmpCodigo)
                 Label9.Text = sentFuncion.Descripcion_Tabla("DESSUCURSAL", "SUCURSAL", "CODSUCURSAL", Campo_clave_tablas, EmpCodigo)

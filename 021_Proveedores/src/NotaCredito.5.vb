@@ -261,7 +261,7 @@ Partial Public Class NotaCredito
                 TextBox17.Focus()
                 Exit Sub
             End If
-            Label9.Text = sentFuncion.Descripcion_Tabla("DESSUCURSAL", "SUCURSAL", "NUMSUCURSAL", TextBox17.Tag, Principal.EmpCodigo)
+            Label9.Text = sentFuncion.Descripcion_Tabla("DESSUCURSAL", "SUCURSAL", "CODSUCURSAL", TextBox17.Tag, Principal.EmpCodigo)
         End If
     End Sub
     Private Sub TextBox22_Validated(sender As Object, e As System.EventArgs)

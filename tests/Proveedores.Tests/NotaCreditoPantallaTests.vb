@@ -2,8 +2,8 @@ Imports Xunit
 
 ''' <summary>
 ''' Nota de Crédito (NotaCredito) driven through its fields and buttons: a note against an invoice with
-''' balance takes it off the instalments and is deleted again; a note against a paid invoice pays another
-''' debit's instalment picked in the panel of debits.
+''' balance, at a branch picked with "*", takes it off the instalments and is deleted again; a note
+''' against a paid invoice pays another debit's instalment picked in the panel of debits.
 ''' </summary>
 <Collection("BaseDeDatos")>
 Public Class NotaCreditoPantallaTests
@@ -53,6 +53,12 @@ Public Class NotaCreditoPantallaTests
             Pantallas.Clic(frm.cmdGrabar)
             Assert.Equal("No ha seleccionado un Proveedor", frm.WinPopup1.WinPopupMensaje)
 
+            ' A branch whose number (004) is not its code (45), picked with "*" and left with Enter.
+            Ejecutar("INSERT INTO SUCURSAL (CODSUCURSAL, CODEMPRESA, NUMSUCURSAL, DESSUCURSAL) VALUES (45, 1, '004', 'SUCURSAL NORTE')")
+            BuscarConAsterisco(frm.TextBox17, "NORTE")
+            Intro(frm.TextBox17)
+            Assert.Equal({"004", "SUCURSAL NORTE"}, {frm.TextBox17.Text, frm.Label9.Text})
+
             Dialogos(Sub() Nota(frm, "4201", "001-001-0009101"))
             Assert.Equal("30.000", frm.TxtMoneda7.Text)
             Dialogos(Sub() Pantallas.Clic(frm.cmdGrabar))
@@ -60,6 +66,7 @@ Public Class NotaCreditoPantallaTests
             Assert.Equal("20000 50000", Saldos(9101))
             Dim fila As DataRow = Filas("SELECT * FROM PAGONOTACREDITO WHERE NUMCOMPROBANTE = 4201")(0)
             Assert.Equal(30000D, CDec(fila("TOTALCOMPROBANTE")))
+            Assert.Equal(45, CInt(fila("CODSUCURSAL")))
             Assert.Single(Filas("SELECT * FROM FACTURAPAGOAFECTADA WHERE CODCOMPRA = 9101 AND IMPORTE = 30000"))
 
             Dialogos(Sub() Pantallas.Clic(frm.cmdEliminar), DialogResult.Yes)
