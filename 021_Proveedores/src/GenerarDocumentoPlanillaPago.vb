@@ -311,6 +311,7 @@ Public Class GenerarDocumentoPlanillaPago
         ' With no end sheet, the range is the start sheet alone.
         If txtHastaPlanilla.Text.Trim = "" Then txtHastaPlanilla.Tag = txtDesdePlanilla.Tag
         dt.Rows.Clear()
+        cmdMostrar.Enabled = False
         Cursor = Cursors.WaitCursor
         ' The Tags hold the keys set by the lookups and Validated handlers, not the typed numbers.
         dt = CargarDetalleProveedor(txtCodMoneda.Tag, txtDesdePlanilla.Tag, txtHastaPlanilla.Tag)

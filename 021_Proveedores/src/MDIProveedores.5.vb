@@ -149,7 +149,7 @@ Partial Public Class MDIProveedores
         Dim frm As New RangoRendicionPagos
         ' The permission checks for this item use the module name given here, not the form's class
         ' name.
-        ModuloCodigo = "Resumen de IVA en Facturas"
+        ModuloCodigo = "Rendición de Pagos"
         Dim PermisoModulo = sentfuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
         If PermisoModulo = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")

@@ -182,7 +182,7 @@ Public Module Principal
         "Resumen de Pagos por Fecha", "Resumen de IVA en Facturas", "Pagos por Forma de Pago", _
         "Orden de Pago por Proveedor", "Orden de Pago por Cheque", "Orden de Pago Pendiente", "Listado de Cheques Emitidos", _
         "Listado de Cotización de Monedas", "Facturas a Pagar por Fecha", "Facturas Pendientes de Pago", "Pagos con Nota de Crédito", _
-        "Pagos con Diferencia de Cambio", "Control de Facturas por Forma de Pago", "Anticipos pendientes de Aplicación", _
+        "Pagos con Diferencia de Cambio", "Rendición de Pagos", "Control de Facturas por Forma de Pago", "Anticipos pendientes de Aplicación", _
         "Acumulado de Compras y Pagos"}
 
     ''' <summary>

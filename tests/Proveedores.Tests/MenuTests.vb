@@ -83,7 +83,7 @@ Public Class MenuTests
     End Sub
 
     <Fact>
-    Public Sub Los_resumenes_por_tipo_de_gasto_y_de_gastos_por_caja_siguen_los_derechos_de_su_modulo_y_no_los_del_resumen_por_fecha()
+    Public Sub Los_resumenes_de_gastos_y_la_rendicion_de_pagos_siguen_los_derechos_de_su_modulo_y_no_los_de_otro_resumen()
         UsuCodigo = 2
         Using mdi As New MDIProveedores
             mdi.Show()
@@ -96,6 +96,14 @@ Public Class MenuTests
                                                                          Assert.Empty(Dialogos(Sub() Clic(mdi.ResumenPorTipoDeGastoToolStripMenuItem)))
                                                                          Assert.True(mdi.MdiChildren.OfType(Of RangoFacturasTipoGasto)().Single().cmdMostrar.Enabled)
                                                                      End Sub)
+            ConModulo("Resumen de IVA en Facturas", 1, 1, Sub()
+                                                              Assert.Equal({"Acceso Denegado"}, Dialogos(Sub() Clic(mdi.RendicionDePagosToolStripMenuItem)))
+                                                              Assert.Empty(mdi.MdiChildren.OfType(Of RangoRendicionPagos)())
+                                                          End Sub)
+            ConModulo("Rendición de Pagos", 1, 1, Sub()
+                                                      Assert.Empty(Dialogos(Sub() Clic(mdi.RendicionDePagosToolStripMenuItem)))
+                                                      Assert.True(mdi.MdiChildren.OfType(Of RangoRendicionPagos)().Single().cmdMostrar.Enabled)
+                                                  End Sub)
         End Using
     End Sub
 

@@ -219,6 +219,11 @@ Public Class PlanillaTests
                                  Assert.Equal("Se ha cargado 2 comprobantes para exportar", pantalla.WinPopup1.WinPopupMensaje)
                                  pantalla.TextBox3.Text = carpeta
                                  Clic(pantalla.cmdMostrar)
+                                 ' The supplier's account is no longer its default: the new load is refused and leaves nothing to export.
+                                 Ejecutar("UPDATE CUENTABANCARIAPROVEEDOR SET PORDEFECTO = 0 WHERE CODPROVEEDOR = " & proveedor)
+                                 Clic(pantalla.Button1)
+                                 Assert.StartsWith("El proveedor ", pantalla.WinPopup1.WinPopupMensaje)
+                                 Assert.False(pantalla.cmdMostrar.Enabled)
                              End Sub))
             End Using
             Dim lineas As String() = IO.File.ReadAllLines(IO.Directory.GetFiles(carpeta, "PLANILLA_PAGO_" & numero & "_AL_*.txt").Single())
