@@ -223,9 +223,11 @@ Partial Public Class DebitosProveedores
 
                 'Buscar si la factura ya existe
                 ss = sentFuncion.Validar_Tabla("CODCOMPRA", "COMPRAS", "NUMCOMPRA", Me.TextBox6.Text.Trim, EmpCodigo.ToString & " AND CODCOMPROBANTE = " & Val(Me.TextBox3.Tag) & " AND CODPROVEEDOR = " & Val(Me.TextBox2.Tag) & "")
-                If ss > 0 Then
+                ' A modification finds the purchase itself: only another purchase with the number stops it.
+                If ss > 0 And (Me.cmdGrabar.Text = "&Grabar" Or ss <> Val(Me.TextBox8.Text)) Then
                     Principal.Mensaje("Comprobante de Compras ya Existe", Me.WinPopup1)
                     TextBox6.Focus()
+                    Exit Sub
                 End If
 
 

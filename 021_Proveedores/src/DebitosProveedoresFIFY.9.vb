@@ -34,7 +34,7 @@ Partial Public Class DebitosProveedores
             f.ShowDialog()
             If f.DialogResult = DialogResult.OK Then
                 Dim ImporteTotal As Parametros = f.ImporteTotal
-                If ImporteTotal.TotalGrabada <> 0 Then
+                If ImporteTotal.TotalImpuesto <> 0 Then
                     TxtMoneda8.Text = ImporteTotal.TotalImpuesto
                     ventails = CDec(TxtMoneda8.Text)
                     ventails = System.Math.Round(ventails, candecimales)
@@ -42,7 +42,7 @@ Partial Public Class DebitosProveedores
                 Else
                     TxtMoneda8.TextoSQL(0)
                 End If
-                If ImporteTotal.TotalImpuesto <> 0 Then
+                If ImporteTotal.TotalGrabada <> 0 Then
                     TxtMoneda9.Text = ImporteTotal.TotalGrabada
                     facailva = CDec(TxtMoneda9.Text)
                     facailva = System.Math.Round(facailva, candecimales)

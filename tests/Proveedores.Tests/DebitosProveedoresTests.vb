@@ -45,14 +45,14 @@ Public MustInherit Class PruebaDePantalla
         GetType(Control).GetMethod("OnKeyPress", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(caja, {New KeyPressEventArgs(tecla)})
     End Sub
 
-    ''' <summary>"*" in the taxed-amount box opens the VAT dialog (frmmagicIVA): types the amount, VAT included, on its 10% line and accepts.</summary>
-    Protected Shared Sub DiscriminarIVA(ByVal caja As Control, ByVal importe10 As String)
+    ''' <summary>"*" in the taxed-amount box opens the VAT dialog (frmmagicIVA): types the amount, VAT included, on its 10% line (or on the line given: 0 the exempt one) and accepts.</summary>
+    Protected Shared Sub DiscriminarIVA(ByVal caja As Control, ByVal importe10 As String, Optional ByVal linea As Integer = 2)
         ConVentana(Of frmmagicIVA)(Sub()
                                        caja.Focus()
                                        Tecla(caja, "*"c)
                                    End Sub,
             Sub(f)
-                f.dgIva.CurrentCell = f.dgIva.Rows(2).Cells("Importe")
+                f.dgIva.CurrentCell = f.dgIva.Rows(linea).Cells("Importe")
                 f.dgIva.BeginEdit(True)
                 f.dgIva.EditingControl.Text = importe10
                 Pantallas.Clic(f.cmdAceptar)
@@ -191,6 +191,27 @@ Public Class DebitosProveedoresTests
             Assert.Empty(Filas("SELECT * FROM COMPRAS WHERE CODCOMPRA = " & codigo))
             Assert.Empty(Filas("SELECT * FROM FACTURAPAGAR WHERE CODCOMPRA = " & codigo))
             Assert.Empty(Filas("SELECT * FROM ORDENPAGO WHERE CODCOMPRA = " & codigo))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Factura_exenta_por_el_dialogo_y_numero_repetido()
+        Using frm As New DebitosProveedores
+            Dialogos(Sub() frm.Show())
+            For Each linea As Integer In {0, 2}
+                Dialogos(Sub() Pantallas.Clic(frm.cmdNuevo))
+                Dialogos(Sub() Cabecera(frm, "001-001-0000106"))
+                DiscriminarIVA(frm.TxtMoneda9, "110000", linea)
+                frm.RadioButton2.Checked = True
+                frm.NumericUpDown1.Value = 2
+                Escribir(frm.TextBox22, "15/01/2027")
+                Dialogos(Sub() Pantallas.Clic(frm.cmdGrabar), DialogResult.No)
+            Next
+            ' The amount typed on the exempt line of the dialog is the taxed total, with no VAT.
+            Dim compras = Filas("SELECT TOTALGRAVADA, TOTALIVA, TOTALCOMPRA FROM COMPRAS WHERE NUMCOMPRA = '001-001-0000106'")
+            Assert.Equal({110000D, 0D, 160000D}, {0, 1, 2}.Select(Function(c) CDec(Assert.Single(compras)(c))))
+            ' The second one, with the same number, supplier and type, is not saved.
+            Assert.Equal("Comprobante de Compras ya Existe", frm.WinPopup1.WinPopupMensaje)
         End Using
     End Sub
 
