@@ -72,9 +72,10 @@ Partial Public Class ComprobanteRetenTotal
         TxtMoneda17.TextoSQL(TxtMoneda17.Text)
         TextBox9.DataBindings.Add(New Binding("Text", DsMover, "table.CONCEPTO"))
 
-        ' Every conversion below turns TxtMoneda18 into a Double. An empty string cannot be
-        ' converted, so MonedaPredeterminada is called before that happens.
-        If TxtMoneda18.Text = "" Then
+        ' Every conversion below divides by TxtMoneda18 as a Double. An empty string cannot be
+        ' converted and a zero rate cannot divide, so MonedaPredeterminada is called before that
+        ' happens.
+        If TxtMoneda18.Text = "" OrElse CType(TxtMoneda18.Text, Double) = 0 Then
             MonedaPredeterminada()
         End If
 

@@ -70,9 +70,9 @@ Partial Public Class ComprobanteRetenTotal
             TxtMoneda17.TextoSQL(TxtMoneda17.Text)
 
             TextBox9.DataBindings.Add(New Binding("Text", DsMover, "table.CONCEPTO"))
-            ' An empty rate after binding falls back to MonedaPredeterminada before any amount is
-            ' divided by it.
-            If TxtMoneda18.Text = "" Then
+            ' An empty or zero rate after binding falls back to MonedaPredeterminada before any
+            ' amount is divided by it.
+            If TxtMoneda18.Text = "" OrElse CDbl(TxtMoneda18.Text) = 0 Then
                 MonedaPredeterminada()
             End If
 

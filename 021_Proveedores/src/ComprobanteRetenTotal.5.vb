@@ -301,9 +301,9 @@ Partial Public Class ComprobanteRetenTotal
 
                 If TextBox18.Tag <> drc.Item("CODMONEDA") Then
 
-                    ' E.g. TOTALIVA 100, TxtMoneda17 7000, TxtMoneda18 1 gives 700000, rounded to
-                    ' candecimales.
-                    col1 = Round(((drc.Item("TOTALIVA") * TxtMoneda17.Text) / TxtMoneda18.Text), candecimales)
+                    ' E.g. TOTALIVA 100 less TOTALIVA1 10, TxtMoneda17 7000, TxtMoneda18 1 gives
+                    ' 630000, rounded to candecimales.
+                    col1 = Round((((drc.Item("TOTALIVA") * TxtMoneda17.Text) / TxtMoneda18.Text) - ((drc.Item("TOTALIVA1") * TxtMoneda17.Text) / TxtMoneda18.Text)), candecimales)
 
                 Else
 

@@ -342,6 +342,8 @@ Partial Public Class ComprobanteRetenTotal
 
             TxtMoneda18.DataBindings.Add(New System.Windows.Forms.Binding("Text", dt, "Table.Cotizacion1Venta"))
             TxtMoneda18.TextoSQL(TxtMoneda18.Text)
+            ' A new rate, not yet applied to the amounts (TxtMoneda18_Validated applies it once).
+            TxtMoneda18.Modified = True
 
             TxtMoneda17.DataBindings.Add(New System.Windows.Forms.Binding("text", dt, "Table.Cotizacion2Venta"))
             TxtMoneda17.TextoSQL(TxtMoneda17.Text)
@@ -502,9 +504,11 @@ Partial Public Class ComprobanteRetenTotal
                 Buscar_TipoRetencion(TxtMoneda9)
             End If
             Total_retencion = CDbl(TxtMoneda9.Text) / 100 * CDbl(TxtMoneda8.Text)
-            ' At 100% the amount in TxtMoneda8 is left unchanged.
-            If CDbl(TxtMoneda9.Text) / 100 <> 1 Then
+            ' At 100% the amount in TxtMoneda8 is left unchanged. The withholding comes off the amount
+            ' as typed (Modified) once: an amount already reduced, or not typed, is not reduced again.
+            If CDbl(TxtMoneda9.Text) / 100 <> 1 AndAlso Total_retencion <> 0 AndAlso TxtMoneda8.Modified Then
                 TxtMoneda8.Text = CDbl(TxtMoneda8.Text) - Total_retencion
+                TxtMoneda8.Modified = False
             End If
             e.Handled = True
         End If

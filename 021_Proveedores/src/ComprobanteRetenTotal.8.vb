@@ -153,12 +153,16 @@ Partial Public Class ComprobanteRetenTotal
     ''' <summary>
     ''' Divides every amount by the exchange rate in TxtMoneda18, rounded to candecimales. For
     ''' example, 7,500,000 at a rate of 7,500 with 2 decimals gives 1000.00.
+    ''' Only a rate not yet applied (typed, or set by the currency's lookup: Modified) divides them,
+    ''' once: leaving the box again with the same rate leaves the amounts as they are.
     ''' </summary>
     Private Sub TxtMoneda18_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtMoneda18.Validated
         Dim cotizacion As Decimal
         Dim Unidown As Integer
         Dim filas, i As Integer
         filas = dtCompras.Rows.Count
+        If Not TxtMoneda18.Modified Then Exit Sub
+        TxtMoneda18.Modified = False
         ' Zero amounts are skipped, so they stay zero without being divided.
         If TxtMoneda2.Text <> 0 Then
             cotizacion = 0

@@ -39,6 +39,10 @@ Public Class RetenTotalTests
         Assert.Equal(buscado, codigo.Text)
     End Sub
 
+    Private Shared Sub Validado(ByVal caja As Control)
+        GetType(Control).GetMethod("OnValidated", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(caja, {EventArgs.Empty})
+    End Sub
+
     Private Shared Sub Foco(ByVal caja As Control)
         GetType(Control).GetMethod("OnGotFocus", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(caja, {EventArgs.Empty})
     End Sub
@@ -98,6 +102,41 @@ Public Class RetenTotalTests
             Assert.Empty(Filas("SELECT * FROM PAGORETENCION WHERE CODRETEN = " & codigo))
             Assert.Empty(Filas("SELECT * FROM PAGORETENFACTURA WHERE CODRETEN = " & codigo))
             Assert.Empty(Filas("SELECT * FROM PAGOTIPORETEN WHERE CODRETEN = " & codigo))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Comprobante_por_total_de_una_compra_en_dolares_resta_su_nota_de_credito_y_divide_por_la_cotizacion_una_vez()
+        ' A purchase in dollars (IVA 100 US$) with a credit note of 10 US$ of IVA, on a voucher in guaranies.
+        Ejecutar("INSERT INTO COMPRAS (CODCOMPRA, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODCOMPROBANTE, CODMONEDA, COTIZACION1, COTIZACION2, " &
+                 "NUMCOMPRA, FECHACOMPRA, TOTALEXENTA, TOTALGRAVADA, TOTALIVA, TOTALDESCUENTO, TOTALCOMPRA, MODALIDADPAGO) VALUES (7321, 1, 1, 930, 1, 2, 7350, 7350, " &
+                 "'001-001-0007321', '20250301', 0, 1000, 100, 0, 1100, 0)")
+        Ejecutar("INSERT INTO PAGONOTACREDITO (CODNCREDITO, CODEMPRESA, CODCOMPRA, CODPROVEEDOR, CODCOMPROBANTE, NUMCOMPROBANTE, TOTALCOMPROBANTE, TOTALGRAVADA, TOTALIVA, ESTADO) " &
+                 "VALUES (7321, 1, 7321, 930, 2, 7321, 110, 100, 10, 0)")
+        Using frm As New ComprobanteRetenTotal
+            Dialogos(Sub() frm.Show())
+            Dialogos(Sub() Pantallas.Clic(frm.cmdNuevo))
+            Dialogos(Sub()
+                         Escribir(frm.TextBox17, "RET")
+                         Escribir(frm.TextBox11, "01/03/2025")
+                         Escribir(frm.TextBox10, "RT930")
+                         frm.FlatCheckBox2.Checked = True
+                         Escribir(frm.TextBox6, "FAC")
+                         Escribir(frm.TextBox7, "001-001-0007321")
+                     End Sub)
+            ' IVA ticked anew shows the running IVA total: the purchase's less its credit note's, 90 US$ at 7.350.
+            frm.FlatCheckBox2.Checked = False
+            frm.FlatCheckBox2.Checked = True
+            Assert.Equal("661.500", frm.TxtMoneda4.Text)
+            ' A rate of 2 typed divides the amounts once; leaving the box again leaves them as they are.
+            Dialogos(Sub()
+                         frm.TxtMoneda18.SelectAll()
+                         TeclearCaracteres(frm.TxtMoneda18, "2")
+                         Validado(frm.TxtMoneda18)
+                         Validado(frm.TxtMoneda18)
+                     End Sub)
+            Assert.Equal("330.750", frm.TxtMoneda4.Text)
+            Assert.Equal(330750D, CDec(CType(frm.dgCompras.DataSource, DataTable).Rows(0)("TotalIva")))
         End Using
     End Sub
 
