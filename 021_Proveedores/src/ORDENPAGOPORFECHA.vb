@@ -725,7 +725,7 @@ Public Class ORDENPAGOPORFECHA
             If FlatRadioButton2.Checked = True Then
                 condiciones &= " AND ISNULL(C.MODALIDADPAGO, 0) = 0"
             ElseIf FlatRadioButton3.Checked = True Then
-                condiciones &= " AND ISNULL(C.MODALIDADPAGO, 1) = 1"
+                condiciones &= " AND ISNULL(C.MODALIDADPAGO, 0) = 1"
             End If
         End If
 

@@ -124,10 +124,11 @@ Partial Public Class OrdenPago
             Dim TOTALGRAVADA As String
             Dim Retencion As String = sentfuncion.Descripcion_Tabla("SUM(TOTALDEVOLUCION)", "DEVOLUCIONCOMPRA", "CODCOMPRA", TextBox19.Tag, EmpCodigo)
             Dim modalidadpago As String = sentFuncion.Descripcion_Tabla("MODALIDADPAGO", "COMPRAS", "CODCOMPRA", TextBox19.Tag, EmpCodigo)
-            ' Returns are subtracted only when the sum is not the exact text "0" and MODALIDADPAGO
-            ' is 0. CDbl throws if MODALIDADPAGO is not numeric. When editing, the receipt balance
+            ' Returns are subtracted only when the sum is not the exact text "0", MODALIDADPAGO
+            ' is 0 and the amount is not the line's own, which cargarlinea put back already net of
+            ' them. CDbl throws if MODALIDADPAGO is not numeric. When editing, the receipt balance
             ' in TxtMoneda5 is also reduced.
-            If Not Retencion = "0" And CDbl(modalidadpago) = 0 Then
+            If Not Retencion = "0" And CDbl(modalidadpago) = 0 And CDec(TxtMoneda4.Text) <> CDec(dtcompras.Rows(linea - 1)("TOTALCOMPRA")) Then
                 TOTALEXENTA = sentfuncion.Descripcion_Tabla("SUM(TOTALEXENTA)", "DEVOLUCIONCOMPRA", "CODCOMPRA", TextBox19.Tag, EmpCodigo)
                 TOTALGRAVADA = sentfuncion.Descripcion_Tabla("SUM(TOTALGRAVADA)", "DEVOLUCIONCOMPRA", "CODCOMPRA", TextBox19.Tag, EmpCodigo)
                 TOTALIVA = sentfuncion.Descripcion_Tabla("SUM(TOTALIVA)", "DEVOLUCIONCOMPRA", "CODCOMPRA", TextBox19.Tag, EmpCodigo)

@@ -17,8 +17,9 @@ Partial Public Class OrdenPago
                 If Me.TxtMoneda4.TextLength = 0 Then Me.TxtMoneda4.Text = 0
                 TOTANTICIPO -= Me.TxtMoneda4.Text
             End If
-            ' The result is written back into TxtMoneda3, so each call takes NCIMPORTE off again.
+            ' The returns of the line just added come off TxtMoneda3 once; NCIMPORTE is then spent.
             Me.TxtMoneda3.Text -= NCIMPORTE
+            NCIMPORTE = 0
             ' E.g. 1000 total, 100 credit note, 700 invoices: cheques get 200.
             CHEQUES = Me.TxtMoneda3.Text - TOTANTICIPO
             Me.TxtMoneda6.TextoSQL(TOTANTICIPO)

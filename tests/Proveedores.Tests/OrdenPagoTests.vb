@@ -160,6 +160,41 @@ Public Class OrdenPagoTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Las_devoluciones_de_una_compra_bajan_una_sola_vez_su_linea_y_la_orden()
+        ' A cash purchase of 500.000 with 100.000 returned goes into the order for 400.000.
+        Compra(9831, 2, 500000)
+        Ejecutar("INSERT INTO DEVOLUCIONCOMPRA (CODCOMPRA, CODEMPRESA, TOTALDEVOLUCION, TOTALEXENTA, TOTALGRAVADA, TOTALIVA) VALUES (9831, 1, 100000, 0, 90909, 9091)")
+        Using f As New OrdenPago
+            f.Show()
+            Clic(f.cmdNuevo)
+            f.TextBox8.Text = "GS"
+            Validar(f.TextBox8)
+            f.TextBox17.Text = "2"
+            Validar(f.TextBox17)
+            AgregarCompra(f, 9831)
+            Assert.Equal(400000D, CDec(f.TxtMoneda3.Text))
+            ' Borrar with no line picked removes nothing, and the total stays.
+            Clic(f.Borrar1)
+            Assert.Equal(400000D, CDec(f.TxtMoneda3.Text))
+            ' The line picked in the grid and added again with the amount it shows keeps its 400.000.
+            Dim celda As Rectangle = f.dgCompras.GetCellBounds(0, 0)
+            Dim e As New MouseEventArgs(MouseButtons.Left, 1, celda.X + celda.Width \ 2, celda.Y + celda.Height \ 2, 0)
+            GetType(DataGrid).GetMethod("OnMouseUp", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f.dgCompras, {e})
+            Assert.Equal("001-001-0009831", f.TextBox19.Text)
+            Dialogos(Sub()
+                         Validar(f.TextBox19)
+                         Validar(f.TxtMoneda4)
+                         Clic(f.Volcar1)
+                     End Sub)
+            Dim dichos = Dialogos(Sub() Clic(f.cmdGrabar))
+            Dim numero As Long = CLng(Val(dichos.First().Split("º"c).Last()))
+
+            Assert.Equal(400000D, CDec(Consultar("SELECT IMPORTE FROM ORDENPAGO WHERE NROORDEN = " & numero).Rows(0)(0)))
+            Assert.Equal({"9831=400000,00"}, Detalle(numero))
+        End Using
+    End Sub
+
     ''' <summary>Company 2, which numbers its orders on its own, with an order of the same number and its purchase on it.</summary>
     Private Sub Orden_de_otra_empresa(ByVal numero As Long, ByVal compra As Integer)
         If Consultar("SELECT CODEMPRESA FROM EMPRESA WHERE CODEMPRESA = 2").Rows.Count = 0 Then
@@ -353,6 +388,12 @@ Public Class OrdenPagoTests
             Assert.Equal(junio, CLng(fila("NROORDEN")))
             Assert.Equal("001-001-0009861", fila("NUMCOMPRA"))
             Assert.Equal(90000D, CDec(fila("IMPORTEDETALLE")))
+            ' A purchase with no payment mode counts as cash: listed under Contado, not under Crédito.
+            Ejecutar("UPDATE COMPRAS SET MODALIDADPAGO = NULL WHERE CODCOMPRA = 9861")
+            Clic(pantalla.FlatRadioButton2)
+            Assert.Single(Mostrar(pantalla.cmdMostrar).Filas.Rows)
+            Clic(pantalla.FlatRadioButton3)
+            Assert.Empty(Mostrar(pantalla.cmdMostrar).Filas.Rows)
 
             pantalla.Fecha1.Text = "30/06/2024"
             pantalla.Fecha2.Text = "01/06/2024"
