@@ -158,7 +158,7 @@ Partial Public Class ComprobanteRetenTotal
     ''' </summary>
     Private Sub TxtMoneda18_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtMoneda18.Validated
         Dim cotizacion As Decimal
-        Dim Unidown As Integer
+        Dim Unidown As Decimal
         Dim filas, i As Integer
         filas = dtCompras.Rows.Count
         If Not TxtMoneda18.Modified Then Exit Sub

@@ -115,7 +115,7 @@ Partial Public Class DebitosProveedores
         Else
             If i = 13 Then TextBox2.Focus()
             If i = 42 Then
-                MdBuscador.Buscar_Tabla("SUCURSAL", "CODSUCURSAL", "NUMSUCURSAL", "DESSUCURSAL")
+                MdBuscador.Buscar_Tabla("SUCURSAL", "DESSUCURSAL", "CODSUCURSAL", "NUMSUCURSAL")
                 If (MdBuscador.Campo_clave_tablas) = 0 Then
                     Me.TextBox17.Tag = 0
                     TextBox17.Text = ""

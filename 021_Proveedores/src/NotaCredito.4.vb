@@ -425,7 +425,7 @@ Partial Public Class NotaCredito
             frmmIVA.ShowDialog()
             If frmmIVA.DialogResult = Windows.Forms.DialogResult.OK Then
                 Dim TotalIva As Parametros = frmmIVA.ImporteTotal
-                If TotalIva.TotalGrabada <> 0 Then
+                If TotalIva.TotalImpuesto <> 0 Then
                     TxtMoneda8.Text = TotalIva.TotalImpuesto
                     Dim importe As Decimal
                     ' Assigning Text to a Decimal converts with the current culture and throws
@@ -437,7 +437,7 @@ Partial Public Class NotaCredito
                     importe = Math.Round(importe, candecimales)
                     TxtMoneda8.TextoText(importe)
                 End If
-                If TotalIva.TotalImpuesto <> 0 Then
+                If TotalIva.TotalGrabada <> 0 Then
                     TxtMoneda9.Text = TotalIva.TotalGrabada
                     Dim importe As Decimal
                     importe = TxtMoneda9.Text

@@ -1154,11 +1154,10 @@ Public Class RangoFacturasTipoGasto
         If Me.FlatRadioButton1.Checked <> True Then
 
             If Me.FlatRadioButton2.Checked = True Then
-                ' ISNULL maps a missing MODALIDADPAGO to the value being tested, so a purchase
-                ' with a null mode passes both the Contado filter (0) and the Crédito filter (1).
+                ' ISNULL counts a missing MODALIDADPAGO as Contado (0), in both filters.
                 Me.condiciones = Me.condiciones + " AND ISNULL(C.MODALIDADPAGO, 0) = 0"
             ElseIf Me.FlatRadioButton3.Checked = True Then
-                Me.condiciones = Me.condiciones + " AND ISNULL(C.MODALIDADPAGO, 1) = 1"
+                Me.condiciones = Me.condiciones + " AND ISNULL(C.MODALIDADPAGO, 0) = 1"
             End If
 
         End If

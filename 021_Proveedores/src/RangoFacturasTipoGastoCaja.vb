@@ -1112,7 +1112,7 @@ Public Class RangoFacturasTipoGastoCaja
             If FlatRadioButton2.Checked = True Then
                 condiciones = condiciones & " AND ISNULL(C.MODALIDADPAGO, 0) = 0"
             ElseIf FlatRadioButton3.Checked = True Then
-                condiciones = condiciones & " AND ISNULL(C.MODALIDADPAGO, 1) = 1"
+                condiciones = condiciones & " AND ISNULL(C.MODALIDADPAGO, 0) = 1"
             End If
         End If
 

@@ -789,7 +789,7 @@ Public Class RangoOrdenPagoPendientes
             If FlatRadioButton2.Checked = True Then '=0 (Contado)
                 condiciones = condiciones & " AND ISNULL(C.MODALIDADPAGO, 0) = 0"
             ElseIf FlatRadioButton3.Checked = True Then '=1 (Credito)
-                condiciones = condiciones & " AND ISNULL(C.MODALIDADPAGO, 1) = 1"
+                condiciones = condiciones & " AND ISNULL(C.MODALIDADPAGO, 0) = 1"
             End If
         End If
     End Sub

@@ -216,6 +216,18 @@ Public Class DebitosProveedoresTests
     End Sub
 
     <Fact>
+    Public Sub La_sucursal_elegida_con_asterisco_se_toma_por_su_codigo()
+        ' A branch whose number (005) is not its code (46).
+        Ejecutar("INSERT INTO SUCURSAL (CODSUCURSAL, CODEMPRESA, NUMSUCURSAL, DESSUCURSAL) VALUES (46, 1, '005', 'SUCURSAL SUR')")
+        Using frm As New DebitosProveedores
+            Dialogos(Sub() frm.Show())
+            Dialogos(Sub() Pantallas.Clic(frm.cmdNuevo))
+            BuscarConAsterisco(frm.TextBox17, "SUR")
+            Assert.Equal({"46", "005", "SUCURSAL SUR"}, {CStr(frm.TextBox17.Tag), frm.TextBox17.Text, frm.Label9.Text})
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Movimientos_Facturas_a_Pagar_abre_la_pantalla()
         Using mdi As New MDIProveedores
             mdi.Show()

@@ -243,6 +243,10 @@ Public Class InformesTests
             Dim pagos As DataTable = informe.Tablas.Single(Function(t) t.TableName = "Pagos")
             Assert.Equal({"001-001-1917"}, Columna(pagos, "NUMCOMPRA"))
             Assert.Equal(60000D, CDec(pagos.Rows(0)("IMPORTE")))
+            ' A purchase with no payment mode counts as cash: not listed under Crédito.
+            Ejecutar("UPDATE COMPRAS SET MODALIDADPAGO = NULL WHERE CODCOMPRA = " & gastos)
+            Clic(pantalla.FlatRadioButton3)
+            Assert.Empty(Mostrar(pantalla.cmdMostrar).Tablas.Single(Function(t) t.TableName = "Compras").Rows)
 
             ' Branches: the "to" box (TextBox1) below the "from" one (TextBox2).
             pantalla.TextBox2.Text = "002"
@@ -280,6 +284,11 @@ Public Class InformesTests
             Dim pagos As DataTable = informe.Tablas.Single(Function(t) t.TableName = "Pagos")
             Assert.Equal({"01", "1908", "25000"}, {CStr(pagos.Rows(0)("NUMEROCAJA")), CStr(pagos.Rows(0)("NUMCOMPROBANTE")), CDec(pagos.Rows(0)("IMPORTE")).ToString("F0")})
             Assert.Equal(1, pagos.Rows.Count)
+            ' A purchase with no payment mode counts as cash: not listed under Crédito.
+            Ejecutar("UPDATE COMPRAS SET MODALIDADPAGO = NULL WHERE CODCOMPRA = " & caja1)
+            Clic(pantalla.FlatRadioButton3)
+            Assert.Empty(Mostrar(pantalla.cmdMostrar).Tablas.Single(Function(t) t.TableName = "Compras").Rows)
+            Clic(pantalla.FlatRadioButton1)
 
             ' By the date of process: the payment's till expense is dated the day of the payment.
             pantalla.CheckBox1.Checked = True

@@ -118,4 +118,14 @@ Public Class NotaCreditoPantallaTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub El_importe_del_renglon_exento_del_dialogo_de_IVA_queda_como_gravado_sin_IVA()
+        Using frm As New NotaCredito
+            Dialogos(Sub() frm.Show())
+            Dialogos(Sub() Pantallas.Clic(frm.cmdNuevo))
+            DiscriminarIVA(frm.TxtMoneda9, "30000", 0)
+            Assert.Equal("30.000", frm.TxtMoneda9.Text)
+        End Using
+    End Sub
+
 End Class

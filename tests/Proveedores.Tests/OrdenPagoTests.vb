@@ -431,6 +431,10 @@ Public Class OrdenPagoTests
             Assert.Equal("001-001-0009871", fila("NUMCOMPRA"))
             Assert.Equal(1, CInt(fila("NUMEROCUOTA")))
             Assert.Equal(30000D, CDec(fila("SALDOCUOTA")))
+            ' A purchase with no payment mode counts as cash: not listed under Crédito.
+            Ejecutar("UPDATE COMPRAS SET MODALIDADPAGO = NULL WHERE CODCOMPRA = 9871")
+            Clic(pantalla.FlatRadioButton3)
+            Assert.Empty(Mostrar(pantalla.cmdMostrar).Filas.Rows)
 
             pantalla.TextBox11.Text = "NC"
             pantalla.TextBox10.Text = "FAC"
