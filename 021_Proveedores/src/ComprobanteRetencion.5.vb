@@ -106,7 +106,7 @@ Partial Public Class ComprobanteRetencion
                     TxtMoneda27.Text = dt.Rows(0)("TOTALGRAVADA")
                     TxtMoneda28.Text = dt.Rows(0)("TOTALEXENTA")
                     TxtMoneda14.Text = dt.Rows(0)("TOTALIVA")
-                    TxtMoneda12.Text = dt.Rows(0)("TOTALCOMPRA")
+                    TxtMoneda12.Text = dt.Rows(0)("TOTALGRAVADA")
                 End If
             Else
                 If Val(TextBox18.Tag) <> Val(TextBox11.Tag) Then

@@ -64,7 +64,7 @@ Partial Public Class ComprobanteRetencion
                     ' The balance is divided by the rate so it is in the same currency as importe
                     ' before the comparison.
                     saldo = Math.Round(CDec(dtCompra.Rows(0)("SALDOCUOTARETENCION") / CDec(TxtMoneda18.Text)), candecimales)
-                    cociente = Math.Round(CDec(TxtMoneda1.Text) / CDec(TxtMoneda18.Text), candecimales)
+                    cociente = Math.Round(CDec(TxtMoneda1.Text) * CDec(TxtMoneda18.Text), candecimales)
                     TotalCompra = CDec(dtCompra.Rows(0)("TOTALCOMPRA"))
                     TxtMoneda20.Text = dtCompra.Rows(0)("COTIZACION1")
                     TxtMoneda21.Text = dtCompra.Rows(0)("COTIZACION2")
@@ -144,7 +144,7 @@ Partial Public Class ComprobanteRetencion
         Dim decimalesMoneda
         decimalesMoneda = sentFuncion.Descripcion_Tabla("DECIMALES", "MONEDA", "NUMMONEDA", TextBox11.Text.Trim, EmpCodigo)
 
-        If decimales = 0 Then
+        If decimalesMoneda = 0 Then
             TxtMoneda20.TxtMonedaDecimales = 0
             TxtMoneda21.TxtMonedaDecimales = 0
             TxtMoneda6.TxtMonedaDecimales = 0

@@ -409,9 +409,9 @@ Partial Public Class ComprobanteRetencion
                 exentas -= CDec(devexe.Replace(".", ","))
                 gravadas -= CDec(devgra.Replace(".", ","))
                 iva -= CDec(devIva.Replace(".", ","))
-                ' Retained VAT drops by the returned VAT times the percentage now in TxtMoneda19.
+                ' Retained VAT drops by the returned VAT times the line's own percentage (Porcentaje).
                 ' For example, 1000 of returned VAT at 30 takes 300 off Retenido.
-                Retenido -= ((CDec(devIva.Replace(".", ",")) * CDec(TxtMoneda19.Text.Trim)) / 100)
+                Retenido -= ((CDec(devIva.Replace(".", ",")) * CDec(dtCompras.Rows(i).Item("Porcentaje"))) / 100)
 
             End If
 
@@ -558,7 +558,7 @@ Partial Public Class ComprobanteRetencion
             Me.TxtMoneda17.TextoSQL(TxtMoneda17.Text)
         Catch
         Finally
-            If CDbl(Me.TxtMoneda18.Text) = 0 Then
+            If Me.TxtMoneda18.Text = "" OrElse CDbl(Me.TxtMoneda18.Text) = 0 Then
                 Mensaje("No existe una cotización cargada para la fecha " & Fecha1.FechaCadena & " , por favor ingrese una")
 
             End If

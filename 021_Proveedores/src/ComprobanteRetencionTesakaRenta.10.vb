@@ -56,7 +56,7 @@ Partial Public Class ComprobanteRetencionTesakaRenta
                     TxtMoneda27.Text = dtCompra.Rows(0).Item("TOTALGRAVADA")
                     TxtMoneda28.Text = dtCompra.Rows(0).Item("TOTALEXENTA")
                     TxtMoneda14.Text = dtCompra.Rows(0).Item("TOTALIVA")
-                    TxtMoneda12.Text = dtCompra.Rows(0).Item("TOTALCOMPRA")
+                    TxtMoneda12.Text = dtCompra.Rows(0).Item("TOTALGRAVADA")
                 End If
             Else 'Contado
                 ' In the cash case only the instalment balance is withheld, so it is split into

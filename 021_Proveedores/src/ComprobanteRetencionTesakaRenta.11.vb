@@ -88,7 +88,7 @@ Partial Public Class ComprobanteRetencionTesakaRenta
                     ' Otherwise they are divided by TxtMoneda18; a balance of 700,000 at 7,000
                     ' becomes 100.
                     IMPORTECOMPROBANTE = Math.Round(CDec(dtCompra.Rows(0).Item("SALDOCUOTARETENCION") / CDec(TxtMoneda18.Text)), candecimales)
-                    IMPORTECOMPRA = Math.Round(CDec(TxtMoneda1.Text) / CDec(TxtMoneda18.Text), candecimales)
+                    IMPORTECOMPRA = Math.Round(CDec(TxtMoneda1.Text) * CDec(TxtMoneda18.Text), candecimales)
                     TotalCompra = dtCompra.Rows(0).Item("TOTALCOMPRA")
 
                     TxtMoneda20.Text = dtCompra.Rows(0).Item("COTIZACION1")
@@ -181,9 +181,9 @@ Partial Public Class ComprobanteRetencionTesakaRenta
 
         Dim codMoneda As Object = sentFuncion.Descripcion_Tabla("DECIMALES", "MONEDA", "NUMMONEDA", TextBox11.Text.Trim, EmpCodigo)
 
-        ' Chooses by the class field decimales: 0 shows whole numbers, any other value uses
-        ' CANDECIMALESIMPORTE.
-        If decimales = 0 Then
+        ' Chooses by the purchase currency's DECIMALES (codMoneda): 0 shows whole numbers, any
+        ' other value uses CANDECIMALESIMPORTE.
+        If codMoneda = 0 Then
             TxtMoneda20.TxtMonedaDecimales = 0
             TxtMoneda21.TxtMonedaDecimales = 0
             TxtMoneda6.TxtMonedaDecimales = 0

@@ -51,9 +51,9 @@ Partial Public Class ComprobanteRetencionTesakaRenta
                 exentas -= CDec(devexe.Replace(".", ","))
                 gravadas -= CDec(devgra.Replace(".", ","))
                 iva -= CDec(devIva.Replace(".", ","))
-                ' Retained VAT drops by the returned VAT times the percentage now in TxtMoneda19.
+                ' Retained VAT drops by the returned VAT times the line's own percentage (Porcentaje).
                 ' For example, 1000 of returned VAT at 30 takes 300 off Retenido.
-                Retenido -= ((CDec(devIva.Replace(".", ",")) * CDec(TxtMoneda19.Text.Trim)) / 100)
+                Retenido -= ((CDec(devIva.Replace(".", ",")) * CDec(dtCompras.Rows(i).Item("Porcentaje"))) / 100)
 
             End If
 

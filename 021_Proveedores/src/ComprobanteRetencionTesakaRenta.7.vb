@@ -299,7 +299,7 @@ Partial Public Class ComprobanteRetencionTesakaRenta
             Me.TxtMoneda17.TextoSQL(TxtMoneda17.Text)
         Catch
         Finally
-            If CDbl(Me.TxtMoneda18.Text) = 0 Then
+            If Me.TxtMoneda18.Text = "" OrElse CDbl(Me.TxtMoneda18.Text) = 0 Then
                 Mensaje("No existe una cotización cargada para la fecha " & Fecha1.FechaCadena & " , por favor ingrese una")
 
             End If

@@ -6,7 +6,8 @@ Imports Xunit
 ''' The withholding voucher (Movimientos > Retencion, ComprobanteRetencion) opened from the main window:
 ''' two vouchers in a row for the instalments of a supplier's credit invoice (the type picked with "*" and left
 ''' for the number), saved through RentencionNuevo and printed with the invoice's amount, VAT and withholding;
-''' the second found again, renumbered and deleted; a voucher without supplier is refused.
+''' the second found again, renumbered and deleted; a voucher without supplier is refused. A cash invoice brings its
+''' taxed total, its returns count at its own percentage, and an amount in dollars is converted to the invoice's guaranies.
 ''' </summary>
 <Collection("BaseDeDatos")>
 Public Class ComprobanteRetencionTests
@@ -33,13 +34,25 @@ Public Class ComprobanteRetencionTests
         Ejecutar("INSERT INTO PROVEEDOR (CODPROVEEDOR, CODEMPRESA, CODUSUARIO, NUMPROVEEDOR, NOMBRE, APELLIDO, RUC, CODIDENTIFICACION) " &
                  "VALUES (" & proveedor & ", 1, 1, 'R" & proveedor & "', 'PROVEEDOR', 'RETENIDO', '7000" & proveedor & "-1', 11)")
         Ejecutar("INSERT INTO COMPRAS (CODCOMPRA, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODCOMPROBANTE, CODMONEDA, NUMCOMPRA, FECHACOMPRA, " &
-                 "COTIZACION1, COTIZACION2, MODALIDADPAGO, TOTALCOMPRA, TOTALEXENTA, TOTALGRAVADA, TOTALIVA, TOTALDESCUENTO, CODCENTRO, NUMRESPONSABLE, RES_CODEMPRESA) " &
-                 "VALUES (" & compra & ", 1, 1, " & proveedor & ", 1, 1, '002002" & proveedor.ToString("0000000") & "', '10/03/2025', 1, 1, 1, 110000, 0, 100000, 10000, 0, 1, 'RTN', 1)")
+                 "COTIZACION1, COTIZACION2, MODALIDADPAGO, TOTALCOMPRA, TOTALEXENTA, TOTALGRAVADA, TOTALIVA, TOTALDESCUENTO, CODCENTRO, NUMRESPONSABLE, RES_CODEMPRESA, CODUSUARIO) " &
+                 "VALUES (" & compra & ", 1, 1, " & proveedor & ", 1, 1, '002002" & proveedor.ToString("0000000") & "', '10/03/2025', 1, 1, 1, 110000, 0, 100000, 10000, 0, 1, 'RTN', 1, 1)")
         For cuota As Integer = 1 To 2
             Ejecutar("INSERT INTO FACTURAPAGAR (CODCOMPRA, CODEMPRESA, NUMEROCUOTA, FECHAVCTO, IMPORTECUOTA, SALDOCUOTA) " &
                      "VALUES (" & compra & ", 1, " & cuota & ", '10/0" & (3 + cuota) & "/2025', 55000, 55000)")
         Next
         Return compra
+    End Function
+
+    ''' <summary>A purchase of the supplier in guaranies, cash or (modalidad 1) credit in one instalment, with that VAT returned; returns its number.</summary>
+    Private Function Compra(ByVal proveedor As Integer, ByVal modalidad As Integer, ByVal exenta As Integer, ByVal gravada As Integer, ByVal devuelto As Integer) As String
+        Dim codigo As Long = CLng(Filas("SELECT ISNULL(MAX(CODCOMPRA), 0) + 1 FROM COMPRAS")(0)(0))
+        Dim total As Integer = exenta + gravada * 11 \ 10
+        Ejecutar("INSERT INTO COMPRAS (CODCOMPRA, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODCOMPROBANTE, CODMONEDA, NUMCOMPRA, FECHACOMPRA, " &
+                 "COTIZACION1, COTIZACION2, MODALIDADPAGO, TOTALCOMPRA, TOTALEXENTA, TOTALGRAVADA, TOTALIVA, TOTALDESCUENTO, CODCENTRO, NUMRESPONSABLE, RES_CODEMPRESA, CODUSUARIO) " &
+                 "VALUES (" & codigo & ", 1, 1, " & proveedor & ", 1, 1, '003003" & codigo.ToString("0000000") & "', '10/03/2025', 1, 1, " & modalidad & ", " & total & ", " & exenta & ", " & gravada & ", " & gravada \ 10 & ", 0, 1, 'RTN', 1, 1)")
+        If modalidad = 1 Then Ejecutar("INSERT INTO FACTURAPAGAR (CODCOMPRA, CODEMPRESA, NUMEROCUOTA, FECHAVCTO, IMPORTECUOTA, SALDOCUOTA) VALUES (" & codigo & ", 1, 1, '10/04/2025', " & total & ", " & total & ")")
+        If devuelto > 0 Then Ejecutar("INSERT INTO DEVOLUCIONCOMPRA (CODCOMPRA, CODEMPRESA, TOTALDEVOLUCION, TOTALEXENTA, TOTALGRAVADA, TOTALIVA) VALUES (" & codigo & ", 1, " & devuelto * 11 & ", 0, " & devuelto * 10 & ", " & devuelto & ")")
+        Return "003003" & codigo.ToString("0000000")
     End Function
 
     <Fact>
@@ -144,6 +157,40 @@ Public Class ComprobanteRetencionTests
             Assert.Equal("Registro Eliminado", frm.WinPopup1.WinPopupMensaje)
             Assert.Equal(0, Filas("SELECT * FROM PAGORETENCION WHERE CODRETEN = " & codigo).Count)
             Assert.Equal(0, Filas("SELECT * FROM PAGORETENFACTURA WHERE CODRETEN = " & codigo).Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Factura_contado_trae_su_gravada_sus_devoluciones_cuentan_con_las_cuotas_y_en_dolares_el_importe_se_convierte()
+        Dim proveedor As Integer
+        Proveedor_con_factura(proveedor)
+        Dim contado As String = Compra(proveedor, 0, 50000, 50000, 1000)
+        Dim credito As String = Compra(proveedor, 1, 0, 100000, 0)
+        Using mdi As New MDIProveedores
+            mdi.Show()
+            Clic(mdi.RetencionToolStripMenuItem)
+            Dim frm As ComprobanteRetencion = mdi.MdiChildren.OfType(Of ComprobanteRetencion)().Single()
+            Clic(frm.cmdNuevo)
+            Escribir(frm.TextBox10, "R" & proveedor)
+            Escribir(frm.TextBox7, contado)
+            Escribir(frm.TxtMoneda9, "1")
+            ' A cash invoice: the taxed total is its taxed part, not its whole total.
+            Assert.Equal("50.000", frm.TxtMoneda12.Text)
+            Escribir(frm.TxtMoneda19, "30")
+            frm.TxtMoneda11.Focus()
+            Clic(frm.Volcar1)
+            ' Then all the instalments of a credit invoice: 1.500 less 30% of the 1.000 of VAT returned, plus 2 x 1.500.
+            Dialogos(Sub() Escribir(frm.TextBox7, "002002" & proveedor.ToString("0000000")), DialogResult.Yes)
+            Assert.Equal(4200D, CDec(frm.TxtMoneda5.Text))
+
+            ' A voucher in dollars (7.350) on an invoice in guaranies: 5 dollars are 36.750 guaranies of the invoice.
+            Clic(frm.cmdNuevo)
+            Escribir(frm.TextBox10, "R" & proveedor)
+            Escribir(frm.TextBox18, "DL")
+            Escribir(frm.TextBox7, credito)
+            Escribir(frm.TxtMoneda9, "1")
+            Escribir(frm.TxtMoneda1, "5")
+            Assert.Equal("36.750", frm.TxtMoneda6.Text)
         End Using
     End Sub
 
