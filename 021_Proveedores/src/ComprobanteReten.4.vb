@@ -461,7 +461,7 @@ Partial Public Class ComprobanteReten
             TxtMoneda17.TextoSQL(TxtMoneda17.Text)
         Catch
         Finally
-            If CDbl(TxtMoneda18.Text) = 0 Then
+            If TxtMoneda18.Text = "" OrElse CDbl(TxtMoneda18.Text) = 0 Then
                 Mensaje("No existe una cotización cargada para la fecha " & TextBox11.Text & " , por favor ingrese una")
             End If
         End Try

@@ -351,7 +351,7 @@ Partial Public Class ComprobanteRetenTotal
         Catch
         Finally
             ' Finally also runs after the early Exit Sub above.
-            If CDbl(TxtMoneda18.Text) = 0 Then
+            If TxtMoneda18.Text = "" OrElse CDbl(TxtMoneda18.Text) = 0 Then
                 Mensaje("No existe una cotización cargada para la fecha " & TextBox11.Text & " , por favor ingrese una")
             End If
         End Try

@@ -109,9 +109,9 @@ Partial Public Class ComprobanteRetencionTesaka
 
         Dim codMoneda As Object = sentFuncion.Descripcion_Tabla("DECIMALES", "MONEDA", "NUMMONEDA", TextBox11.Text.Trim, EmpCodigo)
 
-        ' Chooses by the class field decimales: 0 shows whole numbers, any other value uses
-        ' CANDECIMALESIMPORTE.
-        If decimales = 0 Then
+        ' Chooses by the purchase currency's DECIMALES (codMoneda): 0 shows whole numbers, any
+        ' other value uses CANDECIMALESIMPORTE.
+        If codMoneda = 0 Then
             TxtMoneda20.TxtMonedaDecimales = 0
             TxtMoneda21.TxtMonedaDecimales = 0
             TxtMoneda6.TxtMonedaDecimales = 0
@@ -223,7 +223,7 @@ Partial Public Class ComprobanteRetencionTesaka
                     TxtMoneda27.Text = dtCompra.Rows(0).Item("TOTALGRAVADA")
                     TxtMoneda28.Text = dtCompra.Rows(0).Item("TOTALEXENTA")
                     TxtMoneda14.Text = dtCompra.Rows(0).Item("TOTALIVA")
-                    TxtMoneda12.Text = dtCompra.Rows(0).Item("TOTALCOMPRA")
+                    TxtMoneda12.Text = dtCompra.Rows(0).Item("TOTALGRAVADA")
                 End If
             Else 'Contado
                 ' In the cash case only the instalment balance is withheld, so it is split into
@@ -788,9 +788,9 @@ Partial Public Class ComprobanteRetencionTesaka
                 exentas -= CDec(devexe.Replace(".", ","))
                 gravadas -= CDec(devgra.Replace(".", ","))
                 iva -= CDec(devIva.Replace(".", ","))
-                ' Retained VAT drops by the returned VAT times the percentage now in TxtMoneda19.
+                ' Retained VAT drops by the returned VAT times the line's own percentage (Porcentaje).
                 ' For example, 1000 of returned VAT at 30 takes 300 off Retenido.
-                Retenido -= ((CDec(devIva.Replace(".", ",")) * CDec(TxtMoneda19.Text.Trim)) / 100)
+                Retenido -= ((CDec(devIva.Replace(".", ",")) * CDec(dtCompras.Rows(i).Item("Porcentaje"))) / 100)
 
             End If
 
@@ -828,7 +828,7 @@ Partial Public Class ComprobanteRetencionTesaka
             Me.TxtMoneda17.TextoSQL(TxtMoneda17.Text)
         Catch
         Finally
-            If CDbl(Me.TxtMoneda18.Text) = 0 Then
+            If Me.TxtMoneda18.Text = "" OrElse CDbl(Me.TxtMoneda18.Text) = 0 Then
                 Mensaje("No existe una cotización cargada para la fecha " & Fecha1.FechaCadena & " , por favor ingrese una")
 
             End If

@@ -1593,10 +1593,10 @@ Partial Public Class ComprobanteRetencionTesaka
                     TxtMoneda14.Text = TotalIvaRenta
 
                 Else
-                    ' Otherwise they are divided by TxtMoneda18; a balance of 700,000 at 7,000
-                    ' becomes 100.
+                    ' Otherwise the balance is divided by TxtMoneda18 (a balance of 700,000 at
+                    ' 7,000 becomes 100) and the typed amount is multiplied by it.
                     IMPORTECOMPROBANTE = Math.Round(CDec(dtCompra.Rows(0).Item("SALDOCUOTARETENCION") / CDec(TxtMoneda18.Text)), candecimales)
-                    IMPORTECOMPRA = Math.Round(CDec(TxtMoneda1.Text) / CDec(TxtMoneda18.Text), candecimales)
+                    IMPORTECOMPRA = Math.Round(CDec(TxtMoneda1.Text) * CDec(TxtMoneda18.Text), candecimales)
                     TotalCompra = dtCompra.Rows(0).Item("TOTALCOMPRA")
 
                     TxtMoneda20.Text = dtCompra.Rows(0).Item("COTIZACION1")

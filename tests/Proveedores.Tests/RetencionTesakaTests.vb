@@ -6,7 +6,7 @@ Imports Xunit
 ''' ComprobanteRetencionTesakaRenta (which nothing opens): a voucher for the instalment of a supplier's
 ''' credit invoice is saved and printed (its invoice's amount, VAT and withholding), written to its Tesaka file,
 ''' followed by a second one, voided and deleted; the Renta one
-''' also withholds income tax, and keeps a cash invoice's taxed base, its returns, a dollar amount and a missing rate right.
+''' also withholds income tax. Both keep a cash invoice's taxed base, its returns, a dollar amount and a missing rate right.
 ''' </summary>
 <Collection("BaseDeDatos")>
 Public Class RetencionTesakaTests
@@ -186,46 +186,48 @@ Public Class RetencionTesakaTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub Renta_factura_contado_con_devolucion_todas_las_cuotas_en_dolares_y_sin_fecha()
-        Comprobante(969, "RTC")
-        Factura(9365, "0010019365001")
+    <Theory>
+    <InlineData(GetType(ComprobanteRetencionTesakaRenta), 969, "RTC", 9365)>
+    <InlineData(GetType(ComprobanteRetencionTesaka), 970, "RTD", 9366)>
+    Public Sub Factura_contado_con_devolucion_todas_las_cuotas_en_dolares_y_sin_fecha(ByVal pantalla As Type, ByVal tipo As Integer, ByVal numero As String, ByVal proveedor As Integer)
+        Comprobante(tipo, numero)
+        Factura(proveedor, "001001" & proveedor & "001")
         ' A cash invoice (50.000 exempt, 50.000 taxed, 5.000 VAT, 1.000 of it returned) and a credit one in two instalments.
         Dim compra As Long = CLng(Filas("SELECT ISNULL(MAX(CODCOMPRA), 0) + 1 FROM COMPRAS")(0)(0))
         Ejecutar("INSERT INTO COMPRAS (CODCOMPRA, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODCOMPROBANTE, CODMONEDA, NUMCOMPRA, FECHACOMPRA, MODALIDADPAGO, " &
                  "COTIZACION1, COTIZACION2, TOTALEXENTA, TOTALGRAVADA, TOTALIVA, TOTALDESCUENTO, TOTALCOMPRA, NUMRESPONSABLE, RES_CODEMPRESA, CODCENTRO, CODUSUARIO) VALUES " &
-                 "(" & compra & ", 1, 1, 9365, 1, 1, '0010019365002', '10/03/2025', 0, 1, 1, 50000, 50000, 5000, 0, 105000, 'RTK', 1, 1, 1), " &
-                 "(" & compra + 1 & ", 1, 1, 9365, 1, 1, '0010019365003', '10/03/2025', 1, 1, 1, 0, 100000, 10000, 0, 110000, 'RTK', 1, 1, 1)")
+                 "(" & compra & ", 1, 1, " & proveedor & ", 1, 1, '001001" & proveedor & "002', '10/03/2025', 0, 1, 1, 50000, 50000, 5000, 0, 105000, 'RTK', 1, 1, 1), " &
+                 "(" & compra + 1 & ", 1, 1, " & proveedor & ", 1, 1, '001001" & proveedor & "003', '10/03/2025', 1, 1, 1, 0, 100000, 10000, 0, 110000, 'RTK', 1, 1, 1)")
         Ejecutar("INSERT INTO DEVOLUCIONCOMPRA (CODCOMPRA, CODEMPRESA, TOTALDEVOLUCION, TOTALEXENTA, TOTALGRAVADA, TOTALIVA) VALUES (" & compra & ", 1, 11000, 0, 10000, 1000)")
         Ejecutar("INSERT INTO FACTURAPAGAR (CODCOMPRA, CODEMPRESA, NUMEROCUOTA, FECHAVCTO, IMPORTECUOTA, SALDOCUOTA) VALUES " &
                  "(" & compra + 1 & ", 1, 1, '10/04/2025', 55000, 55000), (" & compra + 1 & ", 1, 2, '10/05/2025', 55000, 55000)")
-        Using frm As New ComprobanteRetencionTesakaRenta
+        Using frm As Form = CType(Activator.CreateInstance(pantalla), Form)
             Dialogos(Sub() frm.Show())
-            Cabecera(frm, "RTC", "9365")
-            Dialogos(Sub() Escribir(frm.TextBox7, "0010019365002"))
-            Dialogos(Sub() Escribir(frm.TxtMoneda9, "1"))
+            Cabecera(frm, numero, CStr(proveedor))
+            Dialogos(Sub() Escribir(C(frm, "TextBox7"), "001001" & proveedor & "002"))
+            Dialogos(Sub() Escribir(C(frm, "TxtMoneda9"), "1"))
             ' A cash invoice: the taxable base is its taxed part, not its whole total.
-            Assert.Equal("50.000", frm.TxtMoneda12.Text)
-            Dialogos(Sub() Escribir(frm.TxtMoneda19, "30"))
-            frm.TxtMoneda11.Focus()
-            Dialogos(Sub() Pantallas.Clic(frm.Volcar1))
+            Assert.Equal("50.000", C(frm, "TxtMoneda12").Text)
+            Dialogos(Sub() Escribir(C(frm, "TxtMoneda19"), "30"))
+            C(frm, "TxtMoneda11").Focus()
+            Dialogos(Sub() Pantallas.Clic(C(frm, "Volcar1")))
             ' Then all the instalments of the credit invoice: 1.500 less 30% of the 1.000 of VAT returned, plus 2 x 1.500.
-            Dialogos(Sub() Escribir(frm.TextBox7, "0010019365003"), DialogResult.Yes)
-            Assert.Equal("4.200", frm.TxtMoneda5.Text)
+            Dialogos(Sub() Escribir(C(frm, "TextBox7"), "001001" & proveedor & "003"), DialogResult.Yes)
+            Assert.Equal(4200D, CDec(C(frm, "TxtMoneda5").Text))
 
             ' A voucher in dollars (7.350) on an invoice in guaranies: 5 dollars are 36.750 guaranies of the invoice.
-            Cabecera(frm, "RTC", "9365")
-            Dialogos(Sub() Escribir(frm.TextBox18, "DL"))
-            Dialogos(Sub() Escribir(frm.TextBox7, "0010019365001"))
-            Dialogos(Sub() Escribir(frm.TxtMoneda9, "1"))
-            Dialogos(Sub() Escribir(frm.TxtMoneda1, "5"))
-            Assert.Equal("36.750", frm.TxtMoneda6.Text)
+            Cabecera(frm, numero, CStr(proveedor))
+            Dialogos(Sub() Escribir(C(frm, "TextBox18"), "DL"))
+            Dialogos(Sub() Escribir(C(frm, "TextBox7"), "001001" & proveedor & "001"))
+            Dialogos(Sub() Escribir(C(frm, "TxtMoneda9"), "1"))
+            Dialogos(Sub() Escribir(C(frm, "TxtMoneda1"), "5"))
+            Assert.Equal("36.750", C(frm, "TxtMoneda6").Text)
 
             ' With neither date nor rate, another currency warns of the missing rate instead of failing.
-            frm.Fecha1.Text = ""
-            frm.TxtMoneda18.Text = ""
-            Dialogos(Sub() Escribir(frm.TextBox18, "GS"))
-            Assert.StartsWith("No existe una cotización", frm.WinPopup1.WinPopupMensaje)
+            C(frm, "Fecha1").Text = ""
+            C(frm, "TxtMoneda18").Text = ""
+            Dialogos(Sub() Escribir(C(frm, "TextBox18"), "GS"))
+            Assert.StartsWith("No existe una cotización", CType(C(frm, "WinPopup1"), WinPopup.WinPopup).WinPopupMensaje)
         End Using
     End Sub
 
