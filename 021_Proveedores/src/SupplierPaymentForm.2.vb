@@ -52,7 +52,7 @@ Partial Public Class SupplierPaymentForm
                     'recorremos cada fila anterior
                     For Each dr As DataRow In dtante.Rows
                         'confirmamos que no exista
-                        If dr1.Item("Número_de_Factura") = dr.Item("Número_de_Factura") And dr1.Item("Número_Documento") = dr.Item("Número_Documento") Then
+                        If dr1.Item("Número_de_Factura") = dr.Item("Número_de_Factura") And dr1.Item("Número_Documento").Equals(dr.Item("Número_Documento")) Then
                             'si ya existe no permitimos su ingreso
                             existe = 1
                         End If

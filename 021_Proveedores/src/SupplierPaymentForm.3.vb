@@ -223,7 +223,7 @@ Partial Public Class SupplierPaymentForm
                             ' A match on both invoice number and document number stops the whole
                             ' load, so rows of this result after the duplicate are not added,
                             ' while those already appended stay.
-                            If r("Número_de_Factura") = r2("Número_de_Factura") And r("Número_Documento") = r2("Número_Documento") Then
+                            If r("Número_de_Factura") = r2("Número_de_Factura") And r("Número_Documento").Equals(r2("Número_Documento")) Then
                                 MsgBox("Ya existe en el detalle ")
                                 Exit Sub
                             End If

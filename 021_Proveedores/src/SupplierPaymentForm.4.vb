@@ -49,84 +49,84 @@ Partial Public Class SupplierPaymentForm
         End With
         With TextCol
             .DataPropertyName = "CuentaDébito"
-            .Frozen = True
+            .Frozen = False
             .HeaderText = "Cuenta Débito"
             .Name = "CuentaDébito"
             .Visible = True
         End With
         With TextCol1
             .DataPropertyName = "Monto_pago"
-            .Frozen = True
+            .Frozen = False
             .HeaderText = "Monto a pagar"
             .Name = "Monto_pago"
             .Visible = True
         End With
         With TextCol2
             .DataPropertyName = "Monto_2do_pago"
-            .Frozen = True
+            .Frozen = False
             .HeaderText = "Monto 2do pago"
             .Name = "Monto_2do_pago"
             .Visible = True
         End With
         With TextCol3
             .DataPropertyName = "Cuenta_Crédito"
-            .Frozen = True
+            .Frozen = False
             .HeaderText = "Cuenta de Crédito"
             .Name = "Cuenta_Crédito"
             .Visible = True
         End With
         With TextCol4
             .DataPropertyName = "A_la_orden_de"
-            .Frozen = True
+            .Frozen = False
             .HeaderText = "A la orden de "
             .Name = "A_la_orden_de"
             .Visible = True
         End With
         With TextCol5
             .DataPropertyName = "Número_documento"
-            .Frozen = True
+            .Frozen = False
             .HeaderText = "Número de documento "
             .Name = "Número_documento"
             .Visible = True
         End With
         With TextCol6
             .DataPropertyName = "Fecha_de_pago"
-            .Frozen = True
+            .Frozen = False
             .HeaderText = "Fecha de pago"
             .Name = "Fecha_de_pago"
             .Visible = True
         End With
         With TextCol7
             .DataPropertyName = "Tipo_Pago"
-            .Frozen = True
+            .Frozen = False
             .HeaderText = "Tipo de Pago "
             .Name = "Tipo_Pago"
             .Visible = True
         End With
         With TextCol8
             .DataPropertyName = "Tipo_de_Factura"
-            .Frozen = True
+            .Frozen = False
             .HeaderText = "Tipo de Factura"
             .Name = "Tipo_de_Factura"
             .Visible = True
         End With
         With TextCol9
             .DataPropertyName = "Banco"
-            .Frozen = True
+            .Frozen = False
             .HeaderText = "Banco "
             .Name = "Banco"
             .Visible = True
         End With
         With TextCol10
             .DataPropertyName = "Referencia"
-            .Frozen = True
+            .Frozen = False
             .HeaderText = "Referencia"
             .Name = "Referencia"
             .Visible = True
         End With
         With TextCol11
             .DataPropertyName = "Comentario"
-            .Frozen = True
+            .Frozen = False
             .HeaderText = "Comentario"
             .Name = "Comentario"
             .Visible = True

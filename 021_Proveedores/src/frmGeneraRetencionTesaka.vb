@@ -645,6 +645,11 @@ Public Class frmGeneraRetencionTesaka
     End Sub
 
     Function Validaciones()
+        ' A date the Validated handlers rejected is still in its box; it is reported here before any cast.
+        If (Fecha1.Text.Trim.Length > 0 And Not IsDate(Fecha1.Text.Trim)) Or (Fecha2.Text.Trim.Length > 0 And Not IsDate(Fecha2.Text.Trim)) Then
+            Mensaje("Fecha no Valida...Verifique!!!")
+            Return False
+        End If
         ' Bounds are checked only when both are filled, because an empty bound means open-ended.
         If Not Fecha1.Text.Trim.Length = 0 And Not Fecha2.Text.Trim.Length = 0 Then
             If (CType(Fecha1.Text.Trim, Date) > CType(Fecha2.Text.Trim, Date)) Then

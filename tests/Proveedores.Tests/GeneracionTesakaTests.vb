@@ -82,6 +82,17 @@ Public Class GeneracionTesakaTests
             frm.Fecha2.Text = "31/01/2001"
             Assert.Empty(Dialogos(Sub() Clic(frm.btnGenerar)))
             Assert.Equal("No hay retenciones en este rango", frm.WinPopup2.WinPopupMensaje)
+
+            ' A date its box rejected on leaving is still there: Generar reports it, with the other date
+            ' filled or not, and writes nothing.
+            Escribir(frm.Fecha1, "31/02/2018")
+            frm.Fecha2.Text = "31/03/2018"
+            Assert.Empty(Dialogos(Sub() Clic(frm.btnGenerar)))
+            Assert.Equal("Fecha no Valida...Verifique!!!", frm.WinPopup2.WinPopupMensaje)
+            frm.Fecha2.Text = ""
+            Assert.Empty(Dialogos(Sub() Clic(frm.btnGenerar)))
+            Assert.Equal("Fecha no Valida...Verifique!!!", frm.WinPopup2.WinPopupMensaje)
+            Assert.Single(Directory.GetFiles(carpeta, "Retencion_*.txt"))
         End Using
         Directory.Delete(carpeta, True)
     End Sub
