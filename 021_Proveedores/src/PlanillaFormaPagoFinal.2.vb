@@ -639,6 +639,7 @@ Partial Public Class PlanillaFormaPagoFinal
                 If Tarjeta = dtTarjeta.Rows(i)("Numero") And detFormaPago.Rows(lineaPago)("LIN") <> dtTarjeta.Rows(i)("LINEA") Then
                     TabControl1.SelectedTab = TabPage4
                     Mensaje("Ya ha ingresado esta Tarjeta", WinPopup1)
+                    aceptar = False
                     TextBox31.Focus()
                     Exit Sub
                 End If

@@ -339,13 +339,19 @@ Partial Public Class PlanillaFormaPagoFinal
         detFormaPagoEnc.DefaultView.RowFilter = "MASIVO = 1"
 
         detFormaPagoEnc = detFormaPagoEnc.DefaultView.ToTable
+        Dim detFormaPagoPro As DataTable = Nothing
+        Dim proveedorPro As String = ""
         For Each row As DataRow In dtAgenda2.Rows
 
-            ' Fresh copy of detFormaPago filtered to this supplier. Changing IMPORTE below leaves
-            ' detFormaPago itself untouched.
-            Dim detFormaPagoPro As DataTable = detFormaPago.Copy
-            detFormaPagoPro.DefaultView.RowFilter = "codProveedor =" & row("codproveedor")
-            detFormaPagoPro = detFormaPagoPro.DefaultView.ToTable
+            ' Fresh copy of detFormaPago filtered to this supplier, made at the supplier's first
+            ' installment (the rows are sorted by supplier), so what one installment takes off a
+            ' line is gone for the next. Changing IMPORTE below leaves detFormaPago itself untouched.
+            If proveedorPro <> row("codproveedor").ToString Then
+                proveedorPro = row("codproveedor").ToString
+                detFormaPagoPro = detFormaPago.Copy
+                detFormaPagoPro.DefaultView.RowFilter = "codProveedor =" & row("codproveedor")
+                detFormaPagoPro = detFormaPagoPro.DefaultView.ToTable
+            End If
             ' A cash installment gets a single row paying its whole SALDO.
             If row("Efectivo") = True Then
 
@@ -387,17 +393,18 @@ Partial Public Class PlanillaFormaPagoFinal
             Else
                 chequeTerminado = 0
                 Dim cont As Integer = 0
-                ' The loop ends only when some payment line of this supplier covers SALDO. If none
-                ' does, cont runs past the last row and the row indexer throws.
-                While chequeTerminado <> 1
+                ' The loop ends when some payment line of this supplier covers SALDO, or after its
+                ' last line, leaving the rest of SALDO unpaid.
+                While chequeTerminado <> 1 And cont < detFormaPagoPro.Rows.Count
                     If detFormaPagoPro.Rows(cont)("IMPORTE") = "0" Then
                     Else
-                        ' A nonzero line smaller than SALDO is used up whole and set to 0. The
-                        ' first line at least as large pays SALDO, keeps the difference and ends
-                        ' the loop. Each piece becomes its own result row.
+                        ' A nonzero line smaller than SALDO is used up whole, taken off SALDO and
+                        ' set to 0. The first line at least as large pays what SALDO still owes,
+                        ' keeps the difference and ends the loop. Each piece becomes its own result row.
                         resto = detFormaPagoPro.Rows(cont)("IMPORTE") - row("SALDO")
                         If resto < 0 Then
                             saldoUsado = detFormaPagoPro.Rows(cont)("IMPORTE")
+                            row("SALDO") = row("SALDO") - saldoUsado
                             detFormaPagoPro.Rows(cont)("IMPORTE") = 0
                         Else
                             chequeTerminado = 1

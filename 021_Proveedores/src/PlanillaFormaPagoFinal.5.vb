@@ -160,13 +160,18 @@ Partial Public Class PlanillaFormaPagoFinal
         dtResultadoPorProveedor = dtResultadoPorProveedor.DefaultView.ToTable()
         '******************************************** TABLA DE GASTOS ***************************************
 
+        Dim dtGastosUsd1 As DataTable = Nothing
+        Dim proveedorGastos As String = ""
         For Each dwRow As DataRow In dtResultadoPorProveedor.Rows
-            Dim dtGastosUsd1 As DataTable
-            dtGastosUsd1 = detFormaPago.Copy()
             ' Filtered by the current invoice's supplier and limited to non-MASIVO payment forms.
-            ' The table is rebuilt for every invoice row.
-            dtGastosUsd1.DefaultView.RowFilter = "CODPROVEEDOR =" & dwRow("CODPROVEEDOR") & " AND MASIVO = 0"
-            dtGastosUsd1 = dtGastosUsd1.DefaultView.ToTable().Copy()
+            ' The table is rebuilt at each supplier's first invoice row (the rows are sorted by
+            ' supplier), so whatever IMPORTE remains after one invoice is carried to the next.
+            If proveedorGastos <> dwRow("CODPROVEEDOR").ToString() Then
+                proveedorGastos = dwRow("CODPROVEEDOR").ToString()
+                dtGastosUsd1 = detFormaPago.Copy()
+                dtGastosUsd1.DefaultView.RowFilter = "CODPROVEEDOR =" & dwRow("CODPROVEEDOR") & " AND MASIVO = 0"
+                dtGastosUsd1 = dtGastosUsd1.DefaultView.ToTable().Copy()
+            End If
 
             dtGastosUsdB.DefaultView.RowFilter = "MASIVO = 1"
 
@@ -280,13 +285,18 @@ Partial Public Class PlanillaFormaPagoFinal
         dtGastosMDS.DefaultView.RowFilter = "MASIVO = 1"
         dtGastosMDS = dtGastosMDS.DefaultView.ToTable
 
+        Dim dtGastos1USD As DataTable = Nothing
+        Dim proveedorGastos As String = ""
         For Each dwRow As DataRow In dtResultadoPorProveedor.Rows
-            Dim dtGastos1USD As DataTable
-            dtGastos1USD = detFormaPago.Copy()
             ' Includes this supplier's MASIVO rows too. The debit and credit loop skips them, and
-            ' the cash branch ignores them.
-            dtGastos1USD.DefaultView.RowFilter = "codProveedor =" & dwRow("codproveedor")
-            dtGastos1USD = dtGastos1USD.DefaultView.ToTable()
+            ' the cash branch ignores them. Made at the supplier's first invoice row (the rows are
+            ' sorted by supplier), so what one invoice takes off a payment form stays taken.
+            If proveedorGastos <> dwRow("codproveedor").ToString() Then
+                proveedorGastos = dwRow("codproveedor").ToString()
+                dtGastos1USD = detFormaPago.Copy()
+                dtGastos1USD.DefaultView.RowFilter = "codProveedor =" & dwRow("codproveedor")
+                dtGastos1USD = dtGastos1USD.DefaultView.ToTable()
+            End If
 
             'Comprobantes que son en efectivo o sin dados de baja total ó descontada
             If dwRow("Efectivo") = True Then
@@ -312,7 +322,7 @@ Partial Public Class PlanillaFormaPagoFinal
                 For i As Integer = 0 To dtGastos1USD.Rows.Count - 1
                     If dtGastos1USD.Rows(i)("NUMTIPOPAGO") = "EFE" Then
                         ' Takes the cash invoice's SALDO off every EFE payment form of this
-                        ' supplier in this per-invoice copy.
+                        ' supplier in this per-supplier copy.
                         dtGastos1USD.Rows(i)("IMPORTE") -= dwRow("SALDO")
                     End If
                 Next
@@ -326,18 +336,19 @@ Partial Public Class PlanillaFormaPagoFinal
 
                 For x = 0 To dtGastos1USD.Rows.Count - 1
 
-                    ' Payment forms that are used up or MASIVO are passed over.
-                    If dtGastos1USD.Rows(x)("IMPORTE") = "0" Or dtGastos1USD.Rows(x)("MASIVO") = True Then
+                    ' Payment forms that are used up or MASIVO are passed over, and all of them once
+                    ' the invoice is paid.
+                    If dtGastos1USD.Rows(x)("IMPORTE") = "0" Or dtGastos1USD.Rows(x)("MASIVO") = True Or fila_anterior = 1 Then
                     Else
 
                         subReturn = dtGastos1USD.Rows(x)("IMPORTE") - dwRow("SALDO")
                         If subReturn < 0 Then
                             ' CUOTASFALTANTE is the smaller of IMPORTE and SALDO. For example,
-                            ' IMPORTE 40 against SALDO 100 writes 40. IMPORTE 120 against SALDO
-                            ' 100 writes 100 and leaves IMPORTE 20. SALDO itself is not reduced
-                            ' here, so every remaining payment form writes a row for the same
-                            ' invoice.
+                            ' IMPORTE 40 against SALDO 100 writes 40 and leaves SALDO 60. IMPORTE
+                            ' 120 against SALDO 100 writes 100, leaves IMPORTE 20 and marks the
+                            ' invoice paid (fila_anterior).
                             CUOTASFALTANTE = dtGastos1USD.Rows(x)("IMPORTE")
+                            dwRow("SALDO") -= CUOTASFALTANTE
                             dtGastos1USD.Rows(x)("IMPORTE") = "0"
 
                         Else

@@ -29,15 +29,21 @@ Partial Public Class PlanillaFormaPagoFinal
         ' Only bulk-line entries supply the concept and cash box for cash purchases.
         detFormaPagoAux.DefaultView.RowFilter = "MASIVO = 1"
         detFormaPagoAux = detFormaPagoAux.DefaultView.ToTable
+        Dim dtRows As DataTable = Nothing
+        Dim proveedorRows As String = ""
         For Each drResult As DataRow In dtResultado.Rows
 
-            Dim dtRows As DataTable
-            ' A new copy is made for every purchase, so amounts deducted below are lost when the
-            ' next purchase starts.
-            dtRows = detFormaPago.Copy
-            dtRows.DefaultView.RowFilter = "codProveedor =" & drResult("codproveedor")
+            ' A new copy is made at each supplier's first purchase (the rows are sorted by
+            ' supplier), so amounts deducted below stay deducted for the supplier's next purchase,
+            ' and the methods are walked again from the first.
+            If proveedorRows <> drResult("codproveedor").ToString Then
+                proveedorRows = drResult("codproveedor").ToString
+                indiceEfectivo = 0
+                dtRows = detFormaPago.Copy
+                dtRows.DefaultView.RowFilter = "codProveedor =" & drResult("codproveedor")
 
-            dtRows = dtRows.DefaultView.ToTable
+                dtRows = dtRows.DefaultView.ToTable
+            End If
             If drResult("Efectivo") = True Then
                 Dim drNew As DataRow
 
@@ -79,19 +85,20 @@ Partial Public Class PlanillaFormaPagoFinal
 
                 hayEfectivo = 0
 
-                ' indiceEfectivo is not reset per purchase or supplier, so this loop begins at the
-                ' method that covered the previous balance. If it is past the last row, no row is
-                ' added.
+                ' indiceEfectivo is the supplier's first method not used up by its earlier
+                ' purchases, so this loop begins there.
                 For ind = indiceEfectivo To dtRows.Rows.Count - 1
                     ' Worked example: methods of 300 and 500 against a balance of 400 add rows of
-                    ' 300 and 400, and the second method drops to 100.
+                    ' 300 and 100, and the second method drops to 400.
                     diferencia = dtRows.Rows(ind)("IMPORTE") - drResult("SALDO")
                     ' A method smaller than the balance goes in whole and the loop moves on. An
                     ' exact match counts as covering.
                     If diferencia < 0 Then
                         saldoEfectivo = dtRows.Rows(ind)("IMPORTE")
+                        drResult("SALDO") -= saldoEfectivo
+                        indiceEfectivo = ind + 1
                     Else
-                        indiceEfectivo = ind
+                        indiceEfectivo = If(diferencia = 0, ind + 1, ind)
 
                         hayEfectivo = 1
                         saldoEfectivo = drResult("SALDO")

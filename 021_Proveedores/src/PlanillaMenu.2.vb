@@ -320,11 +320,12 @@ Partial Public Class PlanillaMenu
     End Sub
 
     ''' <summary>
-    ''' Browsing state: navigation, search and delete are enabled; save and cancel are disabled.
+    ''' Browsing state: new, modify, navigation, search and delete are enabled; save and cancel
+    ''' are disabled.
     ''' </summary>
     Sub HabilitarBotones()
-        cmdNuevo.Enabled = False
-        cmdModificar.Enabled = False
+        cmdNuevo.Enabled = True
+        cmdModificar.Enabled = True
         cmdGrabar.Enabled = False
         cmdCancelar.Enabled = False
         cmdEliminar.Enabled = True

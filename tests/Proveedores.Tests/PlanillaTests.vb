@@ -280,7 +280,7 @@ Public Class PlanillaTests
         Using menu As New PlanillaMenu
             Sin(Dialogos(Sub()
                              menu.Show()
-                             Clic(menu.cmdNuevo)
+                             menu.cmdNuevo.PerformClick()
                              Clic(menu.cmdGrabar)
                              Assert.Equal("Ingrese al menos una factura", menu.WinPopup1.WinPopupMensaje)
                              Elegir(menu.TextBox9, Factura(proveedor))
@@ -299,7 +299,7 @@ Public Class PlanillaTests
             Sin(Dialogos(Sub()
                              Clic(menu.cmdUltimo)
                              Assert.Equal("0", menu.TxtMoneda9.Text)
-                             Clic(menu.cmdModificar)
+                             menu.cmdModificar.PerformClick()
                          End Sub))
             Assert.Equal("55.000", menu.TxtMoneda9.Text)
             Assert.Equal("DE PLANILLA PROVEEDOR", CType(menu.dgDetalle.DataSource, DataTable).Rows(0)("Proveedor").ToString)
