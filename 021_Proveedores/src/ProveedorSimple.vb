@@ -348,9 +348,8 @@ Public Class ProveedorSimple
 
     Private Sub TextBox3_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox3.Validated
         If Me.TextBox3.Text.Trim.Length > 0 Then
-            ' Same lookup and arguments as the code check, applied to the RUC text. A hit clears
-            ' the box.
-            If sentFuncion.Validar_Tabla("CODPROVEEDOR", "PROVEEDOR", "NUMPROVEEDOR", Me.TextBox3.Text.Trim, Principal.EmpCodigo) > 0 Then
+            ' Same lookup as the code check, on the RUC column. A hit clears the box.
+            If sentFuncion.Validar_Tabla("CODPROVEEDOR", "PROVEEDOR", "RUC", Me.TextBox3.Text.Trim, Principal.EmpCodigo) > 0 Then
                 MsgBox("Ya existe un proveedor con ese RUC", MsgBoxStyle.Information, "RUC EXISTENTE")
                 Me.TextBox3.Text = ""
                 Exit Sub

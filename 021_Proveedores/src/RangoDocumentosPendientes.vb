@@ -197,6 +197,7 @@ Public Class RangoDocumentosPendientes
         ' designer.
         CheckedListBox1.SetItemChecked(0, True)
         CheckedListBox1.SetItemChecked(1, False)
+        CheckedListBox1.SelectedIndex = 0
         CheckBox2.Checked = True
         Fecha2.Text = Now.ToShortDateString
         ' MonedaCotizacion reads TextBox7.Tag, so the default currency must be bound first.

@@ -182,6 +182,7 @@ Public Class RangoOrdenPagoPendientes
         ' throws.
         CheckedListBox1.SetItemChecked(0, True)
         CheckedListBox1.SetItemChecked(1, False)
+        CheckedListBox1.SelectedIndex = 0
         CheckBox1.Checked = False
         CheckBox2.Checked = True
         Fecha2.Text = Now.ToShortDateString

@@ -5,7 +5,7 @@ Public Class SeleccionarImpresora
 
     Private Sub cmdAceptar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAceptar.Click
         If ComboBox1.SelectedIndex = -1 Then
-            MsgBox("Seleccione Impresora de Destino", MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.YesNo)
+            MsgBox("Seleccione Impresora de Destino", MsgBoxStyle.Exclamation)
             Exit Sub
         Else
             If ComboBox1.Text.Trim.Length = 0 Then

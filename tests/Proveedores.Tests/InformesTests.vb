@@ -154,6 +154,14 @@ Public Class InformesTests
             pantalla.Fecha2.Text = "31/07/2019"
             Assert.Equal({"001-001-1911"}, Columna(Mostrar(pantalla.cmdMostrar).Tablas.Single(), "NUMCOMPRA"))
 
+            ' Limpiar goes back to Emision: March by order date again.
+            Assert.Empty(Dialogos(Sub() Clic(pantalla.cmdLimpiar)))
+            pantalla.Fecha1.Text = "01/03/2019"
+            pantalla.Fecha2.Text = "31/03/2019"
+            pantalla.TextBox3.Text = "1901"
+            pantalla.TextBox4.Text = "1901"
+            Assert.Equal({"001-001-1901"}, Columna(Mostrar(pantalla.cmdMostrar).Tablas.Single(), "NUMCOMPRA"))
+
             pantalla.Fecha1.Text = "31/07/2019"
             pantalla.Fecha2.Text = "01/07/2019"
             Dim invertido = Mostrar(pantalla.cmdMostrar)

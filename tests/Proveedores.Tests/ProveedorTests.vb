@@ -139,7 +139,12 @@ Public Class ProveedorTests
             frm.TextBox2.Text = "FERRETERIA CENTRAL"
             Assert.Equal({"Debe ingresar el Código de proveedor."}, Clic(frm.cmdGrabar))
             frm.TextBox1.Text = "S901"
+            ' A RUC that supplier 1 already has is refused and cleared.
+            frm.TextBox3.Text = "80023456-1"
+            Assert.Equal({"Ya existe un proveedor con ese RUC"}, Dejar(frm.TextBox3))
+            Assert.Equal("", frm.TextBox3.Text)
             frm.TextBox3.Text = "80099999-1"
+            Assert.Empty(Dejar(frm.TextBox3))
             frm.TextBox6.Text = "15999999"
             frm.Fecha1.Text = "30/06/2026"
             frm.TxtConta1.Tag = 4
