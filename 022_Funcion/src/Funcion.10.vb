@@ -24,6 +24,7 @@ Partial Public Class Funcion
                   "       AND PM.CODEMPRESA = " & codEmpresa & " " & condiciones.Replace("FECHA", "PM.FECHAPRODUCCION") & vbCrLf & _
                   "       ORDER BY PM.FECHAPRODUCCION"
             ser.Abrir(cnn)
+            cmd = New SqlCommand
             cmd.Connection = cnn
             cmd.CommandText = sql
             cmd.CommandTimeout = 0
@@ -96,8 +97,8 @@ Partial Public Class Funcion
                 ' SE CONSULTA EL TOTAL DE CANTIDAD Y PRECIO DE LAS SALIDAS PARA DEPSUES PODER ACTUALIZAR EL COSTO DEL COMPROMISO DE DONDE SE
                 ' SACO EL PRODUCTO QUE ESTA COMO INGRESO
                 sql = ""
-                sql = " SELECT SUM(PMS.CANTIDAD) AS CANTIDADTOTAL, " & vbCrLf & _
-                      " SUM(PMS.CANTIDAD * PMS.PRECIO) AS PRECIOTOTAL " & vbCrLf & _
+                sql = " SELECT ISNULL(SUM(PMS.CANTIDAD), 0) AS CANTIDADTOTAL, " & vbCrLf & _
+                      " ISNULL(SUM(PMS.CANTIDAD * PMS.PRECIO), 0) AS PRECIOTOTAL " & vbCrLf & _
                       " FROM PRODUCCIONMATADEROSALIDA PMS " & vbCrLf & _
                       " WHERE PMS.CODPRODUCCION = " & CODPRODUCCION
                 cmd.CommandText = sql
@@ -146,7 +147,7 @@ Partial Public Class Funcion
 
                     ' SE CALCULA Y SE BUSCA EL COSTO ANTERIOR DEL PRODUCTO ANTES DE LA FECHA DE LA PRODUCCION REGISTRADA
                     If Validar_Tabla("CODPRODUCTO", "COSTOPROMEDIO", "CODPRODUCTO = " & CODPRODUCTO & " AND " & vbCrLf & _
-                    "FECHA <= CAST('" & dtProduccion.Rows(i).Item("FECHAPRODUCCION") & "' AS DATETIME) ---", "", "") = 0 Then
+                    "FECHA < CAST('" & dtProduccion.Rows(i).Item("FECHAPRODUCCION") & "' AS DATETIME) ---", "", "") = 0 Then
                         CostoAnterior = CalcularCostoAnterior(CODPRODUCTO, dtProduccion.Rows(i).Item("FECHAPRODUCCION"), 1, 1)
                     Else
                         Dim FECHAULTIMACOMPRA As String = Descripcion_Tabla("CONVERT(VARCHAR(10), MAX(FECHA), 103)", "COSTOPROMEDIO", "CODPRODUCTO = " & CODPRODUCTO & " AND " & vbCrLf & _

@@ -17,7 +17,7 @@ Partial Public Class Funcion
             ser.Abrir(cnn)
             cmd = New SqlCommand
             cmd.Connection = cnn
-            ' Zero removes the ADO.NET command time limit. The query runs seventeen correlated
+            ' Zero removes the ADO.NET command time limit. The query runs eighteen correlated
             ' subqueries for every product-branch row.
             cmd.CommandTimeout = 0
             ' The date is sent as text and turned into DATETIME by CAST on the server, so it must
@@ -90,6 +90,14 @@ Partial Public Class Funcion
                     " /*DEVOLUCION DE VENTA*/ " & vbCrLf & _
                     " ISNULL((SELECT SUM(DD.CANTIDADDEVUELTA) " & vbCrLf & _
                     " FROM DEVOLUCION D INNER JOIN DEVOLUCIONDETALLE DD ON DD.CODDEVOLUCION = D.CODDEVOLUCION " & vbCrLf & _
+                    " WHERE D.CODSUCURSAL = PS.CODSUCURSAL " & vbCrLf & _
+                    " AND DD.CODPRODUCTO = PS.CODPRODUCTO " & vbCrLf & _
+                    " AND D.FECHADEVOLUCION > PS.ULTIMOINVENTARIO " & vbCrLf & _
+                    " AND D.FECHADEVOLUCION < @FECHAHASTA), 0) " & vbCrLf & _
+                    " - " & vbCrLf & _
+                    " /*DEVOLUCION DE COMPRA*/ " & vbCrLf & _
+                    " ISNULL((SELECT SUM(DD.CANTIDADDEVUELTA) " & vbCrLf & _
+                    " FROM DEVOLUCIONCOMPRA D INNER JOIN DEVOLUCIONCOMPRADETALLE DD ON DD.CODDEVOLUCION = D.CODDEVOLUCION " & vbCrLf & _
                     " WHERE D.CODSUCURSAL = PS.CODSUCURSAL " & vbCrLf & _
                     " AND DD.CODPRODUCTO = PS.CODPRODUCTO " & vbCrLf & _
                     " AND D.FECHADEVOLUCION > PS.ULTIMOINVENTARIO " & vbCrLf & _

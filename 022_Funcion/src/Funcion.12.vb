@@ -35,6 +35,7 @@ Partial Public Class Funcion
                   condiciones.Replace("FECHA", "FECHAAJUSTE") & vbNewLine & _
                   "       ORDER BY P.CODPRODUCTO, A.FECHAAJUSTE, A.CODAJUSTE "
             ser.Abrir(cnn)
+            cmd = New SqlCommand
             cmd.Connection = cnn
             cmd.CommandText = sql
             cmd.CommandTimeout = 0
@@ -159,6 +160,7 @@ Partial Public Class Funcion
                   "       GROUP BY PM.FECHAPRODUCCION, PM.CODPRODUCCION, PMS.CODPRODUCTO " & vbNewLine & _
                   "       ORDER BY FECHA, NUMPRODUCCION, CODPRODUCTO"
             ser.Abrir(cnn)
+            cmd = New SqlCommand
             cmd.Connection = cnn
             cmd.CommandText = sql
             da = New SqlDataAdapter(cmd)

@@ -29,6 +29,7 @@ Partial Public Class Funcion
                   "       ORDER BY P.CODPRODUCTO, OP.FECHAOP"
 
             ser.Abrir(cnn)
+            cmd = New SqlCommand
             cmd.Connection = cnn
             cmd.CommandText = sql
             cmd.CommandTimeout = 0
@@ -134,6 +135,7 @@ Partial Public Class Funcion
                   "       ORDER BY P.CODPRODUCTO, IP.FECHACOMPROBANTE"
 
             ser.Abrir(cnn)
+            cmd = New SqlCommand
             cmd.Connection = cnn
             cmd.CommandText = sql
             cmd.CommandTimeout = 0
@@ -153,7 +155,7 @@ Partial Public Class Funcion
                 FECHATEXTO = INGRESO.Rows(K).Item("FECHA")
 
                 If Validar_Tabla("CODPRODUCTO", "COSTOPROMEDIO", "CODPRODUCTO = " & CODPRODUCTO & " AND " & vbCrLf &
-                                                                 "FECHA <= CAST('" & FECHATEXTO & "' AS DATETIME) ---", "", "") = 0 Then
+                                                                 "FECHA < CAST('" & FECHATEXTO & "' AS DATETIME) ---", "", "") = 0 Then
 
                     COSTOANTERIOR = CalcularCostoAnterior(CODPRODUCTO, FECHATEXTO, 1, 1)
 

@@ -466,11 +466,12 @@ Partial Public Class Funcion
                   "[DESC] = " & ModDesc & ", " & _
                   "ANULAR = " & ModAnular & ", " & _
                   "FECGRA = '" & strFecha & "' WHERE CODMODULO = " & Codigo_De_Modulo & " AND CODSISTEMAS = " & _
-                  Codigo_De_Sistemas & " AND USUARIO = " & Codigo_De_Usuario & ""
+                  Codigo_De_Sistemas & " AND USUARIO = " & Codigo_De_Usuario & " AND CODEMPRESA = @empresa"
             command.CommandText = sql
-            command.ExecuteNonQuery()
+            command.Parameters.AddWithValue("@empresa", Codigo_De_Empresa)
+            Dim filas As Integer = command.ExecuteNonQuery()
             transaction.Commit()
-            Return True
+            Return filas > 0
         Catch ex As Exception
             Try
                 transaction.Rollback("UpdateModulo")

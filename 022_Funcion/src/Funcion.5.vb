@@ -345,8 +345,7 @@ Partial Public Class Funcion
                 ' the question comes up again on the next call.
                 If MsgBox("¿Desea ejecutar este SCRIPT?" & vbCrLf & vbCrLf & sql, MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Función") = MsgBoxResult.Yes Then
                     ser.Abrir(cnn)
-                    ' This method does not create cmd, so a command must already be assigned to
-                    ' the field. Otherwise this throws and the method returns False.
+                    cmd = New SqlCommand
                     cmd.Connection = cnn
                     cmd.CommandText = sql
                     ' The file runs as a single batch. SqlClient does not accept GO separators.
@@ -426,6 +425,7 @@ Partial Public Class Funcion
                 "WHERE CL.CODCLIENTE = " & codcliente & ""
         Try
             ser.Abrir(cnn)
+            cmd = New SqlCommand
             cmd.Connection = cnn
             cmd.CommandText = sql
             cmd.Parameters.Clear()

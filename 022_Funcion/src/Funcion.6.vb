@@ -33,6 +33,7 @@ Partial Public Class Funcion
  " ORDER BY PRODUCTO, FECHA "
 
             ser.Abrir(cnn)
+            cmd = New SqlCommand
             cmd.Connection = cnn
             cmd.CommandText = sql
             cmd.CommandTimeout = 0
@@ -147,6 +148,7 @@ Partial Public Class Funcion
  " ORDER BY PRODUCTO, FECHA "
 
             ser.Abrir(cnn)
+            cmd = New SqlCommand
             cmd.Connection = cnn
             cmd.CommandText = sql
             cmd.CommandTimeout = 0
@@ -229,6 +231,7 @@ Partial Public Class Funcion
             sql = ""
             sql = "DELETE FROM COSTOPROMEDIO WHERE CODEMPRESA = " & codEmpresa & condiciones
             ser.Abrir(cnn)
+            cmd = New SqlCommand
             cmd.Connection = cnn
             cmd.CommandText = sql
             cmd.ExecuteNonQuery()

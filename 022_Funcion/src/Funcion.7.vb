@@ -59,6 +59,7 @@ Partial Public Class Funcion
        ORDER BY P.CODPRODUCTO, A.FECHAAJUSTE, A.CODAJUSTE "
 
             ser.Abrir(cnn)
+            cmd = New SqlCommand
             cmd.Connection = cnn
             cmd.CommandText = sql
             cmd.CommandTimeout = 0
@@ -184,6 +185,7 @@ Partial Public Class Funcion
        ORDER BY P.CODPRODUCTO, C.FECHACOMPRA "
 
             ser.Abrir(cnn)
+            cmd = New SqlCommand
             cmd.Connection = cnn
             cmd.CommandText = sql
             cmd.CommandTimeout = 0
@@ -208,7 +210,7 @@ Partial Public Class Funcion
                 End If
 
                 If Validar_Tabla("CODPRODUCTO", "COSTOPROMEDIO", "CODPRODUCTO = " & codProducto & " AND " & vbNewLine _
-                                 & "FECHA <= CAST('" & fechaCompra & "' AS DATETIME) ---", "", "") = 0 Then
+                                 & "FECHA < CAST('" & fechaCompra & "' AS DATETIME) ---", "", "") = 0 Then
                     costoAnterior = CalcularCostoAnterior(codProducto, fechaCompra, 1, 1)
                 Else
                     Dim fechaAnterior As String = Descripcion_Tabla("CONVERT(VARCHAR(10), MAX(FECHA), 103)", "COSTOPROMEDIO", _
@@ -397,6 +399,7 @@ Partial Public Class Funcion
        ORDER BY P.CODPRODUCTO, OP.FECHAOP"
 
             ser.Abrir(cnn)
+            cmd = New SqlCommand
             cmd.Connection = cnn
             cmd.CommandText = sql
             cmd.CommandTimeout = 0

@@ -55,6 +55,7 @@ Partial Public Class Funcion
 
             ser.Abrir(cnn)
 
+            cmd = New SqlCommand
             cmd.Connection = cnn
             cmd.CommandText = sql
             ' 0 removes the command time limit, since the pass runs over every batch of the

@@ -48,6 +48,7 @@ Partial Public Class Funcion
                   "       ORDER BY P.CODPRODUCTO, PP.FECHAINICIO, PP.CODPRODUCCION "
 
             ser.Abrir(cnn)
+            cmd = New SqlCommand
             cmd.Connection = cnn
             cmd.CommandText = sql
             cmd.CommandTimeout = 0
@@ -181,6 +182,7 @@ Partial Public Class Funcion
                   "       ORDER BY P.CODPRODUCTO, PP.FECHAINICIO, PP.CODPRODUCCION "
 
             ser.Abrir(cnn)
+            cmd = New SqlCommand
             cmd.Connection = cnn
             cmd.CommandText = sql
             cmd.CommandTimeout = 0

@@ -1,3 +1,4 @@
+Imports System.Data.SqlClient
 Imports Xunit
 
 ''' <summary>The lookup helpers of Funcion against the currencies of db/seed.sql (1 GS GUARANIES, 2 DL DOLARES AMERICANOS).</summary>
@@ -5,6 +6,25 @@ Imports Xunit
 Public Class FuncionTablasTests
 
     Private ReadOnly funcion As New Funcion.Funcion
+    Private ReadOnly base As BaseDeDatos
+
+    Public Sub New(base As BaseDeDatos)
+        Me.base = base
+    End Sub
+
+    ''' <summary>Runs the statements (rows of the tables no screen of this program writes) and gives the first column of the last.</summary>
+    Private Function Ejecutar(ByVal ParamArray sentencias() As String) As Object
+        Dim resultado As Object = Nothing
+        Using cnn As New SqlConnection(base.Conexion)
+            cnn.Open()
+            For Each sentencia As String In sentencias
+                Using cmd As New SqlCommand(sentencia, cnn)
+                    resultado = cmd.ExecuteScalar()
+                End Using
+            Next
+        End Using
+        Return resultado
+    End Function
 
     <Fact>
     Public Sub Maximo_Validar_Tabla_y_Descripcion_Tabla_responden_con_las_filas_sembradas()
@@ -24,6 +44,92 @@ Public Class FuncionTablasTests
         ' As Funcion.6.vb calls it: the whole condition in campo_buscado, the rest cut off by "---".
         Assert.Equal(2L, funcion.Validar_Tabla("CODMONEDA", "MONEDA", "NUMMONEDA", "DL"))
         Assert.Equal(2L, funcion.Validar_Tabla("CODMONEDA", "MONEDA", "CODMONEDA > 0 ---", ""))
+    End Sub
+
+    <Fact>
+    Public Sub El_costo_del_matadero_sigue_despues_de_una_faena_sin_salidas()
+        ' Two slaughter productions of March 2031: the first has no output rows yet; the second takes in
+        ' 10 of product 906 (average cost 40) and gives out 10 of product 903, which cost 400 / 10.
+        Ejecutar("INSERT INTO PRODUCCIONMATADERO (CODEMPRESA, CODMONEDA, CODPRODUCCION, CODSUCURSAL, COTIZACION1, FECHAPRODUCCION, NUMPRODUCCION) VALUES (1, 1, 901, 1, 1, '20310310', 901)",
+                 "INSERT INTO PRODUCCIONMATADERO (CODEMPRESA, CODMONEDA, CODPRODUCCION, CODSUCURSAL, COTIZACION1, FECHAPRODUCCION, NUMPRODUCCION) VALUES (1, 1, 902, 1, 1, '20310320', 902)",
+                 "INSERT INTO PRODUCTOS (ACTUALIZARSTOCK, CODEMPRESA, CODMONEDA, CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, COSTOPP) VALUES (1, 1, 1, 906, '906', 'POLLO VIVO', 40)",
+                 "INSERT INTO PRODUCCIONMATADEROINGRESO (CANTIDAD, CODPRODUCCION, CODPRODUCTO, COSTO) VALUES (10, 902, 906, 0)",
+                 "INSERT INTO PRODUCCIONMATADEROSALIDA (CANTIDAD, CODPRODUCCION, CODPRODUCTO, COSTO, PRECIO) VALUES (10, 902, 903, 0, 50)")
+        Try
+            Dim resultado As Boolean
+            Assert.Empty(Dialogos(Sub() resultado = funcion.ActualizarCostoPromedioMatadero(1, 1, " AND FECHA >= '20310301' AND FECHA < '20310401'", 0, 0)))
+            Assert.True(resultado)
+            Assert.Equal(40D, CDec(Ejecutar("SELECT COSTO FROM PRODUCCIONMATADEROSALIDA WHERE CODPRODUCCION = 902")))
+            Assert.Equal(40D, CDec(Ejecutar("SELECT COSTOPROMEDIO FROM COSTOPROMEDIO WHERE CODPRODUCTO = 903")))
+        Finally
+            Ejecutar("DELETE FROM PRODUCCIONMATADERO WHERE CODPRODUCCION IN (901, 902)",
+                     "DELETE FROM PRODUCTOS WHERE CODPRODUCTO = 906",
+                     "DELETE FROM PRODUCCIONMATADEROINGRESO WHERE CODPRODUCCION = 902",
+                     "DELETE FROM PRODUCCIONMATADEROSALIDA WHERE CODPRODUCCION = 902",
+                     "DELETE FROM COSTOPROMEDIO WHERE CODPRODUCTO = 903")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub El_stock_antes_de_una_fecha_descuenta_las_devoluciones_de_compra()
+        ' 10 at the inventory of 01/01/2025, 3 returned to the supplier on 01/03/2025.
+        Ejecutar("INSERT INTO PRODUCTOS (ACTUALIZARSTOCK, CODEMPRESA, CODMONEDA, CODPRODUCTO, CODIGOBARRA, DESPRODUCTO) VALUES (1, 1, 1, 904, '904', 'HARINA')",
+                 "INSERT INTO PRODUCTOSUCURSAL (CODPRODUCTO, CODSUCURSAL, STOCKINICIAL, ULTIMOINVENTARIO) VALUES (904, 1, 10, '20250101')",
+                 "INSERT INTO DEVOLUCIONCOMPRA (CODDEVOLUCION, CODEMPRESA, CODSUCURSAL, FECHADEVOLUCION) VALUES (904, 1, 1, '20250301')",
+                 "INSERT INTO DEVOLUCIONCOMPRADETALLE (CANTIDADDEVUELTA, CODDEVOLUCION, CODPRODUCTO) VALUES (3, 904, 904)")
+        Try
+            Assert.Equal(7D, funcion.CalcularStockAntesFecha(904, "01/04/2025", 1, 0, 0))
+            Assert.Equal(7D, funcion.CalcularStockDesdeFecha(904, "", "01/04/2025", 1, 0, 0))
+        Finally
+            Ejecutar("DELETE FROM PRODUCTOS WHERE CODPRODUCTO = 904",
+                     "DELETE FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = 904",
+                     "DELETE FROM DEVOLUCIONCOMPRA WHERE CODDEVOLUCION = 904",
+                     "DELETE FROM DEVOLUCIONCOMPRADETALLE WHERE CODDEVOLUCION = 904")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub El_ingreso_de_produccion_promedia_con_el_costo_anterior_a_su_fecha()
+        ' 10 bought on 10/03/2025 at 150; the only average-cost row is the one of the income's own date
+        ' (15/03/2025, written by an earlier run); the income brings 10 at 200: (10 * 150 + 10 * 200) / 20.
+        Ejecutar("INSERT INTO PRODUCTOS (ACTUALIZARSTOCK, CODEMPRESA, CODMONEDA, CODPRODUCTO, CODIGOBARRA, DESPRODUCTO) VALUES (1, 1, 1, 905, '905', 'BALANCEADO')",
+                 "INSERT INTO PRODUCTOSUCURSAL (CODPRODUCTO, CODSUCURSAL, STOCKINICIAL, ULTIMOINVENTARIO) VALUES (905, 1, 0, '20250101')",
+                 "INSERT INTO COMPRAS (CODCOMPRA, CODEMPRESA, CODMONEDA, CODSUCURSAL, COTIZACION1, FECHACOMPRA) VALUES (9905, 1, 1, 1, 1, '20250310')",
+                 "INSERT INTO COMPRASDETALLE (CANTIDADCOMPRA, CODCOMPRA, CODPRODUCTO, COSTOPROMEDIO) VALUES (10, 9905, 905, 150)",
+                 "INSERT INTO COSTOPROMEDIO (CODEMPRESA, CODPRODUCTO, CODSUCURSAL, COSTOPROMEDIO, FECHA) VALUES (1, 905, 1, 100, '20250315')",
+                 "INSERT INTO PRODUCCIONDERIVADOINGRESOPRODUCTO (CODINGRESOPROTER, CODMONEDA, CODSUCURSAL, COTIZACION1, FECHACOMPROBANTE) VALUES (905, 1, 1, 1, '20250315')",
+                 "INSERT INTO PRODUCCIONDERIVADOINGRESOPRODUCTODET (CANTIDAD, CODINGRESOPROTER, CODPRODUCTO, COSTO) VALUES (10, 905, 905, 200)")
+        Try
+            Dim resultado As Boolean
+            Assert.Empty(Dialogos(Sub() resultado = funcion.ActualizarCostoPromedioIngresoProduccionDerivado(1, 1, " AND IP.CODINGRESOPROTER = 905", 0, 0)))
+            Assert.True(resultado)
+            Assert.Equal(175D, CDec(Ejecutar("SELECT COSTOPP FROM PRODUCTOS WHERE CODPRODUCTO = 905")))
+            Assert.Equal(175D, CDec(Ejecutar("SELECT COSTOPROMEDIO FROM COSTOPROMEDIO WHERE CODPRODUCTO = 905 AND FECHA = '20250315'")))
+        Finally
+            Ejecutar("DELETE FROM PRODUCTOS WHERE CODPRODUCTO = 905",
+                     "DELETE FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = 905",
+                     "DELETE FROM COMPRAS WHERE CODCOMPRA = 9905",
+                     "DELETE FROM COMPRASDETALLE WHERE CODCOMPRA = 9905",
+                     "DELETE FROM COSTOPROMEDIO WHERE CODPRODUCTO = 905",
+                     "DELETE FROM PRODUCCIONDERIVADOINGRESOPRODUCTO WHERE CODINGRESOPROTER = 905",
+                     "DELETE FROM PRODUCCIONDERIVADOINGRESOPRODUCTODET WHERE CODINGRESOPROTER = 905")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ModificarModulos_cambia_solo_la_fila_del_usuario_en_la_empresa_dada()
+        ' User 2's module 900 in company 1 and in company 2; the rights are given in company 2.
+        Ejecutar("INSERT INTO MODULOS (CODMODULO, CODSISTEMAS, CODEMPRESA, DESMODULO, USUARIO, [SELECT], FECGRA) VALUES (900, 1, 1, 'Prueba', 2, 0, GETDATE())",
+                 "INSERT INTO MODULOS (CODMODULO, CODSISTEMAS, CODEMPRESA, DESMODULO, USUARIO, [SELECT], FECGRA) VALUES (900, 1, 2, 'Prueba', 2, 0, GETDATE())")
+        Try
+            Assert.True(funcion.ModificarModulos(900, 1, 2, 1, 1, 1, 1, 1, 0, 0, 0, 0, 2))
+            Assert.Equal(1, CInt(Ejecutar("SELECT [SELECT] FROM MODULOS WHERE CODMODULO = 900 AND USUARIO = 2 AND CODEMPRESA = 2")))
+            Assert.Equal(0, CInt(Ejecutar("SELECT [SELECT] FROM MODULOS WHERE CODMODULO = 900 AND USUARIO = 2 AND CODEMPRESA = 1")))
+            ' A company where the user has no such row: nothing is written, and it says so.
+            Assert.False(funcion.ModificarModulos(900, 1, 2, 1, 1, 1, 1, 1, 0, 0, 0, 0, 3))
+        Finally
+            Ejecutar("DELETE FROM MODULOS WHERE CODMODULO = 900")
+        End Try
     End Sub
 
 End Class
