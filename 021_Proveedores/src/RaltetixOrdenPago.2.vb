@@ -29,7 +29,7 @@ Inherits MetroFramework.Forms.MetroForm
     ''' <summary>
     ''' Each table name must be unique within any one DataSet it is added to, or the add throws.
     ''' </summary>
-    Dim detFormaPago As New DataTable("FormaPago")
+    Dim detFormaPago As New DataTable("detFormaPago")
     Dim detCheque As New DataTable("Cheques")
     Dim detFactura As New DataTable("Factura")
     Dim detRetencion As New DataTable("Retencion")

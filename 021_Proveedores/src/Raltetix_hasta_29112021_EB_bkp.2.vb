@@ -458,7 +458,7 @@ Partial Public Class Raltetix_hasta_29112021_EB_bkp
         Texto()
         Configuraciones()
         HabilitarBotones()
-        codMonedaPrincipal = sentFuncion.Descripcion_Tabla("DECIMALES", "MONEDA", "NUMMONEDA", MONEDA1, EmpCodigo)
+        codMonedaPrincipal = sentFuncion.Descripcion_Tabla("CODMONEDA", "MONEDA", "NUMMONEDA", MONEDA1, EmpCodigo)
         candecimalMonedaPrincipal = DecimalMoneda(codMonedaPrincipal)
         Nuevo()
     End Sub

@@ -270,8 +270,8 @@ Partial Public Class Raltetix_hasta_29112021_EB_bkp
 
     Public Sub AgregarFP()
 
-        Dim importe As Decimal = TxtMoneda4.Text
-        Dim Cotizacion As Decimal = TxtMoneda5.Text
+        Dim importe As Decimal = If(TxtMoneda4.Text.Length = 0, 0D, CDec(TxtMoneda4.Text))
+        Dim Cotizacion As Decimal = If(TxtMoneda5.Text.Length = 0, 0D, CDec(TxtMoneda5.Text))
 
         ' Each check stops at the first missing value and focuses that field, so nothing is added
         ' to the grid.

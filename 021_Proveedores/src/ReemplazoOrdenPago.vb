@@ -267,7 +267,7 @@ Public Class ReemplazoOrdenPago
             Exit Sub
         End If
 
-        If TextBox5.Text = "" Then
+        If TextBox5.Text = "" Or Val(TextBox5.Tag) = 0 Then
             Mensaje("Ingrese la nueva Orden de Pago")
             TextBox5.Focus()
             Exit Sub
@@ -527,7 +527,8 @@ Public Class ReemplazoOrdenPago
             txtCot1.Text = sentFuncion.Descripcion_Tabla("''), (COTIZACION1", "COMPRAS", "CODCOMPRA", Val(TextBox4.Tag), EmpCodigo)
             txtCot2.Text = sentFuncion.Descripcion_Tabla("''), (COTIZACION2", "COMPRAS", "CODCOMPRA", Val(TextBox4.Tag), EmpCodigo)
 
-            ' moneda also filters the payment-order lookup and validation in TextBox5.
+            ' moneda also filters the payment-order lookup and validation in TextBox5, so an order
+            ' already chosen is checked again against this invoice's currency.
             moneda = sentFuncion.Validar_Tabla("CODMONEDA", "COMPRAS", "CODCOMPRA", TextBox4.Tag, EmpCodigo)
 
             ' A currency with DECIMALES = 0 shows whole amounts in all four amount boxes. This
@@ -543,6 +544,7 @@ Public Class ReemplazoOrdenPago
                 txtCot2.TxtMonedaDecimales = CANDECIMALESIMPORTE
                 TxtMoneda1.TxtMonedaDecimales = CANDECIMALESIMPORTE
             End If
+            If TextBox5.Text <> "" Then TextBox5_Validated(TextBox5, e)
 
             TxtMoneda4.TextoSQL(TxtMoneda4.Text)
             txtCot1.TextoSQL(txtCot1.Text)

@@ -329,6 +329,32 @@ Public Class OrdenPagoTests
             Assert.Equal(200000D, CDec(Consultar("SELECT SALDO FROM ORDENPAGO WHERE NROORDEN = " & nueva).Rows(0)(0)))
             Assert.Equal(0, Consultar("SELECT NROORDEN FROM ORDENPAGO WHERE NROORDEN = " & anterior).Rows.Count)
         End Using
+
+        ' An order chosen for an invoice in guaranies is checked again when the invoice becomes one in dollars.
+        Compra(9843, 1, 300000)
+        Compra(9844, 1, 400)
+        Ejecutar("UPDATE COMPRAS SET CODMONEDA = 2 WHERE CODCOMPRA = 9844")
+        Dim guaranies = Orden(1, "05/03/2025", 700000, saldo:="700000")
+        Using f As New ReemplazoOrdenPago
+            f.Show()
+            Dialogos(Sub()
+                         f.TextBox1.Text = "1"
+                         Validar(f.TextBox1)
+                         f.TextBox3.Text = "FAC"
+                         Validar(f.TextBox3)
+                         f.TextBox4.Text = "001-001-0009843"
+                         Validar(f.TextBox4)
+                         f.TextBox5.Text = CStr(guaranies)
+                         Validar(f.TextBox5)
+                         f.TextBox4.Text = "001-001-0009844"
+                         Validar(f.TextBox4)
+                     End Sub)
+            Dim dichos = Dialogos(Sub() Clic(f.cmdProcesar), DialogResult.Yes)
+
+            Assert.Equal("Ingrese la nueva Orden de Pago", dichos.First())
+            Assert.True(IsDBNull(Consultar("SELECT NROORDEN FROM COMPRAS WHERE CODCOMPRA = 9844").Rows(0)(0)))
+            Assert.Equal(700000D, CDec(Consultar("SELECT SALDO FROM ORDENPAGO WHERE NROORDEN = " & guaranies).Rows(0)(0)))
+        End Using
     End Sub
 
     <Fact>
