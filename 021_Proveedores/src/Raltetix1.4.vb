@@ -529,7 +529,7 @@ Partial Public Class Raltetix
         'Permite Arreglar los colores de los Form
         Configuraciones()
         HabilitarBotones()
-        codMonedaPrincipal = CLng(Descripcion_Tabla("DECIMALES", "MONEDA", "NUMMONEDA", MONEDA1, EmpCodigo.ToString))
+        codMonedaPrincipal = CLng(Descripcion_Tabla("CODMONEDA", "MONEDA", "NUMMONEDA", MONEDA1, EmpCodigo.ToString))
         candecimalMonedaPrincipal = DecimalMoneda(codMonedaPrincipal)
         Nuevo()
     End Sub

@@ -199,8 +199,8 @@ Partial Public Class Raltetix
     ''' </summary>
     Sub AgregarFP()
         Dim FP, IM As Decimal
-        FP = TxtMoneda4.Text
-        IM = TxtMoneda5.Text
+        FP = Valor(TxtMoneda4.Text)
+        IM = Valor(TxtMoneda5.Text)
         'forma de pago
         If TextBox51.Text.Length = 0 Then
             Mensaje("Ingrese Forma de Pago")

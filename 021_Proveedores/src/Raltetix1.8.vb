@@ -430,11 +430,12 @@ Partial Public Class Raltetix
     Private Sub TxtMoneda4_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtMoneda4.Validated
         Dim Imp As Decimal
         If Me.cmdGrabar.Enabled = True Then
-            ' After each message, focus returns to the box but execution continues.
-            ' verificaformapago therefore runs whenever saving is enabled.
+            ' An empty box ends here. After the other message, focus returns to the box but
+            ' execution continues, so verificaformapago runs whenever an amount was typed.
             If Me.TxtMoneda4.Text.Length = 0 Then
                 Me.Mensaje("Ingrese Importe")
                 TxtMoneda4.Focus()
+                Exit Sub
             End If
             Imp = Me.TxtMoneda4.Text
             ' Zero is rejected as well as negative amounts.

@@ -9,6 +9,8 @@ Partial Public Class Raltetix
     Private Sub MakeTablaCheque()
         '   Declaramos y configuramos la tabla
         detCheque = New DataTable("detCheque")
+        ' The new table takes the place of the one of that name the dataset may hold.
+        If myDataSet.Tables.Contains("detCheque") Then myDataSet.Tables.Remove("detCheque")
         '   Declaramos las columnas y le asignamos valor a su propiedad Datatype
         Dim Lin As DataColumn = New DataColumn("Lin", GetType(System.Int64))
         Dim NumBanco As DataColumn = New DataColumn("NumBanco", GetType(System.String))

@@ -164,6 +164,53 @@ Public Class PagosTests
     End Sub
 
     <Fact>
+    Public Sub Linea_de_pago_con_el_importe_vacio_no_se_acepta_y_al_dejarlo_se_pide()
+        Using pantalla As New Raltetix
+            Dialogos(Sub()
+                         pantalla.Show()
+                         Cabecera(pantalla, "1", "10.000")
+                         Intro(pantalla.TextBox51, "TRF")
+                         Intro(pantalla.TextBox50, "GS")
+                         pantalla.TxtMoneda4.Text = ""
+                         Clic(pantalla.CmdGrabar2)
+                     End Sub)
+            Assert.Equal("0", pantalla.TxtMoneda7.Text)
+
+            Dialogos(Sub()
+                         Intro(pantalla.TextBox51, "TRF")
+                         Intro(pantalla.TextBox50, "GS")
+                         Intro(pantalla.TxtMoneda5)
+                         Intro(pantalla.TxtMoneda6)
+                         pantalla.TxtMoneda4.Text = ""
+                         pantalla.TxtMoneda5.Focus()
+                     End Sub)
+            Assert.Equal("Ingrese Importe", pantalla.WinPopup1.WinPopupMensaje)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub La_grilla_de_cheques_muestra_cada_cheque_aceptado()
+        Using pantalla As New Raltetix
+            Assert.Empty(Dialogos(Sub()
+                                      pantalla.Show()
+                                      Cabecera(pantalla, "1", "30.000")
+                                      For Each cheque As String() In {New String() {"111", "10.000"}, New String() {"222", "20.000"}}
+                                          Elegir(pantalla.TextBox51, "CHE")
+                                          Elegir(pantalla.TextBox50, "GS")
+                                          Elegir(pantalla.TextBox7, "ITAU")
+                                          pantalla.TextBox11.Text = cheque(0)
+                                          pantalla.TextBox13.Text = "10/03/2025"
+                                          pantalla.TextBox14.Text = "PROVEEDOR DE PRUEBA"
+                                          pantalla.TxtMoneda4.Text = cheque(1)
+                                          Clic(pantalla.CmdGrabar2)
+                                      Next
+                                  End Sub))
+            Assert.Equal({"111", "222"}, DirectCast(pantalla.DgCheque.DataSource, DataTable).Rows.Cast(Of DataRow)().Select(Function(f) CStr(f("NumeroCheque"))))
+            Assert.Equal("30.000", pantalla.TxtMoneda10.Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Generacion_para_otros_bancos_exporta_las_facturas_del_proveedor()
         Dim compra As Long = Proveedor_con_factura(1703, "100.000", "150.000")
         Ejecutar("INSERT INTO CUENTABANCARIAPROVEEDOR (CODBANCO, CODEMPRESA, CODMONEDA, CODPROVEEDOR, NUMCUENTA, PORDEFECTO) VALUES (1, 1, 1, 1703, '4455667', 1)")
