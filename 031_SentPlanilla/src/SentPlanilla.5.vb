@@ -128,6 +128,7 @@ Partial Public Class SentPlanilla
             Dim restoPendientePago As Decimal = 0
             Dim Importepagar As Decimal = 0
             Dim modificarSaldoFactura As Byte = 0
+            Dim proveedorFactura As String = ""
 
             ' Cash invoices are handled before the rest, and invoices are grouped by supplier.
             dtFacturas.DefaultView.Sort = "EFECTIVO Desc, CodProveedor"
@@ -140,9 +141,16 @@ Partial Public Class SentPlanilla
                 'por cada factura que se agrega a una Orden de pago se inserta
                 'en el forma pago de compra
 
-                detFormaPagoModificado.DefaultView.RowFilter = "codProveedor =" & xRow("codproveedor") & " AND MASIVO = 0 "
                 ' Only that supplier's non-bulk payment methods are used to settle this invoice.
-                detFormaPagoModificado = detFormaPagoModificado.DefaultView.ToTable
+                ' They are copied at the supplier's first invoice (the rows are grouped by
+                ' supplier), so what one invoice takes off a method stays taken for the next.
+                If proveedorFactura <> xRow("codproveedor").ToString Then
+                    proveedorFactura = xRow("codproveedor").ToString
+                    posicion = 0
+                    detFormaPagoModificado = detFormaPago.Copy
+                    detFormaPagoModificado.DefaultView.RowFilter = "codProveedor =" & xRow("codproveedor") & " AND MASIVO = 0 "
+                    detFormaPagoModificado = detFormaPagoModificado.DefaultView.ToTable
+                End If
 
 
                 'cada factura
@@ -178,12 +186,14 @@ Partial Public Class SentPlanilla
                         For j = posicion To detFormaPagoModificado.Rows.Count - 1
 
                             ' When a method is smaller than the balance, its whole amount goes to
-                            ' this invoice. Otherwise the balance is paid and the method keeps the
-                            ' remainder. For example, a method of 1000 against a balance of 600
-                            ' pays 600 and leaves 400.
+                            ' this invoice and comes off the balance. Otherwise the balance is paid
+                            ' and the method keeps the remainder. For example, a method of 1000
+                            ' against a balance of 600 pays 600 and leaves 400.
                             restoPendientePago = detFormaPagoModificado.Rows(j).Item("IMPORTE") - xRow("SALDO")
                             If restoPendientePago < 0 Then
                                 Importepagar = detFormaPagoModificado.Rows(j).Item("IMPORTE")
+                                xRow("SALDO") = xRow("SALDO") - Importepagar
+                                posicion = j + 1
                             Else
                                 ' The next invoice starts from this method, so its remaining
                                 ' amount can still be used.
@@ -213,6 +223,9 @@ Partial Public Class SentPlanilla
                             cmd.Parameters.AddWithValue("@IMPORTE", CStr(Importepagar).Replace(".", "").Replace(",", "."))
                             cmd.ExecuteNonQuery()
                             cmd.Parameters.Clear()
+
+                            ' The invoice is paid: the following methods are kept for the next ones.
+                            If modificarSaldoFactura = 1 Then Exit For
 
                         Next
 

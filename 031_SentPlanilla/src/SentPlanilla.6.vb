@@ -142,8 +142,8 @@ Partial Public Class SentPlanilla
                     Dim saldocompra As String
 
                     saldocompra = detplanilla.DefaultView.Item(j).Item("Saldo")
-                    saldocompra = IMPORTEFORMAPAGO.Replace(".", "")
-                    saldocompra = IMPORTEFORMAPAGO.Replace(",", ".")
+                    saldocompra = saldocompra.Replace(".", "")
+                    saldocompra = saldocompra.Replace(",", ".")
 
 
                     sql = ""

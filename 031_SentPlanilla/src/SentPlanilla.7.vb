@@ -201,8 +201,14 @@ Partial Public Class SentPlanilla
 
 
                         ' Only purchases whose MODALIDADPAGO reads 0 also get a
-                        ' COMPRASCHEQUESEMITIDOS row.
+                        ' COMPRASCHEQUESEMITIDOS row, with @CODPAGO the purchase's cheque payment
+                        ' entry as in the other branch.
                         If sentFuncion.Validar_Tabla("MODALIDADPAGO", "COMPRAS", "CODCOMPRA", detplanilla.DefaultView(j).Item("CODCOMPRA"), codempresa) = 0 Then
+
+                            sql = sql + _
+                              " DECLARE @CODPAGO NUMERIC(18,0) " & _
+                              vbCrLf & "set @CODPAGO =(select codpago from COMPRASFORMAPAGO WITH(NOLOCK) where codcompra = @CODCOMPRA AND codtipopago = (SELECT codtipopago FROM tipopago WHERE NUMTIPOPAGO = 'CHE') ) " & _
+                              vbCrLf
 
                             sql = sql + _
                             vbCrLf & _

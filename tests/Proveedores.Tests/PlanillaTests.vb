@@ -491,4 +491,97 @@ Public Class PlanillaTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub El_cheque_de_la_planilla_se_enlaza_a_cada_orden_por_el_saldo_de_su_cuota()
+        Dim proveedor As Integer
+        Dim compra As Long = Proveedor_con_factura(proveedor, "55.000", "30.000")
+        Dim codigo As Long = Planilla_tecleada(CStr(proveedor), compra, 2)
+        Cuenta_con_chequera()
+        Using pantalla As New PlanillaFormaPagoFinal
+            Sin(Dialogos(Sub()
+                             pantalla.Show()
+                             Clic(pantalla.cmdUltimo)
+                             Assert.Equal("85.000", pantalla.TxtMoneda9.Text)
+                             Clic(pantalla.cmdModificar)
+                             Elegir(pantalla.TextBox38, CStr(proveedor))
+                             Elegir(pantalla.TextBox5, "CHE")
+                             pantalla.TxtMoneda32.Text = "85.000"
+                             Elegir(pantalla.TextBox30, "ITAU")
+                             Elegir(pantalla.TextBox29, "700800900")
+                             Elegir(pantalla.TextBox3, "CHE")
+                             Elegir(pantalla.TextBox4, "1")
+                             Elegir(pantalla.TextBox27, pantalla.TextBox27.Text)
+                             Elegir(pantalla.TextBox28, "05/06/2025")
+                             Clic(pantalla.cmdAceptaFormaPago)
+                             Clic(pantalla.cmdGrabar)
+                         End Sub))
+            Assert.Equal("Registro guardado correctamente", pantalla.WinPopup1.WinPopupMensaje)
+        End Using
+        ' Each instalment's link to the cheque holds what that instalment owed.
+        Assert.Equal(85000D, CDec(Valor("SELECT SUM(O.IMPORTE) FROM ORDENPAGOCHEQUE O INNER JOIN DEBITOS D ON D.CODDEBITO = O.CODDEBITO WHERE D.CODPLANILLA = " & codigo)))
+        Assert.Equal(30000D, CDec(Valor("SELECT MIN(O.IMPORTE) FROM ORDENPAGOCHEQUE O INNER JOIN DEBITOS D ON D.CODDEBITO = O.CODDEBITO WHERE D.CODPLANILLA = " & codigo)))
+    End Sub
+
+    <Fact>
+    Public Sub Las_formas_de_pago_anteriores_pagan_cada_cuota_por_su_saldo_sin_pasarse()
+        Dim proveedor, otro As Integer
+        Dim compra As Long = Proveedor_con_factura(proveedor, "55.000", "55.000")
+        Dim compraOtro As Long = Proveedor_con_factura(otro, "40.000", "40.000")
+        Dim formas As New DataTable
+        For Each columna As String In {"CODCONCEPTO", "IMPORTE", "CODTIPOPAGO", "NUMCAJA", "NUMTIPOPAGO", "CODPROVEEDOR", "PROVEEDOR"}
+            formas.Columns.Add(columna, GetType(String))
+        Next
+        formas.Columns.Add("MASIVO", GetType(Boolean))
+        ' Three cheques for the supplier's two instalments of 55.000, one for the other supplier's 40.000.
+        For Each forma As String() In {New String() {CStr(proveedor), "45.000"}, New String() {CStr(proveedor), "45.000"}, New String() {CStr(proveedor), "20.000"}, New String() {CStr(otro), "40.000"}}
+            formas.Rows.Add("0", forma(1), "2", "0", "CHE", forma(0), "DE PLANILLA PROVEEDOR", False)
+        Next
+        Dim cuotas As New DataTable
+        cuotas.Columns.Add("EFECTIVO", GetType(Boolean))
+        cuotas.Columns.Add("CODPROVEEDOR", GetType(Long))
+        cuotas.Columns.Add("MODALIDADPAGO2", GetType(Integer))
+        cuotas.Columns.Add("CODCOMPRA", GetType(Long))
+        cuotas.Columns.Add("SALDO", GetType(String))
+        cuotas.Rows.Add(False, proveedor, 0, compra, "55.000")
+        cuotas.Rows.Add(False, proveedor, 0, compra, "55.000")
+        cuotas.Rows.Add(False, otro, 0, compraOtro, "40.000")
+        Assert.True(New Global.SentPlanilla.SentPlanilla().InsertarPlanillaFormaPago_Hasta_03122021(1, 1, 0, "0", formas, 0, "1", "1", "1", "1", "0", "150.000", "150.000", cuotas, New DataTable, "CASA CENTRAL"))
+        Assert.Equal(110000D, CDec(Valor("SELECT ISNULL(SUM(IMPORTE), 0) FROM COMPRASFORMAPAGO WHERE CODCOMPRA = " & compra)))
+        Assert.Equal(40000D, CDec(Valor("SELECT ISNULL(SUM(IMPORTE), 0) FROM COMPRASFORMAPAGO WHERE CODCOMPRA = " & compraOtro)))
+    End Sub
+
+    <Fact>
+    Public Sub El_cheque_anterior_en_otra_moneda_que_la_orden_se_enlaza_al_pago_con_cheque_de_la_compra()
+        Dim proveedor As Integer
+        Dim compra As Long = Proveedor_con_factura(proveedor, "55.000", "55.000")
+        ' A purchase whose MODALIDADPAGO is 0, with its cheque payment line; the account is in dollars, the order in guaraníes.
+        Ejecutar("UPDATE COMPRAS SET MODALIDADPAGO = 0 WHERE CODCOMPRA = " & compra)
+        Ejecutar("INSERT INTO COMPRASFORMAPAGO (CODPAGO, CODCOMPRA, CODTIPOPAGO, CODMONEDA, IMPORTE) VALUES (1, " & compra & ", 2, 1, 110000)")
+        If CInt(Valor("SELECT COUNT(*) FROM CUENTABANCARIA WHERE NUMCUENTA = '700800901'")) = 0 Then
+            Ejecutar("INSERT INTO CUENTABANCARIA (CODBANCO, CODEMPRESA, CODMONEDA, NUMCUENTA, DESCRIPCION) VALUES (1, 1, 2, '700800901', 'CUENTA EN DOLARES')")
+        End If
+        Dim orden As Long = CLng(Valor("SELECT NROORDEN FROM ORDENPAGO WHERE CODCOMPRA = " & compra))
+        Dim cheques As New DataTable
+        For Each columna As String In {"ImporteCheque", "Beneficiario", "CODPROVEEDOR", "Cuenta", "CodTipoDebito", "Numero", "Fecha", "Vencimiento", "CodBanco", "Banco", "CodTipoCheque", "Debitado"}
+            cheques.Columns.Add(columna, GetType(String))
+        Next
+        cheques.Rows.Add("110.000", "DE PLANILLA PROVEEDOR", CStr(proveedor), "700800901", "1", "501", "05/06/2025", "05/06/2025", "1", "ITAU", "1", "0")
+        Dim cuotas As New DataTable
+        cuotas.Columns.Add("CODPROVEEDOR", GetType(Long))
+        cuotas.Columns.Add("EFECTIVO", GetType(Boolean))
+        cuotas.Columns.Add("IMPORTECUOTA", GetType(String))
+        cuotas.Columns.Add("NROORDEN", GetType(Long))
+        cuotas.Columns.Add("CODCOMPRA", GetType(Long))
+        cuotas.Rows.Add(proveedor, False, "110.000", orden, compra)
+        Dim hecho As Boolean
+        Using cnn As New SqlConnection(base.Conexion)
+            cnn.Open()
+            hecho = New Global.SentPlanilla.SentPlanilla().InsertarChequePlanillaFormaPago_Hasta_22042024(1, 1, "1", "7.300", 0, cheques, cuotas, 0, 1, "CASA CENTRAL", New SqlCommand("", cnn), New DataTable)
+        End Using
+        Assert.True(hecho)
+        Dim debito As Long = CLng(Valor("SELECT CODDEBITO FROM DEBITOS WHERE NUMCUENTA = '700800901' AND NUMBOLETA = 501"))
+        Assert.Equal(orden, CLng(Valor("SELECT NROORDEN FROM ORDENPAGOCHEQUE WHERE CODDEBITO = " & debito)))
+        Assert.Equal(1, CInt(Valor("SELECT CODPAGO FROM COMPRASCHEQUESEMITIDOS WHERE CODCOMPRA = " & compra & " AND CODDEBITO = " & debito)))
+    End Sub
+
 End Class
