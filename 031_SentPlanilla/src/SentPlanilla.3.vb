@@ -283,7 +283,7 @@ Partial Public Class SentPlanilla
                         " PORCENTAJEIVA, CUOTA, IMPCOMPRARETENIDA, IMPORTEIVA, PORCENTAJERENTA, IMPORTERENTA, GRAVADAMR, IVAMR, EXENTAMR, TOTALMR) " & _
                         " VALUES(@CODRETEN,@CODTIPORETEN," & LiteralNumerico(detalles.Rows(i).Item("Codcompra")) & ", " & ImporteCompraRenta & "," & codmoneda & "," _
                         & cotizacion1 & ", " & cotizacion2 & ", " & Porcenretener & ", " & LiteralNumerico(detalles.Rows(i).Item("Nro. Cuota")) & ", " & ImporteCompraRenta & ", " _
-                        & NumRetencion & ", 0, 0, " & " " & LiteralNumerico(detalles.Rows(i).Item("GRAVADA")) & "," & ImporteCompraIva & ", " & LiteralNumerico(detalles.Rows(i).Item("EXENTA")) & ", " _
+                        & NumRetencion & ", 0, 0, " & " " & bases & "," & ImporteCompraIva & ", " & LiteralNumerico(detalles.Rows(i).Item("EXENTA")) & ", " _
                         & ImporteCompraRenta & "  ) " & vbCrLf & " "
 
                         Dim codtipopagoplanilla As Long = sentFuncion.Validar_Tabla("CODTIPOPAGO", "TIPOPAGO", "NUMTIPOPAGO", "RET", codempresa)
@@ -339,7 +339,7 @@ Partial Public Class SentPlanilla
                         " PORCENTAJEIVA, CUOTA, IMPCOMPRARETENIDA, IMPORTEIVA, PORCENTAJERENTA, IMPORTERENTA, GRAVADAMR, IVAMR, EXENTAMR, TOTALMR) " & _
                         " VALUES(@CODRETEN,@CODTIPORETEN," & LiteralNumerico(detalles.Rows(i).Item("Codcompra")) & ", " & NumRetencion & "," & codmoneda & "," _
                         & cotizacion1 & ", " & cotizacion2 & ", " & Porcenretener & ", " & LiteralNumerico(detalles.Rows(i).Item("Nro. Cuota")) & ", " & ImporteCompra & ", " _
-                        & ImporteCompraIva & ", 0, 0, " & " " & LiteralNumerico(detalles.Rows(i).Item("GRAVADA")) & "," & ImporteCompraIva & ", " & LiteralNumerico(detalles.Rows(i).Item("EXENTA")) & ", " _
+                        & ImporteCompraIva & ", 0, 0, " & " " & LiteralNumerico(CStr(detalles.Rows(i).Item("GRAVADA")).Replace(".", "").Replace(",", ".")) & "," & ImporteCompraIva & ", " & LiteralNumerico(detalles.Rows(i).Item("EXENTA")) & ", " _
                         & NumRetencion & "  ) " & vbCrLf & " "
                     End If
                 End If

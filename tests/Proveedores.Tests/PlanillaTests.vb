@@ -71,6 +71,45 @@ Public Class PlanillaTests
     End Sub
 
     <Fact>
+    Public Sub InsertarNuevo_guarda_la_gravada_de_la_retencion_de_IVA_escrita_con_puntos_de_miles()
+        Dim proveedor As Integer
+        Dim compra As Long = Proveedor_con_factura(proveedor, "55.000", "55.000", retencionIva:=True)
+        Dim detalles As New DataTable
+        For Each columna As String In {"Codcompra", "Nro. Cuota", "Nro. Proveedor", "Fecha de Compra", "Saldo Factura", "Retencion", "Importe Pago", "Porcentaje",
+                                       "EXISTERET", "NRORET", "VALORIVA", "MONTO", "GRAVADA", "EXENTA", "BASE", "IMPORTECOMPRA", "IMPORTEIVA"}
+            detalles.Columns.Add(columna, GetType(String))
+        Next
+        ' The amounts as the sheet shows them: dots for thousands.
+        detalles.Rows.Add(CStr(compra), "1", CStr(proveedor), "05/02/2025", "55.000", "3.000", "52.000", "30",
+                          "0", "001-001-0000121", "3.000", "55.000", "100.000", "0", "50.000", "110.000", "10.000")
+        ' The second instalment, an income withholding (no VAT rate).
+        detalles.Rows.Add(CStr(compra), "2", CStr(proveedor), "05/02/2025", "55.000", "1.000", "54.000", "0",
+                          "0", "001-001-0000122", "0", "55.000", "100.000", "0", "50.000", "110.000", "10.000")
+        Dim codigo As Long
+        Sin(Dialogos(Sub() codigo = New Global.SentPlanilla.SentPlanilla().InsertarNuevo(1, 1, 1, 6, "", "05/06/2025", "1", "1", "110.000", "4.000", "106.000", 1, Maquina,
+                                                                                         detalles, 0, 12345678, 0, 0, 0, 0, "001", "001")))
+        Assert.NotEqual(0L, codigo)
+        Assert.Equal(100000D, CDec(Valor("SELECT GRAVADAMR FROM PAGORETENFACTURA WHERE CODCOMPRA = " & compra & " AND CUOTA = 1")))
+        Assert.Equal(100000D, CDec(Valor("SELECT GRAVADAMR FROM PAGORETENFACTURA WHERE CODCOMPRA = " & compra & " AND CUOTA = 2")))
+    End Sub
+
+    <Fact>
+    Public Sub CargarDetalle_da_solo_las_cuotas_de_la_planilla_pedida()
+        Dim proveedor, otro As Integer
+        Dim compra As Long = Proveedor_con_factura(proveedor, "55.000", "55.000")
+        Dim compraOtra As Long = Proveedor_con_factura(otro, "40.000", "40.000")
+        Planilla_tecleada(CStr(otro), compraOtra, 2)
+        Dim codigo As Long = Planilla_tecleada(CStr(proveedor), compra, 1)
+        Dim compras As New List(Of Long)
+        Using lector As SqlDataReader = New Global.SentPlanilla.SentPlanilla().CargarDetalle(codigo)
+            While lector.Read()
+                compras.Add(CLng(lector("NUMCOMPRA")))
+            End While
+        End Using
+        Assert.Equal({compra}, compras.ToArray())
+    End Sub
+
+    <Fact>
     Public Sub Carga_de_planilla_graba_las_cuotas_tecleadas_de_dos_proveedores_con_su_retencion_y_la_elimina()
         Dim proveedor, otro As Integer
         Dim compra As Long = Proveedor_con_factura(proveedor, "55.000", "55.000", retencionIva:=True)
