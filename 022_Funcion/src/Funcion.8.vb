@@ -114,29 +114,6 @@ Partial Public Class Funcion
 
                 cmd.CommandText = sql
                 cmd.ExecuteNonQuery()
-                ' When the last line of a batch in this order is a purchase, that purchase's
-                ' detail line is deleted, so the cost pass below does not read it.
-                If i <> de_produccion.Rows.Count - 1 Then
-                    If Val(de_produccion.Rows(i + 1)("CODPRODUCCION")) <> codProduccion Then
-                        If Val(de_produccion.Rows(i)("CODCOMPRA")) <> 0 Then
-                            sql = " DELETE FROM PRODUCCIONPOLLODETALLE " & vbCrLf & _
-                            " WHERE CODPRODUCCION = " & codProduccion & vbCrLf & _
-                            " AND CODCOMPRA = " & Val(de_produccion.Rows(i)("CODCOMPRA"))
-
-                            cmd.CommandText = sql
-                            cmd.ExecuteNonQuery()
-                        End If
-                    End If
-                Else
-                    If Val(de_produccion.Rows(i)("CODCOMPRA")) <> 0 Then
-                        sql = " DELETE FROM PRODUCCIONPOLLODETALLE " & vbCrLf & _
-                        " WHERE CODPRODUCCION = " & codProduccion & vbCrLf & _
-                        " AND CODCOMPRA = " & Val(de_produccion.Rows(i)("CODCOMPRA"))
-
-                        cmd.CommandText = sql
-                        cmd.ExecuteNonQuery()
-                    End If
-                End If
             Next
             sql = ""
             sql = " SELECT P.CODSUCURSAL, P.FECHAINICIO, PPD.FECHA, PPD.CODPRODUCCION, PPD.LINEANUMERO, " & vbCrLf & _
@@ -195,13 +172,10 @@ Partial Public Class Funcion
                         ' A CODPOLLITO purchase adds its COSTO value as it stands. It is not
                         ' multiplied by CANTIDAD and not divided by the bird count.
                         costoTotal = de_produccion.Rows(i)("COSTO")
-                        costoTotalStr = costoTotal
-                        ' Precondition: the current culture writes decimals with a dot for
-                        ' thousands and a comma for the decimal separator. This turns, for
-                        ' example, 1.234,56789 into 1234.56789 for the SQL text. The same rule
-                        ' applies to every such conversion below.
-                        costoTotalStr = costoTotalStr.Replace(".", "")
-                        costoTotalStr = costoTotalStr.Replace(",", ".")
+                        ' The value goes into the SQL text with a dot as decimal separator,
+                        ' whatever the culture (for example 1234.56789). The same holds for every
+                        ' such conversion below.
+                        costoTotalStr = costoTotal.ToString(System.Globalization.CultureInfo.InvariantCulture)
                         sql = ""
                         sql = "UPDATE PRODUCCIONPOLLO SET COSTOACTUAL = COSTOACTUAL + " & costoTotalStr & vbCrLf & _
                         "WHERE CODPRODUCCION = " & codProduccion
@@ -246,9 +220,7 @@ Partial Public Class Funcion
                         ' cost.
                         If cantidadFecha <> 0 Then
                             costoTotal = Round((cantidad * costoUnitario) / cantidadFecha, 5)
-                            costoTotalStr = costoTotal
-                            costoTotalStr = costoTotalStr.Replace(".", "")
-                            costoTotalStr = costoTotalStr.Replace(",", ".")
+                            costoTotalStr = costoTotal.ToString(System.Globalization.CultureInfo.InvariantCulture)
                             sql = ""
                             sql = "UPDATE PRODUCCIONPOLLO SET COSTOACTUAL = COSTOACTUAL + " & costoTotalStr & vbCrLf & _
                             "WHERE CODPRODUCCION = " & codProduccion
@@ -342,9 +314,7 @@ Partial Public Class Funcion
                         If cantidadFecha <> 0 Then
                             '--------------ACTUALIZACION DE COSTOS DE SALIDA-----------------------
                             costoTotal = Round((cantidad * costoUnitario) / cantidadFecha, 5)
-                            costoTotalStr = costoTotal
-                            costoTotalStr = costoTotalStr.Replace(".", "")
-                            costoTotalStr = costoTotalStr.Replace(",", ".")
+                            costoTotalStr = costoTotal.ToString(System.Globalization.CultureInfo.InvariantCulture)
                             sql = ""
                             sql = " UPDATE PRODUCCIONPOLLO SET COSTOACTUAL = COSTOACTUAL + " & costoTotalStr & vbCrLf & _
                                   "       WHERE CODPRODUCCION = " & codProduccion
@@ -402,10 +372,7 @@ Partial Public Class Funcion
                 ' Every line stores the bird count left after it. For example, with 1000 birds, a
                 ' transfer of 300 leaves 700 on that line and on the following lines until the
                 ' next exit.
-                Dim cantidadFechaStr As String = cantidadFecha
-
-                cantidadFechaStr = cantidadFechaStr.Replace(".", "")
-                cantidadFechaStr = cantidadFechaStr.Replace(",", ".")
+                Dim cantidadFechaStr As String = cantidadFecha.ToString(System.Globalization.CultureInfo.InvariantCulture)
 
 
                 sql = ""

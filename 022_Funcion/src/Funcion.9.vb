@@ -93,18 +93,14 @@ Partial Public Class Funcion
                 End If
 
                 If codMonedaAjuste <> codMonedaProduccion Then
-                    If codMonedaAjuste = 1 Then
-                        nuevoCosto = CDec(dtProduccion.Rows(f).Item("COSTO")) * CDec(dtProduccion.Rows(f).Item("COTIZACION") / CDec(dtAjustes.Rows(0).Item("COTIZACION")))
-                    End If
+                    nuevoCosto = CDec(dtProduccion.Rows(f).Item("COSTO")) * CDec(dtProduccion.Rows(f).Item("COTIZACION") / CDec(dtAjustes.Rows(0).Item("COTIZACION")))
                 Else
                     nuevoCosto = CDec(dtProduccion.Rows(f).Item("COSTO"))
                 End If
 
                 If costoAjuste <> nuevoCosto Then
 
-                    costoPromedio = CStr(nuevoCosto)
-                    costoPromedio = costoPromedio.Replace(".", "")
-                    costoPromedio = costoPromedio.Replace(",", ".")
+                    costoPromedio = nuevoCosto.ToString(System.Globalization.CultureInfo.InvariantCulture)
 
                     ser.Abrir(cnn)
                     cmd.Connection = cnn
@@ -227,16 +223,12 @@ Partial Public Class Funcion
                 End If
 
                 If codMonedaTransferencia <> codMonedaProduccion Then
-                    If codMonedaTransferencia = 1 Then
-                        nuevoCosto = CDec(dtProduccion.Rows(f).Item("COSTO")) * CDec(dtProduccion.Rows(f).Item("COTIZACION") / CDec(dtTransferencia.Rows(0).Item("COTIZACION")))
-                    End If
+                    nuevoCosto = CDec(dtProduccion.Rows(f).Item("COSTO")) * CDec(dtProduccion.Rows(f).Item("COTIZACION") / CDec(dtTransferencia.Rows(0).Item("COTIZACION")))
                 Else
                     nuevoCosto = CDec(dtProduccion.Rows(f).Item("COSTO"))
                 End If
 
-                costoPromedio = CStr(nuevoCosto)
-                costoPromedio = costoPromedio.Replace(".", "")
-                costoPromedio = costoPromedio.Replace(",", ".")
+                costoPromedio = nuevoCosto.ToString(System.Globalization.CultureInfo.InvariantCulture)
 
                 If costoTransferencia <> nuevoCosto Then
 

@@ -34,6 +34,7 @@ Partial Public Class Funcion
 
             ' The product list is read once and reused for every day in the range.
             ser.Abrir(cnn)
+            cmd = New SqlCommand
             cmd.Connection = cnn
             cmd.CommandText = sql
             da = New SqlDataAdapter(cmd)
@@ -140,11 +141,9 @@ Partial Public Class Funcion
                         ' each header.
                         existeCantidad = existeCantidad + 1
 
-                        ' Turns the decimal's culture text into a SQL numeric literal. This
-                        ' assumes a comma decimal separator, so "3,50000" becomes "3.50000".
-                        cantidad = dtProductos.Rows(i)("CANTIDAD")
-                        cantidad = cantidad.Replace(".", "")
-                        cantidad = cantidad.Replace(",", ".")
+                        ' Writes the shortfall as a SQL numeric literal, with a dot as decimal
+                        ' separator whatever the culture, so 3.5 becomes "3.5".
+                        cantidad = CDec(dtProductos.Rows(i)("CANTIDAD")).ToString(System.Globalization.CultureInfo.InvariantCulture)
 
                         ' The origin branch loses the quantity and the destination gains it. A
                         ' missing origin row is created with the negative quantity. A missing

@@ -26,6 +26,7 @@ Partial Public Class Funcion
                   "       ORDER BY P.CODPRODUCTO, IP.FECHACOMPROBANTE"
 
             ser.Abrir(cnn)
+            cmd = New SqlCommand
             cmd.Connection = cnn
             cmd.CommandText = sql
             cmd.CommandTimeout = 0
@@ -49,9 +50,9 @@ Partial Public Class Funcion
                 descProducto = dv.Rows(i)("DESPRODUCTO")
                 fechaCalculoStock = dv.Rows(i)("FECHA")
 
-                ' Si no existe ningun costo promedio para el producto, obtener el costo del ultimo ingreso como anterior
+                ' Si no existe ningun costo promedio para el producto antes de la fecha, obtener el costo del ultimo ingreso como anterior
                 If Validar_Tabla("CODPRODUCTO", "COSTOPROMEDIO", "CODPRODUCTO = " & codProducto & " AND " & vbCrLf &
-                                 "FECHA <= CAST('" & fechaCalculoStock & "' AS DATETIME) ---", "", "") = 0 Then
+                                 "FECHA < CAST('" & fechaCalculoStock & "' AS DATETIME) ---", "", "") = 0 Then
 
                     costoPromedioAnterior = CalcularCostoAnterior(codProducto, fechaCalculoStock, 1, 1) 'cotizacion
 
@@ -92,8 +93,7 @@ Partial Public Class Funcion
 
                 End Select
 
-                nuevoCostoPromedio = nuevoCostoPromedio.Replace(".", "")
-                nuevoCostoPromedio = nuevoCostoPromedio.Replace(",", ".")
+                nuevoCostoPromedio = CDec(nuevoCostoPromedio).ToString(System.Globalization.CultureInfo.InvariantCulture)
 
                 ' Verificar que si no se hayan registrado movimientos en la tabla COSTOPROMEDIO insertar el calculo.
                 If Validar_Tabla("CODPRODUCTO", "COSTOPROMEDIO", "CODPRODUCTO = " & codProducto & " ---", "", "") = 0 Then
@@ -175,6 +175,7 @@ Partial Public Class Funcion
                   "       ORDER BY TRD.CODPRODUCTO, TR.FECHATRANSFERENCIA"
 
             ser.Abrir(cnn)
+            cmd = New SqlCommand
             cmd.Connection = cnn
             cmd.CommandText = sql
             cmd.CommandTimeout = 0
@@ -217,9 +218,7 @@ Partial Public Class Funcion
 
                 codTransferencia = dv.Rows(i)("CODTRANSFERENCIA")
 
-                nuevoCostoPromedioStr = nuevoCostoPromedio
-                nuevoCostoPromedioStr = nuevoCostoPromedioStr.Replace(".", "")
-                nuevoCostoPromedioStr = nuevoCostoPromedioStr.Replace(",", ".")
+                nuevoCostoPromedioStr = nuevoCostoPromedio.ToString(System.Globalization.CultureInfo.InvariantCulture)
 
                 ser.Abrir(cnn)
                 cmd.Connection = cnn

@@ -132,4 +132,103 @@ Public Class FuncionTablasTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub El_recalculo_del_lote_de_pollos_conserva_sus_compras()
+        ' Batch 908 of May 2031: 1000 chicks (product 9081) bought on the 1st for 5000, then 200 of feed
+        ' (product 9083) at 3.5 on the 10th, the batch's last line: 5000 + 200 * 3.5 / 1000.
+        Ejecutar("INSERT INTO PRODUCCIONPOLLO (CODEMPRESA, CODMONEDA, CODPRODUCCION, CODSUCURSAL, COSTOACTUAL, COTIZACION1, FECHAINICIO) VALUES (1, 1, 908, 1, 0, 1, '20310501')",
+                 "INSERT INTO PRODUCCIONPOLLODETALLE (CANTIDAD, CODCOMPRA, CODPRODUCCION, CODPRODUCTO, COSTO, FECHA, LINEANUMERO) VALUES (1000, 9081, 908, 9081, 5000, '20310501', 1)",
+                 "INSERT INTO PRODUCCIONPOLLODETALLE (CANTIDAD, CODCOMPRA, CODPRODUCCION, CODPRODUCTO, COSTO, FECHA, LINEANUMERO) VALUES (200, 9082, 908, 9083, 3.5, '20310510', 2)")
+        Try
+            Dim resultado As Boolean
+            Assert.Empty(Dialogos(Sub() resultado = funcion.ActualizarCostoPromedioProduccionPollo(1, 1, 9081, 9082, "", "")))
+            Assert.True(resultado)
+            Assert.Equal(2, CInt(Ejecutar("SELECT COUNT(*) FROM PRODUCCIONPOLLODETALLE WHERE CODPRODUCCION = 908")))
+            Assert.Equal(5000.7D, CDec(Ejecutar("SELECT COSTOACTUAL FROM PRODUCCIONPOLLO WHERE CODPRODUCCION = 908")))
+        Finally
+            Ejecutar("DELETE FROM PRODUCCIONPOLLO WHERE CODPRODUCCION = 908",
+                     "DELETE FROM PRODUCCIONPOLLODETALLE WHERE CODPRODUCCION = 908",
+                     "DELETE FROM COSTOPROMEDIO WHERE CODPRODUCTO = 9081")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub El_ajuste_en_otra_moneda_recibe_el_costo_de_la_produccion_convertido()
+        ' Production 909 in guaranies (rate 1) costs 73000 per unit; its adjustment 909 is in dollars at
+        ' 7300: 10 a unit, 100 for the 10 units.
+        Ejecutar("INSERT INTO PRODUCTOS (ACTUALIZARSTOCK, CODEMPRESA, CODMONEDA, CODPRODUCTO, CODIGOBARRA, DESPRODUCTO) VALUES (1, 1, 1, 909, '909', 'POLLITO')",
+                 "INSERT INTO PRODUCCIONPOLLO (CODEMPRESA, CODMONEDA, CODPRODUCCION, CODSUCURSAL, COSTOACTUAL, COTIZACION1, FECHAINICIO) VALUES (1, 1, 909, 1, 0, 1, '20310601')",
+                 "INSERT INTO PRODUCCIONPOLLODETALLE (CANTIDAD, CODAJUSTE, CODPRODUCCION, CODPRODUCTO, COSTO, FECHA, LINEANUMERO) VALUES (10, 909, 909, 909, 73000, '20310610', 1)",
+                 "INSERT INTO AJUSTE (CODAJUSTE, CODMONEDA, CODSUCURSAL, COTIZACION1, FECHAAJUSTE, NUMAJUSTE, TIPOAJUSTE) VALUES (909, 2, 1, 7300, '20310610', '909', 0)",
+                 "INSERT INTO AJUSTEDETALLE (CANTIDADAJUSTE, CODAJUSTE, CODPRODUCTO, COSTOPROMEDIO) VALUES (10, 909, 909, 5)")
+        Try
+            Dim resultado As Boolean
+            Assert.Empty(Dialogos(Sub() resultado = funcion.ActualizarCostoPromedioAjustes(1, " AND PP.CODPRODUCCION = 909", 2)))
+            Assert.True(resultado)
+            Assert.Equal(10D, CDec(Ejecutar("SELECT COSTOPROMEDIO FROM AJUSTEDETALLE WHERE CODAJUSTE = 909")))
+            Assert.Equal(100D, CDec(Ejecutar("SELECT TOTALCOSTOAJUSTE FROM AJUSTE WHERE CODAJUSTE = 909")))
+        Finally
+            Ejecutar("DELETE FROM PRODUCTOS WHERE CODPRODUCTO = 909",
+                     "DELETE FROM PRODUCCIONPOLLO WHERE CODPRODUCCION = 909",
+                     "DELETE FROM PRODUCCIONPOLLODETALLE WHERE CODPRODUCCION = 909",
+                     "DELETE FROM AJUSTE WHERE CODAJUSTE = 909",
+                     "DELETE FROM AJUSTEDETALLE WHERE CODAJUSTE = 909")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub La_transferencia_por_negativos_lleva_el_faltante_con_decimales()
+        ' Product 910 is 3.5 short at branch 1 on 01/03/2025; branch 2 sends it, on a machine whose
+        ' decimal separator is a dot.
+        Ejecutar("INSERT INTO PRODUCTOS (ACTUALIZARSTOCK, CODEMPRESA, CODMONEDA, CODPRODUCTO, CODIGOBARRA, CUENTAMERCADERIA, DESPRODUCTO) VALUES (1, 1, 1, 910, '910', 910, 'MAIZ')",
+                 "INSERT INTO PRODUCTOSUCURSAL (CANTIDAD, CODPRODUCTO, CODSUCURSAL, STOCKINICIAL, ULTIMOINVENTARIO) VALUES (-3.5, 910, 1, -3.5, '20250101')")
+        Dim cultura As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
+        Try
+            Dim resultado As Boolean
+            System.Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("en-GB")
+            Try
+                Assert.Empty(Dialogos(Sub() resultado = funcion.InsertarTransferenciasPorNegativos(1, 2, 1, 910, "01/03/2025", "01/03/2025", 1, "1", "1", 1, 1, "", 0, 0, 910)))
+            Finally
+                System.Threading.Thread.CurrentThread.CurrentCulture = cultura
+            End Try
+            Assert.True(resultado)
+            Assert.Equal(3.5D, CDec(Ejecutar("SELECT CANTIDADTRANFERENCIA FROM TRANSFERENCIASDETALLE WHERE CODPRODUCTO = 910")))
+            Assert.Equal(0D, CDec(Ejecutar("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = 910 AND CODSUCURSAL = 1")))
+            Assert.Equal(-3.5D, CDec(Ejecutar("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = 910 AND CODSUCURSAL = 2")))
+        Finally
+            Ejecutar("DELETE FROM PRODUCTOS WHERE CODPRODUCTO = 910",
+                     "DELETE FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = 910",
+                     "DELETE FROM TRANSFERENCIASDETALLE WHERE CODPRODUCTO = 910",
+                     "DELETE FROM TRANFERENCIA WHERE CODCOMPROBANTE = 910")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub El_ingreso_de_produccion_de_pollos_promedia_con_el_costo_anterior_a_su_fecha()
+        ' As the derived production's income above: 10 bought on 10/03/2025 at 150, the only average-cost
+        ' row dated on the income's own day (15/03/2025), 10 coming in at 200: (10 * 150 + 10 * 200) / 20.
+        Ejecutar("INSERT INTO PRODUCTOS (ACTUALIZARSTOCK, CODEMPRESA, CODMONEDA, CODPRODUCTO, CODIGOBARRA, DESPRODUCTO) VALUES (1, 1, 1, 911, '911', 'POLLO')",
+                 "INSERT INTO PRODUCTOSUCURSAL (CODPRODUCTO, CODSUCURSAL, STOCKINICIAL, ULTIMOINVENTARIO) VALUES (911, 1, 0, '20250101')",
+                 "INSERT INTO COMPRAS (CODCOMPRA, CODEMPRESA, CODMONEDA, CODSUCURSAL, COTIZACION1, FECHACOMPRA) VALUES (9911, 1, 1, 1, 1, '20250310')",
+                 "INSERT INTO COMPRASDETALLE (CANTIDADCOMPRA, CODCOMPRA, CODPRODUCTO, COSTOPROMEDIO) VALUES (10, 9911, 911, 150)",
+                 "INSERT INTO COSTOPROMEDIO (CODEMPRESA, CODPRODUCTO, CODSUCURSAL, COSTOPROMEDIO, FECHA) VALUES (1, 911, 1, 100, '20250315')",
+                 "INSERT INTO PRODUCCIONINGRESOPRODUCTO (CODINGRESOPROTER, CODMONEDA, CODSUCURSAL, COTIZACION1, FECHACOMPROBANTE) VALUES (911, 1, 1, 1, '20250315')",
+                 "INSERT INTO PRODUCCIONINGRESOPRODUCTODET (CANTIDAD, CODINGRESOPROTER, CODPRODUCTO, COSTO) VALUES (10, 911, 911, 200)")
+        Try
+            Dim resultado As Boolean
+            Assert.Empty(Dialogos(Sub() resultado = funcion.ActualizarCostoPromedioIngresoProduccion(1, 1, " AND IP.CODINGRESOPROTER = 911", 0, 0)))
+            Assert.True(resultado)
+            Assert.Equal(175D, CDec(Ejecutar("SELECT COSTOPP FROM PRODUCTOS WHERE CODPRODUCTO = 911")))
+            Assert.Equal(175D, CDec(Ejecutar("SELECT COSTOPROMEDIO FROM COSTOPROMEDIO WHERE CODPRODUCTO = 911 AND FECHA = '20250315'")))
+        Finally
+            Ejecutar("DELETE FROM PRODUCTOS WHERE CODPRODUCTO = 911",
+                     "DELETE FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = 911",
+                     "DELETE FROM COMPRAS WHERE CODCOMPRA = 9911",
+                     "DELETE FROM COMPRASDETALLE WHERE CODCOMPRA = 9911",
+                     "DELETE FROM COSTOPROMEDIO WHERE CODPRODUCTO = 911",
+                     "DELETE FROM PRODUCCIONINGRESOPRODUCTO WHERE CODINGRESOPROTER = 911",
+                     "DELETE FROM PRODUCCIONINGRESOPRODUCTODET WHERE CODINGRESOPROTER = 911")
+        End Try
+    End Sub
+
 End Class
