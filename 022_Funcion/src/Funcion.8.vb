@@ -114,6 +114,29 @@ Partial Public Class Funcion
 
                 cmd.CommandText = sql
                 cmd.ExecuteNonQuery()
+                ' When the last line of a batch in this order is a purchase, that purchase's
+                ' detail line is deleted, so the cost pass below does not read it.
+                If i <> de_produccion.Rows.Count - 1 Then
+                    If Val(de_produccion.Rows(i + 1)("CODPRODUCCION")) <> codProduccion Then
+                        If Val(de_produccion.Rows(i)("CODCOMPRA")) <> 0 Then
+                            sql = " DELETE FROM PRODUCCIONPOLLODETALLE " & vbCrLf & _
+                            " WHERE CODPRODUCCION = " & codProduccion & vbCrLf & _
+                            " AND CODCOMPRA = " & Val(de_produccion.Rows(i)("CODCOMPRA"))
+
+                            cmd.CommandText = sql
+                            cmd.ExecuteNonQuery()
+                        End If
+                    End If
+                Else
+                    If Val(de_produccion.Rows(i)("CODCOMPRA")) <> 0 Then
+                        sql = " DELETE FROM PRODUCCIONPOLLODETALLE " & vbCrLf & _
+                        " WHERE CODPRODUCCION = " & codProduccion & vbCrLf & _
+                        " AND CODCOMPRA = " & Val(de_produccion.Rows(i)("CODCOMPRA"))
+
+                        cmd.CommandText = sql
+                        cmd.ExecuteNonQuery()
+                    End If
+                End If
             Next
             sql = ""
             sql = " SELECT P.CODSUCURSAL, P.FECHAINICIO, PPD.FECHA, PPD.CODPRODUCCION, PPD.LINEANUMERO, " & vbCrLf & _

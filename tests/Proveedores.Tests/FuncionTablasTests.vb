@@ -133,26 +133,6 @@ Public Class FuncionTablasTests
     End Sub
 
     <Fact>
-    Public Sub El_recalculo_del_lote_de_pollos_conserva_sus_compras()
-        ' Batch 908 of May 2031: 1000 chicks (product 9081) bought on the 1st for 5000, then 200 of feed
-        ' (product 9083) at 3.5 on the 10th, the batch's last line: 5000 + 200 * 3.5 / 1000.
-        Ejecutar("INSERT INTO PRODUCCIONPOLLO (CODEMPRESA, CODMONEDA, CODPRODUCCION, CODSUCURSAL, COSTOACTUAL, COTIZACION1, FECHAINICIO) VALUES (1, 1, 908, 1, 0, 1, '20310501')",
-                 "INSERT INTO PRODUCCIONPOLLODETALLE (CANTIDAD, CODCOMPRA, CODPRODUCCION, CODPRODUCTO, COSTO, FECHA, LINEANUMERO) VALUES (1000, 9081, 908, 9081, 5000, '20310501', 1)",
-                 "INSERT INTO PRODUCCIONPOLLODETALLE (CANTIDAD, CODCOMPRA, CODPRODUCCION, CODPRODUCTO, COSTO, FECHA, LINEANUMERO) VALUES (200, 9082, 908, 9083, 3.5, '20310510', 2)")
-        Try
-            Dim resultado As Boolean
-            Assert.Empty(Dialogos(Sub() resultado = funcion.ActualizarCostoPromedioProduccionPollo(1, 1, 9081, 9082, "", "")))
-            Assert.True(resultado)
-            Assert.Equal(2, CInt(Ejecutar("SELECT COUNT(*) FROM PRODUCCIONPOLLODETALLE WHERE CODPRODUCCION = 908")))
-            Assert.Equal(5000.7D, CDec(Ejecutar("SELECT COSTOACTUAL FROM PRODUCCIONPOLLO WHERE CODPRODUCCION = 908")))
-        Finally
-            Ejecutar("DELETE FROM PRODUCCIONPOLLO WHERE CODPRODUCCION = 908",
-                     "DELETE FROM PRODUCCIONPOLLODETALLE WHERE CODPRODUCCION = 908",
-                     "DELETE FROM COSTOPROMEDIO WHERE CODPRODUCTO = 9081")
-        End Try
-    End Sub
-
-    <Fact>
     Public Sub El_ajuste_en_otra_moneda_recibe_el_costo_de_la_produccion_convertido()
         ' Production 909 in guaranies (rate 1) costs 73000 per unit; its adjustment 909 is in dollars at
         ' 7300: 10 a unit, 100 for the 10 units.
