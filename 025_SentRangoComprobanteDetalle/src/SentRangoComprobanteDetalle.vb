@@ -214,7 +214,7 @@ Public Class SentRangoComprobanteDetalle
             da.Fill(dt)
         Catch ex As Exception
         Finally
-            ser.Abrir(sqlc)
+            ser.Cerrar(sqlc)
         End Try
         Return dt
     End Function
@@ -661,7 +661,7 @@ Public Class SentRangoComprobanteDetalle
         Catch ex As Exception
             MsgBox("Error en consulta a base de datos")
         Finally
-            ser.Abrir(sqlc)
+            ser.Cerrar(sqlc)
         End Try
         Return dt
     End Function
@@ -686,7 +686,7 @@ Public Class SentRangoComprobanteDetalle
         Catch ex As Exception
             MsgBox("Error en consulta a base de datos")
         Finally
-            ser.Abrir(sqlc)
+            ser.Cerrar(sqlc)
         End Try
         Return dt
     End Function

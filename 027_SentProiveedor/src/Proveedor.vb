@@ -526,6 +526,8 @@ Public Class Proveedor
             da.Fill(dtZona)
         Catch ex As Exception
 
+        Finally
+            ser.Cerrar(sqlc) ' cerramos la conexión.
         End Try
 
         Return dtZona

@@ -181,7 +181,7 @@ Public Class SentDebitos
                     Dim ImporteCheq As String
                     Dim FechaCheq As String
                     CodMonedaOP = sentfuncion.Validar_Tabla("CODMONEDA", "ORDENPAGO", "NROORDEN", detplanilla.DefaultView(k).Item("nroorden"), codempresa.ToString)
-                    CodMonedaCta = sentfuncion.Validar_Tabla("CODMONEDA", "CUENTABANCARIA", "NUMCUENTA", detDebitos.Rows(i).Item("Cuenta"), codempresa.ToString)
+                    CodMonedaCta = sentfuncion.Validar_Tabla("CODMONEDA", "CUENTABANCARIA", "NUMCUENTA", detDebitos.DefaultView(i).Item("Cuenta"), codempresa.ToString)
                     DesMonedaCta = sentfuncion.Descripcion_Tabla("NUMMONEDA", "MONEDA", "CODMONEDA", CodMonedaCta.ToString, codempresa.ToString)
                     DesMonedaOP = sentfuncion.Descripcion_Tabla("NUMMONEDA", "MONEDA", "CODMONEDA", CodMonedaOP.ToString, codempresa.ToString)
                     FechaCheq = detDebitos.DefaultView(i).Item("Fecha")

@@ -133,7 +133,7 @@ Public Class DiferenciaCambio
                         " 0 , GETDATE(), '5', " &
                         CodConceptoDetPC & ", " &
                         "  0 ," & CodCentroCosto & ", NULL , NULL, @OBSERVACION, " & CodCompra & ", " & CodPagoAnzas & " ) " &
-                        " UPDATE DETPC SET ULTIMO = @NUMERO WHERE IP = @IP AND CODCOMPROBANTE = " & CodTipoComp & "  " &
+                        " UPDATE DETPC SET ULTIMO = @NUMERO WHERE IP = @IP AND CODCOMPROBANTE = " & CodTipoComp & " AND CODSUCURSAL = @CODSUCURSALIP " &
                         " SELECT @CODIGO AS CODIGO, @NUMERO AS NUMERO"
 
                     cmdGenerarMovimiento.CommandText = sql

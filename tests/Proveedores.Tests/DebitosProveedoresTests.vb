@@ -85,7 +85,8 @@ End Class
 ''' <summary>
 ''' Facturas a Pagar (DebitosProveedores) driven through its buttons and fields: a cash invoice with its
 ''' payment forms (cash and withholding), a credit invoice with its instalments, its change and its deletion;
-''' the amounts through the VAT dialog, the responsable the seeded one.
+''' the amounts through the VAT dialog, the responsable the seeded one; and the cheques a payment sheet's
+''' instalments are paid with (SentDebitos), linked to their orders.
 ''' </summary>
 <Collection("BaseDeDatos")>
 Public Class DebitosProveedoresTests
@@ -225,6 +226,41 @@ Public Class DebitosProveedoresTests
             BuscarConAsterisco(frm.TextBox17, "SUR")
             Assert.Equal({"46", "005", "SUCURSAL SUR"}, {CStr(frm.TextBox17.Tag), frm.TextBox17.Text, frm.Label9.Text})
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub Los_cheques_de_la_planilla_se_ligan_a_la_orden_en_la_moneda_de_su_cuenta()
+        ' An instalment in guaranies paid by two cheques (SentDebitos.Insertar, as Consulta de Planilla saves them): the
+        ' first typed on a dollar account of ITAU, the second on a guarani account of CONTINENTAL, which the sort by bank
+        ' saves first.
+        Ejecutar("INSERT INTO CUENTABANCARIA (CODBANCO, CODEMPRESA, CODMONEDA, NUMCUENTA, DESCRIPCION) VALUES (1, 1, 2, '84-DOLARES', 'CUENTA EN DOLARES')")
+        Ejecutar("INSERT INTO CUENTABANCARIA (CODBANCO, CODEMPRESA, CODMONEDA, NUMCUENTA, DESCRIPCION) VALUES (2, 1, 1, '84-GUARANIES', 'CUENTA EN GUARANIES')")
+        Dim compra As Long = CLng(Filas("SELECT ISNULL(MAX(CODCOMPRA), 0) + 1 FROM COMPRAS")(0)(0))
+        Dim orden As Long = CLng(Filas("SELECT ISNULL(MAX(NROORDEN), 0) + 1 FROM ORDENPAGO")(0)(0))
+        Ejecutar("INSERT INTO COMPRAS (CODCOMPRA, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODCOMPROBANTE, CODMONEDA, NUMCOMPRA, FECHACOMPRA, MODALIDADPAGO, TOTALCOMPRA) " &
+                 "VALUES (" & compra & ", 1, 1, 2, 1, 1, '001-001-0000084', '01/03/2025', 1, 55000)")
+        Ejecutar("INSERT INTO ORDENPAGO (NROORDEN, CODCOMPRA, CODEMPRESA, CODMONEDA, CODPROVEEDOR, CODSUCURSAL, IMPORTE) VALUES (" & orden & ", " & compra & ", 1, 1, 2, 1, 55000)")
+        Dim detalle As New DataTable("Planilla")
+        For Each columna As String In {"CODCOMPRA", "IMPORTECUOTA", "SALDO", "NROORDEN", "CODPROVEEDOR"}
+            detalle.Columns.Add(columna, GetType(Decimal))
+        Next
+        detalle.Rows.Add(compra, 55000D, 55000D, orden, 2)
+        Dim cheques As New DataTable("Debitos")
+        For Each columna As String In {"Lin", "CodBanco", "CodTipoCheque", "CodTipoDebito", "CODDEBITO", "codproveedor", "Debitado"}
+            cheques.Columns.Add(columna, GetType(Long))
+        Next
+        For Each columna As String In {"Fecha", "FechaVencimiento", "Banco", "Cuenta", "NroCheque", "ImporteCheque", "PROVEEDOR", "Beneficiario"}
+            cheques.Columns.Add(columna, GetType(String))
+        Next
+        cheques.Rows.Add(1, 1, 1, 1, 0, 2, 0, "05/03/2025", "30/06/2025", "BANCO ITAU PARAGUAY", "84-DOLARES", "101", "55.000", "", "IMPORTADORA DEL SUR")
+        cheques.Rows.Add(2, 2, 1, 1, 0, 2, 0, "05/03/2025", "30/06/2025", "BANCO CONTINENTAL", "84-GUARANIES", "201", "55.000", "", "IMPORTADORA DEL SUR")
+        Dim grabado As Boolean
+        Assert.Empty(Dialogos(Sub() grabado = New Global.SentDebitos.SentDebitos().Insertar(1, 1, "1", "7.300", 0, cheques, New DataTable, detalle, 0, 1)))
+        Assert.True(grabado)
+        ' Each link is in its own cheque's account currency: the dollar one converted at 7.300, the guarani one as is.
+        Assert.Equal({"84-DOLARES 2 7.53", "84-GUARANIES 1 55000.00"},
+                     Filas("SELECT D.NUMCUENTA, O.CODMONEDA, O.IMPORTEPAGO FROM ORDENPAGOCHEQUE O INNER JOIN DEBITOS D ON D.CODDEBITO = O.CODDEBITO " &
+                           "WHERE O.NROORDEN = " & orden & " ORDER BY D.NUMCUENTA").Cast(Of DataRow).Select(Function(r) r(0).ToString & " " & r(1).ToString & " " & CDec(r(2)).ToString("0.00", Globalization.CultureInfo.InvariantCulture)))
     End Sub
 
     <Fact>

@@ -231,6 +231,9 @@ Public Class MantenimientoTests
         Const consulta As String = "SELECT RANGO2, ULTIMO, NROTIMBRADO, IMPRESORA FROM DETPC WHERE IP = '127.0.0.1' AND CODSUCURSAL = 1 AND CODEMPRESA = 1 AND CODCOMPROBANTE = 4"
         Using frm As New RangodeComprobantes
             frm.Show()
+            ' Loading the ranges (CargarDetPc) closes the connection it opened.
+            Dim rango As Object = GetType(RangodeComprobantes).GetField("sentRango", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(frm)
+            Assert.Equal(ConnectionState.Closed, CType(rango.GetType().GetField("sqlc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(rango), SqlConnection).State)
             Clic(frm.cmdNuevo)
             frm.nudHasta.Value = 500
             Assert.Equal({"No ha indicado el comprobante"}, Clic(frm.cmdGrabar))

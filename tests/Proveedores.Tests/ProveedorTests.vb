@@ -81,6 +81,14 @@ Public Class ProveedorTests
     End Sub
 
     <Fact>
+    Public Sub Las_zonas_del_proveedor_se_leen_y_su_conexion_se_cierra()
+        ' The zones the supplier screen lists (SentProiveedor.Proveedor.Zona), and the connection closed after them.
+        Dim datos As New SentProiveedor.Proveedor
+        Assert.Contains("CAPITAL / PARAGUAY / CAPITAL / ASUNCION", datos.Zona(1).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("DESCRIPCION"))))
+        Assert.Equal(ConnectionState.Closed, CType(GetType(SentProiveedor.Proveedor).GetField("sqlc", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(datos), SqlConnection).State)
+    End Sub
+
+    <Fact>
     Public Sub La_retencion_de_renta_abre_Proveedor_con_el_suyo_y_lee_el_elegido()
         Using frm As New ComprobanteRetencionTesakaRenta
             frm.TextBox10.Tag = 3

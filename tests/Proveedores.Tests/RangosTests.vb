@@ -154,7 +154,8 @@ Public Class RangosTests
                  "INSERT INTO FACTURAPAGAR (CODCOMPRA, CODEMPRESA, NUMEROCUOTA, FECHAVCTO, IMPORTECUOTA, SALDOCUOTA) VALUES (9201, 1, 1, '31/07/2024', 100, 0)",
                  "INSERT INTO RALTETIX (CODRALTETIX, NUMCOMPROBANTE, CODEMPRESA, CODSUCURSAL, CODCOMPROBANTE, CODMONEDA, MON_CODMONEDA, CODPROVEEDOR, CODTIPOPAGO, IMPORTE, SALDO, TIPPAGO, COTIZACION1, COTIZACION1MR, FECHAPAGO) VALUES (9202, 9202, 1, 1, 4, 2, 2, 2, 1, 100, 0, 1, 7300, 7300, '15/07/2024')",
                  "INSERT INTO FACTURAPAGOAFECTADA (CODCOMPRA, CODRALTETIX, CODEMPRESA, CODTIPOPAGO, NUMEROCUOTA, IMPORTE) VALUES (9201, 9202, 1, 1, 1, 100)",
-                 "INSERT INTO DETPC (CODEMPRESA, CODSUCURSAL, CODCOMPROBANTE, IP, ULTIMO) VALUES (1, 1, 7, 'PC-RANGOS', 40)")
+                 "INSERT INTO DETPC (CODEMPRESA, CODSUCURSAL, CODCOMPROBANTE, IP, ULTIMO) VALUES (1, 1, 7, 'PC-RANGOS', 40)",
+                 "INSERT INTO DETPC (CODEMPRESA, CODSUCURSAL, CODCOMPROBANTE, IP, ULTIMO) VALUES (1, 2, 7, 'PC-RANGOS', 90)")
 
         Using pantalla As New RangoCobroClienteDifCam
             Dim informe = Mostrar(pantalla, "01/07/2024", "31/07/2024")
@@ -166,6 +167,11 @@ Public Class RangosTests
             Assert.Equal(9202, CInt(fila("RECIBO")))
             Assert.Equal("GS", fila("NUMMONEDA"))
             Assert.Equal(30000D, CDec(fila("TOTALCOMPRA")))
+        End Using
+        ' The same workstation's counter of another branch stays as it was.
+        Using cnn As New SqlConnection(base.Conexion), cmd As New SqlCommand("SELECT ULTIMO FROM DETPC WHERE CODSUCURSAL = 2 AND IP = 'PC-RANGOS' AND CODCOMPROBANTE = 7", cnn)
+            cnn.Open()
+            Assert.Equal(90, CInt(cmd.ExecuteScalar()))
         End Using
     End Sub
 
