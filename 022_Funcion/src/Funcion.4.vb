@@ -123,8 +123,9 @@ Partial Public Class Funcion
             End Select
             Ter = Microsoft.VisualBasic.Len(num) : Cua = 0 'strg longitud
 
-            ' All-zero groups are skipped along with their scale word, so 0 returns an empty
-            ' string apart from any cents.
+            ' All-zero groups are skipped along with their scale word (a zero millions group's
+            ' "MILLONES" is added by the group above it), so 0 returns an empty string apart from
+            ' any cents.
             If Microsoft.VisualBasic.Val(num) <> 0 Then
                 For I = Ter To 1 Step -1 ' inicio for texto 1
                     Select Case I - 1
@@ -193,6 +194,11 @@ salir_si:
                         texto = texto + (DeciMil(Seg))
 
                     End If
+                End If
+                ' The thousands of millions take "MILLONES" from the millions group; when that group
+                ' is zero it is skipped, so they add it here, e.g. 1000000000 reads "UN MIL MILLONES".
+                If Seg = 4 And Val(Texto3) = 0 Then
+                    texto = texto + (DeciMil(3))
                 End If
 
             End If

@@ -208,13 +208,9 @@ Partial Public Class Funcion
                 ' Products whose ACTUALIZAR is not "1" are set to 0 instead of the calculated
                 ' quantity.
                 If dt.Rows(x).Item("ACTUALIZAR") = "1" Then
-                    ' The implicit Decimal-to-String conversion uses the current culture, so this
-                    ' only gives a valid SQL number when that culture writes a comma as the
-                    ' decimal separator. For example, 1234,5 loses any dots and then becomes
-                    ' 1234.5.
-                    cantidad = CType(dt.Rows(x).Item("CANTIDADCALCULADA"), Decimal)
-                    cantidad = cantidad.Replace(".", "")
-                    cantidad = cantidad.Replace(",", ".")
+                    ' The quantity is written with a decimal point, as SQL reads it, whatever the
+                    ' current culture. For example, 1234,5 becomes 1234.5.
+                    cantidad = CType(dt.Rows(x).Item("CANTIDADCALCULADA"), Decimal).ToString(System.Globalization.CultureInfo.InvariantCulture)
                     sql = " UPDATE PRODUCTOSUCURSAL SET CANTIDAD = " & cantidad & " " & vbCrLf & vbCrLf & _
                             "       WHERE CODSUCURSAL = " & dt.Rows(x).Item("CODSUCURSAL") & " " & vbCrLf & vbCrLf & _
                             "       AND CODPRODUCTO = " & dt.Rows(x).Item("CODPRODUCTO")
@@ -229,9 +225,7 @@ Partial Public Class Funcion
                 ' For CODPOLLO at branch 262, the calculated quantity is written even when
                 ' ACTUALIZAR is not "1", replacing the zero just set by the Else branch.
                 If Val(dt.Rows(x).Item("CODPRODUCTO")) = CODPOLLO And Val(dt.Rows(x).Item("CODSUCURSAL")) = 262 Then
-                    cantidad = CType(dt.Rows(x).Item("CANTIDADCALCULADA"), Decimal)
-                    cantidad = cantidad.Replace(".", "")
-                    cantidad = cantidad.Replace(",", ".")
+                    cantidad = CType(dt.Rows(x).Item("CANTIDADCALCULADA"), Decimal).ToString(System.Globalization.CultureInfo.InvariantCulture)
                     sql = " UPDATE PRODUCTOSUCURSAL SET CANTIDAD = " & cantidad & " " & vbCrLf & vbCrLf & _
                             "       WHERE CODSUCURSAL = " & dt.Rows(x).Item("CODSUCURSAL") & " " & vbCrLf & vbCrLf & _
                             "       AND CODPRODUCTO = " & dt.Rows(x).Item("CODPRODUCTO")
@@ -262,9 +256,7 @@ Partial Public Class Funcion
             ' When a branch has several PRODUCCIONPOLLO rows for the same product, each UPDATE
             ' overwrites the previous one. With no ORDER BY, which row wins is not defined.
             For x = 0 To dt.Rows.Count - 1
-                cantidad = CType(dt.Rows(x).Item("CANTIDADACTUAL"), Decimal)
-                cantidad = cantidad.Replace(".", "")
-                cantidad = cantidad.Replace(",", ".")
+                cantidad = CType(dt.Rows(x).Item("CANTIDADACTUAL"), Decimal).ToString(System.Globalization.CultureInfo.InvariantCulture)
                 sql = " UPDATE PRODUCTOSUCURSAL SET CANTIDAD = " & cantidad & " " & vbCrLf & vbCrLf & _
                         "       WHERE CODSUCURSAL = " & dt.Rows(x).Item("CODSUCURSAL") & " " & vbCrLf & vbCrLf & _
                         "       AND CODPRODUCTO = " & dt.Rows(x).Item("CODPRODUCTO")
@@ -296,9 +288,7 @@ Partial Public Class Funcion
             ' the CANTIDADACTUAL set above. With several such batches in one branch, only the last
             ' one read is kept.
             For x = 0 To dt.Rows.Count - 1
-                cantidad = CType(dt.Rows(x).Item("CANTIDAD"), Decimal)
-                cantidad = cantidad.Replace(".", "")
-                cantidad = cantidad.Replace(",", ".")
+                cantidad = CType(dt.Rows(x).Item("CANTIDAD"), Decimal).ToString(System.Globalization.CultureInfo.InvariantCulture)
                 sql = " UPDATE PRODUCTOSUCURSAL SET CANTIDAD = " & cantidad & " " & vbCrLf & vbCrLf & _
                         "       WHERE CODSUCURSAL = " & dt.Rows(x).Item("CODSUCURSAL") & " " & vbCrLf & vbCrLf & _
                         "       AND CODPRODUCTO = " & CODPOLLO
@@ -314,7 +304,8 @@ Partial Public Class Funcion
             MsgBox(ex.ToString)
             ' A failed rollback is swallowed, and the method returns False either way.
             Try
-                tr.Rollback("VerificarStock")
+                ' tr is Nothing when opening the connection or beginning the transaction failed.
+                If Not tr Is Nothing Then tr.Rollback("VerificarStock")
             Catch ex2 As Exception
                 If Not tr.Connection Is Nothing Then
                     Return False

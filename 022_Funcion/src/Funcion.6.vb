@@ -62,16 +62,16 @@ Partial Public Class Funcion
                 End If
 
                 If costocompramatobs <> 0 Then
-                    cantcerosDec = costocompramatobs
-                    cantcerosDec = cantcerosDec.Replace(".", "")
-                    cantcerosDec = cantcerosDec.Replace(",", ".")
+                    cantcerosDec = costocompramatobs.ToString(System.Globalization.CultureInfo.InvariantCulture)
 
                     ser.Abrir(cnn)
                     cmd.Connection = cnn
+                    ' Only the company's valid sales, the ones the query above added up.
+                    cmd.Parameters.AddWithValue("@CODEMPRESA", codEmpresa)
                     sql = (" UPDATE VENTASDETALLE SET COSTOPROMEDIO = " & cantcerosDec & ", " & vbCrLf & _
                            " COSTOULTIMO = " & cantcerosDec & " " & vbCrLf & _
                            " WHERE CODPRODUCTO = " & mTablaProductos.Rows(recorProductos)("PRODUCTO") & vbCrLf & _
-                           " AND CODVENTA IN (SELECT CODVENTA FROM VENTAS WHERE FECHAVENTA = CAST('" & mTablaProductos.Rows(recorProductos)("FECHA") & "' AS DATETIME)) ")
+                           " AND CODVENTA IN (SELECT CODVENTA FROM VENTAS WHERE FECHAVENTA = CAST('" & mTablaProductos.Rows(recorProductos)("FECHA") & "' AS DATETIME) AND CODEMPRESA = @CODEMPRESA AND ESTADO = 0) ")
                     cmd.CommandText = sql
                     cmd.ExecuteNonQuery()
 
@@ -91,16 +91,16 @@ Partial Public Class Funcion
                     costocompramatobs = Descripcion_Tabla("''), (COSTOPROMEDIO", "COSTOPROMEDIO", "CODPRODUCTO = " & mTablaProductos.Rows(recorProductos)("PRODUCTO") & " AND " & vbCrLf & _
                             "FECHA = CAST('" & mFecha & "' AS DATETIME) ---", "", 0)
 
-                    cantcerosDec = costocompramatobs
-                    cantcerosDec = cantcerosDec.Replace(".", "")
-                    cantcerosDec = cantcerosDec.Replace(",", ".")
+                    cantcerosDec = costocompramatobs.ToString(System.Globalization.CultureInfo.InvariantCulture)
 
                     ser.Abrir(cnn)
                     cmd.Connection = cnn
+                    ' Only the company's valid sales, the ones the query above added up.
+                    cmd.Parameters.AddWithValue("@CODEMPRESA", codEmpresa)
                     sql = (" UPDATE VENTASDETALLE SET COSTOPROMEDIO = " & cantcerosDec & ", " & vbCrLf & _
                            " COSTOULTIMO = " & cantcerosDec & " " & vbCrLf & _
                            " WHERE CODPRODUCTO = " & mTablaProductos.Rows(recorProductos)("PRODUCTO") & vbCrLf & _
-                           " AND CODVENTA IN (SELECT CODVENTA FROM VENTAS WHERE FECHAVENTA = CAST('" & mTablaProductos.Rows(recorProductos)("FECHA") & "' AS DATETIME)) ")
+                           " AND CODVENTA IN (SELECT CODVENTA FROM VENTAS WHERE FECHAVENTA = CAST('" & mTablaProductos.Rows(recorProductos)("FECHA") & "' AS DATETIME) AND CODEMPRESA = @CODEMPRESA AND ESTADO = 0) ")
                     cmd.CommandText = sql
                     cmd.ExecuteNonQuery()
 
@@ -177,9 +177,7 @@ Partial Public Class Funcion
                 End If
 
                 If costocompramatobs <> 0 Then
-                    cantcerosDec = costocompramatobs
-                    cantcerosDec = cantcerosDec.Replace(".", "")
-                    cantcerosDec = cantcerosDec.Replace(",", ".")
+                    cantcerosDec = costocompramatobs.ToString(System.Globalization.CultureInfo.InvariantCulture)
 
                     ser.Abrir(cnn)
                     cmd.Connection = cnn
@@ -199,9 +197,7 @@ Partial Public Class Funcion
                     costocompramatobs = Descripcion_Tabla("''), (COSTOPROMEDIO", "COSTOPROMEDIO", "CODPRODUCTO = " & mTablaProductos.Rows(recorProductos)("PRODUCTO") & " AND " & vbCrLf & _
                             "FECHA = CAST('" & mFecha & "' AS DATETIME) ---", "", 0)
 
-                    cantcerosDec = costocompramatobs
-                    cantcerosDec = cantcerosDec.Replace(".", "")
-                    cantcerosDec = cantcerosDec.Replace(",", ".")
+                    cantcerosDec = costocompramatobs.ToString(System.Globalization.CultureInfo.InvariantCulture)
 
                     ser.Abrir(cnn)
                     cmd.Connection = cnn

@@ -80,9 +80,7 @@ Partial Public Class Funcion
                 cantidadAjusteDA = dtAjustes.Rows(f).Item("CANTIDADAJUSTEDA")
                 costoAjuste = dtAjustes.Rows(f).Item("COSTOAJUSTE")
 
-                costo_pro = Math.Round(costoAjuste, 5)
-                costo_pro = costo_pro.Replace(".", "")
-                costo_pro = costo_pro.Replace(",", ".")
+                costo_pro = Math.Round(costoAjuste, 5).ToString(System.Globalization.CultureInfo.InvariantCulture)
 
                 If costoAjuste <> 0 Then
 
@@ -230,13 +228,9 @@ Partial Public Class Funcion
                         costoPromedio = Math.Round((((stockActual * costoAnterior) + (cantidadCompra * costoCompra)) / (stockActual + cantidadCompra)), 5)
                 End Select
 
-                costoPromedio_str = Math.Round(costoPromedio, 5)
-                costoPromedio_str = costoPromedio_str.Replace(".", "")
-                costoPromedio_str = costoPromedio_str.Replace(",", ".")
+                costoPromedio_str = Math.Round(costoPromedio, 5).ToString(System.Globalization.CultureInfo.InvariantCulture)
 
-                costoAnterior_str = Math.Round(costoAnterior, 5)
-                costoAnterior_str = costoAnterior_str.Replace(".", "")
-                costoAnterior_str = costoAnterior_str.Replace(",", ".")
+                costoAnterior_str = Math.Round(costoAnterior, 5).ToString(System.Globalization.CultureInfo.InvariantCulture)
 
                 ser.Abrir(cnn)
                 cmd.Connection = cnn
@@ -429,9 +423,7 @@ Partial Public Class Funcion
                 End If
 
                 codOP = dtOrdenes.Rows(f).Item("CODORDENPRODUCCION")
-                costo_str = costoMateria
-                costo_str = costo_str.Replace(".", "")
-                costo_str = costo_str.Replace(",", ".")
+                costo_str = costoMateria.ToString(System.Globalization.CultureInfo.InvariantCulture)
 
                 ser.Abrir(cnn)
                 cmd.Connection = cnn

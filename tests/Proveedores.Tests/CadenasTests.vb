@@ -15,4 +15,11 @@ Public Class CadenasTests
         Assert.Equal(0, Global.Funcion.Cadenas.CountOccurrences("", ","))
     End Sub
 
+    <Fact>
+    Public Sub NumeroaLetras69_dice_los_millones_aunque_su_grupo_sea_cero()
+        Assert.Equal("UN MIL MILLONES ", Global.Funcion.Funcion.NumeroaLetras69(1000000000D))
+        Assert.Equal("DOS MIL MILLONES TRESCIENTOS MIL ", Global.Funcion.Funcion.NumeroaLetras69(2000300000D))
+        Assert.Equal("DOS MIL CINCO MILLONES ", Global.Funcion.Funcion.NumeroaLetras69(2005000000D))
+    End Sub
+
 End Class

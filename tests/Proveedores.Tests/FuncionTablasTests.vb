@@ -34,6 +34,90 @@ Public Class FuncionTablasTests
     End Sub
 
     <Fact>
+    Public Sub VerificarStock_escribe_la_cantidad_con_su_punto_decimal_y_sin_conexion_da_False()
+        ' Product 909: 2.5 at branch 1 since its inventory of 01/01/2025, no movements after it.
+        Ejecutar("INSERT INTO PRODUCTOS (ACTUALIZARSTOCK, CODEMPRESA, CODMONEDA, CODPRODUCTO, CODIGOBARRA, DESPRODUCTO) VALUES (1, 1, 1, 909, '909', 'SAL')",
+                 "INSERT INTO PRODUCTOSUCURSAL (CANTIDAD, CODPRODUCTO, CODSUCURSAL, STOCKINICIAL, ULTIMOINVENTARIO) VALUES (0, 909, 1, 2.5, '20250101')")
+        Dim cultura As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Try
+            Dim resultado As Boolean
+            ' Under a culture that writes a decimal point, the point was dropped: 25.
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+            Assert.Empty(Dialogos(Sub() resultado = funcion.VerificarStock(1, 0, 0)))
+            Threading.Thread.CurrentThread.CurrentCulture = cultura
+            Assert.True(resultado)
+            Assert.Equal(2.5D, CDec(Ejecutar("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = 909")))
+            ' No server to open the connection on: the error is shown and the answer is False.
+            BD.ABD.Conexion = "Data Source=127.0.0.1,1;Initial Catalog=PROVEEDORES;User ID=proveedores;Password=proveedores;Pooling=false;Connect Timeout=2"
+            Assert.Single(Dialogos(Sub() resultado = funcion.VerificarStock(1, 0, 0)))
+            Assert.False(resultado)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = cultura
+            BD.ABD.Conexion = base.Conexion
+            Ejecutar("DELETE FROM PRODUCTOS WHERE CODPRODUCTO = 909",
+                     "DELETE FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = 909")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub El_costo_de_venta_cambia_solo_las_ventas_validas_de_la_empresa()
+        ' Product 908, average cost 40 on 10/05/2031, sold that day by company 1 (once valid, once cancelled)
+        ' and by company 2, each line at 7.
+        Ejecutar("INSERT INTO FAMILIA (CODFAMILIA, NUMFAMILIA) VALUES (908, '1')",
+                 "INSERT INTO LINEA (CODLINEA) VALUES (908)",
+                 "INSERT INTO RUBRO (CODRUBRO) VALUES (908)",
+                 "INSERT INTO PRODUCTOS (ACTUALIZARSTOCK, CODEMPRESA, CODFAMILIA, CODLINEA, CODMONEDA, CODPRODUCTO, CODRUBRO, CODIGOBARRA, DESPRODUCTO) VALUES (1, 1, 908, 908, 1, 908, 908, '908', 'AZUCAR')",
+                 "INSERT INTO COSTOPROMEDIO (CODEMPRESA, CODPRODUCTO, CODSUCURSAL, COSTOPROMEDIO, FECHA) VALUES (1, 908, 1, 40, '20310510')",
+                 "INSERT INTO VENTAS (CODEMPRESA, CODSUCURSAL, CODVENTA, ESTADO, FECHAVENTA) VALUES (1, 1, 9081, 0, '20310510')",
+                 "INSERT INTO VENTAS (CODEMPRESA, CODSUCURSAL, CODVENTA, ESTADO, FECHAVENTA) VALUES (1, 1, 9082, 1, '20310510')",
+                 "INSERT INTO VENTAS (CODEMPRESA, CODSUCURSAL, CODVENTA, ESTADO, FECHAVENTA) VALUES (2, 1, 9083, 0, '20310510')",
+                 "INSERT INTO VENTASDETALLE (CANTIDADVENTA, CODPRODUCTO, CODVENTA, COSTOPROMEDIO, COSTOULTIMO) VALUES (1, 908, 9081, 7, 7)",
+                 "INSERT INTO VENTASDETALLE (CANTIDADVENTA, CODPRODUCTO, CODVENTA, COSTOPROMEDIO, COSTOULTIMO) VALUES (1, 908, 9082, 7, 7)",
+                 "INSERT INTO VENTASDETALLE (CANTIDADVENTA, CODPRODUCTO, CODVENTA, COSTOPROMEDIO, COSTOULTIMO) VALUES (1, 908, 9083, 7, 7)")
+        Try
+            Dim resultado As Boolean
+            Assert.Empty(Dialogos(Sub() resultado = funcion.ActualizarCostoVenta(1, 1, " AND FECHA >= '20310501' AND FECHA < '20310601'", 0, 0)))
+            Assert.True(resultado)
+            Assert.Equal(40D, CDec(Ejecutar("SELECT COSTOPROMEDIO FROM VENTASDETALLE WHERE CODVENTA = 9081")))
+            Assert.Equal(7D, CDec(Ejecutar("SELECT COSTOPROMEDIO FROM VENTASDETALLE WHERE CODVENTA = 9082")))
+            Assert.Equal(7D, CDec(Ejecutar("SELECT COSTOPROMEDIO FROM VENTASDETALLE WHERE CODVENTA = 9083")))
+        Finally
+            Ejecutar("DELETE FROM FAMILIA WHERE CODFAMILIA = 908",
+                     "DELETE FROM LINEA WHERE CODLINEA = 908",
+                     "DELETE FROM RUBRO WHERE CODRUBRO = 908",
+                     "DELETE FROM PRODUCTOS WHERE CODPRODUCTO = 908",
+                     "DELETE FROM COSTOPROMEDIO WHERE CODPRODUCTO = 908",
+                     "DELETE FROM VENTAS WHERE CODVENTA IN (9081, 9082, 9083)",
+                     "DELETE FROM VENTASDETALLE WHERE CODVENTA IN (9081, 9082, 9083)")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub El_costo_del_ajuste_inicial_guarda_su_punto_decimal()
+        ' A positive adjustment of 15/06/2007 brings product 907 at 12.5.
+        Ejecutar("INSERT INTO PRODUCTOS (ACTUALIZARSTOCK, CODEMPRESA, CODMONEDA, CODPRODUCTO, CODIGOBARRA, DESPRODUCTO) VALUES (1, 1, 1, 907, '907', 'ACEITE')",
+                 "INSERT INTO AJUSTE (CODAJUSTE, CODCOMPROBANTE, CODMONEDA, CODSUCURSAL, COTIZACION1, FECHAAJUSTE, NUMAJUSTE, TIPOAJUSTE) VALUES (907, 1, 1, 1, 1, '20070615', '907', 1)",
+                 "INSERT INTO AJUSTEDETALLE (CANTIDADAJUSTE, CODAJUSTE, CODPRODUCTO, COSTOPROMEDIO) VALUES (10, 907, 907, 12.5)")
+        Dim cultura As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Try
+            Dim resultado As Boolean
+            ' Under a culture that writes a decimal point, the point was dropped: 125.
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+            Assert.Empty(Dialogos(Sub() resultado = funcion.ActualizarCostoPromedioAjusteInicial(1, 1, 0, 0, "")))
+            Threading.Thread.CurrentThread.CurrentCulture = cultura
+            Assert.True(resultado)
+            Assert.Equal(12.5D, CDec(Ejecutar("SELECT COSTOPP FROM PRODUCTOS WHERE CODPRODUCTO = 907")))
+            Assert.Equal(12.5D, CDec(Ejecutar("SELECT COSTOPROMEDIO FROM COSTOPROMEDIO WHERE CODPRODUCTO = 907")))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = cultura
+            Ejecutar("DELETE FROM PRODUCTOS WHERE CODPRODUCTO = 907",
+                     "DELETE FROM AJUSTE WHERE CODAJUSTE = 907",
+                     "DELETE FROM AJUSTEDETALLE WHERE CODAJUSTE = 907",
+                     "DELETE FROM COSTOPROMEDIO WHERE CODPRODUCTO = 907")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Sin_fila_que_coincida_Validar_Tabla_da_0_y_Descripcion_Tabla_el_texto_0()
         Assert.Equal(0L, funcion.Validar_Tabla("CODMONEDA", "MONEDA", "NUMMONEDA", "XX", "1"))
         Assert.Equal("0", funcion.Descripcion_Tabla("DESMONEDA", "MONEDA", "CODMONEDA", "2", "9"))
