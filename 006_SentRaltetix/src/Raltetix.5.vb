@@ -53,8 +53,14 @@ Partial Public Class Raltetix
 
         cmd = New SqlCommand(sql, cnn)
         ' The reader is returned open and keeps using the connection from ser.Abrir(). The caller
-        ' has to read it and then close it.
-        dr = cmd.ExecuteReader
+        ' has to read it and then close it, which closes that connection too; if the query fails,
+        ' the connection is closed here.
+        Try
+            dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
+        Catch
+            cnn.Close()
+            Throw
+        End Try
         Return dr
     End Function
 
@@ -136,8 +142,13 @@ Partial Public Class Raltetix
 
         cmd = New SqlCommand(sql, cnn)
         ' Same as Debitos_Proveedor: the open reader holds the connection until the caller closes
-        ' it.
-        dr = cmd.ExecuteReader
+        ' it, and closing it closes the connection.
+        Try
+            dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
+        Catch
+            cnn.Close()
+            Throw
+        End Try
         Return dr
     End Function
 

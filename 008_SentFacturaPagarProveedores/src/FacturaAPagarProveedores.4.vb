@@ -86,16 +86,20 @@ Partial Public Class FacturaAPagarProveedores
 
         Dim nroOrdenPago As Long
         ' The order number must parse as a Long; otherwise the function returns False before any
-        ' data statement runs.
+        ' data statement runs, rolling back the transaction and closing the connection.
         If Not Long.TryParse(numeroOrdenPago, nroOrdenPago) Then
+            MiTrans.Rollback("ComprobanteCompras")
+            cnn.Close()
             Modificar = False
             Exit Function
         End If
 
         ' A result of 0 is taken to mean there is no order with this number for this company, and
-        ' the function returns False.
+        ' the function returns False in the same way.
         Dim numOrdenPago As Long = sentFuncion.Maximo("NROORDEN", "ORDENPAGO WHERE NROORDEN = " & nroOrdenPago & " AND CODEMPRESA = " & codigo_empresa & "")
         If numOrdenPago = 0 Then
+            MiTrans.Rollback("ComprobanteCompras")
+            cnn.Close()
             Modificar = False
             Exit Function
         End If

@@ -40,10 +40,11 @@ Public Class ConParametros
             cmd.Connection = sqlc
             cmd.CommandText = sql
             ' The reader reads through sqlc, so the caller must finish with it before the
-            ' connection is reused.
-            dr = cmd.ExecuteReader()
+            ' connection is reused; closing the reader closes sqlc.
+            dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
             Return dr
         Catch
+            ser.Cerrar(sqlc)
         Finally
         End Try
     End Function

@@ -185,6 +185,18 @@ Public Class FacturaAPagarProveedoresTests
     End Sub
 
     <Fact>
+    Public Sub Modificar_sin_su_orden_de_pago_no_se_graba_y_no_deja_la_base_tomada()
+        Dim proveedor As Integer = NuevoProveedor(1884)
+        Dim compra As Long = Grabar(proveedor, "001-001-1884", Iva("13.636"))
+        Valor("DELETE FROM ORDENPAGO WHERE CODCOMPRA = @p0", compra)
+
+        Assert.False(Modificar(New SentFacturaPagarProveedores.FacturaAPagarProveedores, compra, proveedor, #3/15/2025#, Iva("13636")))
+        ' The transaction Modificar began is undone: another connection writes at once.
+        Valor("UPDATE COMPRAS SET OBSERVACION = 'SIN ORDEN' WHERE CODCOMPRA = @p0", compra)
+        Assert.Equal("SIN ORDEN", CStr(Valor("SELECT OBSERVACION FROM COMPRAS WHERE CODCOMPRA = @p0", compra)))
+    End Sub
+
+    <Fact>
     Public Sub DsRecorrerDatosCompra_y_DsRecorrerDescripcion_dan_la_descripcion_del_tipo_de_gasto()
         Dim compra As Long = Grabar(NuevoProveedor(1881), "001-001-1881", Iva("13.636"))
         Dim datos As New SentFacturaPagarProveedores.FacturaAPagarProveedores

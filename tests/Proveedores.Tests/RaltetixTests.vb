@@ -1,4 +1,5 @@
 Imports System.Data.SqlClient
+Imports System.Reflection
 Imports Xunit
 
 <Collection("BaseDeDatos")>
@@ -109,6 +110,21 @@ Public Class RaltetixTests
             Assert.Equal(7300D, CDec(Valor("SELECT COTIZACION1 FROM CHEQUEEMITIDO WHERE CODRALTETIX = " & recibo)))
             Assert.Equal(7350D, CDec(Valor("SELECT COTIZACION2 FROM CHEQUEEMITIDO WHERE CODRALTETIX = " & recibo)))
         Next
+    End Sub
+
+    <Fact>
+    Public Sub Cuotas_y_aplicaciones_leidas_y_cerradas_cierran_su_conexion()
+        Dim compra As Long = NuevaCompra(93310, "05/03/2025", 1, 1, 1, 100000, 100000)
+        Dim datos As New SentRaltetix.Raltetix()
+        Dim conexion As FieldInfo = GetType(SentRaltetix.Raltetix).GetField("cnn", BindingFlags.Instance Or BindingFlags.NonPublic)
+        Dim lector As SqlDataReader = datos.Debitos_Proveedor(93310, 1, 1)
+        Assert.True(lector.Read())
+        Assert.Equal(compra, CLng(lector("CODCOMPRA")))
+        lector.Close()
+        Assert.Equal(ConnectionState.Closed, CType(conexion.GetValue(datos), SqlConnection).State)
+
+        datos.ReciboAplicado_Facturas(93310, 1).Close()
+        Assert.Equal(ConnectionState.Closed, CType(conexion.GetValue(datos), SqlConnection).State)
     End Sub
 
     ''' <summary>A detail table of the data class, with these (text) columns.</summary>
