@@ -12,8 +12,9 @@ Partial Public Class Funcion
         Dim _string As String = ""
         Dim linea As String = ""
         Dim COTIZ As Long = 0
+        Dim connes As SqlConnection = Nothing
 
-        cnn = New SqlConnection
+        Dim cnn As New SqlConnection
 
         cnn = ser.Abrir
 
@@ -147,7 +148,6 @@ Partial Public Class Funcion
                 _clienteString = "[{"
                 _clienteString = _clienteString + """detalle"":["
 
-                Dim connes As New SqlConnection
                 connes = New SqlClient.SqlConnection
 
                 connes = ser.Abrir
@@ -318,6 +318,7 @@ Partial Public Class Funcion
             cnn.Close()
 
             ser.Cerrar(cnn)
+            ser.Cerrar(connes)
         End Try
 
     End Function

@@ -18,9 +18,9 @@ Partial Public Class Funcion
                 " ISNULL(IVA_COMPRAS,0)IVA_COMPRAS, ISNULL(IRE_COMPRAS,0)IRE_COMPRAS, ISNULL(IRP_RSP_COMPRAS,0)IRP_RSP_COMPRAS, ISNULL(NOIMPUTA_COMPRAS,0)NOIMPUTA_COMPRAS,   " & vbCrLf & _
                 "ULTIMOASIENTO FROM CONPARAMETRO WHERE CODEMPRESA = " & CStr(Codigo_Empresa) + ""
         cmd = New SqlCommand(sql, cnn)
-        ' The reader is returned still open on cnn. The caller owns it and must close it, which is
-        ' the only point where that connection is released.
-        dr = cmd.ExecuteReader
+        ' The reader is returned still open on cnn. The caller owns it and must close it, which also
+        ' closes that connection.
+        dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
         Try
             Return dr
         Catch

@@ -150,6 +150,8 @@ Partial Public Class Funcion
             Return dt
         Catch ex As Exception
 
+        Finally
+            ser.Cerrar(cnn)
         End Try
     End Function
 

@@ -204,7 +204,7 @@ Partial Public Class Funcion
         Dim Maximo As Long = 1
 
         ser = New BD.ABD
-        cnn = ser.Abrir
+        Dim cnn As SqlConnection = ser.Abrir
         sql = ""
         sql = "SELECT MAX(" & nombre_campo & ") AS maximo FROM " & nombre_tabla & ""
 
@@ -227,7 +227,7 @@ Partial Public Class Funcion
             End Try
 
         Finally
-
+            ser.Cerrar(cnn)
         End Try
     End Function
 

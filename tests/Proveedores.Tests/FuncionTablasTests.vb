@@ -116,6 +116,51 @@ Public Class FuncionTablasTests
         End Try
     End Sub
 
+    ''' <summary>The connections to the stand-in that are open now.</summary>
+    Private Function ConexionesAbiertas() As Integer
+        Dim puerto As Integer = CInt(base.Conexion.Split(","c, ";"c)(1))
+        Return Net.NetworkInformation.IPGlobalProperties.GetIPGlobalProperties().GetActiveTcpConnections().Count(
+            Function(c) c.RemoteEndPoint.Port = puerto AndAlso c.State = Net.NetworkInformation.TcpState.Established)
+    End Function
+
+    <Fact>
+    Public Sub Sueldo_MaximoMas1_BuscarParametro_y_ObtenerStringTesaka_cierran_sus_conexiones()
+        ' A withholding of 3.000 (30% of the VAT) on a cash invoice of 110.000, for the Tesaka text.
+        Ejecutar("INSERT INTO PROVEEDOR (CODPROVEEDOR, CODEMPRESA, CODUSUARIO, NUMPROVEEDOR, NOMBRE, APELLIDO, RUC, DIRECCION, EXENTO) VALUES (9395, 1, 1, '9395', 'PROVEEDOR', 'TESAKA', '80099395-5', 'CALLE', 0)",
+                 "INSERT INTO COMPRAS (CODCOMPRA, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODMONEDA, CODCOMPROBANTE, CODTIPOGASTODET, NUMCOMPRA, FECHACOMPRA, MODALIDADPAGO, NROTIMBRADO) VALUES (9395, 1, 1, 9395, 1, 1, 1, '0010010009395', '20180310', 0, '12345678')",
+                 "INSERT INTO COMPRASDETALLE (CODCOMPRA, CANTIDADCOMPRA, COSTOBRUTO, IVA) VALUES (9395, 1, 110000, 10)",
+                 "INSERT INTO PAGORETENCION (CODRETEN, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODMONEDA, CODCOMPROBANTE, NUMRETEN, FECHA, FECHAEMISION, COTIZACION1, COTIZACION2, IMPORTE, ESTADO) VALUES (9395, 1, 1, 9395, 1, 3, '0010939500001', '20180315', '20180315', 1, 1, 3000, 0)",
+                 "INSERT INTO PAGORETENFACTURA (CODRETEN, CODCOMPRA, CODMONEDA, CUOTA, PORCENTAJEIVA, IMPORTEIVA, PORCENTAJERENTA, IMPORTERENTA) VALUES (9395, 9395, 1, 0, 30, 3000, 0, 0)")
+        Try
+            ' Connections that earlier tests left to the garbage collector are let go first.
+            GC.Collect()
+            GC.WaitForPendingFinalizers()
+            Dim abiertas As Integer = ConexionesAbiertas()
+            Assert.Equal(0, funcion.Sueldo(1).Rows.Count)
+            Assert.Equal(abiertas, ConexionesAbiertas())
+            Using cnn As New SqlConnection(base.Conexion)
+                cnn.Open()
+                Assert.Equal(funcion.Maximo("CODMONEDA", "MONEDA") + 1, funcion.MaximoMas1("CODMONEDA", "MONEDA", cnn))
+            End Using
+            Assert.Equal(abiertas, ConexionesAbiertas())
+            ' The caller closes the reader, as Principal.CargarVentasConfig does.
+            Dim dr As SqlDataReader = funcion.BuscarParametro(1)
+            Assert.True(dr.Read())
+            dr.Close()
+            Assert.Equal(abiertas, ConexionesAbiertas())
+            Dim texto As String = ""
+            Assert.Empty(Dialogos(Sub() texto = funcion.ObtenerStringTesaka(9395)))
+            Assert.StartsWith("[{""detalle"":[{""cantidad"":1,""tasaAplica"":""10"",""precioUnitario"":110000,", texto)
+            Assert.Equal(abiertas, ConexionesAbiertas())
+        Finally
+            Ejecutar("DELETE FROM PROVEEDOR WHERE CODPROVEEDOR = 9395",
+                     "DELETE FROM COMPRAS WHERE CODCOMPRA = 9395",
+                     "DELETE FROM COMPRASDETALLE WHERE CODCOMPRA = 9395",
+                     "DELETE FROM PAGORETENCION WHERE CODRETEN = 9395",
+                     "DELETE FROM PAGORETENFACTURA WHERE CODRETEN = 9395")
+        End Try
+    End Sub
+
     <Fact>
     Public Sub ModificarModulos_cambia_solo_la_fila_del_usuario_en_la_empresa_dada()
         ' User 2's module 900 in company 1 and in company 2; the rights are given in company 2.
