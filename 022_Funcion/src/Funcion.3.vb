@@ -381,6 +381,11 @@ Partial Public Class Funcion
                         LarLetras = LarLetras & GruVec(Cont)
                     End If
                 End If
+                ' A zero millions group is skipped, so the thousands of millions add "MILLONES" for it,
+                ' e.g. 1000000000 reads "UN MIL MILLONES".
+                If Cont = 4 And Val(MenosC) = 0 Then
+                    LarLetras = LarLetras & GruVec(3)
+                End If
 
             End If
         Next Cont
@@ -537,6 +542,11 @@ Partial Public Class Funcion
                     Else
                         LarLetras = LarLetras & GruVec(Cont)
                     End If
+                End If
+                ' A zero millions group is skipped, so the thousands of millions add "MILLONES" for it,
+                ' e.g. 1000000000 reads "UN MIL MILLONES".
+                If Cont = 4 And Val(MenosC) = 0 Then
+                    LarLetras = LarLetras & GruVec(3)
                 End If
 
             End If

@@ -20,6 +20,9 @@ Public Class CadenasTests
         Assert.Equal("UN MIL MILLONES ", Global.Funcion.Funcion.NumeroaLetras69(1000000000D))
         Assert.Equal("DOS MIL MILLONES TRESCIENTOS MIL ", Global.Funcion.Funcion.NumeroaLetras69(2000300000D))
         Assert.Equal("DOS MIL CINCO MILLONES ", Global.Funcion.Funcion.NumeroaLetras69(2005000000D))
+        ' The same for the amounts in letters of the withholding receipts and the cheques.
+        Assert.Equal("UN MIL MILLONES ", Global.Funcion.Funcion.NumeroaLetras(1000000000D))
+        Assert.Equal("UN MIL MILLONES CON CINCUENTA ", Global.Funcion.Funcion.NumeroaLetrasDec(1000000000.5D))
     End Sub
 
 End Class
