@@ -26,6 +26,17 @@ Public Class FuncionTablasTests
         Return resultado
     End Function
 
+    ''' <summary>Runs the call under a culture that writes a decimal point (en-GB), then puts the culture back.</summary>
+    Private Shared Sub ConPuntoDecimal(llamada As Action)
+        Dim cultura As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+        Try
+            llamada()
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = cultura
+        End Try
+    End Sub
+
     <Fact>
     Public Sub Maximo_Validar_Tabla_y_Descripcion_Tabla_responden_con_las_filas_sembradas()
         Assert.Equal(2L, funcion.Maximo("CODMONEDA", "MONEDA"))
@@ -38,13 +49,10 @@ Public Class FuncionTablasTests
         ' Product 909: 2.5 at branch 1 since its inventory of 01/01/2025, no movements after it.
         Ejecutar("INSERT INTO PRODUCTOS (ACTUALIZARSTOCK, CODEMPRESA, CODMONEDA, CODPRODUCTO, CODIGOBARRA, DESPRODUCTO) VALUES (1, 1, 1, 909, '909', 'SAL')",
                  "INSERT INTO PRODUCTOSUCURSAL (CANTIDAD, CODPRODUCTO, CODSUCURSAL, STOCKINICIAL, ULTIMOINVENTARIO) VALUES (0, 909, 1, 2.5, '20250101')")
-        Dim cultura As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
         Try
             Dim resultado As Boolean
             ' Under a culture that writes a decimal point, the point was dropped: 25.
-            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
-            Assert.Empty(Dialogos(Sub() resultado = funcion.VerificarStock(1, 0, 0)))
-            Threading.Thread.CurrentThread.CurrentCulture = cultura
+            ConPuntoDecimal(Sub() Assert.Empty(Dialogos(Sub() resultado = funcion.VerificarStock(1, 0, 0))))
             Assert.True(resultado)
             Assert.Equal(2.5D, CDec(Ejecutar("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = 909")))
             ' No server to open the connection on: the error is shown and the answer is False.
@@ -52,7 +60,6 @@ Public Class FuncionTablasTests
             Assert.Single(Dialogos(Sub() resultado = funcion.VerificarStock(1, 0, 0)))
             Assert.False(resultado)
         Finally
-            Threading.Thread.CurrentThread.CurrentCulture = cultura
             BD.ABD.Conexion = base.Conexion
             Ejecutar("DELETE FROM PRODUCTOS WHERE CODPRODUCTO = 909",
                      "DELETE FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = 909")
@@ -98,18 +105,14 @@ Public Class FuncionTablasTests
         Ejecutar("INSERT INTO PRODUCTOS (ACTUALIZARSTOCK, CODEMPRESA, CODMONEDA, CODPRODUCTO, CODIGOBARRA, DESPRODUCTO) VALUES (1, 1, 1, 907, '907', 'ACEITE')",
                  "INSERT INTO AJUSTE (CODAJUSTE, CODCOMPROBANTE, CODMONEDA, CODSUCURSAL, COTIZACION1, FECHAAJUSTE, NUMAJUSTE, TIPOAJUSTE) VALUES (907, 1, 1, 1, 1, '20070615', '907', 1)",
                  "INSERT INTO AJUSTEDETALLE (CANTIDADAJUSTE, CODAJUSTE, CODPRODUCTO, COSTOPROMEDIO) VALUES (10, 907, 907, 12.5)")
-        Dim cultura As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
         Try
             Dim resultado As Boolean
             ' Under a culture that writes a decimal point, the point was dropped: 125.
-            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
-            Assert.Empty(Dialogos(Sub() resultado = funcion.ActualizarCostoPromedioAjusteInicial(1, 1, 0, 0, "")))
-            Threading.Thread.CurrentThread.CurrentCulture = cultura
+            ConPuntoDecimal(Sub() Assert.Empty(Dialogos(Sub() resultado = funcion.ActualizarCostoPromedioAjusteInicial(1, 1, 0, 0, ""))))
             Assert.True(resultado)
             Assert.Equal(12.5D, CDec(Ejecutar("SELECT COSTOPP FROM PRODUCTOS WHERE CODPRODUCTO = 907")))
             Assert.Equal(12.5D, CDec(Ejecutar("SELECT COSTOPROMEDIO FROM COSTOPROMEDIO WHERE CODPRODUCTO = 907")))
         Finally
-            Threading.Thread.CurrentThread.CurrentCulture = cultura
             Ejecutar("DELETE FROM PRODUCTOS WHERE CODPRODUCTO = 907",
                      "DELETE FROM AJUSTE WHERE CODAJUSTE = 907",
                      "DELETE FROM AJUSTEDETALLE WHERE CODAJUSTE = 907",
@@ -291,15 +294,9 @@ Public Class FuncionTablasTests
         ' decimal separator is a dot.
         Ejecutar("INSERT INTO PRODUCTOS (ACTUALIZARSTOCK, CODEMPRESA, CODMONEDA, CODPRODUCTO, CODIGOBARRA, CUENTAMERCADERIA, DESPRODUCTO) VALUES (1, 1, 1, 910, '910', 910, 'MAIZ')",
                  "INSERT INTO PRODUCTOSUCURSAL (CANTIDAD, CODPRODUCTO, CODSUCURSAL, STOCKINICIAL, ULTIMOINVENTARIO) VALUES (-3.5, 910, 1, -3.5, '20250101')")
-        Dim cultura As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
         Try
             Dim resultado As Boolean
-            System.Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("en-GB")
-            Try
-                Assert.Empty(Dialogos(Sub() resultado = funcion.InsertarTransferenciasPorNegativos(1, 2, 1, 910, "01/03/2025", "01/03/2025", 1, "1", "1", 1, 1, "", 0, 0, 910)))
-            Finally
-                System.Threading.Thread.CurrentThread.CurrentCulture = cultura
-            End Try
+            ConPuntoDecimal(Sub() Assert.Empty(Dialogos(Sub() resultado = funcion.InsertarTransferenciasPorNegativos(1, 2, 1, 910, "01/03/2025", "01/03/2025", 1, "1", "1", 1, 1, "", 0, 0, 910))))
             Assert.True(resultado)
             Assert.Equal(3.5D, CDec(Ejecutar("SELECT CANTIDADTRANFERENCIA FROM TRANSFERENCIASDETALLE WHERE CODPRODUCTO = 910")))
             Assert.Equal(0D, CDec(Ejecutar("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = 910 AND CODSUCURSAL = 1")))
