@@ -128,7 +128,7 @@ Public Class FuncionTablasTests
 
     <Fact>
     Public Sub Validar_Tabla_de_cuatro_argumentos_busca_sin_empresa_y_admite_la_condicion_entera()
-        ' As Funcion.6.vb calls it: the whole condition in campo_buscado, the rest cut off by "---".
+        ' As Funcion.CostoVenta.vb calls it: the whole condition in campo_buscado, the rest cut off by "---".
         Assert.Equal(2L, funcion.Validar_Tabla("CODMONEDA", "MONEDA", "NUMMONEDA", "DL"))
         Assert.Equal(2L, funcion.Validar_Tabla("CODMONEDA", "MONEDA", "CODMONEDA > 0 ---", ""))
     End Sub
