@@ -1,4 +1,0 @@
-Partial Class OrdenCompraProveedores
-    Inherits System.Windows.Forms.Form
-
-End Class
