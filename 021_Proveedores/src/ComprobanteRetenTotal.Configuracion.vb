@@ -1,5 +1,5 @@
 ' The screen's own events that no piece handled (Load, Closing, Resize, the colour pickers), from
-' ComprobanteRetencionTesakaRenta.4.vb, the screen cloned from this one, adapted to its controls.
+' ComprobanteRetencionTesakaRenta.Configuracion.vb, the screen cloned from this one, adapted to its controls.
 Imports System.Xml
 
 Partial Public Class ComprobanteRetenTotal
