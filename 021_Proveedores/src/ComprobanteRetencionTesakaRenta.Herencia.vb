@@ -1,3 +1,0 @@
-Partial Public Class ComprobanteRetencionTesakaRenta
-    Inherits System.Windows.Forms.Form
-End Class
