@@ -1,7 +1,0 @@
-Partial Public Class DebitosProveedores
-    Inherits System.Windows.Forms.Form
-
-#Region " Código generado por el Diseñador de Windows Forms "
-#End Region
-
-End Class

@@ -1,4 +1,0 @@
-Partial Class MDIPROVEEDORES2
-    Inherits MetroFramework.Forms.MetroForm
-
-End Class
