@@ -6,7 +6,7 @@
 Public Class CustomButton
     Inherits Button
 
-    Private fondoPropio, letraPropia As Color
+    Private fondoPropio, colorLetraPropio As Color
     Private fuentePropia As Font
 
     Public Property OnHoverBackground As Color = Color.Empty
@@ -15,7 +15,7 @@ Public Class CustomButton
 
     Protected Overrides Sub OnMouseEnter(ByVal e As EventArgs)
         fondoPropio = BackColor
-        letraPropia = ForeColor
+        colorLetraPropio = ForeColor
         fuentePropia = Font
         If OnHoverBackground <> Color.Empty Then BackColor = OnHoverBackground
         If OnHoverForeColor <> Color.Empty Then ForeColor = OnHoverForeColor
@@ -26,7 +26,7 @@ Public Class CustomButton
     Protected Overrides Sub OnMouseLeave(ByVal e As EventArgs)
         If fuentePropia IsNot Nothing Then
             BackColor = fondoPropio
-            ForeColor = letraPropia
+            ForeColor = colorLetraPropio
             Font = fuentePropia
         End If
         MyBase.OnMouseLeave(e)
