@@ -4,7 +4,7 @@ Imports System.Threading
 Imports Xunit
 
 ''' <summary>
-''' The rules the data parts' own methods rest on (issue 18), through each class against the database
+''' The rules the data parts' own methods rest on, through each class against the database
 ''' stand-in; each class of tests works on suppliers, numbers and machines of its own.
 ''' </summary>
 Public MustInherit Class PruebaDeDatos
