@@ -463,7 +463,7 @@ Public Class DatosSinPantallaTests
         Assert.Equal(1, CInt(fila("EXENTO")))
         Assert.Equal(0, CInt(fila("CODPLANCUENTA")))
         Assert.Equal("CAPITAL", fila("DESZONA"))
-        Assert.Equal(CStr(ultimo + 1), CStr(datos.UltimoNumero(1)))
+        Assert.Equal(CStr(ultimo + 1), datos.UltimoNumero(1))
     End Sub
 
 End Class
