@@ -16,7 +16,7 @@ sealed class Conexion(TcpClient cliente, Func<Sesion> abrir)
     long numTransaccion;
     byte[] transaccion;
     Sesion sesion;
-    static readonly byte[] Colacion = [0x0A, 0x0C, 0xD0, 0x00, 0x00]; // Modern_Spanish_CI_AS
+    internal static readonly byte[] Colacion = [0x0A, 0x0C, 0xD0, 0x00, 0x00]; // Modern_Spanish_CI_AS
 
     public void Atender()
     {
@@ -386,7 +386,7 @@ sealed class Escritor : MemoryStream
             case K.Dec: B(0x6A); B(17); B(38); B((byte)Escala(t)); break;
             case K.Flt: B(0x6D); B((byte)t.N); break;
             case K.Fecha: B(0x6F); B(8); break;
-            default: B(0xE7); U16(Largo(t) ? 0xFFFF : 8000); Bytes([0x0A, 0x0C, 0xD0, 0x00, 0x00]); break;
+            default: B(0xE7); U16(Largo(t) ? 0xFFFF : 8000); Bytes(Conexion.Colacion); break;
         }
     }
 
