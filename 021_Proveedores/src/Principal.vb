@@ -115,9 +115,9 @@ Public Module Principal
     ''' screen on Escape.
     ''' </summary>
     Public Sub AsignarEventos(ByVal formulario As Control)
-        Dim letraEntrada As Single = CType(TAMANO1, Double) + 0.25
-        Dim letraEtiqueta As Single = CType(TAMANO2, Double) + 0.25
-        Dim letraBoton As Single = CType(TAMANO3, Double) + 0.25
+        Dim letraEntrada As Single = TAMANO1 + 0.25
+        Dim letraEtiqueta As Single = TAMANO2 + 0.25
+        Dim letraBoton As Single = TAMANO3 + 0.25
         For Each l As Control In formulario.Controls
             AddHandler l.KeyPress, AddressOf Salir
             Select Case l.GetType.Name
@@ -149,7 +149,7 @@ Public Module Principal
     ''' </summary>
     Public Function ControlFechaCierre(ByVal fecha As String) As Boolean
         If Not IsDate(fecha) Then Return True
-        Dim inicio As String = CStr(sentfuncion.Periodo_Fecha_Inicio(EmpCodigo))
+        Dim inicio As String = sentfuncion.Periodo_Fecha_Inicio(EmpCodigo)
         If Not IsDate(inicio) Then Return True
         Return CDate(fecha) >= CDate(inicio)
     End Function
