@@ -124,7 +124,7 @@ Partial Public Class AplicacionPagoAvance
     End Sub
 
     Private Sub txtProveedor_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles txtProveedor.KeyPress
-        If e.KeyChar = ChrW(13) Then
+        If e.KeyChar = ChrW(eKeyAscii.vbKeyReturn) Then
             txtFecha.Focus()
         ElseIf e.KeyChar = "*"c Then
             MdBuscador.Buscar_Tabla("PROVEEDOR", "RTRIM(APELLIDO)+' '+RTRIM(NOMBRE)", "CODPROVEEDOR", "NUMPROVEEDOR", "Buscar Proveedor")

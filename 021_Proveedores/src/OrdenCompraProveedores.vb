@@ -425,7 +425,7 @@ Partial Class OrdenCompraProveedores
             TxtMoneda4.KeyPress, TxtMoneda5.KeyPress, TextBox13.KeyPress, TextBox10.KeyPress
         Dim campo As TextBox = CType(sender, TextBox)
         Select Case Asc(e.KeyChar)
-            Case 13
+            Case eKeyAscii.vbKeyReturn
                 If campo Is TextBox10 Then GrabarLinea() Else orden(Array.IndexOf(orden, campo) + 1).Focus()
                 e.Handled = True
             Case 42

@@ -117,7 +117,7 @@ Partial Public Class PagoAutomaticoProveedor
 
     Private Sub Codigo_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles txtProveedor.KeyPress, txtMoneda.KeyPress, txtFormaPago.KeyPress, txtComprobante.KeyPress
         Dim caja As TextBox = CType(sender, TextBox)
-        If e.KeyChar = ChrW(13) Then
+        If e.KeyChar = ChrW(eKeyAscii.vbKeyReturn) Then
             SelectNextControl(caja, True, True, False, True)
         ElseIf e.KeyChar = "*"c Then
             Dim t() As String = Tabla(caja)

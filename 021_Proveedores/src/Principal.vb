@@ -44,9 +44,9 @@ Public Module Principal
     Public TAMANO3 As Single = 8
     Public TAMANO4 As Single = 8
     ''' <summary>The keys the text and code boxes accept: letters (with ñ and accents), digits, space, the punctuation of names, addresses and dates, "*" (search), Backspace and Enter.</summary>
-    Public StringCadena As String = "abcdefghijklmnñopqrstuvwxyzABCDEFGHIJKLMNÑOPQRSTUVWXYZáéíóúüÁÉÍÓÚÜ0123456789 .,-/()&'""#°@*" & ChrW(8) & ChrW(13)
+    Public StringCadena As String = "abcdefghijklmnñopqrstuvwxyzABCDEFGHIJKLMNÑOPQRSTUVWXYZáéíóúüÁÉÍÓÚÜ0123456789 .,-/()&'""#°@*" & ChrW(eKeyAscii.vbKeyBack) & ChrW(eKeyAscii.vbKeyReturn)
     ''' <summary>The keys the number boxes accept: digits, Backspace and Enter.</summary>
-    Public StringNumero As String = "0123456789" & ChrW(8) & ChrW(13)
+    Public StringNumero As String = "0123456789" & ChrW(eKeyAscii.vbKeyBack) & ChrW(eKeyAscii.vbKeyReturn)
 #End Region
 
 #Region "Busqueda y configuracion de ventas"
@@ -139,7 +139,7 @@ Public Module Principal
     End Sub
 
     Private Sub Salir(ByVal sender As Object, ByVal e As KeyPressEventArgs)
-        If Asc(e.KeyChar) = 27 Then CType(sender, Control).FindForm().Close()
+        If Asc(e.KeyChar) = Keys.Escape Then CType(sender, Control).FindForm().Close()
     End Sub
 
     ''' <summary>

@@ -206,7 +206,7 @@ Partial Public MustInherit Class RangoInforme
     Private Sub Rango_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles Fecha1.KeyPress, Fecha2.KeyPress,
             TextBox1.KeyPress, TextBox2.KeyPress, TextBox3.KeyPress, TextBox4.KeyPress
         Dim caja As TextBox = CType(sender, TextBox)
-        If e.KeyChar = ChrW(13) Then
+        If e.KeyChar = ChrW(eKeyAscii.vbKeyReturn) Then
             SelectNextControl(caja, True, True, True, True)
             e.Handled = True
         ElseIf e.KeyChar = "*"c AndAlso Not TypeOf caja Is Fecha.Fecha Then
