@@ -15,7 +15,7 @@ Public Class TablaSimple
     Public ReadOnly Otros As New List(Of String)
 
     Dim ser As New BD.ABD
-    Dim max As New Funcion.Funcion
+    Dim sentFuncion As New Funcion.Funcion
     Dim auditoria As New SentAuditoria.Auditoria
 
     Public Sub New(ByVal tabla As String, ByVal campoCodigo As String, ByVal campoNumero As String, ByVal campoDescripcion As String, ByVal campoEmpresa As String, ByVal nombreAuditoria As String)
@@ -40,7 +40,7 @@ Public Class TablaSimple
     ''' <summary>Adds the row under the next key and returns that key; 0 when it could not.</summary>
     Public Function Insertar(ByVal numero As String, ByVal descripcion As String, ByVal valores() As Object, ByVal codUsuario As Long, ByVal codEmpresa As Long) As Long
         Dim cnn As SqlConnection = ser.Abrir
-        Dim codigo As Long = max.MaximoMas1(CampoCodigo, Tabla, cnn)
+        Dim codigo As Long = sentFuncion.MaximoMas1(CampoCodigo, Tabla, cnn)
         Dim myTrans As SqlTransaction = cnn.BeginTransaction(IsolationLevel.ReadCommitted, "Insertar" & Tabla)
         Dim cmd As SqlCommand = cnn.CreateCommand
         cmd.Transaction = myTrans
