@@ -44,9 +44,9 @@ Public Module Principal
     Public TAMANO3 As Single = 8
     Public TAMANO4 As Single = 8
     ''' <summary>The keys the text and code boxes accept: letters (with ñ and accents), digits, space, the punctuation of names, addresses and dates, "*" (search), Backspace and Enter.</summary>
-    Public StringCadena As String = "abcdefghijklmnñopqrstuvwxyzABCDEFGHIJKLMNÑOPQRSTUVWXYZáéíóúüÁÉÍÓÚÜ0123456789 .,-/()&'""#°@*" & ChrW(8) & ChrW(13)
+    Public StringCadena As String = "abcdefghijklmnñopqrstuvwxyzABCDEFGHIJKLMNÑOPQRSTUVWXYZáéíóúüÁÉÍÓÚÜ0123456789 .,-/()&'""#°@*" & ChrW(eKeyAscii.vbKeyBack) & ChrW(eKeyAscii.vbKeyReturn)
     ''' <summary>The keys the number boxes accept: digits, Backspace and Enter.</summary>
-    Public StringNumero As String = "0123456789" & ChrW(8) & ChrW(13)
+    Public StringNumero As String = "0123456789" & ChrW(eKeyAscii.vbKeyBack) & ChrW(eKeyAscii.vbKeyReturn)
 #End Region
 
 #Region "Busqueda y configuracion de ventas"
@@ -115,9 +115,9 @@ Public Module Principal
     ''' screen on Escape.
     ''' </summary>
     Public Sub AsignarEventos(ByVal formulario As Control)
-        Dim letraEntrada As Single = CType(TAMANO1, Double) + 0.25
-        Dim letraEtiqueta As Single = CType(TAMANO2, Double) + 0.25
-        Dim letraBoton As Single = CType(TAMANO3, Double) + 0.25
+        Dim letraEntrada As Single = TAMANO1 + 0.25
+        Dim letraEtiqueta As Single = TAMANO2 + 0.25
+        Dim letraBoton As Single = TAMANO3 + 0.25
         For Each l As Control In formulario.Controls
             AddHandler l.KeyPress, AddressOf Salir
             Select Case l.GetType.Name
@@ -139,7 +139,7 @@ Public Module Principal
     End Sub
 
     Private Sub Salir(ByVal sender As Object, ByVal e As KeyPressEventArgs)
-        If Asc(e.KeyChar) = 27 Then CType(sender, Control).FindForm().Close()
+        If Asc(e.KeyChar) = Keys.Escape Then CType(sender, Control).FindForm().Close()
     End Sub
 
     ''' <summary>
@@ -149,7 +149,7 @@ Public Module Principal
     ''' </summary>
     Public Function ControlFechaCierre(ByVal fecha As String) As Boolean
         If Not IsDate(fecha) Then Return True
-        Dim inicio As String = CStr(sentfuncion.Periodo_Fecha_Inicio(EmpCodigo))
+        Dim inicio As String = sentfuncion.Periodo_Fecha_Inicio(EmpCodigo)
         If Not IsDate(inicio) Then Return True
         Return CDate(fecha) >= CDate(inicio)
     End Function
