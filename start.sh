@@ -6,7 +6,7 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 puerto=14330
-dotnet build 021_Proveedores/src/Proveedores.vbproj -nologo -v q -clp:ErrorsOnly
+dotnet build Proveedores/Proveedores.vbproj -nologo -v q -clp:ErrorsOnly
 dotnet build stubs/SqlServer -c Release -nologo -v q -clp:ErrorsOnly
 if ! (exec 3<>"/dev/tcp/127.0.0.1/$puerto") 2>/dev/null; then
   mkdir -p .datos
@@ -20,4 +20,4 @@ if ! (exec 3<>"/dev/tcp/127.0.0.1/$puerto") 2>/dev/null; then
   done
 fi
 export MONO_IOMAP=all LANG=es_PY.UTF-8
-exec mono 021_Proveedores/src/bin/Debug/net48/Proveedores.exe "$@"
+exec mono Proveedores/bin/Debug/net48/Proveedores.exe "$@"
