@@ -51,7 +51,7 @@ namespace SiniestrosAnterior
 
 			try {
 				// An empty deposit number becomes the "NULL" marker, which is bound as DBNull below.
-				if (Operators.CompareString(credito, "", false) == 0)
+				if (string.IsNullOrEmpty(credito))
 					credito = "NULL";
 
 				// The command object is shared by every method, so any parameters left from an
@@ -80,7 +80,7 @@ namespace SiniestrosAnterior
 				cmd.Parameters.AddWithValue("@DESCRIPCION2", descripcion2 ?? "");
 				cmd.Parameters.AddWithValue("@NRODEPOSITO", credito == "NULL" ? (object)DBNull.Value : credito);
 
-				if (Operators.CompareString(fproceso, "", false) != 0) {
+				if (!string.IsNullOrEmpty(fproceso)) {
 					// This runs in the same batch as the DECLARE, so @CODIGO still holds the key
 					// just inserted. An empty date leaves the column NULL.
 					sql = sql + " UPDATE SINIESTROS_ANTERIOR SET FPROCESO = @FPROCESO WHERE CODSINIESTRO = @CODIGO ";
@@ -89,7 +89,7 @@ namespace SiniestrosAnterior
 
 				// Like the processing date, this is set only when a value is given, so an empty
 				// string never reaches the date column.
-				if (Operators.CompareString(fsiniestro, "", false) != 0) {
+				if (!string.IsNullOrEmpty(fsiniestro)) {
 					sql = sql + " UPDATE SINIESTROS_ANTERIOR SET FSINIESTRO = @FSINIESTRO WHERE CODSINIESTRO = @CODIGO ";
 					cmd.Parameters.AddWithValue("@FSINIESTRO", fsiniestro);
 				}
@@ -135,7 +135,7 @@ namespace SiniestrosAnterior
 				moc = new ManagementObjectSearcher(query).Get().GetEnumerator();
 				while (moc.MoveNext()) {
 					ManagementObject mo = (ManagementObject)moc.Current;
-					string macadd = Conversions.ToString(mo["MacAddress"]);
+					string macadd = (string)mo["MacAddress"];
 					if (macadd != null)
 						return macadd;
 				}
@@ -204,7 +204,7 @@ namespace SiniestrosAnterior
 				dr = cmd.ExecuteReader();
 				dr.Read();
 				// A DECIMALES value of 0 means no decimals. Any other value gives true.
-				if (Operators.ConditionalCompareObjectEqual(dr["DECIMALES"], 0, false)) {
+				if (Convert.ToDecimal(dr["DECIMALES"]) == 0) {
 					return false;
 				}
 				return true;
