@@ -23,7 +23,7 @@ Public Class ResponsableRecepcion
             ' Next key is MAX+1 over the whole table, not per company, and 1 when the table is
             ' empty; with keys 1 to 7 the new row gets 8. It is read in the same statement and
             ' transaction as the insert.
-            sql = "DECLARE @CODIGO AS NUMERIC(18) SET @CODIGO = (SELECT ISNULL(MAX(CODRESPONSABLERECEPCION), 0) + 1 FROM RESPONSABLERECEPCION) " & _
+            sql = "DECLARE @CODIGO AS NUMERIC(18) SET @CODIGO = (SELECT ISNULL(MAX(CODRESPONSABLERECEPCION), 0) + 1 FROM RESPONSABLERECEPCION WITH (UPDLOCK, HOLDLOCK)) " & _
                   "INSERT INTO RESPONSABLERECEPCION(CODRESPONSABLERECEPCION, NUMRESPONSABLERECEPCION, DESRESPONSABLERECEPCION, CODUSUARIO, CODEMPRESA, FECGRA) " & _
                   "VALUES(@CODIGO, @NUMRESPONSABLE, @DESRESPONSABLE, " & codUsuario & ", " & codEmpresa & ", GETDATE())"
             cmd.CommandText = sql
@@ -156,7 +156,7 @@ Public Class ResponsableRecepcion
             da = New SqlClient.SqlDataAdapter(cmd)
             da.Fill(dtDescripcion)
         Catch ex As Exception
-
+            Throw
         Finally
             ser.Cerrar(sqlc)
         End Try
