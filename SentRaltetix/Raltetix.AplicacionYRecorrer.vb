@@ -88,10 +88,10 @@ Partial Public Class Raltetix
                     ' reversal.
                     codCompra = CInt(DetFactura.Rows(cont).Item("Codaplicada"))
                     ImporteMonedaCobro = CDec(DetFactura.Rows(cont).Item("Importe"))
-                    ' CStr follows the current culture, and this assumes a comma decimal
-                    ' separator: the Decimal 1234.50 becomes "1234,50" and then the SQL literal
+                    ' The amount is first written with a comma decimal separator whatever the
+                    ' culture: the Decimal 1234.50 becomes "1234,50" and then the SQL literal
                     ' "1234.50".
-                    Sal = CStr(ImporteMonedaCobro)
+                    Sal = ImporteMonedaCobro.ToString(Globalization.CultureInfo.InvariantCulture).Replace(".", ",")
                     Sal = Sal.Replace(".", "")
                     Sal = Sal.Replace(",", ".")
                     ' Only rows that belong to the same application as the first row restore an
@@ -123,7 +123,7 @@ Partial Public Class Raltetix
                     CodafectadaAPLI = CLng(DtDetAplicada.Rows(conAplic).Item("Codafectada"))
                     tipoafectadoAppli = CLng(DtDetAplicada.Rows(conAplic).Item("TipoAfectado"))
                     Dim Sal As String
-                    Sal = CStr(DtDetAplicada.Rows(conAplic).Item("ImporteMonedaCobro"))
+                    Sal = CDec(DtDetAplicada.Rows(conAplic).Item("ImporteMonedaCobro")).ToString(Globalization.CultureInfo.InvariantCulture).Replace(".", ",")
                     Sal = Sal.Replace(".", "")
                     Sal = Sal.Replace(",", ".")
 
@@ -282,8 +282,11 @@ Partial Public Class Raltetix
         da.SelectCommand.Parameters.AddWithValue("@TIPOPAGO1", If(TIPOPAGO1, ""))
         da.SelectCommand.Parameters.AddWithValue("@TIPOPAGO2", If(TIPOPAGO2, ""))
         ds = New DataSet
-        da.Fill(ds)
-        cnn.Close()
+        Try
+            da.Fill(ds)
+        Finally
+            cnn.Close()
+        End Try
         Return ds
 
     End Function
@@ -334,9 +337,12 @@ Partial Public Class Raltetix
         da = New SqlDataAdapter
         da = New SqlDataAdapter(sql, cnn)
         ds = New DataSet
-        da.Fill(ds)
-        cnn.Close()
-        dbd.Cerrar(cnn)
+        Try
+            da.Fill(ds)
+        Finally
+            cnn.Close()
+            dbd.Cerrar(cnn)
+        End Try
         Return ds
     End Function
 End Class
