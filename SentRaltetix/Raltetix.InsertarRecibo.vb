@@ -78,7 +78,7 @@ Partial Public Class Raltetix
                                 "SET @CODIGO = " & CodRaltetix.ToString & " " & vbCrLf &
                                 "IF @CODIGO = 0 " & vbCrLf &
                                 "   BEGIN " & vbCrLf &
-                                "       SET @CODIGO = (SELECT ISNULL(MAX(CODRALTETIX), 0) + 1 FROM RALTETIX) " & vbCrLf &
+                                "       SET @CODIGO = (SELECT ISNULL(MAX(CODRALTETIX), 0) + 1 FROM RALTETIX WITH (UPDLOCK, HOLDLOCK)) " & vbCrLf &
                                 "   END " & vbCrLf &
                                 " INSERT INTO RALTETIX(CODRALTETIX, CODUSUARIO, CODEMPRESA, CODTIPOPAGO, CODPROVEEDOR, MON_CODMONEDA, " & vbCrLf &
                                 " CODSUCURSAL, CODMONEDA, CODCOMPROBANTE, NUMCOMPROBANTE, TOTALDESCUENTO, TIPPAGO, IMPORTE, SALDO, " & vbCrLf &
@@ -119,7 +119,7 @@ Partial Public Class Raltetix
                                 "SET @CODIGO = " & CodRaltetix.ToString & " " & vbCrLf &
                                 "IF @CODIGO = 0 " & vbCrLf &
                                 "   BEGIN " & vbCrLf &
-                                "       SET @CODIGO = (SELECT ISNULL(MAX(CODRALTETIX), 0) + 1 FROM RALTETIX) " & vbCrLf &
+                                "       SET @CODIGO = (SELECT ISNULL(MAX(CODRALTETIX), 0) + 1 FROM RALTETIX WITH (UPDLOCK, HOLDLOCK)) " & vbCrLf &
                                 "   END " & vbCrLf &
                                 " INSERT INTO RALTETIX(CODRALTETIX, CODUSUARIO, CODEMPRESA, CODTIPOPAGO, CODPROVEEDOR, MON_CODMONEDA, " & vbCrLf &
                                 " CODSUCURSAL, CODMONEDA, CODCOMPROBANTE, NUMCOMPROBANTE, TOTALDESCUENTO, TIPPAGO, IMPORTE, SALDO, " & vbCrLf &
@@ -186,7 +186,7 @@ Partial Public Class Raltetix
                         sql = ""
                         sql =
                             "DECLARE @NUMERO AS NUMERIC(18) " &
-                            " SET @NUMERO = (SELECT ISNULL(MAX(CODEGRESO), 0) + 1 FROM CAJAEGRESOS ) " &
+                            " SET @NUMERO = (SELECT ISNULL(MAX(CODEGRESO), 0) + 1 FROM CAJAEGRESOS WITH (UPDLOCK, HOLDLOCK)) " &
                             "INSERT INTO CAJAEGRESOS(CODEGRESO, CODTIPOEGRESO, NUMCAJA, CODRALTETIX, IMPORTE, CODMONEDA, COTIZACION1, COTIZACION2, " &
                             " FECHAMOVIMIENTO, OBSERVACION,  FECGRA, CODUSUARIO, CODEMPRESA, codforcobro) " &
                             "VALUES(@NUMERO, " & detFormaPago.Rows(wI3)("CODCONCEPTO") & ", " & detFormaPago.Rows(wI3)("NUMCAJA") & "," &
@@ -261,7 +261,7 @@ Partial Public Class Raltetix
                                 VarCotCom2 = VarCotCom2.Replace(".", "")
                                 VarCotCom2 = VarCotCom2.Replace(",", ".")
                                 sql = ""
-                                sql = "SELECT MAX(CODPAGOAFECTADA)AS MAXAFECTADA FROM FACTURAPAGOAFECTADA "
+                                sql = "SELECT MAX(CODPAGOAFECTADA)AS MAXAFECTADA FROM FACTURAPAGOAFECTADA WITH (UPDLOCK, HOLDLOCK) "
                                 Cmd.CommandText = sql
                                 Cmd.CommandTimeOut = 900000000
                                 dr = Cmd.ExecuteReader
