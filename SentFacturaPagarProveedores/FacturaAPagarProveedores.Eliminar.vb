@@ -186,7 +186,7 @@ Partial Public Class FacturaAPagarProveedores
             ' The audit call receives cmd, which carries the open transaction. It runs before
             ' Commit, so a failure here still rolls everything back.
             auditoria.InsertarMovimiento("Factura a Pagar a Proveedores", sentFuncion.Descripcion_Tabla("DESSUCURSAL", "SUCURSAL", "CODSUCURSAL", codigo_sucursal, codigo_empresa), sentFuncion.Descripcion_Tabla("DESCOMPROBANTE", "TIPOCOMPROBANTE", "CODCOMPROBANTE", codcomprobante, codigo_empresa) & " Proveedor= " & sentFuncion.Descripcion_Tabla("RTRIM(NOMBRE)+' '+RTRIM(APELLIDO)", "PROVEEDOR", "CODPROVEEDOR", codproveedor, codigo_empresa) & " Modalidad Pago = " & modalidadpago, numerocompra, sentFuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "CODMONEDA", codmoneda, codigo_empresa), cotizacion1, cotizacion2, fechacompra, _
-            fechacompra, "Orden Pago Nro. " & CODNROORDEN, totalcompra, detpaganza.Rows.Count, 0, 0, 1, codusuario, codigo_empresa, cmd)
+            fechaproceso, "Orden Pago Nro. " & CODNROORDEN, totalcompra, detpaganza.Rows.Count, 0, 0, 1, codusuario, codigo_empresa, cmd)
 
             objetoTran.Commit()
 
