@@ -74,7 +74,7 @@ Public Class OrdenCompraOrigen
             cmm.Parameters.Clear()
             ' The three numeric flags are 1,0,0 here, 0,1,0 in Modificar and 0,0,1 in
             ' Eliminar.
-            auditoria.InsertarTabla("Sección de la Empresa", _
+            auditoria.InsertarTabla("Origen de Orden de Compra", _
             "Codigo = " & numOrigen, "DESCRIPCION = " & desOrigen, 1, 0, _
             0, codUsuario, codEmpresa, cmm)
             myTrans.Commit()
@@ -124,7 +124,7 @@ Public Class OrdenCompraOrigen
             cantidad = cmm.ExecuteNonQuery
             cmm.Parameters.Clear()
 
-            auditoria.InsertarTabla("Sección de la Empresa", _
+            auditoria.InsertarTabla("Origen de Orden de Compra", _
             "Codigo = " & numorigen, "DESCRIPCION = " & desorigen, 0, 0, _
             1, codusuario, codempresa, cmm)
 
@@ -171,7 +171,7 @@ Public Class OrdenCompraOrigen
             cmm.Parameters.AddWithValue("@DESCRIPCION", If(desOrigen, ""))
             cantidad = cmm.ExecuteNonQuery
             cmm.Parameters.Clear()
-            auditoria.InsertarTabla("Sección de la Empresa", _
+            auditoria.InsertarTabla("Origen de Orden de Compra", _
             "Codigo = " & numOrigen, "DESCRIPCION = " & _
             desOrigen, 0, 1, 0, codUsuario, codempresa, cmm)
 
