@@ -55,8 +55,8 @@ Public Class RentencionNuevo
     ByVal SucursalTimbrado As String, ByVal CajaTimbrado As String, ByVal codSucursal As Long, ByVal codEmpresa As Long, ByVal codUsuario As Long, ByVal nroOrden As Integer, Optional ByVal estadoReten As Integer = 0) As Long
 
         cnn = New SqlClient.SqlConnection
-        cnn = ser.Abrir()
         numRetencion = numRetencion.Substring(6, 6 + 1)
+        cnn = ser.Abrir()
 
         Dim CodigoRet As Long
         Dim NumeroRet As String
@@ -496,7 +496,7 @@ Public Class RentencionNuevo
         Catch ex As Exception
             MsgBox(ex.ToString)
             Try
-                myTrans.Rollback("ModificarTipoReten")
+                myTrans.Rollback("ModificarRetencion")
             Catch sqlError As SqlException
                 If Not myTrans.Connection Is Nothing Then
 
@@ -620,6 +620,7 @@ Public Class RentencionNuevo
             da = New SqlDataAdapter(cmd)
             da.Fill(dtCodigo)
         Catch ex As Exception
+            MsgBox(ex.ToString)
         Finally
             cnn.Close()
             ser.Cerrar(cnn)
@@ -809,12 +810,14 @@ Public Class RentencionNuevo
             " WHERE P.CODRETEN = @CodReten And P.CODEMPRESA = " & codigo_empresa & " " & _
             " AND P.CODPROVEEDOR = PR.CODPROVEEDOR AND P.CODMONEDA = M.CODMONEDA "
 
-        da = New SqlClient.SqlDataAdapter(sql, cnn)
-        da.SelectCommand.Parameters.AddWithValue("@CodReten", If(codigo_de_busqueda, ""))
-        ds = New DataSet
-        da.Fill(ds)
-
-        serv.Cerrar(cnn)
+        Try
+            da = New SqlClient.SqlDataAdapter(sql, cnn)
+            da.SelectCommand.Parameters.AddWithValue("@CodReten", If(codigo_de_busqueda, ""))
+            ds = New DataSet
+            da.Fill(ds)
+        Finally
+            serv.Cerrar(cnn)
+        End Try
         Return ds
     End Function
 
@@ -1038,8 +1041,8 @@ Public Class RentencionNuevo
     ByVal SucursalTimbrado As String, ByVal CajaTimbrado As String, ByVal codSucursal As Long, ByVal codEmpresa As Long, ByVal codUsuario As Long, ByVal nroTimbrado As String, Optional ByVal estadoReten As Integer = 0) As Long
 
         cnn = New SqlClient.SqlConnection
-        cnn = ser.Abrir()
         numRetencion = numRetencion.Substring(6, 6 + 1)
+        cnn = ser.Abrir()
 
         Dim CodigoRet As Long
         Dim NumeroRet As String
@@ -1193,7 +1196,7 @@ Public Class RentencionNuevo
             cmd.ExecuteNonQuery()
             cmd.Parameters.Clear()
 
-            auditoria.InsertarMovimiento("Generacion de Retención", sentFuncion.Descripcion_Tabla("DESSUCURSAL", "SUCURSAL", "CODSUCURSAL", codSucursal, codEmpresa), " Proveedor = " & sentFuncion.Descripcion_Tabla("RTRIM(NOMBRE)+' '+RTRIM(APELLIDO)", "PROVEEDOR", "CODPROVEEDOR", CodProveedor, codEmpresa), NumeroRet, sentFuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "CODMONEDA", codMoneda, codEmpresa), Cotizacion1, Cotizacion2, fechaMovimiento, Today.ToShortDateString, "", "Importe IVA Retenido: " & totalIvaRetenido & " Importe Renta: " & totalRenta, dtDetalle.Rows.Count, 1, 0, 0, codUsuario, codEmpresa, cmd)  '1 = Insert ,0 = Update, 0 = Delete
+            auditoria.InsertarMovimiento("Generacion de Retención", sentFuncion.Descripcion_Tabla("DESSUCURSAL", "SUCURSAL", "CODSUCURSAL", codSucursal, codEmpresa), " Proveedor = " & sentFuncion.Descripcion_Tabla("RTRIM(NOMBRE)+' '+RTRIM(APELLIDO)", "PROVEEDOR", "CODPROVEEDOR", CodProveedor, codEmpresa), NumeroRet, sentFuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "CODMONEDA", codMoneda, codEmpresa), Cotizacion1, Cotizacion2, fechaMovimiento, Today.ToShortDateString, "", "Importe IVA Retenido: " & totalIvaRetenido & " Importe Renta: " & totalRenta, 1, 1, 0, 0, codUsuario, codEmpresa, cmd)  '1 = Insert ,0 = Update, 0 = Delete
 
             myTrans.Commit()
             Return CodigoRet
