@@ -132,7 +132,7 @@ Public Class SentPlanilla1
                  " VALUES (@CODIGO," & codigo & ", @CODCOMPRA, @CUOTA, @IMPORTECUOTA, @IMPORTERETENCION, @SALDO, @RETEN) " & vbCrLf
                 cmd.Parameters.Clear()
                 cmd.Parameters.AddWithValue("@CODCOMPRA", detalles.Rows(i).Item("CodCompra"))
-                cmd.Parameters.AddWithValue("@CUOTA", detalles.Rows(i).Item("Cuota"))
+                cmd.Parameters.AddWithValue("@CUOTA", cuota)
                 cmd.Parameters.AddWithValue("@IMPORTECUOTA", importecuota)
                 cmd.Parameters.AddWithValue("@IMPORTERETENCION", importeretencion)
                 cmd.Parameters.AddWithValue("@SALDO", saldo)
@@ -707,7 +707,7 @@ Public Class SentPlanilla1
     End Function
 
     ''' <summary>
-    ''' The reader is returned open, so its connection stays open until the caller closes them. If
+    ''' The reader is returned open, and closing it also closes its connection. If
     ''' execution fails, the exception is dropped and dr is returned with whatever it last held.
     ''' </summary>
     Public Function CargarDetalle(ByVal codigo As Int64) As SqlClient.SqlDataReader
@@ -722,7 +722,7 @@ Public Class SentPlanilla1
         Try
             cmd.Connection = sqlc
             cmd.CommandText = sql
-            dr = cmd.ExecuteReader
+            dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
         Catch ex As Exception
         Finally
 
@@ -761,8 +761,9 @@ Public Class SentPlanilla1
             da = New SqlClient.SqlDataAdapter(cmd)
             da.Fill(dt)
         Catch ex As Exception
+            Throw
         Finally
-
+            ser.Cerrar(sqlc)
         End Try
 
         Return dt
