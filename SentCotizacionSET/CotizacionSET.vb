@@ -69,7 +69,7 @@ Public Class CotizacionSET
 
             Try
 
-                myTrans.Rollback("InsertarCotizacionSet")
+                myTrans.Rollback("InsertarCotizacion")
 
             Catch exec As Exception
 
@@ -127,7 +127,7 @@ Public Class CotizacionSET
 
             Try
 
-                myTrans.Rollback("ModificarMoneda")
+                myTrans.Rollback("ModificarCotizacion")
 
             Catch exec As Exception
 
@@ -139,7 +139,6 @@ Public Class CotizacionSET
 
             End Try
 
-            MsgBox(ex.ToString)
             Return False
 
         Finally
@@ -223,8 +222,8 @@ Public Class CotizacionSET
     Function DsRecorrerCodigo(ByVal codigo As Long) As DataTable
 
         ' dtCodigo is one table per instance. Each call clears and refills it and returns the same
-        ' object, so a table handed out earlier changes too. Errors are swallowed, which leaves it
-        ' empty or partly filled.
+        ' object, so a table handed out earlier changes too. Errors are shown in a message, which
+        ' leaves it empty or partly filled.
         dtCodigo.Rows.Clear()
         ser.Abrir(sqlc)
 
@@ -240,6 +239,8 @@ Public Class CotizacionSET
             da.Fill(dtCodigo)
 
         Catch ex As Exception
+
+            MsgBox(ex.ToString)
 
         Finally
 
@@ -273,6 +274,8 @@ Public Class CotizacionSET
             da.Fill(dtDescripcion)
 
         Catch ex As Exception
+
+            MsgBox(ex.ToString)
 
         Finally
 
