@@ -172,6 +172,7 @@ Public Class SentProveedoresConfig
             da.Fill(dtCodigo)
 
         Catch ex As Exception
+            MsgBox(ex.ToString)
         Finally
             ser.Cerrar(sqlc)
         End Try
