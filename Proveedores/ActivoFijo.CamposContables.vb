@@ -32,7 +32,7 @@ Partial Public Class ActivoFijo
         Dim Codigo As Long
         Dim Descripcion As String
         Label15.Text = ""
-        If TxtConta1.Cuenta <> "" Then
+        If TxtConta2.Cuenta <> "" Then
             Codigo = Validar_Tabla("CODPLANCUENTA", "PLANCUENTAS", "NUMPLANCUENTA", TxtConta2.Cuenta, EmpCodigo & " and asentable = 1")
             If Codigo = 0 Then
                 Mensaje("La cuenta contable no existe, Verifique!!!")
@@ -41,7 +41,7 @@ Partial Public Class ActivoFijo
                 TxtConta2.Mask = TxtConta1.Mask
                 TxtConta2.Focus()
             Else
-                temp_Cuenta = TxtConta1.Cuenta
+                temp_Cuenta = TxtConta2.Cuenta
                 Descripcion = Descripcion_Tabla("DESPLANCUENTA", "PLANCUENTAS", "CODPLANCUENTA", Codigo.ToString, EmpCodigo)
                 Label15.Text = Descripcion
                 TxtConta2.Tag = Codigo
