@@ -133,16 +133,25 @@ Public Class AgendaAnterior
                 End If
 
                 If miNodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    ' Color.FromName gives a colour with zero ARGB for a name it does not know.
-                    TopLeftColor.Color = Color.FromName(miNodo.Attributes.GetNamedItem("value").Value.ToString)
+                    ' LeerColor gives a colour with zero ARGB for a name it does not know.
+                    TopLeftColor.Color = LeerColor(miNodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If miNodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    BottomRightColor.Color = Color.FromName(miNodo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = LeerColor(miNodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
 
     End Sub
+    Private Function LeerColor(ByVal valor As String) As Color
+        ' Color.Name gives a known name, or the ARGB value in hex for an unnamed colour.
+        Dim argb As Integer
+        Dim c As Color = Color.FromName(valor)
+        If Not c.IsKnownColor AndAlso Integer.TryParse(valor, Globalization.NumberStyles.HexNumber, Globalization.CultureInfo.InvariantCulture, argb) Then
+            c = Color.FromArgb(argb)
+        End If
+        Return c
+    End Function
 
     Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         '-----------------------Guardamos en el estado actual el estado de la ventana
