@@ -239,6 +239,7 @@ Partial Public Class ComprobanteRetenTotal
 
                 MakeStyleCompra()
                 Limpiar_dgCompras()
+                Linea = 0
                 TextBox6.Focus()
 
             End If
@@ -349,6 +350,10 @@ Partial Public Class ComprobanteRetenTotal
             TxtMoneda17.TextoSQL(TxtMoneda17.Text)
 
         Catch
+            TxtMoneda17.DataBindings.Clear()
+            TxtMoneda18.DataBindings.Clear()
+            TxtMoneda17.Text = 0
+            TxtMoneda18.Text = 0
         Finally
             ' Finally also runs after the early Exit Sub above.
             If TxtMoneda18.Text = "" OrElse CDbl(TxtMoneda18.Text) = 0 Then
@@ -486,6 +491,7 @@ Partial Public Class ComprobanteRetenTotal
             control.TextoSQL(control.Text)
 
         End If
+        VentanaBuscador.Dispose()
     End Sub
 
 #End Region
@@ -496,9 +502,9 @@ Partial Public Class ComprobanteRetenTotal
         End If
         If KeyAscii = 42 Then
             Dim dt As New DataSet
-            ' Being an Integer, Total_retencion rounds the product to a whole number. For example,
-            ' 12% of 150.50 is 18.06, which is stored as 18.
-            Dim Total_retencion As Integer
+            ' Total_retencion keeps the cents of the product. For example,
+            ' 12% of 150.50 is 18.06.
+            Dim Total_retencion As Decimal
 
             If cmdGrabar.Text = "&Grabar" Then
                 Buscar_TipoRetencion(TxtMoneda9)

@@ -106,6 +106,39 @@ Public Class RetenTotalTests
     End Sub
 
     <Fact>
+    Public Sub Comprobante_por_total_borrar_otra_vez_sin_elegir_linea_no_borra_nada()
+        ' Invoice numbers that CInt can read, as EliminarCompra turns the number of the line into an Integer.
+        For Each codigo As Integer In {7331, 7332}
+            Ejecutar("INSERT INTO COMPRAS (CODCOMPRA, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODCOMPROBANTE, CODMONEDA, COTIZACION1, COTIZACION2, " &
+                     "NUMCOMPRA, FECHACOMPRA, TOTALEXENTA, TOTALGRAVADA, TOTALIVA, TOTALDESCUENTO, TOTALCOMPRA, MODALIDADPAGO) VALUES (" & codigo &
+                     ", 1, 1, 930, 1, 1, 1, 1, '" & codigo & "', '20250301', 0, 1000000, 100000, 0, 1100000, 0)")
+        Next
+        Using frm As New ComprobanteRetenTotal
+            Dialogos(Sub() frm.Show())
+            Dialogos(Sub() Pantallas.Clic(frm.cmdNuevo))
+            Dialogos(Sub()
+                         Escribir(frm.TextBox17, "RET")
+                         Escribir(frm.TextBox11, "01/03/2025")
+                         Escribir(frm.TextBox10, "RT930")
+                         frm.FlatCheckBox2.Checked = True
+                         Foco(frm.TxtMoneda10)
+                         Escribir(frm.TextBox6, "FAC")
+                         Escribir(frm.TextBox7, "7331")
+                         Escribir(frm.TextBox6, "FAC")
+                         Escribir(frm.TextBox7, "7332")
+                     End Sub)
+            Assert.Equal("7332", CStr(frm.dgCompras(1, 2)))
+            ' The user picks the second line with the mouse and deletes it.
+            Dim celda As Rectangle = frm.dgCompras.GetCellBounds(1, 0)
+            GetType(Control).GetMethod("OnMouseUp", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm.dgCompras, {New MouseEventArgs(MouseButtons.Left, 1, celda.X + 2, celda.Y + 2, 0)})
+            Assert.Equal(1, Dialogos(Sub() Pantallas.Clic(frm.CmdBorrar1), DialogResult.Yes).Count)
+            ' Delete once more, no line picked: nothing is asked and the first line stays.
+            Assert.Empty(Dialogos(Sub() Pantallas.Clic(frm.CmdBorrar1), DialogResult.Yes))
+            Assert.Equal("7331", CStr(frm.dgCompras(0, 2)))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Comprobante_por_total_de_una_compra_en_dolares_resta_su_nota_de_credito_y_divide_por_la_cotizacion_una_vez()
         ' A purchase in dollars (IVA 100 US$) with a credit note of 10 US$ of IVA, on a voucher in guaranies.
         Ejecutar("INSERT INTO COMPRAS (CODCOMPRA, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODCOMPROBANTE, CODMONEDA, COTIZACION1, COTIZACION2, " &
