@@ -85,7 +85,7 @@ Partial Public Class ComprobanteRetenTotal
         ' restores the cached total_renta, resulrenta and porcenrenta and sets it to 1.
         If FlatCheckBox1.Checked = False Then
             GroupBox3.Enabled = False
-            GroupBox3.Enabled = False
+            GroupBox5.Enabled = False
             TxtMoneda6.Text = 0
             TxtMoneda7.Text = 0
             TxtMoneda22.Text = 0
