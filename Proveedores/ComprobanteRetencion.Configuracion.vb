@@ -13,13 +13,21 @@ Partial Class ComprobanteRetencion
 
 	''' <summary>
 	''' The colour names saved here are what the Closing handler writes to the settings file and
-	''' what Configuraciones reads back through Color.FromName.
+	''' what Configuraciones reads back through LeerColor.
 	''' </summary>
 	Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
 		Refresh() ' Redibuja el Formulario 
 		color1 = TopLeftColor.Color.Name.ToString
 		color2 = BottomRightColor.Color.Name.ToString
 	End Sub
+
+	' A named colour is read by its name; a custom colour is stored as its ARGB hex value.
+	Private Function LeerColor(ByVal valor As String) As System.Drawing.Color
+		Dim c As System.Drawing.Color = System.Drawing.Color.FromName(valor)
+		Dim argb As Integer
+		If Not c.IsKnownColor AndAlso Integer.TryParse(valor, System.Globalization.NumberStyles.HexNumber, Nothing, argb) Then c = System.Drawing.Color.FromArgb(argb)
+		Return c
+	End Function
 
 	''' <summary>
 	''' The brush is created and disposed on every paint, so a gradient is never reused after a
@@ -68,10 +76,10 @@ Partial Class ComprobanteRetencion
 				If node.Attributes.GetNamedItem("key").Value = "ComprobanteReten" Then
 				End If
 				If node.Attributes.GetNamedItem("key").Value = "ComprobanteRetenColor1" Then
-					TopLeftColor.Color = System.Drawing.Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+					TopLeftColor.Color = LeerColor(node.Attributes.GetNamedItem("value").Value.ToString)
 				End If
 				If node.Attributes.GetNamedItem("key").Value = "ComprobanteRetenColor2" Then
-					BottomRightColor.Color = System.Drawing.Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+					BottomRightColor.Color = LeerColor(node.Attributes.GetNamedItem("value").Value.ToString)
 				End If
 			End If
 		Next
