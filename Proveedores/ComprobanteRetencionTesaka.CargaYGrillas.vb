@@ -132,6 +132,7 @@ Partial Public Class ComprobanteRetencionTesaka
                 dgCompras.DataSource = dsCompras.Tables("dtCompras")
                 Dim Rows As Integer = dtCompras.Rows.Count - 1
                 Dim currentCell As DataGridCell = New DataGridCell(Rows, 0)
+                dgCompras.CurrentCell = currentCell
             Else
                 dgCompras.TableStyles.Clear()
                 dgCompras.DataSource = Nothing
