@@ -34,7 +34,7 @@ Partial Public Class ComprobanteRetencionTesakaRenta
     ''' on-screen preview, so the user always gets one of the two.
     ''' </summary>
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        Dim Vmsg As New frmMensaje
+        Using Vmsg As New frmMensaje
         Vmsg.lblMensaje.Text = "Desea Imprimir el Comprobante?"
         Vmsg.ShowDialog()
         If Vmsg.DialogResult = DialogResult.Yes Then
@@ -42,6 +42,7 @@ Partial Public Class ComprobanteRetencionTesakaRenta
         Else
             ImprimirEnPantalla()
         End If
+        End Using
     End Sub
 
     ''' <summary>
