@@ -9,7 +9,7 @@ Partial Public Class ComprobanteRetencionTesakaRenta
       If Not (TextBox17.Tag = 0) Then
         nomImpresora = ""
         TextBox1.Text = sentFuncion.recuperarTimbrado(TextBox6.Tag, TextBox17.Tag, IpMaquina, EmpCodigo)
-        If CDbl(TextBox1.Text) = 0 Or TextBox1.Text = "" Then
+        If TextBox1.Text = "" OrElse CDbl(TextBox1.Text) = 0 Then
           Mensaje("Este comprobante no tiene asignado un nro de Timbrado, por favor verifique")
           TextBox1.Text = ""
           TextBox1.Tag = 0
