@@ -201,7 +201,12 @@ Partial Public Class DebitosProveedores
                 Label32.Text = ""
             End If
 
-        Catch
+        Catch ex As Exception
+            TxtConta1.Tag = Nothing
+            TxtConta1.Text = ""
+            TxtConta1.SetText(TxtConta1.Text)
+            Label32.Text = ""
+            Mensaje(ex.Message, WinPopup1)
         Finally
             If TextBox1.Text = "" Then
                 Mensaje("No existe un Tipo de Gasto predeterminado, por favor ingrese uno", WinPopup1)
@@ -241,6 +246,12 @@ Partial Public Class DebitosProveedores
             rbCotizacion2Venta.Checked = True
 
         Catch
+            rbCotizacion1Venta.Tag = Nothing
+            rbCotizacion1Compra.Tag = Nothing
+            rbCotizacion2Venta.Tag = Nothing
+            rbCotizacion2Compra.Tag = Nothing
+            TxtMoneda1.Text = ""
+            TxtMoneda2.Text = ""
         Finally
             ' The message appears when either rate is missing for Fecha1's date, including when
             ' the lookup itself failed.
