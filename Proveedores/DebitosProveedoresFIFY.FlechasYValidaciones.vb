@@ -517,8 +517,8 @@ Partial Public Class DebitosProveedores
                 TextBox1.Focus()
             Else
                 Label21.Text = Descripcion_Tabla("DESPLANCUENTA", "PLANCUENTAS", "NUMPLANCUENTA", TextBox1.Text, EmpCodigo)
-                If Label32.Text.Trim = "0" Then
-                    Label32.Text = ""
+                If Label21.Text.Trim = "0" Then
+                    Label21.Text = ""
                 End If
             End If
         End If
