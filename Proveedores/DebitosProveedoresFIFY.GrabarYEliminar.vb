@@ -19,6 +19,7 @@ Partial Public Class DebitosProveedores
         Dim e As EventArgs
 
 
+        tempGenerar = 0
         If Me.CheckBox2.Checked = True Then
             Dim msg As New frmMensaje
             msg.lblMensaje.Text = "Desea marcar como importación la compra?"
@@ -28,6 +29,7 @@ Partial Public Class DebitosProveedores
             Else
                 Me.CheckBox2.Checked = False
             End If
+            msg.Dispose()
         ElseIf CheckBox2.Checked = False Then
         End If
 
@@ -40,8 +42,9 @@ Partial Public Class DebitosProveedores
                 tempGenerar = 1
             Else
                 CheckBox3.Checked = False
-                tempGenerar = 0
+                If Me.CheckBox2.Checked = False Then tempGenerar = 0
             End If
+            msg.Dispose()
         End If
 
         If Me.CheckBox1.Checked = True Then
@@ -49,6 +52,7 @@ Partial Public Class DebitosProveedores
             msg.lblMensaje.Text = "Esta seguro de no incluir al Hechauka?"
             msg.ShowDialog()
             Dim msg_result As DialogResult = msg.DialogResult
+            msg.Dispose()
             If msg_result = Windows.Forms.DialogResult.Yes Then
                 Me.CheckBox1.Checked = True
             Else
@@ -261,6 +265,7 @@ Partial Public Class DebitosProveedores
                         Principal.Mensaje("Comprobante no Impreso...", Me.WinPopup1)
 
                     End If
+                    mensaje1.Dispose()
                 End If
 
                 If Me.cmdGrabar.Text = "&GrabarMod." Then
@@ -292,6 +297,7 @@ Partial Public Class DebitosProveedores
                         Principal.Mensaje("Comprobante guardado Correctamente", Me.WinPopup1)
 
                     End If
+                    mensaje1.Dispose()
 
 
                 End If
@@ -348,7 +354,7 @@ Partial Public Class DebitosProveedores
         HabilitarBotones()
         CargarDatos = True
 
-        If Me.cmdGrabar.Text = "&Grabar Mod." Then
+        If Me.cmdGrabar.Text = "&GrabarMod." Then
 
             Me.cmdGrabar.Text = "&Grabar"
 

@@ -217,6 +217,47 @@ Public Class DebitosProveedoresTests
     End Sub
 
     <Fact>
+    Public Sub Importacion_confirmada_y_no_generable_rechazada_se_graba_como_importacion()
+        ' The screen opens on the last purchase: one with no retention, so that none is carried into the new invoice.
+        Dim ultima As Long = CLng(Filas("SELECT ISNULL(MAX(CODCOMPRA), 0) + 1 FROM COMPRAS")(0)(0))
+        Ejecutar("INSERT INTO COMPRAS (CODCOMPRA, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODCOMPROBANTE, CODMONEDA, NUMCOMPRA, FECHACOMPRA, MODALIDADPAGO, TOTALCOMPRA, ESTADO) " &
+                 "VALUES (" & ultima & ", 1, 1, 1, 1, 1, '001-001-0000109', '01/03/2025', 1, 55000, 5)")
+        Using frm As New DebitosProveedores
+            Dialogos(Sub() frm.Show())
+            Dialogos(Sub() Pantallas.Clic(frm.cmdNuevo))
+            Dialogos(Sub() Cabecera(frm, "001-001-0000107"))
+            DiscriminarIVA(frm.TxtMoneda9, "110000")
+            frm.RadioButton2.Checked = True
+            frm.NumericUpDown1.Value = 2
+            Escribir(frm.TextBox22, "15/01/2027")
+            frm.CheckBox2.Checked = True
+            frm.CheckBox3.Checked = True
+            ' Yes to "importación", No to "No Generable" and to printing.
+            Dim dichos As New List(Of String)
+            Dim respondidas As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form)())
+            Dim reloj As New Timer With {.Interval = 50}
+            AddHandler reloj.Tick, Sub()
+                                       For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                           If respondidas.Contains(f) OrElse Not f.Modal Then Continue For
+                                           respondidas.Add(f)
+                                           Dim texto As String = If(TryCast(f, frmMensaje)?.lblMensaje.Text, f.Text)
+                                           dichos.Add(texto)
+                                           f.DialogResult = If(texto.Contains("importación"), DialogResult.Yes, DialogResult.No)
+                                       Next
+                                   End Sub
+            reloj.Start()
+            Try
+                Pantallas.Clic(frm.cmdGrabar)
+            Finally
+                reloj.Stop()
+                reloj.Dispose()
+            End Try
+            Assert.Equal({"Desea marcar como importación la compra?", "Desea marcar como No Generable?", "Desea Imprimir el Comprobante.?"}, dichos)
+            Assert.Equal(2, CInt(Assert.Single(Filas("SELECT ACCION FROM COMPRAS WHERE NUMCOMPRA = '001-001-0000107'"))(0)))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub La_sucursal_elegida_con_asterisco_se_toma_por_su_codigo()
         ' A branch whose number (005) is not its code (46).
         Ejecutar("INSERT INTO SUCURSAL (CODSUCURSAL, CODEMPRESA, NUMSUCURSAL, DESSUCURSAL) VALUES (46, 1, '005', 'SUCURSAL SUR')")
