@@ -44,7 +44,8 @@ Partial Public Class DebitosProveedores
             Me.DgCuotas.DataBindings.Clear()
             cuentacuota = 0
             Call CargaFacturaCobrar()
-            ' With no instalments, NumericUpDown1 and TextBox22 keep their previous values.
+            ' With no instalments, NumericUpDown1 and TextBox22 keep the reset values that
+            ' AsignarDataBindsBuscar gave them.
             If cuentacuota > 0 Then
 
                 Call MakeTotalesCobranza()
@@ -260,6 +261,9 @@ Partial Public Class DebitosProveedores
                 NumericUpDown1.Value = cuentacuota
                 TextBox22.Text = fechaPV
             End If
+        Else
+            NumericUpDown1.Value = NumericUpDown1.Minimum
+            TextBox22.Text = ""
         End If
 
         ' MODALIDADPAGO above zero selects RadioButton2 and disables LinkLabel2. Zero or less

@@ -179,7 +179,8 @@ Partial Public Class DebitosProveedores
         cuentacuota = 0
 
         CargaFacturaCobrar()
-        ' With no instalments loaded, NumericUpDown1 and TextBox22 keep whatever they held before.
+        ' With no instalments loaded, NumericUpDown1 and TextBox22 are reset so nothing from the
+        ' previous document remains.
         If cuentacuota > 0 Then
             MakeTotalesCobranza()
             If cuentacuota = 1 Then
@@ -189,6 +190,9 @@ Partial Public Class DebitosProveedores
                 NumericUpDown1.Value = cuentacuota
                 TextBox22.Text = fechaPV
             End If
+        Else
+            NumericUpDown1.Value = NumericUpDown1.Minimum
+            TextBox22.Text = ""
         End If
         totales()
 
@@ -526,7 +530,7 @@ Partial Public Class DebitosProveedores
         If KeyAscii = 13 Then 'Enter
             TxtMoneda8.Focus()
         End If
-        totales()
+        Me.BeginInvoke(New MethodInvoker(AddressOf totales))
         If KeyAscii = 0 Then
             e.Handled = True
         End If
@@ -537,7 +541,7 @@ Partial Public Class DebitosProveedores
         If KeyAscii = 13 Then 'Enter
             TxtMoneda9.Focus()
         End If
-        totales()
+        Me.BeginInvoke(New MethodInvoker(AddressOf totales))
         If KeyAscii = 0 Then
             e.Handled = True
         End If

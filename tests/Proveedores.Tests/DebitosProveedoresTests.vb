@@ -258,6 +258,21 @@ Public Class DebitosProveedoresTests
     End Sub
 
     <Fact>
+    Public Sub El_total_toma_la_ultima_cifra_tecleada_en_exentas()
+        Using frm As New DebitosProveedores
+            Dialogos(Sub() frm.Show())
+            Dialogos(Sub() Pantallas.Clic(frm.cmdNuevo))
+            Dialogos(Sub() Cabecera(frm, "001-001-0000108"))
+            DiscriminarIVA(frm.TxtMoneda9, "110000")
+            frm.TxtMoneda6.Text = ""
+            frm.TxtMoneda6.Focus()
+            Pantallas.TeclearCaracteres(frm.TxtMoneda6, "60000")
+            Application.DoEvents()
+            Assert.Equal("170.000", frm.TxtMoneda7.Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub La_sucursal_elegida_con_asterisco_se_toma_por_su_codigo()
         ' A branch whose number (005) is not its code (46).
         Ejecutar("INSERT INTO SUCURSAL (CODSUCURSAL, CODEMPRESA, NUMSUCURSAL, DESSUCURSAL) VALUES (46, 1, '005', 'SUCURSAL SUR')")
