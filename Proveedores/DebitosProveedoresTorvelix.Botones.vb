@@ -363,9 +363,9 @@ Partial Public Class DebitosProveedoresTorvelix
             ' retention not found there blocks the edit.
             If Val(NumRetenFact) <> 0 And Val(rete2) <> 0 Then
                 If MsgBox("La Factura ya tiene una Retención generada. " & vbCrLf & "Desea continuar de todas formas?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Factura a Pagar") = MsgBoxResult.No Then
-                    TieneCheque = 1
                     Exit Sub
                 End If
+                TieneCheque = 1
             ElseIf Val(NumRetenFact) <> 0 Then
                 Mensaje("No se puede eliminar porque tiene aplicada la Retención Nº " & NumRetenFact & " ", WinPopup1)
                 Exit Sub
