@@ -287,6 +287,7 @@ Partial Public Class DebitosProveedoresTorvelix
                         Else
                             Principal.Mensaje("Comprobante no Impreso...", WinPopup1)
                         End If
+                        Frm.Dispose()
                     End If
                     If Me.cmdGrabar.Text = "&GrabarMod." Then
                         ' The key of the modified record is the numeric value of TextBox8, which
@@ -311,6 +312,7 @@ Partial Public Class DebitosProveedoresTorvelix
                             Else
                                 Principal.Mensaje("Comprobante guardado Correctamente", WinPopup1)
                             End If
+                            Frm1.Dispose()
                         End If
                     End If
                     ' With Me.Tag = 1 the save button is disabled, so the form saves once.
@@ -347,8 +349,8 @@ Partial Public Class DebitosProveedoresTorvelix
         Call limpiar()
         Call HabilitarBotones()
         CargarDatos = True
-        ' This caption is written with a space, unlike the one set in Grabar.
-        If Me.cmdGrabar.Text = "&Grabar Mod." Then
+        ' This caption is written the same as the one checked in Grabar.
+        If Me.cmdGrabar.Text = "&GrabarMod." Then
             Me.cmdGrabar.Text = "&Grabar"
         Else
             Call VerificarDatos()
