@@ -208,7 +208,6 @@ Partial Public Class DesmarcarComprobantes
         Limpiar()
         Configuraciones()
         Me.HabilitarBotones()
-        MonedaPredeterminada()
         TextBox4.Focus()
         Fecha8.Text = Today
     End Sub
