@@ -136,6 +136,7 @@ INICIO:
         rr.Label21.Text = Label21.Text
 
         rr.ShowDialog()
+        rr.Dispose()
         Call Limpiar()
         Call MakeTableGenerar()
         Call MakeTableOtro()
