@@ -325,9 +325,8 @@ Partial Public Class DesmarcarComprobantes
                 If Fecha6.Text.Trim.Length <> 0 Then
 
 
-                    ' Fecha5 is not checked first. An empty or invalid Fecha5 also lands in the
-                    ' Catch and shows the badly-written-date message.
-                    If CDate(Fecha6.Text) > CDate(Fecha5.Text) Then
+                    ' An empty or invalid Fecha5 skips the range check.
+                    If IsDate(Fecha5.Text) AndAlso CDate(Fecha6.Text) > CDate(Fecha5.Text) Then
                         Mensaje("La fecha de planilla no debe ser mayor que la fecha hasta")
                         Fecha6.Focus()
                     End If
@@ -418,9 +417,9 @@ Partial Public Class DesmarcarComprobantes
         SAscII = Asc(e.KeyChar)
         'Definimos los números y a barra como caracteres válidos
         Dim numero As Object
-        ' Allowed: slash, digits, backspace (8) and Enter (13). Every other key is swallowed by
+        ' Allowed: slash, digits, star, backspace (8) and Enter (13). Every other key is swallowed by
         ' setting Handled.
-        numero = "/0123456789" & Chr(8) & Chr(13)
+        numero = "/0123456789*" & Chr(8) & Chr(13)
         If InStr(numero, Chr(SAscII), CompareMethod.Binary) = 0 Then
             SAscII = 0
         Else
