@@ -57,7 +57,7 @@ Public Class ExcelConverter
                             excelWorksheet.Cells(rowIndex, columnIndex).NumberFormat = "@" ' Formato de texto
                         End If
                         If column.ColumnName = "IMPORTE DEBITO" Or column.ColumnName = "Monto_2do_pago" Or column.ColumnName = "Monto_pago" Then
-                            excelWorksheet.Cells(rowIndex, columnIndex).NumberFormat = "0,00" ' Formato numérico con dos decimales
+                            excelWorksheet.Cells(rowIndex, columnIndex).NumberFormat = "0.00" ' Formato numérico con dos decimales
                             ' The raw value is assigned, not its ToString(), so the cell holds a
                             ' number that Excel can add up.
                             excelWorksheet.Cells(rowIndex, columnIndex).Value = row(column.ColumnName)
@@ -88,6 +88,8 @@ Public Class ExcelConverter
             excelApp.Quit()
 
         Catch ex As Exception
+            If excelWorkbook IsNot Nothing Then excelWorkbook.Close(False)
+            excelApp.Quit()
             Console.WriteLine("Error al exportar a Excel: " & ex.Message)
         Finally
             ' Liberar los objetos COM de Excel
@@ -142,7 +144,7 @@ Public Class ExcelConverter
                 For Each column As DataColumn In dataTable.Columns
                     If column.ColumnName = "IMPORTE DEBITO" Then
                         ' Establecer el formato de número en la celda
-                        excelWorksheet.Cells(rowIndex, columnIndex).NumberFormat = "0,00" ' Formato numérico con dos decimales
+                        excelWorksheet.Cells(rowIndex, columnIndex).NumberFormat = "0.00" ' Formato numérico con dos decimales
 
                         excelWorksheet.Cells(rowIndex, columnIndex).Value = row(column.ColumnName)
                     Else
@@ -160,7 +162,10 @@ Public Class ExcelConverter
             excelApp.Quit()
 
         Catch ex As Exception
+            If excelWorkbook IsNot Nothing Then excelWorkbook.Close(False)
+            excelApp.Quit()
             Console.WriteLine("Error al exportar a Excel: " & ex.Message)
+            Throw
         Finally
             ' Liberar los objetos COM de Excel
             ReleaseObject(excelWorksheet)

@@ -141,7 +141,8 @@ Namespace Global.Microsoft.Office.Interop.Excel
             Libro.SaveAs(Filename)
         End Sub
 
-        Public Sub Close()
+        ''' <summary>Closes the workbook without saving it, whatever SaveChanges says.</summary>
+        Public Sub Close(Optional ByVal SaveChanges As Object = Nothing)
             lista.Abiertos.Remove(Me)
             Libro.Dispose()
         End Sub
