@@ -451,12 +451,13 @@ Public Class GenerarDocumentoPlanillaPago
             cnn.Close()
         Catch ex As Exception
             MsgBox(ex.ToString)
+            dt.Rows.Clear()
         Finally
             cnn.Close()
             ser.Cerrar(cnn)
         End Try
 
-        ' After a caught error, dt may be empty or partly filled. Cargar then reports that nothing
+        ' After a caught error, dt is emptied. Cargar then reports that nothing
         ' was loaded.
         Return dt
     End Function
@@ -650,8 +651,9 @@ Public Class GenerarDocumentoPlanillaPago
 
                 If dt.Rows.Count > 1 Then
                     Mensaje("Se ha exportado las planillas cargadas", WinPopup1)
+                Else
+                    Mensaje("Se han exportado las planillas cargadas", WinPopup1)
                 End If
-                Mensaje("Se han exportado las planillas cargadas", WinPopup1)
 
                 cmdMostrar.Enabled = True
                 cmdLimpiar.Enabled = True
@@ -1011,8 +1013,8 @@ Public Class GenerarDocumentoPlanillaPago
 
     Private Sub txtHastaPlanilla_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtHastaPlanilla.Validated
         If txtHastaPlanilla.Text.Trim <> "" Then
-            ' The comparison is on text, so "10" is less than "9".
-            If txtHastaPlanilla.Text.Trim < txtDesdePlanilla.Text.Trim Then
+            ' The sheet numbers are compared as numbers.
+            If Val(txtHastaPlanilla.Text.Trim) < Val(txtDesdePlanilla.Text.Trim) Then
                 Mensaje("El hasta no puede ser menor al desde", WinPopup1)
                 txtHastaPlanilla.Tag = 0
                 txtHastaPlanilla.Text = ""

@@ -278,6 +278,19 @@ Public Class PlanillaTests
     End Sub
 
     <Fact>
+    Public Sub La_planilla_hasta_de_mas_cifras_que_la_desde_se_acepta()
+        Using pantalla As New GenerarDocumentoPlanillaPago
+            Sin(Dialogos(Sub()
+                             pantalla.Show()
+                             Elegir(pantalla.txtDesdePlanilla, "9")
+                             Elegir(pantalla.txtHastaPlanilla, "10")
+                         End Sub))
+            Assert.Equal("10", pantalla.txtHastaPlanilla.Text)
+            Assert.NotEqual("El hasta no puede ser menor al desde", pantalla.WinPopup1.WinPopupMensaje)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Consulta_de_planilla_muestra_la_planilla_y_graba_sus_cheques()
         Dim proveedor As Integer
         Dim compra As Long = Proveedor_con_factura(proveedor, "55.000", "55.000")
