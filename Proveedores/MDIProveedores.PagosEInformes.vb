@@ -48,6 +48,7 @@ Partial Public Class MDIProveedores
             ' this line. If it ran after, it would only change buttons on a screen that has
             ' already been closed.
             Cuentas.ShowDialog()
+            Cuentas.Dispose()
         End If
     End Sub
 
@@ -61,6 +62,7 @@ Partial Public Class MDIProveedores
                 MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
             End If
             PagosAutomaticosProveedor.ShowDialog()
+            PagosAutomaticosProveedor.Dispose()
         End If
     End Sub
 
@@ -94,6 +96,7 @@ Partial Public Class MDIProveedores
             ' Advance payment application is modal like payments, so its permissions are applied
             ' before the dialog opens.
             AplicarPagosEnAvance.ShowDialog()
+            AplicarPagosEnAvance.Dispose()
         End If
     End Sub
 
