@@ -425,6 +425,8 @@ Partial Public Class NotaCredito
         TextBox14.DataBindings.Clear()
         TextBox12.DataBindings.Clear()
         TextBox22.DataBindings.Clear()
+        TextBox1.DataBindings.Clear()
+        TextBox10.DataBindings.Clear()
 
         TxtMoneda1.DataBindings.Clear()
         TxtMoneda2.DataBindings.Clear()
