@@ -9,9 +9,9 @@ Partial Public Class NotaCredito
         Dim importerecibo, CantidadDebito As Decimal
         Dim importe As Decimal = TxtMoneda11.Text
         Dim dec As Integer = DecimalMoneda(TextBox20.Tag)
-        CantidadDebito = Math.Round(CantidadDebito, dec)
         'Verificando que el importe a pagar no supere al saldo
         CantidadDebito = TxtMoneda10.Text
+        CantidadDebito = Math.Round(CantidadDebito, dec)
         importerecibo = TxtMoneda10.Text
         If CantidadDebito > Importesaldo Then
             CantidadDebito = Importesaldo
