@@ -257,13 +257,14 @@ Partial Public Class OrdenPago
         linea = 0
         txtmoneda6.text = ""
         txtmoneda5.text = ""
-        Label5.Text = ""
+        Label5.Text = "Fecha"
         fecha2.text = ""
         TextBox17.Text = ""
         TextBox18.Text = ""
         TextBox19.Text = ""
         TextBox22.Text = ""
         txtmoneda4.text = ""
+        txtmoneda4.Tag = 0
         txtmoneda8.text = ""
 
     End Sub
@@ -320,7 +321,7 @@ Partial Public Class OrdenPago
             Ctl.Focus()
             Dim Contenedor As Control
             Dim Ctler As Control
-            Dim nombre_contenedor, nombre_siguiente As String
+            Dim nombre_contenedor As String, nombre_siguiente As Integer
             Contenedor = Ctl.Parent
             nombre_contenedor = Contenedor.Name
             nombre_siguiente = Contenedor.Controls.IndexOf(Ctl) + 1
@@ -539,6 +540,7 @@ Partial Public Class OrdenPago
                     Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            dialogo.Dispose()
         End If
     End Sub
 
