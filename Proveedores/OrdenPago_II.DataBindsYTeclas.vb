@@ -208,7 +208,7 @@ Partial Public Class OrdenPago
         If InStr(StringCadena, Chr(tecla)) = 0 Then tecla = 0 ' se verifica si el caracter es valido 
         Select Case tecla
             Case 13
-                TextBox19.Focus()
+                TxtMoneda3.Focus()
             Case 42
                 Buscar_Tabla("PROVEEDOR", "rtrim(APELLIDO) + ' ' + rtrim(NOMBRE)", "CODPROVEEDOR", "NUMPROVEEDOR", "Buscar Proveedor", "", "", "", "", "", "", "", "", "", "", "", "")
                 If Not Campo_clave_tablas = 0 Then
