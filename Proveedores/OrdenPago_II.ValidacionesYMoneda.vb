@@ -34,7 +34,7 @@ Partial Public Class OrdenPago
     Private Sub TextBox19_Validated(sender As Object, e As System.EventArgs) Handles TextBox19.Validated
         Dim A As New Label
         Dim nroCuota As Long
-        Dim prueba As Long = 0
+        Dim prueba As Decimal = 0
         Dim ExisteCompro As Long
         Dim Prueba2 As Long
         If TextBox19.Text.Length > 0 Then
@@ -62,7 +62,7 @@ Partial Public Class OrdenPago
                             Principal.Mensaje("Comprobante ya está afectado por una OP anterior.")
                             TextBox19.Focus()
                         Else
-                            prueba = CLng(sentFuncion.Descripcion_Tabla("MAX(C.TOTALCOMPRA) - SUM(OPD.IMPORTE)", "COMPRAS C left outer join ORDENPAGODETALLE OPD ON C.CODCOMPRA  = OPD.CODCOMPRA", "C.CODCOMPRA",
+                            prueba = CDec(sentFuncion.Descripcion_Tabla("MAX(C.TOTALCOMPRA) - SUM(OPD.IMPORTE)", "COMPRAS C left outer join ORDENPAGODETALLE OPD ON C.CODCOMPRA  = OPD.CODCOMPRA", "C.CODCOMPRA",
                                                                       CStr(TextBox19.Tag), EmpCodigo).Replace(".", ","))
                             If prueba <= 0 Then
                                 Principal.Mensaje("Comprobante ya está afectado por una OP anterior.")
@@ -141,7 +141,7 @@ Partial Public Class OrdenPago
                     ElseIf CLng(sentFuncion.Descripcion_Tabla2("OD.SALDO", "ORDENPAGO C INNER JOIN ORDENPAGODETALLE OD ON C.NROORDEN  = OD.NROORDEN",
                                              " OD.NROCUOTA = " & cuota & "AND OD.NROORDEN = " & CStr(prueba) & " AND OD.CODCOMPRA", CStr(TextBox19.Tag), EmpCodigo)) > 0 And CLng(sentFuncion.Descripcion_Tabla2("OD.IMPORTE", "ORDENPAGO C INNER JOIN ORDENPAGODETALLE OD ON C.NROORDEN  = OD.NROORDEN",
                                              " OD.NROCUOTA = " & cuota & "AND OD.NROORDEN = " & CStr(prueba) & " AND OD.CODCOMPRA", CStr(TextBox19.Tag), EmpCodigo)) > 0 Then
-                        TxtMoneda4.Text = CStr(CLng(sentFuncion.Descripcion_Tabla2("OD.SALDO", "ORDENPAGO C INNER JOIN ORDENPAGODETALLE OD ON C.NROORDEN  = OD.NROORDEN",
+                        TxtMoneda4.Text = CStr(CDec(sentFuncion.Descripcion_Tabla2("OD.SALDO", "ORDENPAGO C INNER JOIN ORDENPAGODETALLE OD ON C.NROORDEN  = OD.NROORDEN",
                                                                  " OD.NROCUOTA = " & cuota & " AND OD.NROORDEN = " & CStr(prueba) & " AND OD.CODCOMPRA", CStr(TextBox19.Tag), EmpCodigo).Replace(".", ",")))
                         TxtMoneda4.TextoSQL(TxtMoneda4.Text)
                         TxtMoneda8.Text = TxtMoneda4.Text
@@ -156,7 +156,8 @@ Partial Public Class OrdenPago
 
                 End If
             End If
-            saldo = CDec(TxtMoneda8.Text)
+            ' The amount of this line already in the total (TxtMoneda4.Tag) comes off the balance too.
+            saldo = CDec(TxtMoneda8.Text) - CDec(TxtMoneda4.Tag)
         End If
     End Sub
     Private Sub TxtMoneda3_Validated(sender As Object, e As System.EventArgs) Handles TxtMoneda3.Validated
@@ -177,14 +178,17 @@ Partial Public Class OrdenPago
                 TxtMoneda4.Text = "0"
             End If
             If saldo > Val(TxtMoneda4.Text) Then
-                saldo = saldo - CDec(TxtMoneda4.Text)
+                saldo = saldo + CDec(TxtMoneda4.Tag) - CDec(TxtMoneda4.Text)
             Else
-                saldo = saldo - CDec(TxtMoneda4.Text)
+                saldo = saldo + CDec(TxtMoneda4.Tag) - CDec(TxtMoneda4.Text)
             End If
             If TxtMoneda3.Text = "" Then
                 TxtMoneda3.Text = CStr(0)
             End If
-            TxtMoneda3.Text = CStr(CDec(TxtMoneda3.Text) + CDec(TxtMoneda4.Text))
+            ' TxtMoneda4.Tag holds the amount of this line already in the total (limpiarDetalle sets it
+            ' back to 0), so validating the box again replaces that amount instead of adding it twice.
+            TxtMoneda3.Text = CStr(CDec(TxtMoneda3.Text) - CDec(TxtMoneda4.Tag) + CDec(TxtMoneda4.Text))
+            TxtMoneda4.Tag = CDec(TxtMoneda4.Text)
             TxtMoneda3.TextoSQL(TxtMoneda3.Text)
             If Not (TxtMoneda3.Text = "") And Not (TxtMoneda3.Text = "0") Then
                 TxtMoneda5.Text = TxtMoneda3.Text
@@ -276,7 +280,8 @@ Partial Public Class OrdenPago
             TxtMoneda2.Text = rbCotizacion2Venta.Tag
             TxtMoneda2.TextoSQL(TxtMoneda2.Text)
             rbCotizacion2Venta.Checked = True
-        Catch
+        Catch ex As Exception
+            Principal.Mensaje(ex.Message)
         Finally
         End Try
 

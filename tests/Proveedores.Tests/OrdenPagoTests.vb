@@ -195,6 +195,35 @@ Public Class OrdenPagoTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Dejar_otra_vez_el_importe_de_una_compra_no_lo_suma_dos_veces()
+        Compra(9891, 2, 500000)
+        Using f As New OrdenPago
+            f.Show()
+            Clic(f.cmdNuevo)
+            f.TextBox8.Text = "GS"
+            Validar(f.TextBox8)
+            f.TextBox9.Text = "UNA SOLA VEZ"
+            f.TextBox17.Text = "2"
+            Validar(f.TextBox17)
+            ' The user leaves the amount box, comes back to it and leaves it again before adding the line.
+            Dialogos(Sub()
+                         f.TextBox19.Text = "001-001-0009891"
+                         Validar(f.TextBox19)
+                         Validar(f.TextBox22)
+                         Validar(f.TxtMoneda4)
+                         Validar(f.TxtMoneda4)
+                         Clic(f.Volcar1)
+                     End Sub)
+            Assert.Equal(500000D, CDec(f.TxtMoneda3.Text))
+            Dim dichos = Dialogos(Sub() Clic(f.cmdGrabar))
+            Dim numero As Long = CLng(Val(dichos.First().Split("º"c).Last()))
+
+            Assert.Equal(500000D, CDec(Consultar("SELECT IMPORTE FROM ORDENPAGO WHERE NROORDEN = " & numero).Rows(0)(0)))
+            Assert.Equal({"9891=500000,00"}, Detalle(numero))
+        End Using
+    End Sub
+
     ''' <summary>Company 2, which numbers its orders on its own, with an order of the same number and its purchase on it.</summary>
     Private Sub Orden_de_otra_empresa(ByVal numero As Long, ByVal compra As Integer)
         If Consultar("SELECT CODEMPRESA FROM EMPRESA WHERE CODEMPRESA = 2").Rows.Count = 0 Then
