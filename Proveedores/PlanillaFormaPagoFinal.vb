@@ -121,9 +121,11 @@ Partial Public Class PlanillaFormaPagoFinal
 
     Sub DecimalCotizacion()
         If sentfuncion.DecimalPrincipal(EmpCodigo) Then
-            TxtMoneda32.TxtMonedaDecimales = CANDECIMALESIMPORTE
+            TxtMoneda36.TxtMonedaDecimales = CANDECIMALESIMPORTE
+            TxtMoneda34.TxtMonedaDecimales = CANDECIMALESIMPORTE
         Else
-            TxtMoneda32.TxtMonedaDecimales = 0
+            TxtMoneda36.TxtMonedaDecimales = 0
+            TxtMoneda34.TxtMonedaDecimales = 0
         End If
     End Sub
 
@@ -165,12 +167,12 @@ Partial Public Class PlanillaFormaPagoFinal
             TextBox24.Focus()
             Exit Sub
         End If
-        If CDec(TxtMoneda36.Text.Trim) = 0 Then
+        If TxtMoneda36.Text.Trim = "" OrElse CDec(TxtMoneda36.Text.Trim) = 0 Then
             Mensaje("Ingrese una cotizacion", WinPopup1)
             TxtMoneda36.Focus()
             Exit Sub
         End If
-        If CDec(TxtMoneda34.Text.Trim) = 0 Then
+        If TxtMoneda34.Text.Trim = "" OrElse CDec(TxtMoneda34.Text.Trim) = 0 Then
             Mensaje("Ingrese una cotizacion", WinPopup1)
             TxtMoneda34.Focus()
             Exit Sub
@@ -251,6 +253,7 @@ Partial Public Class PlanillaFormaPagoFinal
     End Sub
 
     Private Sub MostrarDataGridFormaPago()
+        Dim enlazada As Boolean = False
         Try
             dgFormaPago.DataSource = Nothing : dgCheque.DataSource = Nothing : dgTarjeta.DataSource = Nothing : dgNotaCredito.DataSource = Nothing : dgRetencion.DataSource = Nothing
             Select Case TabControl1.SelectedIndex
@@ -295,6 +298,7 @@ Partial Public Class PlanillaFormaPagoFinal
                         dgRetencion.TableStyles.Clear() : dgRetencion.DataSource = Nothing
                     End If
             End Select
+            enlazada = True
             If CodigoCompra = 0 Then
                 Select Case TabControl1.SelectedIndex
                     Case 0 : TextBox5.Focus()
@@ -307,6 +311,8 @@ Partial Public Class PlanillaFormaPagoFinal
                 cmdAceptar.Focus()
             End If
         Catch ex As Exception
+            ' Only a failure while binding a grid is reported; one while moving the focus is not.
+            If Not enlazada Then Mensaje(ex.Message, WinPopup1)
         Finally
 
         End Try

@@ -387,6 +387,27 @@ Public Class PlanillaTests
     End Sub
 
     <Fact>
+    Public Sub Aceptar_una_forma_de_pago_sin_cotizacion_la_pide()
+        Dim proveedor As Integer
+        Dim compra As Long = Proveedor_con_factura(proveedor, "55.000", "55.000")
+        Planilla_tecleada(CStr(proveedor), compra, 1)
+        Using pantalla As New PlanillaFormaPagoFinal
+            Sin(Dialogos(Sub()
+                             pantalla.Show()
+                             Clic(pantalla.cmdUltimo)
+                             Clic(pantalla.cmdModificar)
+                             Elegir(pantalla.TextBox38, CStr(proveedor))
+                             Elegir(pantalla.TextBox5, "CHE")
+                             pantalla.TxtMoneda32.Text = "55.000"
+                             ' No rate for the day: the box stays empty.
+                             pantalla.TxtMoneda36.Text = ""
+                             Clic(pantalla.cmdAceptaFormaPago)
+                         End Sub))
+            Assert.Equal("Ingrese una cotizacion", pantalla.WinPopup1.WinPopupMensaje)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Cerrar_Agenda_pidiendo_guardar_sin_concepto_la_deja_abierta()
         Dim proveedor As Integer
         Dim compra As Long = Proveedor_con_factura(proveedor, "55.000", "55.000")
