@@ -25,7 +25,7 @@ Partial Public Class Planilla_Hasta_14122021_SIN_RET10
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
 
-        ' Colours are stored by Color.Name, which Configuraciones reads back with Color.FromName.
+        ' Colours are stored by Color.Name, which Configuraciones reads back with LeerColor.
         Color1 = TopLeftColor.Color.Name.ToString()
         Color2 = BottomRightColor.Color.Name.ToString()
     End Sub
@@ -51,6 +51,15 @@ Partial Public Class Planilla_Hasta_14122021_SIN_RET10
 
     End Sub
     'fin parte del control de color de fondo de los formularios
+
+    Private Function LeerColor(ByVal valor As String) As Color
+        Dim c As Color = Color.FromName(valor)
+        Dim argb As Integer
+        If Not c.IsKnownColor AndAlso Integer.TryParse(valor, System.Globalization.NumberStyles.HexNumber, System.Globalization.CultureInfo.InvariantCulture, argb) Then
+            c = Color.FromArgb(argb)
+        End If
+        Return c
+    End Function
 
     Private Sub Configuraciones()
         Dim miAssembly As System.Reflection.Assembly 'Creamos una instancia del objeto Assembly 
@@ -80,10 +89,10 @@ Partial Public Class Planilla_Hasta_14122021_SIN_RET10
                 End If
                 'para manejar la gradiente, para que las plantillas salven y lean el color de fondo
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString() & "Color1" Then
-                    TopLeftColor.Color = Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString())
+                    TopLeftColor.Color = LeerColor(nodo.Attributes.GetNamedItem("value").Value.ToString())
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString() & "Color2" Then
-                    BottomRightColor.Color = Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString())
+                    BottomRightColor.Color = LeerColor(nodo.Attributes.GetNamedItem("value").Value.ToString())
                 End If
             End If
         Next
