@@ -11,7 +11,7 @@ Partial Public Class Polizas
         Me.Refresh()
         ' Color1 and Color2 are assigned only here, and these are the values written back on
         ' close. They are kept as colour names so Configuraciones can read them with
-        ' Color.FromName.
+        ' LeerColor.
         Color1 = TopLeftColor.Color.Name.ToString()
         Color2 = BottomRightColor.Color.Name.ToString()
     End Sub
@@ -82,11 +82,11 @@ Partial Public Class Polizas
                     End If
                 End If
                 If oXmlNode.Attributes.GetNamedItem("key").Value = "PolizasColor1" Then
-                    Me.TopLeftColor.Color = Color.FromName(oXmlNode.Attributes.GetNamedItem("value").Value.ToString())
+                    Me.TopLeftColor.Color = LeerColor(oXmlNode.Attributes.GetNamedItem("value").Value.ToString())
                 End If
 
                 If oXmlNode.Attributes.GetNamedItem("key").Value = "PolizasColor2" Then
-                    Me.BottomRightColor.Color = Color.FromName(oXmlNode.Attributes.GetNamedItem("value").Value.ToString())
+                    Me.BottomRightColor.Color = LeerColor(oXmlNode.Attributes.GetNamedItem("value").Value.ToString())
                 End If
 
             End If
@@ -94,6 +94,15 @@ Partial Public Class Polizas
 
 
     End Sub
+    Private Function LeerColor(ByVal valor As String) As Color
+        ' Color.Name gives a known name, or the ARGB value in hex for an unnamed colour.
+        Dim argb As Integer
+        Dim c As Color = Color.FromName(valor)
+        If Not c.IsKnownColor AndAlso Integer.TryParse(valor, Globalization.NumberStyles.HexNumber, Globalization.CultureInfo.InvariantCulture, argb) Then
+            c = Color.FromArgb(argb)
+        End If
+        Return c
+    End Function
     ''' <summary>
     ''' This writes back the same three keys and saves the file in place. Only entries already in
     ''' the file are updated; no entry is added when a key is absent.
@@ -512,9 +521,7 @@ Partial Public Class Polizas
             Principal.Mensaje("Esta Poliza ya genero facturas, solo puede modificar el bien asegurado", Me.WinPopup1)
             Me.TextBox1.Focus()
             Me.DeshabilitarParaModificar()
-        End If
-
-        If Me.TextBox12.Text.Trim() <> "" Then
+        ElseIf Me.TextBox12.Text.Trim() <> "" Then
             Principal.Mensaje("Esta Poliza ya genero facturas, solo puede modificar el bien asegurado", Me.WinPopup1)
             Me.TextBox1.Focus()
             Me.DeshabilitarParaModificar()
