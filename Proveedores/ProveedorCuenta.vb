@@ -119,14 +119,23 @@ End Sub
                     End If
                 End If
                 If resultadoNodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    Me.TopLeftColor.Color = Color.FromName(resultadoNodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = LeerColor(resultadoNodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If resultadoNodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = Color.FromName(resultadoNodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = LeerColor(resultadoNodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
     End Sub
+    Private Function LeerColor(ByVal valor As String) As Color
+        ' Color.Name gives a known name, or the ARGB value in hex for an unnamed colour.
+        Dim argb As Integer
+        Dim c As Color = Color.FromName(valor)
+        If Not c.IsKnownColor AndAlso Integer.TryParse(valor, Globalization.NumberStyles.HexNumber, Globalization.CultureInfo.InvariantCulture, argb) Then
+            c = Color.FromArgb(argb)
+        End If
+        Return c
+    End Function
 
     Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim ensamblacion As Assembly
@@ -326,7 +335,7 @@ End Sub
         ' clears.
         VerificarDatos()
 
-        If Not txtProveedor.Tag = 0 Or txtProveedor.Tag = Nothing Then
+        If Not (txtProveedor.Tag = 0 Or txtProveedor.Tag = Nothing) Then
             CargarGrilla()
             lblProveedor.Text = funcion.Descripcion_Tabla("RTRIM(NOMBRE)+' '+RTRIM(APELLIDO)", "PROVEEDOR", "CODPROVEEDOR", txtProveedor.Tag, EmpCodigo)
         End If
@@ -571,6 +580,7 @@ End Sub
                     Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            Frm.Dispose()
         End If
         Me.cmdNuevo.Focus()
     End Sub
@@ -1031,6 +1041,13 @@ End Sub
         End If
         If KeyAscii = 0 Then
             e.Handled = True
+        End If
+    End Sub
+    Private Sub txtMoneda_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtMoneda.Validated
+        If Not txtMoneda.Text.Trim = "" Then
+            txtMoneda.Tag = sentfuncion.Descripcion_Tabla("CODMONEDA", "MONEDA", "NUMMONEDA", txtMoneda.Text.Trim, EmpCodigo)
+            txtMoneda.Text = sentfuncion.Descripcion_Tabla("NUMMONEDA", "MONEDA", "CODMONEDA", txtMoneda.Tag, EmpCodigo)
+            lblMoneda.Text = sentfuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "CODMONEDA", txtMoneda.Tag, EmpCodigo)
         End If
     End Sub
     Private Sub cmdLimpiar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdLimpiar.Click

@@ -141,6 +141,30 @@ Public Class ProveedorTests
     End Sub
 
     <Fact>
+    Public Sub ProveedorCuenta_graba_la_moneda_tecleada_en_su_casilla()
+        Using frm As New ProveedorCuenta
+            frm.desdeMaestroPro = True
+            frm.txtProveedor.Tag = 3
+            frm.txtProveedor.Text = "3"
+            frm.Show()
+            Clic(frm.cmdNuevo)
+            frm.txtBanco.Text = "CONT"
+            Dejar(frm.txtBanco)
+            frm.txtCuentaBancaria.Text = "100-777888"
+            ' The dollar account's currency is typed by its number, not picked with the search.
+            frm.txtMoneda.Text = "DL"
+            Dejar(frm.txtMoneda)
+            Assert.Equal("DOLARES AMERICANOS", frm.lblMoneda.Text)
+            Assert.Equal({"Se ha guardado correctamente la cuenta bancaria"}, Clic(frm.cmdGrabar))
+            Assert.Equal(2, CInt(Filas("SELECT CODMONEDA FROM CUENTABANCARIAPROVEEDOR WHERE CODPROVEEDOR = 3 AND NUMCUENTA = '100-777888'")(0)(0)))
+        End Using
+        Using cnn As New SqlConnection(base.Conexion)
+            cnn.Open()
+            Call New SqlCommand("DELETE FROM CUENTABANCARIAPROVEEDOR WHERE CODPROVEEDOR = 3 AND NUMCUENTA = '100-777888'", cnn).ExecuteNonQuery()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ProveedorSimple_graba_por_InsertarSimple()
         Using frm As New ProveedorSimple
             frm.Show()
