@@ -441,7 +441,7 @@ Public Class ProveedorSimple
     Private Sub CheckBox1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CheckBox1.KeyDown
         Select Case e.KeyCode
             Case Keys.Up
-                Me.Fecha1.Focus()
+                Me.TxtConta2.Focus()
                 e.Handled = True
             Case Keys.Down
                 Me.cmdGrabar.Focus()
