@@ -83,14 +83,23 @@ Public Class ProveedoresIRP
                     End If
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    Me.TopLeftColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = LeerColor(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = LeerColor(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
     End Sub
+    Private Function LeerColor(ByVal valor As String) As System.Drawing.Color
+        ' Color.Name gives a known name, or the ARGB value in hex for an unnamed colour.
+        Dim argb As Integer
+        Dim c As System.Drawing.Color = System.Drawing.Color.FromName(valor)
+        If Not c.IsKnownColor AndAlso Integer.TryParse(valor, System.Globalization.NumberStyles.HexNumber, System.Globalization.CultureInfo.InvariantCulture, argb) Then
+            c = System.Drawing.Color.FromArgb(argb)
+        End If
+        Return c
+    End Function
 
     Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim assembly As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
@@ -317,7 +326,7 @@ Public Class ProveedoresIRP
         If funcion.Descripcion_Tabla3("NOMCONTRIBUYENTE", "EMPRESA", "CODEMPRESA", EmpCodigo).Contains("MOLINO") Then
             dt = informes.proveedoresIRP(Me.Fecha1.Text, Me.Fecha2.Text, CORREO_RALSALIA, DPTO_RALSALIA, DISTRITO_RALSALIA, BARRIO_RALSALIA, DIRECION_RALSALIA, PREFIJOTEL_RALSALIA, TEL_RALSALIA, PREFIJOCEL_RALSALIA, CEL_RALSALIA, EmpCodigo)
         Else
-            dt = informes.proveedoresIRP(Me.Fecha1.Text, Me.Fecha2.Text, CORREO_RALSALIA, DPTO_PRILAFEN, DISTRITO_PRILAFEN, BARRIO_PRILAFEN, DIRECION_PRILAFEN, PREFIJOTEL_PRILAFEN, TEL_PRILAFEN, PREFIJOCEL_PRILAFEN, CEL_PRILAFEN, EmpCodigo)
+            dt = informes.proveedoresIRP(Me.Fecha1.Text, Me.Fecha2.Text, CORREO_PRILAFEN, DPTO_PRILAFEN, DISTRITO_PRILAFEN, BARRIO_PRILAFEN, DIRECION_PRILAFEN, PREFIJOTEL_PRILAFEN, TEL_PRILAFEN, PREFIJOCEL_PRILAFEN, CEL_PRILAFEN, EmpCodigo)
         End If
     End Sub
 
