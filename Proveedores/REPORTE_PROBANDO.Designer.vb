@@ -32,7 +32,7 @@ Partial Class REPORTE_PROBANDO
         Me.CrystalReportViewer1.Location = New System.Drawing.Point(0, 0)
         Me.CrystalReportViewer1.Name = "CrystalReportViewer1"
         Me.CrystalReportViewer1.ReportSource = _
-"F:\Proyecto ramon\TORVELIX\PROVEEDORES\Proveedores\Reportes\REPORTE_PRUEBA.rpt"
+System.IO.Path.Combine(System.Windows.Forms.Application.StartupPath, "Reportes\REPORTE_PRUEBA.rpt")
         Me.CrystalReportViewer1.Size = New System.Drawing.Size(408, 266)
         Me.CrystalReportViewer1.TabIndex = 0
         '
