@@ -161,9 +161,13 @@ Partial Public Class RaltetixOrdenPago
             TxtMoneda5.TextoSQL(TxtMoneda5.Text)
             TxtMoneda6.TextoSQL(TxtMoneda6.Text)
         Catch ex As Exception
+            TxtMoneda5.DataBindings.Clear()
+            TxtMoneda6.DataBindings.Clear()
+            TxtMoneda5.Text = ""
+            TxtMoneda6.Text = ""
         Finally
-            ' Finally runs even when the rate lookup threw and the exception was swallowed, so an
-            ' empty rate box is the only signal that no rate exists for the date in TextBox9.
+            ' Finally runs even when the rate lookup threw, in which case the rate boxes are emptied,
+            ' so an empty rate box is the only signal that no rate exists for the date in TextBox9.
             If TxtMoneda5.Text.Length = 0 Or TxtMoneda6.Text.Length = 0 Then
                 Mensaje("No existe una cotización cargada para la fecha " & TextBox9.Text & " , por favor ingrese una")
             End If
@@ -205,15 +209,20 @@ Partial Public Class RaltetixOrdenPago
 
 
     End Sub
+    Private LineaFPAceptada As Boolean
+
     Private Sub AceptaFP()
-        ' AgregarNuevaFP runs whether or not AgregarFP accepted the line, so the entry fields are
-        ' cleared in either case.
+        ' AgregarNuevaFP runs only when AgregarFP accepted the line, so the entry fields are
+        ' kept for correction otherwise.
         AgregarFP()
-        AgregarNuevaFP()
+        If LineaFPAceptada Then
+            AgregarNuevaFP()
+        End If
     End Sub
     Public Sub AgregarFP()
         ' Parsed before the empty check, so empty text counts as 0. The amount must be above zero
         ' for the line to be added.
+        LineaFPAceptada = False
         Dim ImporteArticulo As Decimal = If(TxtMoneda4.Text.Length = 0, 0D, CDec(TxtMoneda4.Text))
         Dim ImporteMonedaRecibo As Decimal = If(TxtMoneda5.Text.Length = 0, 0D, CDec(TxtMoneda5.Text))
 
@@ -269,6 +278,7 @@ Partial Public Class RaltetixOrdenPago
         MakeStyleFormaPago()
 
         dgformas.DataSource = myDataSet.tables("detFormaPago")
+        LineaFPAceptada = True
 
     End Sub
     Public Sub AgregarNuevaFP()
