@@ -21,6 +21,7 @@ Partial Public Class RaltetixOrdenPago
             If Importe <= 0 Then
                 Mensaje("Importe no puede ser menor a cero")
                 TxtMoneda4.Focus()
+                Exit Sub
             End If
             verificaformapago()
         End If
