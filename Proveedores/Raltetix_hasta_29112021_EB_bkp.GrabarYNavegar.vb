@@ -290,7 +290,7 @@ Partial Public Class Raltetix_hasta_29112021_EB_bkp
             ' the number is built into the SQL filter.
             If Not sentFuncion.Validar_Tabla("NUMCOMPROBANTE", "RALTETIX", "CODRALTETIX", TextBox1.Text, EmpCodigo) = TextBox5.Text.Trim Then
                 'estoy cambiando el numcomprobante
-                If sentFuncion.Validar_NumCodigo("CODRALTETIX", "RALTETIX", "NUMCOMPROBANTE = '" & TextBox5.Text.Replace("'", "''") & "'", EmpCodigo) = True Then
+                If sentFuncion.Validar_NumCodigo("CODRALTETIX", "RALTETIX", "NUMCOMPROBANTE = '" & TextBox5.Text.Trim.Replace("'", "''") & "'", EmpCodigo) = True Then
                     Mensaje("Comprobante ya Existe")
                     Exit Sub
                 End If
