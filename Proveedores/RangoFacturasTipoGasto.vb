@@ -28,8 +28,8 @@ Public Class RangoFacturasTipoGasto
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Me.Refresh()
-        ' Color.Name gives the known name for named colours and a hex string for others, and only
-        ' named colours read back through FromName.
+        ' Color.Name gives the known name for named colours and a hex string for others, and
+        ' LeerColor reads both back.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub
@@ -91,16 +91,25 @@ Public Class RangoFacturasTipoGasto
                     End If
                 End If
                 If node.Attributes.GetNamedItem("key").Value = "RangoResumenFacturasColor1" Then
-                    ' Color.FromName resolves only known colour names. Any other stored text gives
-                    ' an empty colour.
-                    TopLeftColor.Color = System.Drawing.Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    ' LeerColor resolves known colour names and hex ARGB values. Any other stored
+                    ' text gives an empty colour.
+                    TopLeftColor.Color = LeerColor(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If node.Attributes.GetNamedItem("key").Value = "RangoResumenFacturasColor2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = LeerColor(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
     End Sub
+    Private Function LeerColor(ByVal valor As String) As System.Drawing.Color
+        ' Color.Name gives a known name, or the ARGB value in hex for an unnamed colour.
+        Dim argb As Integer
+        Dim c As System.Drawing.Color = System.Drawing.Color.FromName(valor)
+        If Not c.IsKnownColor AndAlso Integer.TryParse(valor, System.Globalization.NumberStyles.HexNumber, System.Globalization.CultureInfo.InvariantCulture, argb) Then
+            c = System.Drawing.Color.FromArgb(argb)
+        End If
+        Return c
+    End Function
 
     ''' <summary>
     ''' Writes the same three keys back into ElriVo.xml. Keys absent from the file are not created.
@@ -232,11 +241,12 @@ Public Class RangoFacturasTipoGasto
 
     ''' <summary>
     ''' Fills TextBox7 with the currency number, its Tag with the internal code, and Label15 with
-    ''' the description of the default currency. Any error is swallowed, and the Finally block warns
-    ''' when no currency was loaded.
+    ''' the description of the default currency. Any error is shown, and otherwise the Finally block
+    ''' warns when no currency was loaded.
     ''' </summary>
     Private Sub MonedaPredeterminada()
 
+        Dim fallo As Boolean = False
         Try
             Dim dsModenapre As New DataSet
             dsModenapre = Principal.sentfuncion.Predeterminado("CODMONEDA", "NUMMONEDA", "DESMONEDA", "MONEDA", EmpCodigo, "PRIORIDAD")
@@ -248,9 +258,11 @@ Public Class RangoFacturasTipoGasto
             Me.TextBox7.DataBindings.Add(New System.Windows.Forms.Binding("Text", dsModenapre, "Table.NUMMONEDA"))
             Me.TextBox7.DataBindings.Add(New System.Windows.Forms.Binding("Tag", dsModenapre, "Table.CODMONEDA"))
             MonedaCotizacion()
-        Catch
+        Catch ex As Exception
+            fallo = True
+            MsgBox("Error" & vbNewLine & ex.Message)
         Finally
-            If Me.TextBox7.Text = "" Then
+            If Not fallo AndAlso Me.TextBox7.Text = "" Then
                 Dim mensaj As String
                 mensaj = "No existe una moneda predeterminada, por favor ingrese una"
                 Mensaje(mensaj)
@@ -289,7 +301,7 @@ Public Class RangoFacturasTipoGasto
             ' in the Try.
             If Me.TxtMoneda1.Text.Length = 0 Then
                 Dim mensaj As String
-                mensaj = "No existe una cotización cargada para la fecha " + Me.TextBox4.Text + " , por favor ingrese una"
+                mensaj = "No existe una cotización cargada para la fecha " + Now.ToShortDateString + " , por favor ingrese una"
                 Mensaje(mensaj)
             End If
         End Try
@@ -870,9 +882,9 @@ Public Class RangoFacturasTipoGasto
                 Me.TextBox12.Focus()
             Else
                 Me.Label21.Text = sentfuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "NUMMONEDA", Me.TextBox12.Text, EmpCodigo)
-                ' MonedaCotizacion reads TextBox7.Tag, so this reloads the rate of the report
-                ' currency, not of the one typed in this range box.
-                MonedaCotizacion()
+                ' MonedaCotizacion reads TextBox7.Tag, so this fills in the rate of the report
+                ' currency, not of the one typed in this range box, when no rate has been entered.
+                If Me.TxtMoneda1.Text.Trim.Length = 0 Then MonedaCotizacion()
             End If
         Else
             Me.Label21.Text = ""
@@ -890,7 +902,7 @@ Public Class RangoFacturasTipoGasto
                 Me.TextBox13.Focus()
             Else
                 Me.Label23.Text = sentfuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "NUMMONEDA", Me.TextBox13.Text, EmpCodigo)
-                MonedaCotizacion()
+                If Me.TxtMoneda1.Text.Trim.Length = 0 Then MonedaCotizacion()
             End If
         Else
             Me.Label23.Text = ""
@@ -1136,16 +1148,16 @@ Public Class RangoFacturasTipoGasto
             ' during the last day can still fall inside the range. The payment side stays on
             ' FECHAPAGO in both branches; only its bounds gain the time parts.
             If Me.Fecha1.FechaCadena <> "" And Me.Fecha2.FechaCadena <> "" Then
-                Me.condiciones = Me.condiciones + " AND C.FECHAPROCESO BETWEEN CAST('" + Me.Fecha1.FechaCadena + " 00:00:000' AS DATETIME)" + " AND CAST('" + Me.Fecha2.FechaCadena + " 23:59:000' AS DATETIME) "
-                Me.condicionesPagos = Me.condicionesPagos + " AND PA.FECHAPAGO BETWEEN CAST('" + Me.Fecha1.FechaCadena + " 00:00:000' AS DATETIME)" + " AND CAST('" + Me.Fecha2.FechaCadena + " 23:59:000' AS DATETIME) "
+                Me.condiciones = Me.condiciones + " AND C.FECHAPROCESO BETWEEN CAST('" + Me.Fecha1.FechaCadena + " 00:00:000' AS DATETIME)" + " AND CAST('" + Me.Fecha2.FechaCadena + " 23:59:59.997' AS DATETIME) "
+                Me.condicionesPagos = Me.condicionesPagos + " AND PA.FECHAPAGO BETWEEN CAST('" + Me.Fecha1.FechaCadena + " 00:00:000' AS DATETIME)" + " AND CAST('" + Me.Fecha2.FechaCadena + " 23:59:59.997' AS DATETIME) "
             End If
             If Me.Fecha1.FechaCadena <> "" And Me.Fecha2.FechaCadena = "" Then
                 Me.condiciones = Me.condiciones + " AND C.FECHAPROCESO >= CAST('" + Me.Fecha1.FechaCadena + " 00:00:000' AS DATETIME) "
                 Me.condicionesPagos = Me.condicionesPagos + " AND PA.FECHAPAGO >= CAST('" + Me.Fecha1.FechaCadena + " 00:00:000' AS DATETIME) "
             End If
             If Me.Fecha1.FechaCadena = "" And Me.Fecha2.FechaCadena <> "" Then
-                Me.condiciones = Me.condiciones + " AND C.FECHAPROCESO <= CAST('" + Me.Fecha2.FechaCadena + " 23:59:000' AS DATETIME) "
-                Me.condicionesPagos = Me.condicionesPagos + " AND PA.FECHAPAGO <= CAST('" + Me.Fecha2.FechaCadena + " 23:59:000' AS DATETIME) "
+                Me.condiciones = Me.condiciones + " AND C.FECHAPROCESO <= CAST('" + Me.Fecha2.FechaCadena + " 23:59:59.997' AS DATETIME) "
+                Me.condicionesPagos = Me.condicionesPagos + " AND PA.FECHAPAGO <= CAST('" + Me.Fecha2.FechaCadena + " 23:59:59.997' AS DATETIME) "
 
             End If
 

@@ -266,6 +266,26 @@ Public Class InformesTests
     End Sub
 
     <Fact>
+    Public Sub Gastos_por_tipo_por_fecha_de_proceso_toma_el_ultimo_minuto_del_dia_hasta()
+        ' Supplier 1910's purchase was processed on 30/09/2019 at 23:59:30, in the last minute of the range.
+        Proveedor(1910)
+        Dim procesada As Long = Compra(1910, "001-001-1910", #9/30/2019#, 2, 45000D)
+        Ejecutar("UPDATE COMPRAS SET FECHAPROCESO = '20190930 23:59:30' WHERE CODCOMPRA = " & procesada)
+
+        Using pantalla = Abrir(Of RangoFacturasTipoGasto)()
+            pantalla.CheckBox1.Checked = True
+            pantalla.Fecha1.Text = "30/09/2019"
+            pantalla.Fecha2.Text = "30/09/2019"
+            pantalla.TextBox3.Text = "1910"
+            pantalla.TextBox4.Text = "1910"
+            Dim informe = Mostrar(pantalla.cmdMostrar)
+
+            Assert.Empty(informe.Dichos)
+            Assert.Equal({"001-001-1910"}, Columna(informe.Tablas.Single(Function(t) t.TableName = "Compras"), "NUMCOMPRA"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Gastos_por_caja_toma_las_compras_y_pagos_salidos_de_las_cajas_del_rango()
         ' Supplier 1908: a purchase paid out of till 01 and another out of till 02 (their till expenses), and a
         ' cash payment, which the payment data class takes out of till 01.
