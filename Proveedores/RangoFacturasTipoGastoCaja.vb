@@ -73,7 +73,7 @@ Public Class RangoFacturasTipoGastoCaja
         xmlDoc.Load(fi.FullName)
         ' Only add elements are read, matched by their key attribute. For RangoResumenFacturas,
         ' "1" means maximised and anything else normal. Colours are stored by name and read back
-        ' with Color.FromName.
+        ' with LeerColor.
         For Each xmlNode As XmlNode In xmlDoc("configuration")("Usuario")
             If xmlNode.Name = "add" Then
                 If xmlNode.Attributes.GetNamedItem("key").Value = "RangoResumenFacturas" Then
@@ -85,15 +85,24 @@ Public Class RangoFacturasTipoGastoCaja
 
                 End If
                 If xmlNode.Attributes.GetNamedItem("key").Value = "RangoResumenFacturasColor1" Then
-                    TopLeftColor.Color = System.Drawing.Color.[FromName](xmlNode.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = LeerColor(xmlNode.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
                 If xmlNode.Attributes.GetNamedItem("key").Value = "RangoResumenFacturasColor2" Then
-                    BottomRightColor.Color = System.Drawing.Color.[FromName](xmlNode.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = LeerColor(xmlNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
     End Sub
+    Private Function LeerColor(ByVal valor As String) As System.Drawing.Color
+        ' Color.Name gives a known name, or the ARGB value in hex for an unnamed colour.
+        Dim argb As Integer
+        Dim c As System.Drawing.Color = System.Drawing.Color.FromName(valor)
+        If Not c.IsKnownColor AndAlso Integer.TryParse(valor, System.Globalization.NumberStyles.HexNumber, System.Globalization.CultureInfo.InvariantCulture, argb) Then
+            c = System.Drawing.Color.FromArgb(argb)
+        End If
+        Return c
+    End Function
     Private Sub RangoDocIngresadosProv_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim archivo As Assembly
         Dim strRutaArchivo As String
@@ -209,6 +218,7 @@ Public Class RangoFacturasTipoGastoCaja
         FlatRadioButton7.Checked = True
     End Sub
     Private Sub MonedaPredeterminada()
+        Dim fallo As Boolean = False
         Try
             Dim mDs As New DataSet
             mDs = Principal.sentfuncion.Predeterminado("CODMONEDA", "NUMMONEDA", "DESMONEDA", "MONEDA", Principal.EmpCodigo, "PRIORIDAD")
@@ -224,10 +234,12 @@ Public Class RangoFacturasTipoGastoCaja
             TextBox7.DataBindings.Add(New Binding("Tag", mDs, "Table.CODMONEDA"))
             MonedaCotizacion()
         Catch ex As Exception
+            fallo = True
+            MsgBox("Error" & vbNewLine & ex.Message)
         Finally
-            ' Any exception above is swallowed. The only sign of failure is this message when no
-            ' currency number was bound.
-            If TextBox7.Text = "" Then
+            ' An exception above is shown as it is. This message says only that no currency
+            ' number was bound.
+            If Not fallo AndAlso TextBox7.Text = "" Then
                 Principal.mensaje("No existe una moneda predeterminada, por favor ingrese una")
             End If
         End Try
@@ -258,7 +270,7 @@ Public Class RangoFacturasTipoGastoCaja
         Catch ex As Exception
         Finally
             If TxtMoneda1.Text.Length = 0 Then
-                Principal.mensaje("No existe una cotización cargada para la fecha " + TextBox4.Text + " , por favor ingrese una")
+                Principal.mensaje("No existe una cotización cargada para la fecha " + Now.ToShortDateString + " , por favor ingrese una")
             End If
         End Try
     End Sub
@@ -668,7 +680,7 @@ Public Class RangoFacturasTipoGastoCaja
     Private Sub TextBox7_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox7.KeyDown
         Select Case e.KeyCode
             Case Keys.Up
-                TextBox13.Focus()
+                TextBox9.Focus()
             Case Keys.Down
                 TxtMoneda1.Focus()
         End Select
@@ -863,7 +875,7 @@ Public Class RangoFacturasTipoGastoCaja
                 TextBox12.Focus()
             Else
                 Label21.Text = Principal.sentfuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "NUMMONEDA", TextBox12.Text, Principal.EmpCodigo)
-                MonedaCotizacion()
+                If TxtMoneda1.Text.Trim.Length = 0 Then MonedaCotizacion()
             End If
         Else
             Label21.Text = ""
@@ -878,7 +890,7 @@ Public Class RangoFacturasTipoGastoCaja
                 TextBox13.Focus()
             Else
                 Label23.Text = Principal.sentfuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "NUMMONEDA", TextBox13.Text, Principal.EmpCodigo)
-                MonedaCotizacion()
+                If TxtMoneda1.Text.Trim.Length = 0 Then MonedaCotizacion()
             End If
         Else
             Label23.Text = ""
@@ -1082,17 +1094,17 @@ Public Class RangoFacturasTipoGastoCaja
         Else
             If Fecha1.FechaCadena <> "" And Fecha2.FechaCadena <> "" Then
                 ' Processing dates carry a time of day. The lower end gets " 00:00:000" and the
-                ' upper end " 23:59:000" appended, so the last day is taken in up to 23:59.
-                condiciones = condiciones & " AND C.FECHAPROCESO BETWEEN CAST('" & Fecha1.FechaCadena & " 00:00:000' AS DATETIME) AND CAST('" & Fecha2.FechaCadena & " 23:59:000' AS DATETIME) "
-                condicionesPagos = condicionesPagos & " AND PA.FECHAPROCESO BETWEEN CAST('" & Fecha1.FechaCadena & " 00:00:000' AS DATETIME) AND CAST('" & Fecha2.FechaCadena & " 23:59:000' AS DATETIME) "
+                ' upper end " 23:59:59.997" appended, so the whole last day is taken in.
+                condiciones = condiciones & " AND C.FECHAPROCESO BETWEEN CAST('" & Fecha1.FechaCadena & " 00:00:000' AS DATETIME) AND CAST('" & Fecha2.FechaCadena & " 23:59:59.997' AS DATETIME) "
+                condicionesPagos = condicionesPagos & " AND PA.FECHAPROCESO BETWEEN CAST('" & Fecha1.FechaCadena & " 00:00:000' AS DATETIME) AND CAST('" & Fecha2.FechaCadena & " 23:59:59.997' AS DATETIME) "
             End If
             If Fecha1.FechaCadena <> "" And Fecha2.FechaCadena = "" Then
                 condiciones = condiciones & " AND C.FECHAPROCESO >= CAST('" & Fecha1.FechaCadena & " 00:00:000' AS DATETIME) "
                 condicionesPagos = condicionesPagos & " AND PA.FECHAPROCESO >= CAST('" & Fecha1.FechaCadena & " 00:00:000' AS DATETIME) "
             End If
             If Fecha1.FechaCadena = "" And Fecha2.FechaCadena <> "" Then
-                condiciones = condiciones & " AND C.FECHAPROCESO <= CAST('" & Fecha2.FechaCadena & " 23:59:000' AS DATETIME) "
-                condicionesPagos = condicionesPagos & " AND PA.FECHAPROCESO <= CAST('" & Fecha2.FechaCadena & " 23:59:000' AS DATETIME) "
+                condiciones = condiciones & " AND C.FECHAPROCESO <= CAST('" & Fecha2.FechaCadena & " 23:59:59.997' AS DATETIME) "
+                condicionesPagos = condicionesPagos & " AND PA.FECHAPROCESO <= CAST('" & Fecha2.FechaCadena & " 23:59:59.997' AS DATETIME) "
             End If
         End If
         If TextBox8.Text.Trim.Length <> 0 And TextBox9.Text.Trim.Length <> 0 Then
