@@ -19,7 +19,7 @@ Public Class RangoOrdenPagoPendientes
     Dim canDecimales As Integer
     ''' <summary>
     ''' Stores the colour names so the Closing handler can write them to ElriVo.xml, and
-    ''' Configuraciones can read them back with Color.FromName.
+    ''' Configuraciones can read them back with LeerColor.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
@@ -72,14 +72,23 @@ Public Class RangoOrdenPagoPendientes
                     End If
                 End If
                 If Item.Attributes.GetNamedItem("key").Value = "RangoOrdenPagoPendientesColor1" Then
-                    Me.TopLeftColor.Color = Color.FromName(Item.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = LeerColor(Item.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If Item.Attributes.GetNamedItem("key").Value = "RangoOrdenPagoPendientesColor2" Then
-                    Me.BottomRightColor.Color = Color.FromName(Item.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = LeerColor(Item.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
     End Sub
+    Private Function LeerColor(ByVal valor As String) As Color
+        ' Color.Name gives a known name, or the ARGB value in hex for an unnamed colour.
+        Dim argb As Integer
+        Dim c As Color = Color.FromName(valor)
+        If Not c.IsKnownColor AndAlso Integer.TryParse(valor, Globalization.NumberStyles.HexNumber, Globalization.CultureInfo.InvariantCulture, argb) Then
+            c = Color.FromArgb(argb)
+        End If
+        Return c
+    End Function
     ''' <summary>
     ''' Writes only keys that already exist in the file. A key missing from ElriVo.xml is never
     ''' added, so that setting is not persisted.
@@ -198,6 +207,7 @@ Public Class RangoOrdenPagoPendientes
     ''' Windows Forms throws if a second binding targets the same property.
     ''' </summary>
     Private Sub MonedaPredeterminada()
+        Dim falloConsulta As Boolean = False
         Try
             Dim dsPredetMoneda As New DataSet
             dsPredetMoneda = sentfuncion.Predeterminado("CODMONEDA", "NUMMONEDA", "DESMONEDA", "MONEDA", EmpCodigo, "PRIORIDAD")
@@ -208,10 +218,12 @@ Public Class RangoOrdenPagoPendientes
             TextBox7.DataBindings.Add(New System.Windows.Forms.Binding("Tag", dsPredetMoneda, "Table.CODMONEDA"))
             MonedaCotizacion()
         Catch ex As Exception
+            falloConsulta = True
+            Principal.Mensaje(ex.Message)
         Finally
-            ' Finally also runs after a swallowed exception, so the warning appears whenever no
-            ' currency number reached TextBox7.
-            If TextBox7.Text = "" Then Principal.Mensaje("No existe una moneda predeterminada, por favor ingrese una")
+            ' Finally also runs after an exception. The error is shown in the Catch, so this
+            ' warning appears only when the query ran and no currency number reached TextBox7.
+            If Not falloConsulta AndAlso TextBox7.Text = "" Then Principal.Mensaje("No existe una moneda predeterminada, por favor ingrese una")
         End Try
     End Sub
     ''' <summary>
@@ -665,9 +677,9 @@ Public Class RangoOrdenPagoPendientes
                 Mensaje("Moneda no esta definida")
             Else
                 Label21.Text = sentfuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "NUMMONEDA", TextBox12.Text, EmpCodigo)
-                ' MonedaCotizacion always reads TextBox7.Tag, so this refreshes the rate of the
-                ' report currency, not of TextBox12.
-                MonedaCotizacion()
+                ' MonedaCotizacion always reads TextBox7.Tag, so this fills in the rate of the
+                ' report currency, not of TextBox12, when no rate has been entered.
+                If TxtMoneda1.Text.Trim.Length = 0 Then MonedaCotizacion()
             End If
         Else
             Label21.Text = ""
@@ -680,7 +692,7 @@ Public Class RangoOrdenPagoPendientes
                 Mensaje("Moneda no esta definida")
             Else
                 Label23.Text = sentfuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "NUMMONEDA", TextBox13.Text, EmpCodigo)
-                MonedaCotizacion()
+                If TxtMoneda1.Text.Trim.Length = 0 Then MonedaCotizacion()
             End If
         Else
             Label23.Text = ""

@@ -500,6 +500,24 @@ Public Class OrdenPagoTests
     End Sub
 
     <Fact>
+    Public Sub Ordenes_pendientes_deja_la_cotizacion_tecleada_al_elegir_el_rango_de_monedas()
+        Using pantalla As New RangoOrdenPagoPendientes
+            Dialogos(Sub() pantalla.Show())
+            pantalla.TextBox7.Text = "DL"
+            Dialogos(Sub() Validar(pantalla.TextBox7))
+            ' The user types the day's rate over the stored one, then narrows the report to dollar orders.
+            pantalla.TxtMoneda1.Text = "7.400"
+            pantalla.TextBox12.Text = "DL"
+            pantalla.TextBox13.Text = "DL"
+            Assert.Empty(Dialogos(Sub()
+                                      Validar(pantalla.TextBox12)
+                                      Validar(pantalla.TextBox13)
+                                  End Sub))
+            Assert.Equal("7.400", pantalla.TxtMoneda1.Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub El_menu_abre_cada_pantalla()
         Using mdi As New MDIProveedores
             mdi.Show()
