@@ -86,16 +86,25 @@ Partial Public Class RangoPagoFecha
                     End If
                 End If
                 If (node.Attributes.GetNamedItem("key").Value = "RangoPagoFechaColor1") Then
-                    ' Colours are read with Color.FromName and saved from Color.Name, so the two
+                    ' Colours are read with LeerColor and saved from Color.Name, so the two
                     ' must stay paired.
-                    Me.TopLeftColor.Color = Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString())
+                    Me.TopLeftColor.Color = LeerColor(node.Attributes.GetNamedItem("value").Value.ToString())
                 End If
                 If (node.Attributes.GetNamedItem("key").Value = "RangoPagoFechaColor2") Then
-                    Me.BottomRightColor.Color = Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString())
+                    Me.BottomRightColor.Color = LeerColor(node.Attributes.GetNamedItem("value").Value.ToString())
                 End If
             End If
         Next
     End Sub
+    Private Function LeerColor(ByVal valor As String) As Color
+        ' Color.Name gives a known name, or the ARGB value in hex for an unnamed colour.
+        Dim argb As Integer
+        Dim c As Color = Color.FromName(valor)
+        If Not c.IsKnownColor AndAlso Integer.TryParse(valor, Globalization.NumberStyles.HexNumber, Globalization.CultureInfo.InvariantCulture, argb) Then
+            c = Color.FromArgb(argb)
+        End If
+        Return c
+    End Function
     Private Sub RangoPagoFecha_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
         Dim Ensamblado As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
@@ -602,6 +611,7 @@ Partial Public Class RangoPagoFecha
         End If
     End Sub
     Private Sub MonedaPredeterminada()
+        Dim fallo As Boolean = False
         Try
             Dim dsMoneda As New DataSet
             dsMoneda = sentFuncion.Predeterminado("CODMONEDA", "NUMMONEDA", "DESMONEDA", "MONEDA", EmpCodigo, "PRIORIDAD")
@@ -615,10 +625,11 @@ Partial Public Class RangoPagoFecha
             ' the currency key.
             Me.TextBox5.DataBindings.Add(New Binding("Tag", dsMoneda, "Table.CODMONEDA"))
             Call MonedaCotizacion()
-        Catch
-
+        Catch ex As Exception
+            fallo = True
+            MsgBox("Error" & vbNewLine & ex.Message)
         Finally
-            If Me.TextBox5.Text = "" Then
+            If Not fallo AndAlso Me.TextBox5.Text = "" Then
                 Dim passval As String
                 passval = "No existe una moneda predeterminada, por favor ingrese una"
                 Call Mensaje(passval)
