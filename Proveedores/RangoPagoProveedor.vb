@@ -74,15 +74,25 @@ Public Class RangoPagoProveedor
                     End If
                 End If
                 If dc.Attributes.GetNamedItem("key").Value = "RangoPagoFechaColor1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(dc.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = LeerColor(dc.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If dc.Attributes.GetNamedItem("key").Value = "RangoPagoFechaColor2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(dc.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = LeerColor(dc.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
 
     End Sub
+
+    ' A custom colour is saved by Color.Name as its ARGB value in hexadecimal, so it is read back from that value.
+    Private Function LeerColor(ByVal valor As String) As System.Drawing.Color
+        Dim c As System.Drawing.Color = System.Drawing.Color.FromName(valor)
+        Dim argb As Integer
+        If Not c.IsKnownColor AndAlso Integer.TryParse(valor, System.Globalization.NumberStyles.HexNumber, Nothing, argb) Then
+            c = System.Drawing.Color.FromArgb(argb)
+        End If
+        Return c
+    End Function
 
     Private Sub RangoPagoFecha_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim Asm As System.Reflection.Assembly
@@ -704,6 +714,7 @@ Public Class RangoPagoProveedor
         End If
     End Sub
     Private Sub MonedaPredeterminada()
+        Dim fallo As Boolean = False
         Try
             Dim dsPredetreminado = New DataSet
             dsPredetreminado = sentFuncion.Predeterminado("CODMONEDA", "NUMMONEDA", "DESMONEDA", "MONEDA", EmpCodigo, "PRIORIDAD")
@@ -715,11 +726,13 @@ Public Class RangoPagoProveedor
             TextBox5.DataBindings.Add(New Binding("Text", dsPredetreminado, "Table.NUMMONEDA"))
             TextBox5.DataBindings.Add(New Binding("Tag", dsPredetreminado, "Table.CODMONEDA"))
             MonedaCotizacion()
-        Catch
+        Catch ex As Exception
+            fallo = True
+            MsgBox("Error" & vbCrLf & ex.Message)
         Finally
-            ' This runs even when the lookup failed, so an empty TextBox5 here means no default
-            ' currency was bound.
-            If TextBox5.Text = "" Then
+            ' This runs even when the lookup failed. A failure is shown above, so an empty
+            ' TextBox5 here means no default currency was bound.
+            If Not fallo AndAlso TextBox5.Text = "" Then
                 Mensaje("No existe una moneda predeterminada, por favor ingrese una", Nothing)
             End If
         End Try
