@@ -55,8 +55,8 @@ Partial Public Class SupplierPaymentForm
     Friend WithEvents FlatRadioButton2 As System.Windows.Forms.RadioButton
 
 	''' <summary>
-	''' The repaint reads the pickers directly; Color1 and Color2 only hold the names that the
-	''' Closing handler writes back to the settings file.
+	''' The repaint reads the pickers directly; Color1 and Color2 only hold the names of the
+	''' last chosen colors.
 	''' </summary>
 	Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
 		Refresh()
@@ -151,12 +151,16 @@ Partial Public Class SupplierPaymentForm
                     End If
                 End If
                 If Ele.Attributes.GetNamedItem("key").Value = "RangoResumenFacturasColor1" Then
-                    ' Color1 and Color2 are only assigned in ColorChanged, so these values depend
-                    ' on that event having run during this session.
-                    Ele.Attributes.GetNamedItem("value").Value = Color1
+                    ' Only named colors are written, because Configuraciones reads them back with
+                    ' Color.FromName; any other color leaves the saved value as it is.
+                    If TopLeftColor.Color.IsNamedColor Then
+                        Ele.Attributes.GetNamedItem("value").Value = TopLeftColor.Color.Name
+                    End If
                 End If
                 If Ele.Attributes.GetNamedItem("key").Value = "RangoResumenFacturasColor2" Then
-                    Ele.Attributes.GetNamedItem("value").Value = Color2
+                    If BottomRightColor.Color.IsNamedColor Then
+                        Ele.Attributes.GetNamedItem("value").Value = BottomRightColor.Color.Name
+                    End If
                 End If
             End If
         Next
@@ -464,9 +468,8 @@ Partial Public Class SupplierPaymentForm
 				SeleccionaTexto(TextBox5)
 				Return False
 			Else
-                ' The payment date must not be empty. It is compared as text with today's date in
-                ' dd-MM-yyyy form.
-                If Fecha1.FechaCadena = "" Or Fecha1.FechaCadena < DateTime.Now.ToString("dd-MM-yyyy") Then
+                ' The payment date must not be empty. It is compared as a date with today's date.
+                If Fecha1.FechaCadena = "" OrElse Fecha1.FechaDate < DateTime.Today Then
                     Mensaje("Ingrese Fecha valida, Favor Verifique....", Nothing)
                     SeleccionaTexto(TextBox5)
                     Return False
