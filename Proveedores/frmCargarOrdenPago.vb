@@ -35,6 +35,7 @@ Public Class frmCargarOrdenPago
         If dt Is Nothing Then
             DialogResult = DialogResult.Cancel
             Me.Close()
+            Exit Sub
         End If
 
         dtComprasOrdenPago = dt
