@@ -660,7 +660,7 @@ Public Class frmGeneraRetencionTesaka
         End If
 
         If Not TextBox3.Text.Trim.Length = 0 And Not TextBox4.Text.Trim.Length = 0 Then
-            If TextBox3.Text.Trim > TextBox4.Text.Trim Then
+            If TextBox3.Text.Trim.PadLeft(10, "0"c) > TextBox4.Text.Trim.PadLeft(10, "0"c) Then
                 Mensaje("El Hasta no puede ser menor al desde. Favor Verifique....")
                 SeleccionaTexto(TextBox4)
                 Return False

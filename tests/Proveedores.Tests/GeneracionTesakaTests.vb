@@ -98,6 +98,30 @@ Public Class GeneracionTesakaTests
     End Sub
 
     <Fact>
+    Public Sub Generacion_masiva_Tesaka_acepta_un_rango_de_proveedores_de_numeros_de_distinto_largo()
+        Proveedor(961)
+        Proveedor(9604)
+        Retencion(9604, Compra(9604, "0010010009604", "10/05/2016"), "0010960000004", "15/05/2016")
+        Using mdi As New MDIProveedores
+            mdi.Show()
+            Assert.Empty(Dialogos(Sub() Clic(mdi.GeneracionMasivaTesakaToolStripMenuItem)))
+            Dim frm = Assert.IsType(Of frmGeneraRetencionTesaka)(Assert.Single(mdi.MdiChildren))
+            frm.Fecha1.Text = "01/05/2016"
+            frm.Fecha2.Text = "31/05/2016"
+            ' 961 comes before 9604, as the list of suppliers orders them, though "961" > "9604" as text.
+            Escribir(frm.TextBox3, "961")
+            Escribir(frm.TextBox4, "9604")
+            Dim antes As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form)())
+            Assert.Empty(Dialogos(Sub() Clic(frm.cmdMostrar)))
+            Dim ver As VerInformes = Application.OpenForms.OfType(Of VerInformes)().SingleOrDefault(Function(f) Not antes.Contains(f))
+            Assert.NotNull(ver)
+            Dim filas = CType(ver.MyCrystalReportViewer1.Controls.OfType(Of DataGridView)().Single().DataSource, DataTable)
+            ver.Close()
+            Assert.Equal("0010960000004 9604", String.Join(",", filas.Rows.Cast(Of DataRow).Select(Function(r) r("NUMRETEN").ToString & " " & r("NUMPROVEEDOR").ToString)))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Generar_retenciones_por_proveedor_genera_las_de_las_facturas_marcadas()
         Proveedor(9602)
         Dim factura As Integer = Compra(9602, "0010010009602", Today.AddDays(-10).ToString("dd/MM/yyyy"))
