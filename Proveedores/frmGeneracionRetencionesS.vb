@@ -495,6 +495,7 @@ Public Class frmGeneracionRetenciones
             Dim strNumDev As String = ""
             ceros = ""
             Dim i As Integer
+            Dim bSinNumero As Boolean = False
             For i = 1 To dtRetenciones.Rows.Count
 
                 ' Grid row i - 1 is the same as DataTable row i - 1 because the designer sets
@@ -542,6 +543,7 @@ Public Class frmGeneracionRetenciones
                     ' the remaining ticked rows.
                     If strNumDev = "" Or strNumDev = "0" Then
                         Mensaje("No se pudo generar la numeración de retencion. Verifique su configuración de SUCURSAL e IP/MAQUINA.")
+                        bSinNumero = True
                     Else
                         ' Grid column indexes here follow the order built by MakeTableRetenciones
                         ' and MakeStyleRetenciones: 1 CodCompra, 4 Cuota, 6 TotalCompra, 8
@@ -570,7 +572,7 @@ Public Class frmGeneracionRetenciones
                 End If
             Next i
 
-            MsgBox("Retenciones generadas correctamente.")
+            If Not bSinNumero Then MsgBox("Retenciones generadas correctamente.")
 
             ' Reloads the list for the same supplier and date range, which first clears the
             ' current rows with its own popup.
@@ -657,7 +659,6 @@ Public Class frmGeneracionRetenciones
 " INNER JOIN TIPOCOMPROBANTE TC ON C.CODCOMPROBANTE = TC.CODCOMPROBANTE   " & vbCrLf & _
 " INNER JOIN MONEDA M ON M.CODMONEDA = C.CODMONEDA " & vbCrLf & _
 " LEFT OUTER JOIN FACTURAPAGAR FP ON C.CODCOMPRA = FP.CODCOMPRA  " & vbCrLf & _
-" LEFT OUTER JOIN ORDENPAGO OP ON C.CODCOMPRA = OP.CODCOMPRA    " & vbCrLf & _
 " WHERE /*RTRIM(TC.DESCOMPROBANTE) LIKE '%%'   " & vbCrLf & _
 " AND*/  C.CODPROVEEDOR = " & Val(txtProveedor.Tag) & vbCrLf & _
 " AND C.FECHACOMPRA >= '" & Replace(FechaDesde.FechaCadena, "'", "''") & "' " & vbCrLf & _

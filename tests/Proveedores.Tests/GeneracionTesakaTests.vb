@@ -163,6 +163,23 @@ Public Class GeneracionTesakaTests
     End Sub
 
     <Fact>
+    Public Sub Generar_retenciones_por_proveedor_lista_una_vez_la_factura_con_dos_ordenes_de_pago()
+        Proveedor(9605)
+        Dim factura As Integer = Compra(9605, "0010010009605", Today.AddDays(-10).ToString("dd/MM/yyyy"))
+        Ejecutar("INSERT INTO ORDENPAGO (CODCOMPRA, CODEMPRESA, CODPROVEEDOR, NROORDEN, IMPORTE, SALDO) VALUES (" & factura & ", 1, 9605, 96051, 50000, 0)")
+        Ejecutar("INSERT INTO ORDENPAGO (CODCOMPRA, CODEMPRESA, CODPROVEEDOR, NROORDEN, IMPORTE, SALDO) VALUES (" & factura & ", 1, 9605, 96052, 60000, 0)")
+        Using mdi As New MDIProveedores
+            mdi.Show()
+            Assert.Empty(Dialogos(Sub() GetType(MDIProveedores).GetMethod("GenerarMasivaDeRetencionesToolStripMenuItem_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(mdi, {Nothing, EventArgs.Empty})))
+            Dim frm = Assert.IsType(Of frmGeneracionRetenciones)(Assert.Single(mdi.MdiChildren))
+            Escribir(frm.TextBox17, "RET")
+            Escribir(frm.txtProveedor, "9605")
+            ' One line for the invoice, however many payment orders it has: each line gives a voucher.
+            Assert.Equal("Total registros: 1", frm.lblTotalRegistros.Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Importar_de_Tesaka_da_a_las_retenciones_su_numero()
         Proveedor(9603)
         Dim codigo As Integer = Retencion(9603, Compra(9603, "0010010009603", "10/04/2018"), "0010960000003", "20/04/2018")
