@@ -144,24 +144,24 @@ mError:
                     rucExcel = Replace(rucExcel, "'", "''")
                     numFacturaExcel = Replace(numFacturaExcel, "'", "''")
 
-                    If Tabla.Rows(c).Item(4) = "0010010000998" Or Tabla.Rows(c).Item(4) = "0010010000202" Then
-                        tipocomprobante = Tabla.Rows(c).Item(4)
+                    If (numFacturaExcel = "0010010000998" Or numFacturaExcel = "0010010000202") AndAlso Trim(fechaExcel) <> "" Then
+                        tipocomprobante = numFacturaExcel
                         Dim n As String
-                        n = sentFuncion.ExecuteScalar("select count(pr.NUMRETEN) from PAGORETENCION pr join PAGORETENFACTURA prf on prf.CODRETEN = pr.CODRETEN join compras c on c.CODCOMPRA = prf.CODCOMPRA where pr.NUMRETEN = '" & numRetenExcel & "' and c.NUMCOMPRA = '" & numFacturaExcel & "' and ( SELECT SUBSTRING(P.RUC, 1, (Len(P.ruc) - 2)) FROM PROVEEDOR P WHERE P.CODPROVEEDOR = PR.CODPROVEEDOR) = '" & rucExcel & "' and fecha = '" & CDate(fechaExcel) & "' ")
+                        n = sentFuncion.ExecuteScalar("select count(pr.NUMRETEN) from PAGORETENCION pr join PAGORETENFACTURA prf on prf.CODRETEN = pr.CODRETEN join compras c on c.CODCOMPRA = prf.CODCOMPRA where pr.NUMRETEN = '" & numRetenExcel & "' and c.NUMCOMPRA = '" & numFacturaExcel & "' and ( SELECT SUBSTRING(P.RUC, 1, (Len(P.ruc) - 2)) FROM PROVEEDOR P WHERE P.CODPROVEEDOR = PR.CODPROVEEDOR) = '" & rucExcel & "' and fecha = '" & Format(CDate(fechaExcel), "yyyyMMdd") & "' ")
                     End If
 
                     If LCase(Trim(estado)) = "borrador" Then
                         cant_ignorados += 1
                     Else
-                        If (LCase(Trim(numRetenExcel))) = "" Then
+                        If (LCase(Trim(numRetenExcel))) = "" Or Trim(fechaExcel) = "" Then
                             cant_ignorados += 1
                         Else
-                            If sentFuncion.ExecuteScalar("select count(pr.NUMRETEN) from PAGORETENCION pr join PAGORETENFACTURA prf on prf.CODRETEN = pr.CODRETEN join compras c on c.CODCOMPRA = prf.CODCOMPRA where pr.NUMRETEN = '" & numRetenExcel & "' and c.NUMCOMPRA = '" & numFacturaExcel & "' and ( SELECT SUBSTRING(P.RUC, 1, (Len(P.ruc) - 2)) FROM PROVEEDOR P WHERE P.CODPROVEEDOR = PR.CODPROVEEDOR) = '" & rucExcel & "' and fecha = '" & CDate(fechaExcel) & "' ") > 0 Then
+                            If sentFuncion.ExecuteScalar("select count(pr.NUMRETEN) from PAGORETENCION pr join PAGORETENFACTURA prf on prf.CODRETEN = pr.CODRETEN join compras c on c.CODCOMPRA = prf.CODCOMPRA where pr.NUMRETEN = '" & numRetenExcel & "' and c.NUMCOMPRA = '" & numFacturaExcel & "' and ( SELECT SUBSTRING(P.RUC, 1, (Len(P.ruc) - 2)) FROM PROVEEDOR P WHERE P.CODPROVEEDOR = PR.CODPROVEEDOR) = '" & rucExcel & "' and fecha = '" & Format(CDate(fechaExcel), "yyyyMMdd") & "' ") > 0 Then
                                 cant_ignorados += 1
                             Else
                                 If sentFuncion.ExecuteNonQuery("update PAGORETENCION set TESAKA = 1, NUMRETEN = '" & numRetenExcel & "' " & _
                                                                "where CODRETEN in (select max(pr.CODRETEN) as CODRETEN from pagoretencion pr join PAGORETENFACTURA prf on prf.CODRETEN = pr.CODRETEN left outer join compras c on c.CODCOMPRA = prf.CODCOMPRA where c.NUMCOMPRA = '" & numFacturaExcel & "' and pr.codproveedor in (SELECT P.CODPROVEEDOR  FROM PROVEEDOR P WHERE  LEN(P.RUC) > 4 AND SUBSTRING(P.RUC, 1, (Len(P.ruc) - 2)) = '" & rucExcel & "') " & _
-                                                               " and fecha = '" & CDate(fechaExcel) & "' )   ") > 0 Then
+                                                               " and fecha = '" & Format(CDate(fechaExcel), "yyyyMMdd") & "' )   ") > 0 Then
                                     cant_actualizados += 1
                                 Else
                                     cant_ignorados += 1

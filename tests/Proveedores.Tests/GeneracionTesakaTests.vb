@@ -200,4 +200,22 @@ Public Class GeneracionTesakaTests
         File.Delete(archivo)
     End Sub
 
+    <Fact>
+    Public Sub Importar_de_Tesaka_ignora_la_fila_sin_fecha_y_sigue_con_las_demas()
+        Proveedor(9606)
+        Dim codigo As Integer = Retencion(9606, Compra(9606, "0010010009606", "10/06/2018"), "0010960000006", "20/06/2018")
+        Dim archivo As String = Path.Combine(Path.GetTempPath(), "tesaka9606.csv")
+        File.WriteAllLines(archivo, {"Retenciones emitidas", "Estado;Numero;Tipo;Nombre;RUC;DV;Fecha;Factura",
+                                     "Confirmado;001-001-0004570;IVA;TESAKA 9606;80099606;5;;001-001-0009606",
+                                     "Confirmado;001-001-0004571;IVA;TESAKA 9606;80099606;5;20/06/2018;001-001-0009606"})
+        Using frm As New frmImportarExcelTesaka
+            Dialogos(Sub() frm.Show())
+            frm.txtUbicacion.Text = archivo
+            Assert.Empty(Dialogos(Sub() Clic(frm.btnAceptar)))
+            Assert.Equal("Actualizados: 1" & vbCrLf & "Ignorados: 1", frm.WinPopup1.WinPopupMensaje)
+            Assert.Equal("0010010004571", Filas("SELECT NUMRETEN FROM PAGORETENCION WHERE CODRETEN = " & codigo)(0)(0).ToString.Trim)
+        End Using
+        File.Delete(archivo)
+    End Sub
+
 End Class
