@@ -113,6 +113,7 @@ Partial Public Class Funcion
             MsgBox(ex.ToString)
             Return False
         Finally
+            ser.Cerrar(cnn)
         End Try
     End Function
 #End Region
