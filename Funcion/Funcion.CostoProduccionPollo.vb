@@ -85,15 +85,21 @@ Partial Public Class Funcion
                     cmd.CommandText = sql
                     cmd.ExecuteNonQuery()
 
-                    ' Sets the CODPOLLITO average for this branch to 0 on every date, once per
-                    ' batch. Dates that get no row below are left at 0 instead of an earlier cost.
+                    ' Sets the CODPOLLITO average for this branch to 0 on every date (only on the
+                    ' dates of this batch when fechaInicio is given), once per batch. Dates that
+                    ' get no row below are left at 0 instead of an earlier cost.
                     sql = " UPDATE COSTOPROMEDIO " & vbCrLf & _
                         " SET COSTOPROMEDIO = 0 " & vbCrLf & _
                         " WHERE CODSUCURSAL = " & de_produccion.Rows(i)("CODSUCURSAL") & vbCrLf & _
                         " AND CODPRODUCTO = " & CODPOLLITO
+                    If fechaInicio <> "" Then
+                        sql = sql & " AND FECHA IN (SELECT FECHA FROM PRODUCCIONPOLLODETALLE WHERE CODPRODUCCION = @CODPRODUCCION)"
+                        cmd.Parameters.AddWithValue("@CODPRODUCCION", codProduccion)
+                    End If
 
                     cmd.CommandText = sql
                     cmd.ExecuteNonQuery()
+                    If cmd.Parameters.Contains("@CODPRODUCCION") Then cmd.Parameters.RemoveAt("@CODPRODUCCION")
                 End If
                 n_linea = n_linea + 1
                 ' Each line is matched by the one document code it carries, checked in the order
@@ -419,6 +425,7 @@ Partial Public Class Funcion
             If cmd IsNot Nothing AndAlso cmd.Parameters.Contains("@FECHAINICIO") Then
                 cmd.Parameters.RemoveAt("@FECHAINICIO")
             End If
+            ser.Cerrar(cnn)
         End Try
     End Function
 End Class
