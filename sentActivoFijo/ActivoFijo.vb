@@ -63,8 +63,11 @@ Public Class ActivoFijo
         codactivo = sentFuncion.MaximoMas1("codactivo", "ActivoFijo", cnn)
 
         ' Each code argument is compared with 0 by late-bound conversion, so it must be numeric
-        ' text. An empty or non-numeric string throws InvalidCastException here, outside the Try.
+        ' text. An empty or non-numeric string throws InvalidCastException here; the connection is
+        ' closed and the exception passes on to the caller.
         ' A "0" becomes the marker "NULL", which ValorNumerico later turns into DBNull.
+        Dim proveedor As String
+        Try
         If codsucursal = 0 Then
             codsucursal = "NULL"
         End If
@@ -112,7 +115,7 @@ Public Class ActivoFijo
         ' codproveedor is written straight into the SQL text, so here "NULL" is the SQL keyword
         ' itself, not a marker for ValorNumerico. For example, 0 gives "..., NULL,
         ' @codcomprobante" and 12 gives "..., 12, @codcomprobante".
-        Dim proveedor As String = CStr(codproveedor)
+        proveedor = CStr(codproveedor)
         If codproveedor = 0 Then
             proveedor = "NULL"
         End If
@@ -120,6 +123,10 @@ Public Class ActivoFijo
         If CodPiso = 0 Then
             CodPiso = "NULL"
         End If
+        Catch
+            cnn.Close()
+            Throw
+        End Try
 
         ' Now is turned into text with es-PY and parsed back with es-PY. strFecha then holds the
         ' current culture's text of that date.
@@ -181,10 +188,8 @@ Public Class ActivoFijo
             sql = sql & " @numactivo, @desactivo, @fecadquisicion, "
             sql = sql & " @costo, @cohefiactual, " & proveedor & ", @codcomprobante, "
             sql = sql & " @numcomprobante, " & codcentro & ", "
-            ' fecgra is not a parameter. strFecha goes into the SQL text between quotes, with a
-            ' space on each side inside them, so the server must accept the current culture's date
-            ' text for that column.
-            sql = sql & " ' " & strFecha & " ' , @codcategoriaactivo, @codsubcategoriaactivo, "
+            ' fecgra travels as a date parameter, so no date text has to be read by the server.
+            sql = sql & " @fecgra , @codcategoriaactivo, @codsubcategoriaactivo, "
             sql = sql & " @medida, @codmaterial, @codcoloractivo, @codmarca, @codmodeloactivo, "
             sql = sql & " @nroserie , @codestadoproducto , "
             sql = sql & " @obs , "
@@ -222,6 +227,8 @@ Public Class ActivoFijo
             cmd.Parameters.AddWithValue("@obs", If(OBS, ""))
             cmd.Parameters.AddWithValue("@fechainventario", If(Fechainventario, ""))
             cmd.Parameters.AddWithValue("@modelo", If(Modelo, ""))
+
+            cmd.Parameters.AddWithValue("@fecgra", Now)
 
             cmd.ExecuteNonQuery()
             myTrans.Commit()
@@ -324,6 +331,8 @@ Public Class ActivoFijo
         cmd.Connection = cnn
         cmd.Transaction = myTrans
 
+        Dim proveedor As String
+        Try
         If codActivo = 0 Then
             codActivo = "NULL"
         End If
@@ -367,7 +376,7 @@ Public Class ActivoFijo
         End If
 
         ' As in Insertar, proveedor is inlined, so "NULL" here is the SQL keyword.
-        Dim proveedor As String = CStr(codproveedor)
+        proveedor = CStr(codproveedor)
         If codproveedor = 0 Then
             proveedor = "NULL"
         End If
@@ -375,6 +384,10 @@ Public Class ActivoFijo
         If codpiso = 0 Then
             codpiso = "NULL"
         End If
+        Catch
+            cnn.Close()
+            Throw
+        End Try
 
 
         Try
@@ -384,6 +397,7 @@ Public Class ActivoFijo
             sql = "UPDATE ActivoFijo SET " & _
                   "CODUSUARIO=" & usugra & ", " &
                   "CODEMPRESA=" & codempresa & ", " &
+                  "CODSUCURSAL = @codsucursal, " &
                   "CODMONEDA = " & codmoneda & " , " &
                   " COTIZACION1 = @cotizacion1, " &
                   " COTIZACION2 = @cotizacion2, " &
@@ -399,7 +413,7 @@ Public Class ActivoFijo
                   "CODCOMPROBANTE = @codcomprobante, " &
                   "NUMCOMPROBANTE = @numcomprobante, " &
                   "CODCENTRO = " & codcentro & ", " &
-                  "FECGRA = '" & strFecha & "', " &
+                  "FECGRA = @fecgra, " &
                   "Codcategoriaactivo = @codcategoriaactivo, " &
                   "codsubcategoriaactivo = @codsubcategoriaactivo, " &
                   "Medida = @medida, " &
@@ -437,11 +451,13 @@ Public Class ActivoFijo
             cmd.Parameters.AddWithValue("@codestadoproducto", ValorNumerico(codEstadoProducto))
             cmd.Parameters.AddWithValue("@codpiso", ValorNumerico(codpiso))
             cmd.Parameters.AddWithValue("@coddepartamento", ValorNumerico(Coddepartamento))
+            cmd.Parameters.AddWithValue("@codsucursal", If(codsucursal = 0, DBNull.Value, CObj(codsucursal)))
             cmd.Parameters.AddWithValue("@medida", If(Medida, ""))
             cmd.Parameters.AddWithValue("@nroserie", If(NROSERIE, ""))
             cmd.Parameters.AddWithValue("@obs", If(OBS, ""))
             cmd.Parameters.AddWithValue("@fechainventario", If(Fechainventario, ""))
             cmd.Parameters.AddWithValue("@modelo", If(Modelo, ""))
+            cmd.Parameters.AddWithValue("@fecgra", Now)
 
             cmd.ExecuteNonQuery()
             myTrans.Commit()
@@ -499,8 +515,11 @@ Public Class ActivoFijo
                                 " WHERE CODEMPRESA = " & cod_empresa & " " & Titular, cnn)
 
         ds = New DataSet
-        da.Fill(ds)
-        cnn.Close()
+        Try
+            da.Fill(ds)
+        Finally
+            cnn.Close()
+        End Try
         Return ds
     End Function
 
@@ -818,8 +837,11 @@ Public Class ActivoFijo
                                 " AND A.CODEMPRESA = @Empre "
 
         ds = New DataSet
-        da.Fill(ds)
-        cnn.Close()
+        Try
+            da.Fill(ds)
+        Finally
+            cnn.Close()
+        End Try
         Return ds
     End Function
 

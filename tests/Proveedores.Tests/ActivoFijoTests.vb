@@ -74,6 +74,40 @@ Public Class ActivoFijoTests
     End Sub
 
     <Fact>
+    Public Sub Cambiar_la_sucursal_de_un_activo_graba_la_nueva()
+        If Filas("SELECT CODSUCURSAL FROM SUCURSAL WHERE CODSUCURSAL = 47").Count = 0 Then
+            Using cnn As New SqlConnection(base.Conexion)
+                cnn.Open()
+                Call New SqlCommand("INSERT INTO SUCURSAL (CODSUCURSAL, CODEMPRESA, NUMSUCURSAL, DESSUCURSAL) VALUES (47, 1, '006', 'SUCURSAL ESTE')", cnn).ExecuteNonQuery()
+            End Using
+        End If
+        Using frm As New ActivoFijo
+            frm.Show()
+            Clic(frm.cmdNuevo)
+            frm.TextBox2.Text = "AF02"
+            frm.TextBox3.Text = "IMPRESORA"
+            frm.TextBox5.Text = "15/01/2025"
+            frm.TextBox9.Text = "1"
+            Dejar(frm.TextBox9)
+            frm.TxtMoneda3.Text = "1.000.000"
+            frm.TextBox21.Text = "001"
+            Dejar(frm.TextBox21)
+            Assert.Equal({"Registro grabado"}, Clic(frm.cmdGrabar))
+            Assert.Equal(1, CInt(Filas("SELECT CODSUCURSAL FROM ACTIVOFIJO WHERE NUMACTIVO = 'AF02'")(0)(0)))
+
+            Clic(frm.cmdModificar)
+            frm.TextBox21.Text = "006"
+            Dejar(frm.TextBox21)
+            Assert.Equal("SUCURSAL ESTE", frm.Label47.Text)
+            Assert.Equal({"Registro grabado"}, Clic(frm.cmdGrabar))
+            Assert.Equal(47, CInt(Filas("SELECT CODSUCURSAL FROM ACTIVOFIJO WHERE NUMACTIVO = 'AF02'")(0)(0)))
+
+            Clic(frm.cmdEliminar, DialogResult.Yes)
+            Assert.Empty(Filas("SELECT * FROM ACTIVOFIJO WHERE NUMACTIVO = 'AF02'"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub La_fecha_de_inventario_tecleada_con_sus_barras_o_cerrada_con_Enter_no_duplica_la_barra()
         Using frm As New ActivoFijo
             frm.Show()
