@@ -217,13 +217,13 @@ Public Class DesmarcarComprobantes
             "                          WHEN @MONEDA2 THEN (ISNULL((SELECT SUM(PD.IMPORTE / PL.COTIZACION2) FROM PLANILLADETALLE PD  " & vbCrLf & _
             "                                                      INNER JOIN PLANILLA PL ON PD.CODPLANILLA = PL.CODPLANILLA  " & vbCrLf & _
             "                                                      WHERE PD.CODCOMPRA = C.CODCOMPRA  AND PD.CODPROVEEDOR = C.CODPROVEEDOR),0)  " & vbCrLf & _
-            "                         - ISNULL((SELECT SUM(DC.TOTALDEVOLUCION) FROM DEVOLUCIONCOMPRA DC WHERE DC.CODCOMPRA = C.CODCOMPRA  " & vbCrLf & _
+            "                         + ISNULL((SELECT SUM(DC.TOTALDEVOLUCION) FROM DEVOLUCIONCOMPRA DC WHERE DC.CODCOMPRA = C.CODCOMPRA  " & vbCrLf & _
             "                                   AND DC.CODPROVEEDOR = C.CODPROVEEDOR),0) ) " & vbCrLf & _
             " ELSE  " & vbCrLf & _
             "      (ISNULL((SELECT SUM(PD.IMPORTE) " & vbCrLf & _
             "               FROM PLANILLADETALLE PD " & vbCrLf & _
             "               INNER JOIN PLANILLA PL ON PD.CODPLANILLA = PL.CODPLANILLA   " & vbCrLf & _
-            "               WHERE C.CODCOMPRA = PD.CODCOMPRA AND  PD.CODPROVEEDOR = C.CODPROVEEDOR),0) - " & vbCrLf & _
+            "               WHERE C.CODCOMPRA = PD.CODCOMPRA AND  PD.CODPROVEEDOR = C.CODPROVEEDOR),0) + " & vbCrLf & _
             "      ISNULL((SELECT SUM(DC.TOTALDEVOLUCION) FROM DEVOLUCIONCOMPRA DC WHERE DC.CODCOMPRA = C.CODCOMPRA  " & vbCrLf & _
             "              AND DC.CODPROVEEDOR = C.CODPROVEEDOR),0)) " & vbCrLf & _
             " END " & vbCrLf & _
@@ -304,9 +304,12 @@ Public Class DesmarcarComprobantes
         da = New SqlClient.SqlDataAdapter(sql, cnn)
         da.SelectCommand.Parameters.AddWithValue("@BaseValor", base)
         dt = New DataTable("Detalle")
-        da.Fill(dt)
-        cnn.Close()
-        singltoneconexion.Cerrar(cnn)
+        Try
+            da.Fill(dt)
+        Finally
+            cnn.Close()
+            singltoneconexion.Cerrar(cnn)
+        End Try
         Return dt
     End Function
     Public Function DtCargarDetalleComprobante_Hasta_14122021_EB(ByVal empcodigo As Long, ByVal condicion As String, _
@@ -642,7 +645,7 @@ Public Class DesmarcarComprobantes
             End If
         Catch ex As Exception
             MsgBox(ex.ToString)
-            Return Nothing
+            Throw
         Finally
             singltoneconexion.Cerrar(cnn)
         End Try
@@ -717,7 +720,7 @@ Public Class DesmarcarComprobantes
         cmd = New SqlClient.SqlCommand
         Dim singltoneconexion As New BD.ABD
         cnn = singltoneconexion.Abrir
-        Dim retencion As Long
+        Dim retencion As Decimal
 
         sql = ""
         sql = " SELECT ISNULL(IMPCOMPRARETENIDA , 0) AS RETENCION " & _
@@ -826,7 +829,7 @@ Public Class DesmarcarComprobantes
             da.Fill(dtDatosCompra)
         Catch ex As Exception
             MsgBox(ex.ToString)
-
+            Throw
         Finally
             singltoneconexion.Cerrar(cnn)
         End Try

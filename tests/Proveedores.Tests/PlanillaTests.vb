@@ -71,6 +71,41 @@ Public Class PlanillaTests
     End Sub
 
     <Fact>
+    Public Sub Desmarcar_comprobantes_resta_del_saldo_de_una_compra_al_contado_su_planilla_y_su_devolucion()
+        ' A cash purchase of 100.000 with 30.000 already on a sheet and 20.000 returned still owes 50.000.
+        Dim proveedor As Integer = CInt(Valor("SELECT ISNULL(MAX(CODPROVEEDOR), 0) + 1 FROM PROVEEDOR"))
+        Ejecutar("INSERT INTO PROVEEDOR (CODPROVEEDOR, CODEMPRESA, CODUSUARIO, NUMPROVEEDOR, NOMBRE, APELLIDO, RUC, CODIDENTIFICACION, MARCARETENCION) " &
+                 "VALUES (" & proveedor & ", 1, 1, '" & proveedor & "', 'PROVEEDOR', 'AL CONTADO', '8000" & proveedor & "-1', 11, 0)")
+        Dim compra As Integer = CInt(Valor("SELECT ISNULL(MAX(CODCOMPRA), 0) + 1 FROM COMPRAS"))
+        Ejecutar("INSERT INTO COMPRAS (CODCOMPRA, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODCOMPROBANTE, CODMONEDA, NUMCOMPRA, FECHACOMPRA, COTIZACION1, COTIZACION2, MODALIDADPAGO, TOTALCOMPRA, TOTALGRAVADA, TOTALIVA, TOTALEXENTA) " &
+                 "VALUES (" & compra & ", 1, 1, " & proveedor & ", 1, 1, '" & Factura(proveedor) & "', '05/02/2025', 1, 1, 0, 100000, 90909, 9091, 0)")
+        Ejecutar("INSERT INTO COMPRASDETALLE (CODCOMPRA, CODPRODUCTO, CANTIDADCOMPRA, COSTOBRUTO, IVA) VALUES (" & compra & ", 0, 1, 100000, 10)")
+        Ejecutar("INSERT INTO ORDENPAGO (NROORDEN, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODMONEDA, IMPORTE, COTIZACION1, COTIZACION2, ESTADO, CODCOMPRA) " &
+                 "SELECT ISNULL(MAX(NROORDEN), 0) + 1, 1, 1, " & proveedor & ", 1, 100000, 1, 1, 1, " & compra & " FROM ORDENPAGO")
+        Dim hoja As Integer = CInt(Valor("SELECT ISNULL(MAX(CODPLANILLA), 0) + 1 FROM PLANILLA"))
+        Ejecutar("INSERT INTO PLANILLA (CODPLANILLA, CODCOMPROBANTE, CODEMPRESA, CODMONEDA, CODSUCURSAL, COTIZACION1, COTIZACION2) VALUES (" & hoja & ", 6, 1, 1, 1, 1, 1)")
+        Ejecutar("INSERT INTO PLANILLADETALLE (CODPLANILLADET, CODPLANILLA, CODCOMPRA, NUMEROCUOTA, IMPORTE, IMPORTERETENCION, SALDO, CODPROVEEDOR) " &
+                 "SELECT ISNULL(MAX(CODPLANILLADET), 0) + 1, " & hoja & ", " & compra & ", 0, 30000, 0, 30000, " & proveedor & " FROM PLANILLADETALLE")
+        Ejecutar("INSERT INTO DEVOLUCIONCOMPRA (CODCOMPRA, CODEMPRESA, CODPROVEEDOR, TOTALDEVOLUCION, TOTALEXENTA, TOTALGRAVADA, TOTALIVA) VALUES (" & compra & ", 1, " & proveedor & ", 20000, 0, 18182, 1818)")
+        Try
+            Using pantalla As New DesmarcarComprobantes(False)
+                Sin(Dialogos(Sub()
+                                 pantalla.Show()
+                                 Elegir(pantalla.TextBox4, CStr(proveedor))
+                                 pantalla.Fecha5.Text = "31/12/2025"
+                                 Clic(pantalla.cmdVerificar)
+                             End Sub))
+                Dim filas As DataRowCollection = CType(pantalla.DataGrid1.DataSource, DataTable).Rows
+                Assert.Equal(1, filas.Count)
+                Assert.Equal("50.000", filas(0)("Saldo Factura"))
+            End Using
+        Finally
+            Ejecutar("DELETE FROM PLANILLADETALLE WHERE CODPLANILLA = " & hoja)
+            Ejecutar("DELETE FROM PLANILLA WHERE CODPLANILLA = " & hoja)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub InsertarNuevo_guarda_la_gravada_de_la_retencion_de_IVA_escrita_con_puntos_de_miles()
         Dim proveedor As Integer
         Dim compra As Long = Proveedor_con_factura(proveedor, "55.000", "55.000", retencionIva:=True)
