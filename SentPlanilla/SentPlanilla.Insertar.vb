@@ -237,7 +237,7 @@ Partial Public Class SentPlanilla
                                  "INSERT INTO PAGORETENFACTURA (CODRETEN,CODTIPORETEN,CODCOMPRA, IMPMONEDACOMPRA,CODMONEDA, " & _
                                  " COTIZACION1,COTIZACION2, CUOTA, IMPCOMPRARETENIDA, IMPORTEIVA, " & _
                                   " PORCENTAJEIVA, PORCENTAJERENTA, IMPORTERENTA, GRAVADAMR, EXENTAMR, IVAMR, TOTALMR) " & _
-                                  " VALUES(@CODRETEN,@CODTIPORETEN," & Numero(detalles.Rows(i0).Item("Codcompra")) & ", " & importemoneda & "," & codmoneda & "," & cotizacion1 & ", " & cotizacion2 & ", " & Numero(detalles.Rows(i0).Item("Nro. Cuota")) & ", 0, " & IvaMR2 & ", 0, " & ivamr & ", 0, 0, 0, 0 ) " & vbCrLf & " "
+                                  " VALUES(@CODRETEN,@CODTIPORETEN," & Numero(detalles.Rows(i0).Item("Codcompra")) & ", " & importemoneda & "," & codmoneda & "," & cotizacion1 & ", " & cotizacion2 & ", " & Numero(detalles.Rows(i0).Item("Nro. Cuota")) & ", 0, " & IvaMR2 & ", 0, " & ivamr & ", 0, 0, 0, 0, " & importemoneda & " ) " & vbCrLf & " "
 
                                 val2 = detalles.Rows(i0).Item("VALORIVA")
                                 val2 = val2.Replace(".", "")
@@ -283,7 +283,7 @@ Partial Public Class SentPlanilla
                                 ' read sees the inserts and the DETPC update made earlier in the
                                 ' same batch.
                                 sql = sql & " SELECT @CODRETEN=(ISNULL(MAX(CODRETEN),0)+ 1) FROM PAGORETENCION " & _
-                                     "SELECT @NUMRETEN =ULTIMO +1 FROM DETPC WHERE CODCOMPROBANTE=(SELECT CODCOMPROBANTE FROM TIPOCOMPROBANTE WHERE NUMTIPOCOMPRO='RET') AND CODSUCURSAL=" & codsucursal & " " &
+                                     "SELECT @NUMRETEN =ULTIMO +1 FROM DETPC WHERE CODCOMPROBANTE=(SELECT CODCOMPROBANTE FROM TIPOCOMPROBANTE WHERE NUMTIPOCOMPRO='RET') AND CODSUCURSAL=" & codsucursal & " AND CODEMPRESA= " & codempresa & " AND IP= @IP " &
                                       "INSERT INTO PAGORETENCION (CODRETEN,CODUSUARIO,CODEMPRESA,CODSUCURSAL,NUMRETEN,FECHA,CONCEPTO, VALORRENTA, VALORRENTA2, EXENTA, " & _
                                       " VALORIVA, MONTO, BASE, IMPORTE, RESPONSABLE, RUCCI, FECGRA,CODPROVEEDOR,CODMONEDA, COTIZACION1,COTIZACION2, " & _
                                       " FECHAEMISION, NUMEROEMISION, ESTADO, MONTORENTA, MONTOIVA, CODCOMPROBANTE, NROTIMBRADO) " & _
@@ -327,7 +327,7 @@ Partial Public Class SentPlanilla
                                 Bas = Bas.Replace(".", "")
                                 Bas = Numero(Bas.Replace(",", "."))
                                 sql = sql & "SELECT @CODRETEN=(ISNULL(MAX(CODRETEN),0)+ 1) FROM PAGORETENCION " & _
-                                      "SELECT @NUMRETEN =ULTIMO +1 FROM DETPC WHERE CODCOMPROBANTE=(SELECT CODCOMPROBANTE FROM TIPOCOMPROBANTE WHERE NUMTIPOCOMPRO='RET') AND CODSUCURSAL=" & codsucursal & " " &
+                                      "SELECT @NUMRETEN =ULTIMO +1 FROM DETPC WHERE CODCOMPROBANTE=(SELECT CODCOMPROBANTE FROM TIPOCOMPROBANTE WHERE NUMTIPOCOMPRO='RET') AND CODSUCURSAL=" & codsucursal & " AND CODEMPRESA= " & codempresa & " AND IP= @IP " &
                                        "INSERT INTO PAGORETENCION (CODRETEN,CODUSUARIO,CODEMPRESA,CODSUCURSAL,NUMRETEN,FECHA, CONCEPTO,VALORRENTA,MONTORENTA,MONTOIVA,FECGRA,CODPROVEEDOR,CODMONEDA, " & _
                                               "COTIZACION1,COTIZACION2,CODCOMPROBANTE) " & _
                                             "VALUES (@CODRETEN, " & codusuario & " ," & codempresa & "," & codsucursal & ",@NUMRETEN,GETDATE(), ' ', " & _
@@ -376,10 +376,10 @@ Partial Public Class SentPlanilla
                             Bas = Bas.Replace(".", "")
                             Bas = Numero(Bas.Replace(",", "."))
                             sql = sql & "SELECT @CODRETEN=(ISNULL(MAX(CODRETEN),0)+ 1) FROM PAGORETENCION " & _
-                                  "SELECT @NUMRETEN =ULTIMO +1 FROM DETPC WHERE CODCOMPROBANTE=(SELECT CODCOMPROBANTE FROM TIPOCOMPROBANTE WHERE NUMTIPOCOMPRO='RET') AND CODSUCURSAL=" & codsucursal & " " &
+                                  "SELECT @NUMRETEN =ULTIMO +1 FROM DETPC WHERE CODCOMPROBANTE=(SELECT CODCOMPROBANTE FROM TIPOCOMPROBANTE WHERE NUMTIPOCOMPRO='RET') AND CODSUCURSAL=" & codsucursal & " AND CODEMPRESA= " & codempresa & " AND IP= @IP " &
                                    "INSERT INTO PAGORETENCION (CODRETEN,CODUSUARIO,CODEMPRESA,CODSUCURSAL,NUMRETEN,FECHA, CONCEPTO,VALORIVA,MONTO,BASE,IMPORTE,FECGRA,CODPROVEEDOR,CODMONEDA, " & _
-                                                         "COTIZACION1,COTIZACION2,CODCOMPROBANTE) VALUES (@CODRETEN, " & codusuario & " ," & codempresa & "," & codsucursal & ",@NUMRETEN,GETDATE(),' ', " & _
-                                                        " " & val2 & ", " & val3 & ", " & Bas & "," & importemoneda & ",GETDATE(), " & Numero(detalles.Rows(i0).Item("Nro. Proveedor")) & ", " & codmoneda & "," & cotizacion1 & ", " & cotizacion2 & "," & codcomprobanteretencion & ") " & vbCrLf & " "
+                                                         "COTIZACION1,COTIZACION2,CODCOMPROBANTE, EXENTA, FECHAEMISION, NUMEROEMISION, NROTIMBRADO) VALUES (@CODRETEN, " & codusuario & " ," & codempresa & "," & codsucursal & ",@NUMRETEN,GETDATE(),' ', " & _
+                                                        " " & val2 & ", " & val3 & ", " & Bas & "," & importemoneda & ",GETDATE(), " & Numero(detalles.Rows(i0).Item("Nro. Proveedor")) & ", " & codmoneda & "," & cotizacion1 & ", " & cotizacion2 & "," & codcomprobanteretencion & ", " & Numero(detalles.Rows(i0).Item("EXENTA")) & ", @FECHAPLANILLA, @NUMRETEN, " & NroTimbrado & ") " & vbCrLf & " "
                             sql = sql & _
                                 "UPDATE DETPC SET ULTIMO= CAST(@NUMRETEN AS INT) WHERE CODCOMPROBANTE=(SELECT CODCOMPROBANTE FROM TIPOCOMPROBANTE WHERE NUMTIPOCOMPRO='RET') AND CODSUCURSAL =" & codsucursal & "  AND CODEMPRESA= " & codempresa & " AND IP= @IP "
 
@@ -416,7 +416,7 @@ Partial Public Class SentPlanilla
 
 
                             sql = sql & "SELECT @CODRETEN=(ISNULL(MAX(CODRETEN),0)+ 1) FROM PAGORETENCION " & _
-                                  "SELECT @NUMRETEN =ULTIMO +1 FROM DETPC WHERE CODCOMPROBANTE=(SELECT CODCOMPROBANTE FROM TIPOCOMPROBANTE WHERE NUMTIPOCOMPRO='RET') AND CODSUCURSAL=" & codsucursal & " " &
+                                  "SELECT @NUMRETEN =ULTIMO +1 FROM DETPC WHERE CODCOMPROBANTE=(SELECT CODCOMPROBANTE FROM TIPOCOMPROBANTE WHERE NUMTIPOCOMPRO='RET') AND CODSUCURSAL=" & codsucursal & " AND CODEMPRESA= " & codempresa & " AND IP= @IP " &
                                    "INSERT INTO PAGORETENCION (CODRETEN,CODUSUARIO,CODEMPRESA,CODSUCURSAL,NUMRETEN,FECHA, CONCEPTO,VALORRENTA,MONTORENTA,MONTOIVA,FECGRA,CODPROVEEDOR,CODMONEDA, " & _
                                           "COTIZACION1,COTIZACION2,CODCOMPROBANTE) " & _
                                         "VALUES (@CODRETEN, " & codusuario & " ," & codempresa & "," & codsucursal & ",@NUMRETEN,GETDATE(), ' ',  " & importemoneda & ", " & val3 & ", " & val2 & ",GETDATE(), " & Numero(detalles.Rows(i0).Item("Nro. Proveedor")) & ", " & codmoneda & "," & cotizacion1 & ", " & cotizacion2 & "," & codcomprobanteretencion & ") " & vbCrLf & " "

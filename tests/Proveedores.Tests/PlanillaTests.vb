@@ -129,6 +129,28 @@ Public Class PlanillaTests
     End Sub
 
     <Fact>
+    Public Sub Insertar_guarda_la_retencion_de_renta_que_sigue_a_una_de_IVA_del_mismo_proveedor()
+        Dim proveedor As Integer
+        Dim compra As Long = Proveedor_con_factura(proveedor, "55.000", "55.000", retencionIva:=True)
+        Dim detalles As New DataTable
+        For Each columna As String In {"Codcompra", "Nro. Cuota", "Nro. Proveedor", "Fecha de Compra", "Saldo Factura", "Retencion", "Importe Pago", "Porcentaje",
+                                       "VALORIVA", "MONTO", "GRAVADA", "EXENTA", "BASE", "IMPORTECOMPRA", "IMPORTEIVA"}
+            detalles.Columns.Add(columna, GetType(String))
+        Next
+        detalles.Rows.Add(CStr(compra), "1", CStr(proveedor), "05/02/2025", "55.000", "3.000", "52.000", "30",
+                          "3.000", "55.000", "100.000", "0", "50.000", "110.000", "10.000")
+        ' The second instalment, an income withholding (no VAT rate), goes on the voucher the first opened.
+        detalles.Rows.Add(CStr(compra), "2", CStr(proveedor), "05/02/2025", "55.000", "1.000", "54.000", "0",
+                          "0", "55.000", "100.000", "0", "50.000", "110.000", "10.000")
+        Dim codigo As Long
+        Sin(Dialogos(Sub() codigo = New Global.SentPlanilla.SentPlanilla().Insertar(1, 1, 1, 6, "", "05/06/2025", "1", "1", "110.000", "4.000", "106.000", 1, Maquina,
+                                                                                     detalles, 0, 12345678, 0, 0, 0, 0)))
+        Assert.NotEqual(0L, codigo)
+        Assert.Equal(2, CInt(Valor("SELECT COUNT(*) FROM PLANILLADETALLE WHERE CODPLANILLA = " & codigo)))
+        Assert.Equal(1000D, CDec(Valor("SELECT TOTALMR FROM PAGORETENFACTURA WHERE CODCOMPRA = " & compra & " AND CUOTA = 2")))
+    End Sub
+
+    <Fact>
     Public Sub CargarDetalle_da_solo_las_cuotas_de_la_planilla_pedida()
         Dim proveedor, otro As Integer
         Dim compra As Long = Proveedor_con_factura(proveedor, "55.000", "55.000")
