@@ -42,7 +42,7 @@ Partial Public Class SentPlanilla
             da = New SqlDataAdapter(cmd)
             da.Fill(dt)
         Catch ex As Exception
-
+            Throw
         Finally
             ' Runs on success and on failure, so ser.Cerrar always gets the connection opened
             ' above.
@@ -82,7 +82,7 @@ Partial Public Class SentPlanilla
             da = New SqlDataAdapter(cmd)
             da.Fill(dt)
         Catch ex As Exception
-
+            Throw
         Finally
             cmd.Parameters.Clear()
             ser.Cerrar(sqlc)
@@ -122,7 +122,7 @@ Partial Public Class SentPlanilla
 "JOIN PROVEEDOR PR ON PR.CODPROVEEDOR = PD.CODPROVEEDOR" & vbCrLf & _
 "JOIN COMPRAS C ON C.CODCOMPRA = PD.CODCOMPRA" & vbCrLf & _
 "JOIN TIPOPAGO TP ON TP.NUMTIPOPAGO ='RET'" & vbCrLf & _
-"WHERE IMPORTERETENCION > 0" & vbCrLf & _
+"WHERE PD.IMPORTERETENCION > 0" & vbCrLf & _
 "AND P.CODPLANILLA = @codigo" & vbCrLf & _
 "UNION ALL" & vbCrLf & _
 "SELECT C.CODCOMPRA, C.NUMCOMPRA," & vbCrLf & _
@@ -144,7 +144,7 @@ Partial Public Class SentPlanilla
 "JOIN COMPRAS C ON C.CODCOMPRA = PD.CODCOMPRA" & vbCrLf & _
 "INNER JOIN DEVOLUCIONCOMPRA DC ON DC.CODCOMPRA = C.CODCOMPRA" & vbCrLf & _
 "JOIN TIPOPAGO TP ON TP.NUMTIPOPAGO = 'NC'" & vbCrLf & _
-"WHERE IMPORTERETENCION > 0" & vbCrLf & _
+"WHERE PD.IMPORTERETENCION > 0" & vbCrLf & _
 "AND P.CODPLANILLA = @codigo" & vbCrLf & _
 "ORDER BY CODPROVEEDOR "
         Try
@@ -155,7 +155,7 @@ Partial Public Class SentPlanilla
             da = New SqlDataAdapter(cmd)
             da.Fill(dt)
         Catch ex As Exception
-
+            Throw
         Finally
             cmd.Parameters.Clear()
             ser.Cerrar(sqlc)
