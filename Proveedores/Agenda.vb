@@ -131,10 +131,10 @@ Public Class Agenda
                     End If
                 End If
                 If aSetting.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    Me.TopLeftColor.Color = Color.FromName(aSetting.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = LeerColor(aSetting.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If aSetting.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = Color.FromName(aSetting.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = LeerColor(aSetting.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

@@ -92,14 +92,14 @@ Public Class AnularRetencion
         docXML.XmlResolver = Nothing
         docXML.Load(fichero.FullName)
         ' The settings file sits next to the assembly. Keys are the form Name plus "Color1" or
-        ' "Color2", and values are colour names for Color.FromName.
+        ' "Color2", and values are colour names for LeerColor.
         For Each nodo As XmlNode In docXML("configuration")("Usuario")
             If nodo.Name = "add" Then
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    Me.TopLeftColor.Color = Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = LeerColor(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = LeerColor(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

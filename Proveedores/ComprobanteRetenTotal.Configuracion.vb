@@ -32,8 +32,8 @@ Partial Public Class ComprobanteRetenTotal
         Documento.Load(Archivo.FullName)
         For Each Nodo As XmlNode In Documento("configuration")("Usuario")
             If Nodo.Name = "add" Then
-                If Nodo.Attributes.GetNamedItem("key").Value = "ComprobanteRetenColor1" Then Me.TopLeftColor.Color = System.Drawing.Color.FromName(Nodo.Attributes.GetNamedItem("value").Value.ToString)
-                If Nodo.Attributes.GetNamedItem("key").Value = "ComprobanteRetenColor2" Then Me.BottomRightColor.Color = System.Drawing.Color.FromName(Nodo.Attributes.GetNamedItem("value").Value.ToString)
+                If Nodo.Attributes.GetNamedItem("key").Value = "ComprobanteRetenColor1" Then Me.TopLeftColor.Color = LeerColor(Nodo.Attributes.GetNamedItem("value").Value.ToString)
+                If Nodo.Attributes.GetNamedItem("key").Value = "ComprobanteRetenColor2" Then Me.BottomRightColor.Color = LeerColor(Nodo.Attributes.GetNamedItem("value").Value.ToString)
             End If
         Next
     End Sub

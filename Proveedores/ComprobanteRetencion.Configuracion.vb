@@ -21,14 +21,6 @@ Partial Class ComprobanteRetencion
 		color2 = BottomRightColor.Color.Name.ToString
 	End Sub
 
-	' A named colour is read by its name; a custom colour is stored as its ARGB hex value.
-	Private Function LeerColor(ByVal valor As String) As System.Drawing.Color
-		Dim c As System.Drawing.Color = System.Drawing.Color.FromName(valor)
-		Dim argb As Integer
-		If Not c.IsKnownColor AndAlso Integer.TryParse(valor, System.Globalization.NumberStyles.HexNumber, Nothing, argb) Then c = System.Drawing.Color.FromArgb(argb)
-		Return c
-	End Function
-
 	''' <summary>
 	''' The brush is created and disposed on every paint, so a gradient is never reused after a
 	''' resize. A zero-width or zero-height client area, as when minimized, makes the

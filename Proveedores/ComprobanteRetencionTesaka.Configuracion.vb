@@ -14,7 +14,7 @@ Partial Public Class ComprobanteRetencionTesaka
         ' The form is repainted so the new gradient colours show at once.
         Me.Refresh()
         ' The colour names are kept so Closing can write them to the settings file and
-        ' Configuraciones can read them back through ColorDesdeNombre.
+        ' Configuraciones can read them back through LeerColor.
         color1 = TopLeftColor.Color.Name.ToString()
         color2 = BottomRightColor.Color.Name.ToString()
     End Sub
@@ -57,19 +57,11 @@ Partial Public Class ComprobanteRetencionTesaka
         ' keys are ignored.
         For Each nodo In documento("configuration")("Usuario")
             If nodo.Name = "add" Then
-                If nodo.Attributes.GetNamedItem("key").Value = "ComprobanteRetenColor1" Then TopLeftColor.Color = ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString())
-                If nodo.Attributes.GetNamedItem("key").Value = "ComprobanteRetenColor2" Then BottomRightColor.Color = ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString())
+                If nodo.Attributes.GetNamedItem("key").Value = "ComprobanteRetenColor1" Then TopLeftColor.Color = LeerColor(nodo.Attributes.GetNamedItem("value").Value.ToString())
+                If nodo.Attributes.GetNamedItem("key").Value = "ComprobanteRetenColor2" Then BottomRightColor.Color = LeerColor(nodo.Attributes.GetNamedItem("value").Value.ToString())
             End If
         Next
     End Sub
-
-    ' A named colour is read by its name; a custom colour is stored as its ARGB hex value.
-    Private Function ColorDesdeNombre(ByVal nombre As String) As System.Drawing.Color
-        Dim c As System.Drawing.Color = System.Drawing.Color.FromName(nombre)
-        Dim argb As Integer
-        If Not c.IsKnownColor AndAlso Integer.TryParse(nombre, System.Globalization.NumberStyles.HexNumber, Nothing, argb) Then c = System.Drawing.Color.FromArgb(argb)
-        Return c
-    End Function
 
     Private Sub ComprobanteRetencion_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim ensamblado As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()

@@ -44,19 +44,11 @@ Partial Public Class ComprobanteRetencionTesakaRenta
             If Nodo.Name = "add" Then
                 If Nodo.Attributes.GetNamedItem("key").Value = "ComprobanteReten" Then
                 End If
-                If Nodo.Attributes.GetNamedItem("key").Value = "ComprobanteRetenColor1" Then Me.TopLeftColor.Color = ColorDesdeNombre(Nodo.Attributes.GetNamedItem("value").Value.ToString)
-                If Nodo.Attributes.GetNamedItem("key").Value = "ComprobanteRetenColor2" Then Me.BottomRightColor.Color = ColorDesdeNombre(Nodo.Attributes.GetNamedItem("value").Value.ToString)
+                If Nodo.Attributes.GetNamedItem("key").Value = "ComprobanteRetenColor1" Then Me.TopLeftColor.Color = LeerColor(Nodo.Attributes.GetNamedItem("value").Value.ToString)
+                If Nodo.Attributes.GetNamedItem("key").Value = "ComprobanteRetenColor2" Then Me.BottomRightColor.Color = LeerColor(Nodo.Attributes.GetNamedItem("value").Value.ToString)
             End If
         Next
     End Sub
-
-    Private Function ColorDesdeNombre(ByVal nombre As String) As Color
-        Dim c As Color = System.Drawing.Color.FromName(nombre)
-        If c.IsKnownColor Then Return c
-        Dim argb As Integer
-        If Integer.TryParse(nombre, Globalization.NumberStyles.HexNumber, Nothing, argb) Then Return System.Drawing.Color.FromArgb(argb)
-        Return c
-    End Function
 
 
     Private Sub ComprobanteRetencion_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing

@@ -58,8 +58,8 @@ Partial Class DebitosPlanilla
             Dim clave As String = nodo.Attributes.GetNamedItem("key").Value
             Dim valor As String = nodo.Attributes.GetNamedItem("value").Value
             If clave = Me.Name Then Me.WindowState = If(valor = "1", FormWindowState.Maximized, FormWindowState.Normal)
-            If clave = Me.Name & "Color1" Then TopLeftColor.Color = Color.FromName(valor)
-            If clave = Me.Name & "Color2" Then BottomRightColor.Color = Color.FromName(valor)
+            If clave = Me.Name & "Color1" Then TopLeftColor.Color = LeerColor(valor)
+            If clave = Me.Name & "Color2" Then BottomRightColor.Color = LeerColor(valor)
         Next
     End Sub
 

@@ -3,9 +3,7 @@ Partial Public Class DebitosProveedores
 
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
-        ' Only predefined colours round-trip through the settings file. For a custom colour,
-        ' Color.Name is its hex ARGB text, and Color.FromName of that text yields a colour with
-        ' ARGB value 0.
+        ' For a custom colour, Color.Name is its hex ARGB text, which LeerColor reads back.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub
@@ -73,10 +71,10 @@ Partial Public Class DebitosProveedores
                     End If
                 End If
                 If xn.Attributes.GetNamedItem("key").Value = "DebitosProveedoresColor1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(xn.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = LeerColor(xn.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If xn.Attributes.GetNamedItem("key").Value = "DebitosProveedoresColor2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(xn.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = LeerColor(xn.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If

@@ -31,25 +31,25 @@ Partial Public Class DesmarcarComprobantes
                     End If
                 End If
                 If node.Attributes.GetNamedItem("key").Value = "PreciosColor1" Then
-                    Me.TopLeftColor.Color = Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString())
+                    Me.TopLeftColor.Color = LeerColor(node.Attributes.GetNamedItem("value").Value.ToString())
                 End If
                 If node.Attributes.GetNamedItem("key").Value = "PreciosColor2" Then
-                    Me.BottomRightColor.Color = Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString())
+                    Me.BottomRightColor.Color = LeerColor(node.Attributes.GetNamedItem("value").Value.ToString())
                 End If
                 If pantalla102 = True Then
                     If node.Attributes.GetNamedItem("key").Value = "DesmarcarColor1" Then
-                        Me.TopLeftColor.Color = Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString())
+                        Me.TopLeftColor.Color = LeerColor(node.Attributes.GetNamedItem("value").Value.ToString())
                     End If
                     If node.Attributes.GetNamedItem("key").Value = "DesmarcarColor2" Then
-                        Me.BottomRightColor.Color = Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString())
+                        Me.BottomRightColor.Color = LeerColor(node.Attributes.GetNamedItem("value").Value.ToString())
                     End If
                 End If
                 If pantalla102 = False Then
                     If node.Attributes.GetNamedItem("key").Value = "DesmarcarColor3" Then
-                        Me.TopLeftColor.Color = Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString())
+                        Me.TopLeftColor.Color = LeerColor(node.Attributes.GetNamedItem("value").Value.ToString())
                     End If
                     If node.Attributes.GetNamedItem("key").Value = "DesmarcarColor4" Then
-                        Me.BottomRightColor.Color = Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString())
+                        Me.BottomRightColor.Color = LeerColor(node.Attributes.GetNamedItem("value").Value.ToString())
                     End If
                 End If
             End If

@@ -82,10 +82,10 @@ Public Class GenerarDocumentoPlanillaPago
                         End If
                     End If
                     If Dir.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                        TopLeftColor.Color = Color.FromName(Dir.Attributes.GetNamedItem("value").Value.ToString)
+                        TopLeftColor.Color = LeerColor(Dir.Attributes.GetNamedItem("value").Value.ToString)
                     End If
                     If Dir.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                        BottomRightColor.Color = Color.FromName(Dir.Attributes.GetNamedItem("value").Value.ToString)
+                        BottomRightColor.Color = LeerColor(Dir.Attributes.GetNamedItem("value").Value.ToString)
                     End If
             End Select
         Next

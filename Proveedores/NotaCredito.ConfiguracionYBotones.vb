@@ -69,27 +69,14 @@ Partial Public Class NotaCredito
                     End If
                 End If
                 If (node.Attributes.GetNamedItem("key").Value = "NotaCreditoColor1") Then
-                    TopLeftColor.Color = ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = LeerColor(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If (node.Attributes.GetNamedItem("key").Value = "NotaCreditoColor2") Then
-                    BottomRightColor.Color = ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = LeerColor(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
     End Sub
-
-    ''' <summary>
-    ''' Returns the colour for a stored name. A name that is not a known colour is read as the
-    ''' hexadecimal ARGB value that Color.Name gives for custom colours.
-    ''' </summary>
-    Private Function ColorDesdeNombre(ByVal nombre As String) As System.Drawing.Color
-        Dim c As System.Drawing.Color = System.Drawing.Color.FromName(nombre)
-        Dim argb As Integer
-        If Not c.IsKnownColor AndAlso Integer.TryParse(nombre, Globalization.NumberStyles.HexNumber, Globalization.CultureInfo.InvariantCulture, argb) Then
-            c = System.Drawing.Color.FromArgb(argb)
-        End If
-        Return c
-    End Function
 
     ''' <summary>
     ''' Writes the window state and gradient colours back into the same file on every close. Only

@@ -82,11 +82,11 @@ Public Class ORDENPAGOPORFECHA
 
                 End If
                 If y.Attributes.GetNamedItem("key").Value = "ORDENPAGOPORFECHAColor1" Then
-                    ' Colours are stored by name and rebuilt with Color.FromName.
-                    Me.TopLeftColor.Color = Color.FromName(y.Attributes.GetNamedItem("value").Value.ToString)
+                    ' Colours are stored by name and rebuilt with LeerColor.
+                    Me.TopLeftColor.Color = LeerColor(y.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If y.Attributes.GetNamedItem("key").Value = "ORDENPAGOPORFECHAColor2" Then
-                    Me.BottomRightColor.Color = Color.FromName(y.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = LeerColor(y.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

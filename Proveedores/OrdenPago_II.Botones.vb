@@ -81,10 +81,10 @@ Partial Public Class OrdenPago
                     End If
                 End If
                 If nodo1.Attributes.GetNamedItem("key").Value = "OrdenPagoColor1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(nodo1.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = LeerColor(nodo1.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If nodo1.Attributes.GetNamedItem("key").Value = "OrdenPagoColor2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(nodo1.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = LeerColor(nodo1.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

@@ -106,10 +106,10 @@ Public Class PagoProveedoresBancos
                     End If
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = "RangoResumenFacturasColor1" Then
-                    Me.TopLeftColor.Color = Color.FromName(CType((nodo.Attributes.GetNamedItem("value").Value.ToString), String))
+                    Me.TopLeftColor.Color = LeerColor(CType((nodo.Attributes.GetNamedItem("value").Value.ToString), String))
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = "RangoResumenFacturasColor2" Then
-                    Me.BottomRightColor.Color = Color.FromName(CType((nodo.Attributes.GetNamedItem("value").Value.ToString), String))
+                    Me.BottomRightColor.Color = LeerColor(CType((nodo.Attributes.GetNamedItem("value").Value.ToString), String))
                 End If
             End If
         Next

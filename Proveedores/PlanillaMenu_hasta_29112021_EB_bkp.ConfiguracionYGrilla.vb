@@ -71,25 +71,16 @@ Partial Public Class PlanillaMenu_hasta_29112021_EB_bkp
                 ' Keys Name & "Color1" and Name & "Color2" hold the gradient colour names, or the
                 ' ARGB hex value for a colour without a name.
                 If unNodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    Me.TopLeftColor.Color = ColorDesdeNombre(unNodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = LeerColor(unNodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If unNodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = ColorDesdeNombre(unNodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = LeerColor(unNodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
 
         Next
 
     End Sub
-
-    Private Function ColorDesdeNombre(ByVal nombre As String) As Color
-        Dim argb As Integer
-        Dim c As Color = Color.FromName(nombre)
-        If Not c.IsKnownColor AndAlso Integer.TryParse(nombre, System.Globalization.NumberStyles.HexNumber, Nothing, argb) Then
-            c = Color.FromArgb(argb)
-        End If
-        Return c
-    End Function
 
     Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim oAssembly As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly

@@ -52,15 +52,6 @@ Partial Public Class Planilla_Hasta_14122021_SIN_RET10
     End Sub
     'fin parte del control de color de fondo de los formularios
 
-    Private Function LeerColor(ByVal valor As String) As Color
-        Dim c As Color = Color.FromName(valor)
-        Dim argb As Integer
-        If Not c.IsKnownColor AndAlso Integer.TryParse(valor, System.Globalization.NumberStyles.HexNumber, System.Globalization.CultureInfo.InvariantCulture, argb) Then
-            c = Color.FromArgb(argb)
-        End If
-        Return c
-    End Function
-
     Private Sub Configuraciones()
         Dim miAssembly As System.Reflection.Assembly 'Creamos una instancia del objeto Assembly 
         miAssembly = System.Reflection.Assembly.GetExecutingAssembly

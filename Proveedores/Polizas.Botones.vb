@@ -94,15 +94,6 @@ Partial Public Class Polizas
 
 
     End Sub
-    Private Function LeerColor(ByVal valor As String) As Color
-        ' Color.Name gives a known name, or the ARGB value in hex for an unnamed colour.
-        Dim argb As Integer
-        Dim c As Color = Color.FromName(valor)
-        If Not c.IsKnownColor AndAlso Integer.TryParse(valor, Globalization.NumberStyles.HexNumber, Globalization.CultureInfo.InvariantCulture, argb) Then
-            c = Color.FromArgb(argb)
-        End If
-        Return c
-    End Function
     ''' <summary>
     ''' This writes back the same three keys and saves the file in place. Only entries already in
     ''' the file are updated; no entry is added when a key is absent.

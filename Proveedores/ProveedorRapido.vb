@@ -23,18 +23,6 @@ Public Class ProveedorRapido
 
     End Sub
 
-    ''' <summary>
-    ''' Color.Name gives a known colour name, or the ARGB value in hex for a custom colour.
-    ''' </summary>
-    Private Function ColorDesdeNombre(ByVal nombre As String) As Color
-        Dim c As Color = Color.FromName(nombre)
-        Dim argb As Integer
-        If Not c.IsKnownColor AndAlso Integer.TryParse(nombre, Globalization.NumberStyles.HexNumber, Globalization.CultureInfo.InvariantCulture, argb) Then
-            c = Color.FromArgb(argb)
-        End If
-        Return c
-    End Function
-
 
     ''' <summary>
     ''' Paints a diagonal gradient from TopLeftColor to BottomRightColor over the whole client area.
@@ -86,10 +74,10 @@ Public Class ProveedorRapido
         For Each myNode In xmlDoc("configuration")("Usuario")
             If myNode.Name = "add" Then
                 If myNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = ColorDesdeNombre(myNode.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = LeerColor(myNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If myNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = ColorDesdeNombre(myNode.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = LeerColor(myNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

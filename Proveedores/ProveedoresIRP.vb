@@ -91,15 +91,6 @@ Public Class ProveedoresIRP
             End If
         Next
     End Sub
-    Private Function LeerColor(ByVal valor As String) As System.Drawing.Color
-        ' Color.Name gives a known name, or the ARGB value in hex for an unnamed colour.
-        Dim argb As Integer
-        Dim c As System.Drawing.Color = System.Drawing.Color.FromName(valor)
-        If Not c.IsKnownColor AndAlso Integer.TryParse(valor, System.Globalization.NumberStyles.HexNumber, System.Globalization.CultureInfo.InvariantCulture, argb) Then
-            c = System.Drawing.Color.FromArgb(argb)
-        End If
-        Return c
-    End Function
 
     Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim assembly As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly

@@ -8,7 +8,7 @@ Partial Public Class Raltetix
         ' Update and repaint
         Me.Refresh()
         ' These names are what Raltetix_Closing writes back. Configuraciones restores them with
-        ' Color.FromName, so a value survives the round trip only when it is a known colour name.
+        ' LeerColor, which reads a known colour's name and a custom colour's hex ARGB value.
         ' Refresh repaints at once because OnPaintBackground reads the pickers directly.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
@@ -93,13 +93,12 @@ Partial Public Class Raltetix
                 End If
                 If cadenaNodos.Attributes.GetNamedItem _
                  ("key").Value = "RaltetixColor1" Then
-                    ' Color.FromName rebuilds a colour only from a known colour name.
-                    TopLeftColor.Color = Color.FromName(cadenaNodos.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = LeerColor(cadenaNodos.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
                 If cadenaNodos.Attributes.GetNamedItem _
                ("key").Value = "RaltetixColor2" Then
-                    BottomRightColor.Color = Color.FromName(cadenaNodos.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = LeerColor(cadenaNodos.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

@@ -66,13 +66,12 @@ Partial Public Class Raltetix_hasta_29112021_EB_bkp
                 End If
 
                 If XmlUsuario.Attributes.GetNamedItem("key").Value = "RaltetixColor1" Then
-                    ' Color.FromName maps back only named colours. A custom colour's Name is its
-                    ' ARGB hex, which does not resolve here.
-                    TopLeftColor.Color = Color.FromName(XmlUsuario.Attributes.GetNamedItem("value").Value.ToString)
+                    ' LeerColor maps back named colours and a custom colour's ARGB hex.
+                    TopLeftColor.Color = LeerColor(XmlUsuario.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
                 If XmlUsuario.Attributes.GetNamedItem("key").Value = "RaltetixColor2" Then
-                    BottomRightColor.Color = Color.FromName(XmlUsuario.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = LeerColor(XmlUsuario.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

@@ -94,11 +94,11 @@ Public Class RangoDocumentosPendientes
                     End If
                 End If
                 If myNodes.Attributes.GetNamedItem("key").Value = "RangoDocumentosPendientesColor1" Then
-                    ' Colours are stored by name and rebuilt with Color.FromName.
-                    TopLeftColor.Color = Color.FromName(myNodes.Attributes.GetNamedItem("value").Value.ToString)
+                    ' Colours are stored by name and rebuilt with LeerColor.
+                    TopLeftColor.Color = LeerColor(myNodes.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If myNodes.Attributes.GetNamedItem("key").Value = "RangoDocumentosPendientesColor2" Then
-                    BottomRightColor.Color = Color.FromName(myNodes.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = LeerColor(myNodes.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -163,7 +163,7 @@ Public Class RangoDocumentosPendientes
         CheckBox2.Text = "Una página por Proveedor"
         ' One selected row at a time. ArmarCondicion reads SelectedIndex, not the check marks.
         CheckedListBox1.SelectionMode = SelectionMode.One
-        CheckedListBox1.BackColor = Color.FromName(Color1)
+        CheckedListBox1.BackColor = LeerColor(Color1)
         CheckedListBox1.Items.Clear()
         CheckedListBox1.Items.Add("Emision", True)
         CheckedListBox1.Items.Add("Vencimiento", False)

@@ -101,15 +101,6 @@ Public Class RangoFacturasTipoGasto
             End If
         Next
     End Sub
-    Private Function LeerColor(ByVal valor As String) As System.Drawing.Color
-        ' Color.Name gives a known name, or the ARGB value in hex for an unnamed colour.
-        Dim argb As Integer
-        Dim c As System.Drawing.Color = System.Drawing.Color.FromName(valor)
-        If Not c.IsKnownColor AndAlso Integer.TryParse(valor, System.Globalization.NumberStyles.HexNumber, System.Globalization.CultureInfo.InvariantCulture, argb) Then
-            c = System.Drawing.Color.FromArgb(argb)
-        End If
-        Return c
-    End Function
 
     ''' <summary>
     ''' Writes the same three keys back into ElriVo.xml. Keys absent from the file are not created.

@@ -80,15 +80,6 @@ Public Class RangoOrdenPagoPendientes
             End If
         Next
     End Sub
-    Private Function LeerColor(ByVal valor As String) As Color
-        ' Color.Name gives a known name, or the ARGB value in hex for an unnamed colour.
-        Dim argb As Integer
-        Dim c As Color = Color.FromName(valor)
-        If Not c.IsKnownColor AndAlso Integer.TryParse(valor, Globalization.NumberStyles.HexNumber, Globalization.CultureInfo.InvariantCulture, argb) Then
-            c = Color.FromArgb(argb)
-        End If
-        Return c
-    End Function
     ''' <summary>
     ''' Writes only keys that already exist in the file. A key missing from ElriVo.xml is never
     ''' added, so that setting is not persisted.
@@ -151,7 +142,7 @@ Public Class RangoOrdenPagoPendientes
         CheckBox1.Text = "Mostrar total en Cheque"
         CheckBox2.Text = "Una página por Proveedor"
         CheckedListBox1.SelectionMode = SelectionMode.One
-        CheckedListBox1.BackColor = Drawing.Color.FromName(Color1)
+        CheckedListBox1.BackColor = LeerColor(Color1)
         GroupBox1.Text = "Compra"
         FlatRadioButton1.Text = "Todos"
         FlatRadioButton2.Text = "Contado"

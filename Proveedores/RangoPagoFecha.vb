@@ -96,15 +96,6 @@ Partial Public Class RangoPagoFecha
             End If
         Next
     End Sub
-    Private Function LeerColor(ByVal valor As String) As Color
-        ' Color.Name gives a known name, or the ARGB value in hex for an unnamed colour.
-        Dim argb As Integer
-        Dim c As Color = Color.FromName(valor)
-        If Not c.IsKnownColor AndAlso Integer.TryParse(valor, Globalization.NumberStyles.HexNumber, Globalization.CultureInfo.InvariantCulture, argb) Then
-            c = Color.FromArgb(argb)
-        End If
-        Return c
-    End Function
     Private Sub RangoPagoFecha_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
         Dim Ensamblado As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()

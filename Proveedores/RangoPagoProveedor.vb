@@ -23,8 +23,8 @@ Public Class RangoPagoProveedor
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         ' Closing saves Color1 and Color2, and this handler is the only place they are set.
         Me.Refresh()
-        ' For a known colour, Color.Name gives its name, which is the form Color.FromName reads
-        ' back in Configuraciones.
+        ' Color.Name gives a known colour's name or a custom colour's hex ARGB, which LeerColor
+        ' reads back in Configuraciones.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub
@@ -83,16 +83,6 @@ Public Class RangoPagoProveedor
         Next
 
     End Sub
-
-    ' A custom colour is saved by Color.Name as its ARGB value in hexadecimal, so it is read back from that value.
-    Private Function LeerColor(ByVal valor As String) As System.Drawing.Color
-        Dim c As System.Drawing.Color = System.Drawing.Color.FromName(valor)
-        Dim argb As Integer
-        If Not c.IsKnownColor AndAlso Integer.TryParse(valor, System.Globalization.NumberStyles.HexNumber, Nothing, argb) Then
-            c = System.Drawing.Color.FromArgb(argb)
-        End If
-        Return c
-    End Function
 
     Private Sub RangoPagoFecha_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim Asm As System.Reflection.Assembly

@@ -30,7 +30,7 @@ Public Class ReemplazoOrdenPago
 
     ''' <summary>
     ''' Repaints with the new colours and keeps their names so that _Closing can write them back and
-    ''' Configuraciones can restore them through Color.FromName.
+    ''' Configuraciones can restore them through LeerColor.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Refresh()
@@ -183,10 +183,10 @@ Public Class ReemplazoOrdenPago
 
             If node.Name = "add" Then
                 If (node.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1") Then
-                    TopLeftColor.Color = Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = LeerColor(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If (node.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2") Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = LeerColor(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

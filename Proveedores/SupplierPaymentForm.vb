@@ -55,8 +55,8 @@ Partial Public Class SupplierPaymentForm
     Friend WithEvents FlatRadioButton2 As System.Windows.Forms.RadioButton
 
 	''' <summary>
-	''' The repaint reads the pickers directly; Color1 and Color2 only hold the names of the
-	''' last chosen colors.
+	''' The repaint reads the pickers directly; Color1 and Color2 only hold the names that the
+	''' Closing handler writes back to the settings file.
 	''' </summary>
 	Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
 		Refresh()
@@ -119,10 +119,10 @@ Partial Public Class SupplierPaymentForm
                     End If
                 End If
                 If Ele.Attributes.GetNamedItem("key").Value = "RangoResumenFacturasColor1" Then
-                    Me.TopLeftColor.Color = Color.FromName(Ele.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = LeerColor(Ele.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If Ele.Attributes.GetNamedItem("key").Value = "RangoResumenFacturasColor2" Then
-                    Me.BottomRightColor.Color = Color.FromName(Ele.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = LeerColor(Ele.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -151,16 +151,12 @@ Partial Public Class SupplierPaymentForm
                     End If
                 End If
                 If Ele.Attributes.GetNamedItem("key").Value = "RangoResumenFacturasColor1" Then
-                    ' Only named colors are written, because Configuraciones reads them back with
-                    ' Color.FromName; any other color leaves the saved value as it is.
-                    If TopLeftColor.Color.IsNamedColor Then
-                        Ele.Attributes.GetNamedItem("value").Value = TopLeftColor.Color.Name
-                    End If
+                    ' Color1 and Color2 are only assigned in ColorChanged, so these values depend
+                    ' on that event having run during this session.
+                    Ele.Attributes.GetNamedItem("value").Value = Color1
                 End If
                 If Ele.Attributes.GetNamedItem("key").Value = "RangoResumenFacturasColor2" Then
-                    If BottomRightColor.Color.IsNamedColor Then
-                        Ele.Attributes.GetNamedItem("value").Value = BottomRightColor.Color.Name
-                    End If
+                    Ele.Attributes.GetNamedItem("value").Value = Color2
                 End If
             End If
         Next

@@ -25,13 +25,23 @@ Friend Module Ventana
                         formulario.WindowState = If(valor.Value = "1", FormWindowState.Maximized, FormWindowState.Normal)
                     End If
                 Case formulario.Name & "Color1"
-                    If guardar Then valor.Value = arriba.Color.Name Else arriba.Color = Color.FromName(valor.Value)
+                    If guardar Then valor.Value = arriba.Color.Name Else arriba.Color = LeerColor(valor.Value)
                 Case formulario.Name & "Color2"
-                    If guardar Then valor.Value = abajo.Color.Name Else abajo.Color = Color.FromName(valor.Value)
+                    If guardar Then valor.Value = abajo.Color.Name Else abajo.Color = LeerColor(valor.Value)
             End Select
         Next
         If guardar Then docXML.Save(archivo)
     End Sub
+
+    ''' <summary>The colour a setting holds: Color.Name gives a known colour's name, or the ARGB value in hex for another.</summary>
+    Friend Function LeerColor(ByVal valor As String) As Color
+        Dim c As Color = Color.FromName(valor)
+        Dim argb As Integer
+        If Not c.IsKnownColor AndAlso Integer.TryParse(valor, Globalization.NumberStyles.HexNumber, Globalization.CultureInfo.InvariantCulture, argb) Then
+            c = Color.FromArgb(argb)
+        End If
+        Return c
+    End Function
 
     ''' <summary>Paints the screen's background with the diagonal gradient of its two colours.</summary>
     Friend Sub PintarFondo(ByVal formulario As Form, ByVal arriba As LaMarvin.Windows.Forms.ColorPicker, ByVal abajo As LaMarvin.Windows.Forms.ColorPicker, ByVal e As PaintEventArgs)

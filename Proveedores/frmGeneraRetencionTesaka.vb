@@ -25,7 +25,7 @@ Public Class frmGeneraRetencionTesaka
         ' Repaints so the gradient uses the colour just picked.
         Me.Refresh()
         ' Names are kept for the closing handler to write back, so Configuraciones can restore
-        ' them with Color.FromName.
+        ' them with LeerColor.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub
@@ -84,13 +84,12 @@ Public Class frmGeneraRetencionTesaka
                 End If
 
                 If nodo.Attributes.GetNamedItem("key").Value = "RangoRetencionesColor1" Then
-                    ' Colours are stored by name. Color.FromName gives a zero-ARGB colour for a
-                    ' name it does not know.
-                    Me.TopLeftColor.Color = Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    ' Colours are stored by name, or by hex ARGB for a custom colour.
+                    Me.TopLeftColor.Color = LeerColor(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
                 If nodo.Attributes.GetNamedItem("key").Value = "RangoRetencionesColor2" Then
-                    Me.BottomRightColor.Color = Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = LeerColor(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If

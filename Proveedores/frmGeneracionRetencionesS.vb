@@ -210,10 +210,10 @@ Public Class frmGeneracionRetenciones
                 If node.Attributes.GetNamedItem("key").Value = "ComprobanteReten" Then
                 End If
                 If node.Attributes.GetNamedItem("key").Value = "ComprobanteRetenColor1" Then
-                    Me.TopLeftColor.Color = Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = LeerColor(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If node.Attributes.GetNamedItem("key").Value = "ComprobanteRetenColor2" Then
-                    Me.BottomRightColor.Color = Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = LeerColor(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
