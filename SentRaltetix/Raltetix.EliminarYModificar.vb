@@ -255,7 +255,7 @@ Partial Public Class Raltetix
                                     sql = ""
                                     ' Read inside the transaction. The new code is the current
                                     ' maximum plus one.
-                                    sql = "SELECT MAX(CODPAGOAFECTADA)AS MAXAFECTADA FROM FACTURAPAGOAFECTADA"
+                                    sql = "SELECT MAX(CODPAGOAFECTADA)AS MAXAFECTADA FROM FACTURAPAGOAFECTADA WITH (UPDLOCK, HOLDLOCK)"
                                     cmd.CommandText = sql
                                     dr = cmd.ExecuteReader()
                                     Try

@@ -242,7 +242,7 @@ Partial Public Class Raltetix
                             sql = ""
                             ' The next CODPAGOAFECTADA is the table maximum plus one, read inside
                             ' the transaction.
-                            sql = "SELECT MAX(CODPAGOAFECTADA)AS MAXAFECTADA FROM FACTURAPAGOAFECTADA"
+                            sql = "SELECT MAX(CODPAGOAFECTADA)AS MAXAFECTADA FROM FACTURAPAGOAFECTADA WITH (UPDLOCK, HOLDLOCK)"
                             cmd.CommandText = sql
                             dr = cmd.ExecuteReader
                             ' On an empty table MAX gives NULL and the read fails silently.

@@ -266,7 +266,7 @@ Partial Public Class Raltetix
                                 importeDimp1 = importeDimp1.Replace(",", ".")
                                 Dim codPagoAfectada As Long
                                 sql = ""
-                                sql = "SELECT MAX(CODPAGOAFECTADA)AS MAXAFECTADA FROM FACTURAPAGOAFECTADA "
+                                sql = "SELECT MAX(CODPAGOAFECTADA)AS MAXAFECTADA FROM FACTURAPAGOAFECTADA WITH (UPDLOCK, HOLDLOCK) "
                                 cmdTrans.CommandText = sql
                                 dr = cmdTrans.ExecuteReader()
                                 ' On an empty table MAX returns NULL and adding 1 to it throws.
