@@ -430,8 +430,7 @@ Partial Public Class Raltetix
     Private Sub TxtMoneda4_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtMoneda4.Validated
         Dim Imp As Decimal
         If Me.cmdGrabar.Enabled = True Then
-            ' An empty box ends here. After the other message, focus returns to the box but
-            ' execution continues, so verificaformapago runs whenever an amount was typed.
+            ' An empty box or an amount of zero or less ends here, with focus back on the box.
             If Me.TxtMoneda4.Text.Length = 0 Then
                 Me.Mensaje("Ingrese Importe")
                 TxtMoneda4.Focus()
@@ -442,6 +441,7 @@ Partial Public Class Raltetix
             If Imp <= 0 Then
                 Me.Mensaje("Importe no puede ser menor a cero")
                 TxtMoneda4.Focus()
+                Exit Sub
             End If
             Call Me.verificaformapago()
         Else
