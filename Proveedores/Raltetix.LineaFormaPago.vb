@@ -188,9 +188,13 @@ Partial Public Class Raltetix
         If KeyAscii = 0 Then e.Handled = True
     End Sub
 
+    Private LineaFPAceptada As Boolean
+
     Private Sub AceptaFP()
         AgregarFP()
-        AgregarNuevaFP()
+        If LineaFPAceptada Then
+            AgregarNuevaFP()
+        End If
     End Sub
 
     ''' <summary>
@@ -198,6 +202,7 @@ Partial Public Class Raltetix
     ''' one that fails focuses its field and ends the routine before the grid is rebuilt.
     ''' </summary>
     Sub AgregarFP()
+        LineaFPAceptada = False
         Dim FP, IM As Decimal
         FP = Valor(TxtMoneda4.Text)
         IM = Valor(TxtMoneda5.Text)
@@ -236,6 +241,7 @@ Partial Public Class Raltetix
         MakeStyleFormaPago()
         ' myDataSet is an Object, so this table access is resolved late.
         dgformas.DataSource = myDataSet.tables("detFormaPago")
+        LineaFPAceptada = True
     End Sub
     Sub AgregarNuevaFP()
         limpiarFP()

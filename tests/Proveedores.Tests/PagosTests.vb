@@ -175,6 +175,9 @@ Public Class PagosTests
                          Clic(pantalla.CmdGrabar2)
                      End Sub)
             Assert.Equal("0", pantalla.TxtMoneda7.Text)
+            ' The rejected line keeps what was typed.
+            Assert.Equal("TRF", pantalla.TextBox51.Text)
+            Assert.Equal("GS", pantalla.TextBox50.Text)
 
             Dialogos(Sub()
                          Intro(pantalla.TextBox51, "TRF")
