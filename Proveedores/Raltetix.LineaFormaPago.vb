@@ -129,7 +129,7 @@ Partial Public Class Raltetix
                     des = sentFuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "NUMMONEDA", TextBox50.Text, Principal.EmpCodigo)
                     TextBox25.Text = des
                     MonedaCotizacion()
-                    If TxtMoneda5.Text > 0 Then
+                    If TxtMoneda5.Text.Length > 0 AndAlso TxtMoneda5.Text > 0 Then
                         SaldoRecibo()
                     End If
 
@@ -157,8 +157,12 @@ Partial Public Class Raltetix
             TxtMoneda5.TextoSQL(TxtMoneda5.Text)
             TxtMoneda6.TextoSQL(TxtMoneda6.Text)
         Catch
+            TxtMoneda5.DataBindings.Clear()
+            TxtMoneda6.DataBindings.Clear()
+            TxtMoneda5.Text = ""
+            TxtMoneda6.Text = ""
         Finally
-            ' Any error in the lookup is swallowed above, so this empty check also reports
+            ' A failed lookup empties the rate boxes above, so this empty check also reports
             ' failures as a missing rate.
             If TxtMoneda5.Text.Length = 0 Or TxtMoneda6.Text.Length = 0 Then
                 Mensaje("No existe una cotización cargada para la fecha " + Me.TextBox9.Text + " , por favor ingrese una")
