@@ -632,7 +632,7 @@ Partial Public Class FacturaAPagarProveedores
                                              numero_compra,
                                              sentFuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "CODMONEDA",
                                                                            codigo_moneda, codigo_empresa), cotizacion1,
-                                             cotizacion2, fecha_compra, fecha_compra, "Orden Pago Nro. " & ultimaOrden,
+                                             cotizacion2, fecha_compra, fechaProceso, "Orden Pago Nro. " & ultimaOrden,
                                              total_compra, detpaganza.Rows.Count, 1, 0, 0, codigo_usuario, codigo_empresa, cmd)
                 trans.Commit()
             Else

@@ -989,7 +989,7 @@ Partial Public Class FacturaAPagarProveedores
                 " Proveedor= " & sentFuncion.Descripcion_Tabla("RTRIM(NOMBRE)+' '+RTRIM(APELLIDO)", "PROVEEDOR", "CODPROVEEDOR", codigo_proveedor, codigo_empresa) & _
                 " Modalidad Pago = " & ModalidadPago, _
                 numero_compra, sentFuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "CODMONEDA", codigo_moneda, codigo_empresa), _
-                cotizacion1, cotizacion2, fecha_compra, fecha_compra, _
+                cotizacion1, cotizacion2, fecha_compra, fechaProceso, _
                 "Orden Pago Nro. " & numOrdenPago, _
                 total_compra, detpaganza.Rows.Count, 0, 1, 0, codigo_usuario, codigo_empresa, cmd)
                 MiTrans.Commit()

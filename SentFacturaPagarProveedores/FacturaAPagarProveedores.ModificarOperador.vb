@@ -970,7 +970,7 @@ Partial Public Class FacturaAPagarProveedores
                     numero_compra, _
                     sentFuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "CODMONEDA", codigo_moneda, codigo_empresa), cotizacion1, cotizacion2, _
                     fecha_compra, _
-                    fecha_compra, _
+                    fechaProceso, _
                     "Orden Pago Nro. " & numeroOrdenPagoBorrar, _
                     total_compra, _
                     detpaganza.Rows.Count, 0, 1, 0, codigo_usuario, codigo_empresa, cmd)

@@ -119,7 +119,7 @@ Partial Public Class FacturaAPagarProveedores
                                          " Proveedor= " & sentFuncion.Descripcion_Tabla("RTRIM(NOMBRE)+' '+RTRIM(APELLIDO)", "PROVEEDOR", "CODPROVEEDOR", codigo_proveedor, codigo_empresa) & _
                                          " Modalidad Pago = " & ModalidadPago, _
                                          numero_compra, sentFuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "CODMONEDA", codigo_moneda, codigo_empresa), _
-                                         cotizacion1, cotizacion2, fecha_compra, fecha_compra, "Orden Pago Nro. " & numeroOrdenPagoModif, total_compra, detpaganza.Rows.Count, 0, 1, 0, codigo_usuario, codigo_empresa, comando)
+                                         cotizacion1, cotizacion2, fecha_compra, fechaProceso, "Orden Pago Nro. " & numeroOrdenPagoModif, total_compra, detpaganza.Rows.Count, 0, 1, 0, codigo_usuario, codigo_empresa, comando)
             tr.Commit()
             Return True
 
