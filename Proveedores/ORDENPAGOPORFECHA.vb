@@ -195,6 +195,7 @@ Public Class ORDENPAGOPORFECHA
     ''' </summary>
     Private Sub MonedaPredeterminada()
         'Carga la moneda predeterminada
+        Dim fallo As Boolean = False
         Try
             Dim rs As New DataSet
             rs = sentfuncion.Predeterminado("CODMONEDA", "NUMMONEDA", "DESMONEDA", "MONEDA", EmpCodigo, "PRIORIDAD")
@@ -206,11 +207,13 @@ Public Class ORDENPAGOPORFECHA
 
             TextBox7.DataBindings.Add(New Binding("Tag", rs, "Table.CODMONEDA"))
             MonedaCotizacion()
-        Catch
+        Catch ex As Exception
+            fallo = True
+            Mensaje(ex.Message)
         Finally
-            ' Any failure is swallowed, so an empty TextBox7 is the only signal that no default
-            ' currency was found.
-            If TextBox7.Text = "" Then
+            ' A failure is shown as it is, so an empty TextBox7 after a lookup that ran means that no
+            ' default currency was found.
+            If Not fallo AndAlso TextBox7.Text = "" Then
                 Mensaje("No existe una moneda predeterminada, por favor ingrese una")
             End If
         End Try
