@@ -208,10 +208,11 @@ Public Class RangoDocumentosPendientes
     End Sub
     ''' <summary>
     ''' Binds TextBox7 (Text = NUMMONEDA, Tag = CODMONEDA) and Label15 to the first row returned as
-    ''' the default currency. Lookup errors are swallowed, and the empty-field check warns the user
-    ''' instead.
+    ''' the default currency. A lookup error is shown, and otherwise the empty-field check warns the
+    ''' user when no currency was loaded.
     ''' </summary>
     Private Sub MonedaPredeterminada()
+        Dim fallo As Boolean = False
         Try
             Dim ds As New DataSet
             ds = sentfuncion.Predeterminado("CODMONEDA", "NUMMONEDA", "DESMONEDA", "MONEDA", EmpCodigo, "PRIORIDAD")
@@ -223,10 +224,11 @@ Public Class RangoDocumentosPendientes
             TextBox7.DataBindings.Add(New Binding("Text", ds, "Table.NUMMONEDA"))
             TextBox7.DataBindings.Add(New Binding("Tag", ds, "Table.CODMONEDA"))
             MonedaCotizacion()
-        Catch
-
+        Catch ex As Exception
+            fallo = True
+            Mensaje(ex.Message)
         Finally
-            If TextBox7.Text = "" Then
+            If Not fallo AndAlso TextBox7.Text = "" Then
                 Mensaje("No existe una moneda predeterminada, por favor ingrese una")
             End If
         End Try
