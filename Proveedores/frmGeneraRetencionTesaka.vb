@@ -585,6 +585,7 @@ Public Class frmGeneraRetencionTesaka
     End Function
 
     Private Sub MonedaPredeterminada()
+        Dim fallo As Boolean = False
         Try
             Dim ds As New DataSet
             ds = sentFuncion.Predeterminado("CODMONEDA", "NUMMONEDA", "DESMONEDA", "MONEDA", EmpCodigo, "PRIORIDAD")
@@ -596,10 +597,13 @@ Public Class frmGeneraRetencionTesaka
             TextBox7.DataBindings.Add(New Binding("Text", ds, "Table.NUMMONEDA"))
             TextBox7.DataBindings.Add(New Binding("Tag", ds, "Table.CODMONEDA"))
             MonedaCotizacion()
-        Catch
+        Catch ex As Exception
+            fallo = True
+            Mensaje(ex.Message)
         Finally
-            ' Also runs after an exception, so a failed lookup shows the same prompt.
-            If TextBox7.Text = "" Then
+            ' Also runs after an exception, which is shown above, so the prompt is only for a lookup
+            ' that found no default currency.
+            If Not fallo AndAlso TextBox7.Text = "" Then
                 Mensaje("No existe una moneda predeterminada, por favor ingrese una")
             End If
         End Try
