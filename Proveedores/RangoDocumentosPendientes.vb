@@ -625,9 +625,9 @@ Public Class RangoDocumentosPendientes
                 Mensaje("Moneda no esta definida")
             Else
                 Label21.Text = sentfuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "NUMMONEDA", TextBox12.Text, EmpCodigo)
-                ' The rate refreshed is for TextBox7.Tag, the report currency, not for the one
-                ' entered here.
-                MonedaCotizacion()
+                ' The rate filled in, when none has been entered, is for TextBox7.Tag, the report
+                ' currency, not for the one entered here.
+                If TxtMoneda1.Text.Trim.Length = 0 Then MonedaCotizacion()
             End If
         Else
             Label21.Text = ""
@@ -640,7 +640,7 @@ Public Class RangoDocumentosPendientes
                 Mensaje("Moneda no esta definida")
             Else
                 Label23.Text = sentfuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "NUMMONEDA", TextBox13.Text, EmpCodigo)
-                MonedaCotizacion()
+                If TxtMoneda1.Text.Trim.Length = 0 Then MonedaCotizacion()
             End If
         Else
             Label23.Text = ""
