@@ -595,8 +595,8 @@ Public Class ORDENPAGOPORFECHA
     End Sub
 
     ''' <summary>
-    ''' A valid range currency also reloads the rate, and that rate is still the one for TextBox7's
-    ''' currency.
+    ''' A valid range currency also fills in the rate when none has been entered, and that rate is
+    ''' still the one for TextBox7's currency.
     ''' </summary>
     Private Sub TextBox12_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox12.Validated
         If TextBox12.Text.Trim.Length > 0 Then
@@ -605,7 +605,7 @@ Public Class ORDENPAGOPORFECHA
                 Mensaje("Moneda no esta definida")
             Else
                 Label21.Text = sentfuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "NUMMONEDA", TextBox12.Text, EmpCodigo)
-                MonedaCotizacion()
+                If TxtMoneda1.Text.Trim.Length = 0 Then MonedaCotizacion()
             End If
         Else
             Label21.Text = ""
@@ -620,7 +620,7 @@ Public Class ORDENPAGOPORFECHA
                 Mensaje("Moneda no esta definida")
             Else
                 Label23.Text = sentfuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "NUMMONEDA", TextBox13.Text, EmpCodigo)
-                MonedaCotizacion()
+                If TxtMoneda1.Text.Trim.Length = 0 Then MonedaCotizacion()
             End If
         Else
             Label23.Text = ""
