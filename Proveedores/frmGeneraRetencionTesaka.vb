@@ -626,7 +626,7 @@ Public Class frmGeneraRetencionTesaka
         Catch ex As Exception
         Finally
             If TxtMoneda1.Text.Length = 0 Then
-                Mensaje("No existe una cotización cargada para la fecha " & TextBox4.Text & " , por favor ingrese una")
+                Mensaje("No existe una cotización cargada para la fecha " & funFecha() & " , por favor ingrese una")
             End If
         End Try
 
