@@ -509,7 +509,7 @@ Public Class PagoProveedoresBancos
                 Return False
             End If
         End If
-        If Fecha1.FechaCadena = "" Or Fecha1.FechaCadena < Date.Now.ToString("dd-MM-yyyy") Then
+        If Fecha1.FechaCadena = "" OrElse Fecha1.FechaDate < Date.Today Then
             Dim txtCampo As TextBox
             Mensaje("Ingrese Fecha valida, Favor Verifique....")
             txtCampo = TextBox5

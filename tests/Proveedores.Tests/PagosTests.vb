@@ -246,6 +246,29 @@ Public Class PagosTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Generacion_para_otros_bancos_acepta_una_fecha_de_pago_del_mes_que_viene()
+        ' The 1st of next month: as text, "01/..." sorts before today's "dd-..." (but on a 1st).
+        Dim pago As Date = New Date(Today.Year, Today.Month, 1).AddMonths(1)
+        Proveedor_con_factura(1705, "100.000", "150.000")
+        Ejecutar("INSERT INTO CUENTABANCARIAPROVEEDOR (CODBANCO, CODEMPRESA, CODMONEDA, CODPROVEEDOR, NUMCUENTA, PORDEFECTO) VALUES (1, 1, 1, 1705, '4455668', 1)")
+        Using pantalla As New PagoProveedoresBancos
+            Dim dichos As List(Of String) = Dialogos(Sub()
+                                                         pantalla.Show()
+                                                         pantalla.TextBox3.Text = "1705"
+                                                         pantalla.TextBox4.Text = "1705"
+                                                         pantalla.TextBox5.Text = "001122"
+                                                         pantalla.Fecha1.Text = pago.ToString("dd/MM/yyyy")
+                                                         pantalla.TextBox9.Text = "pagos"
+                                                         pantalla.TextBox8.Text = IO.Path.GetTempPath()
+                                                         Clic(pantalla.cmdMostrar)
+                                                     End Sub)
+            Assert.DoesNotContain("Ingrese Fecha valida, Favor Verifique....", dichos)
+            Assert.False(pantalla.cmdMostrar.Enabled)
+            Assert.Equal(pago.ToString("dd/MM/yyyy"), CStr(DirectCast(pantalla.DataGridView1.DataSource, DataTable).Rows(0)("FECHA DE PAGO")))
+        End Using
+    End Sub
+
     ''' <summary>Supplier, a receipt (REC) numbered as the supplier, and the amount; the currency is the default one.</summary>
     Private Shared Sub Cabecera(ByVal pantalla As Raltetix, ByVal proveedor As String, ByVal importe As String)
         Elegir(pantalla.TextBox3, proveedor)
