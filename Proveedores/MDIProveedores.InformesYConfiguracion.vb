@@ -180,6 +180,7 @@ Partial Public Class MDIProveedores
         ' Configuration windows open modally and only pass the entry check; no report permission
         ' check follows.
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 
     Private Sub ProveedoresToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ProveedoresToolStripMenuItem.Click
@@ -193,6 +194,7 @@ Partial Public Class MDIProveedores
         ' ShowDialog blocks until the window closes, so this handler finishes only after the user
         ' leaves the configuration window.
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 
     ''' <summary>
