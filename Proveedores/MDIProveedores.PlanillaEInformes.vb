@@ -30,6 +30,7 @@ Partial Public Class MDIProveedores
             ' ShowDialog is modal and does not return until the form closes, so the permission
             ' call has to come before it for the button changes to be in place.
             Salirf.ShowDialog()
+            Salirf.Dispose()
         End If
     End Sub
 
@@ -52,6 +53,7 @@ Partial Public Class MDIProveedores
                 MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
             End If
             Salirf.ShowDialog()
+            Salirf.Dispose()
         End If
     End Sub
 
