@@ -103,6 +103,7 @@ Partial Public Class MDIProveedores
                 MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
             End If
             ofrmComprobRetencionTesaka.ShowDialog()
+            ofrmComprobRetencionTesaka.Dispose()
         End If
 
     End Sub
