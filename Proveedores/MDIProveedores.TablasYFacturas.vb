@@ -141,6 +141,7 @@ Partial Public Class MDIProveedores
 
         ' Unlike the catalogs opened through AbreForm, this window is shown modally.
         frm.ShowDialog()
+        frm.Dispose()
 
     End Sub
 
