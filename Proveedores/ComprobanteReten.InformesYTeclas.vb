@@ -177,6 +177,7 @@ Partial Public Class ComprobanteReten
 
                 MakeStyleCompra()
                 Limpiar_dgCompras()
+                Linea = 0
                 TextBox6.Focus()
             End If
             mframe.Dispose()

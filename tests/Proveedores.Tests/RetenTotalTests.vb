@@ -351,6 +351,31 @@ Public Class RetenTotalTests
     End Sub
 
     <Fact>
+    Public Sub Comprobante_de_retencion_borrar_otra_vez_sin_elegir_linea_no_borra_nada()
+        Compra(7333)
+        Compra(7334)
+        Using frm As New ComprobanteReten
+            Dialogos(Sub() frm.Show())
+            Dialogos(Sub() Pantallas.Clic(frm.cmdNuevo))
+            Dialogos(Sub()
+                         Encabezado(frm, "9999333")
+                         For Each factura As String In {"001-001-0007333", "001-001-0007334"}
+                             Escribir(frm.TextBox6, "FAC")
+                             frm.TxtMoneda11.Text = "30.000"
+                             Escribir(frm.TextBox7, factura)
+                         Next
+                     End Sub)
+            ' The user picks the second line and deletes it.
+            Linea(frm, 1)
+            Assert.Equal(1, Dialogos(Sub() Pantallas.Clic(frm.CmdBorrar1), DialogResult.Yes).Count)
+            ' Delete once more, no line picked: nothing is asked and the first line stays.
+            Assert.Empty(Dialogos(Sub() Pantallas.Clic(frm.CmdBorrar1), DialogResult.Yes))
+            Assert.Equal(1, CType(frm.dgCompras.DataSource, DataTable).Rows.Count)
+            Assert.Equal("001-001-0007333", CStr(frm.dgCompras(0, 2)))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Comprobante_de_retencion_no_graba_las_notas_de_credito_de_una_compra_ya_retenida()
         Compra(7306)
         Compra(7307)
