@@ -122,8 +122,7 @@ Partial Public Class NotaCredito
         cuentacuota = 0
         ' Runs once all amounts are loaded and cuentacuota is back to 0.
         totales()
-        ' Second round of clearing. TextBox1 and TextBox10 are not in this list and keep their
-        ' bindings.
+        ' Second round of clearing.
         TextBox17.DataBindings.Clear() ' codigo
         TextBox2.DataBindings.Clear()
         TextBox3.DataBindings.Clear()
@@ -137,6 +136,8 @@ Partial Public Class NotaCredito
         TextBox14.DataBindings.Clear()
         TextBox12.DataBindings.Clear()
         TextBox22.DataBindings.Clear()
+        TextBox1.DataBindings.Clear()
+        TextBox10.DataBindings.Clear()
         TxtMoneda1.DataBindings.Clear()
         TxtMoneda2.DataBindings.Clear()
         TxtMoneda6.DataBindings.Clear()
