@@ -133,11 +133,11 @@ Public Class AgendaAnterior
                 End If
 
                 If miNodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    ' Color.FromName gives a colour with zero ARGB for a name it does not know.
-                    TopLeftColor.Color = Color.FromName(miNodo.Attributes.GetNamedItem("value").Value.ToString)
+                    ' LeerColor gives a colour with zero ARGB for a name it does not know.
+                    TopLeftColor.Color = LeerColor(miNodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If miNodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    BottomRightColor.Color = Color.FromName(miNodo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = LeerColor(miNodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

@@ -13,7 +13,7 @@ Partial Class ComprobanteRetencion
 
 	''' <summary>
 	''' The colour names saved here are what the Closing handler writes to the settings file and
-	''' what Configuraciones reads back through Color.FromName.
+	''' what Configuraciones reads back through LeerColor.
 	''' </summary>
 	Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
 		Refresh() ' Redibuja el Formulario 
@@ -68,10 +68,10 @@ Partial Class ComprobanteRetencion
 				If node.Attributes.GetNamedItem("key").Value = "ComprobanteReten" Then
 				End If
 				If node.Attributes.GetNamedItem("key").Value = "ComprobanteRetenColor1" Then
-					TopLeftColor.Color = System.Drawing.Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+					TopLeftColor.Color = LeerColor(node.Attributes.GetNamedItem("value").Value.ToString)
 				End If
 				If node.Attributes.GetNamedItem("key").Value = "ComprobanteRetenColor2" Then
-					BottomRightColor.Color = System.Drawing.Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+					BottomRightColor.Color = LeerColor(node.Attributes.GetNamedItem("value").Value.ToString)
 				End If
 			End If
 		Next

@@ -14,7 +14,7 @@ Partial Public Class ComprobanteRetencionTesaka
         ' The form is repainted so the new gradient colours show at once.
         Me.Refresh()
         ' The colour names are kept so Closing can write them to the settings file and
-        ' Configuraciones can read them back through Color.FromName.
+        ' Configuraciones can read them back through LeerColor.
         color1 = TopLeftColor.Color.Name.ToString()
         color2 = BottomRightColor.Color.Name.ToString()
     End Sub
@@ -57,8 +57,8 @@ Partial Public Class ComprobanteRetencionTesaka
         ' keys are ignored.
         For Each nodo In documento("configuration")("Usuario")
             If nodo.Name = "add" Then
-                If nodo.Attributes.GetNamedItem("key").Value = "ComprobanteRetenColor1" Then TopLeftColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString())
-                If nodo.Attributes.GetNamedItem("key").Value = "ComprobanteRetenColor2" Then BottomRightColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString())
+                If nodo.Attributes.GetNamedItem("key").Value = "ComprobanteRetenColor1" Then TopLeftColor.Color = LeerColor(nodo.Attributes.GetNamedItem("value").Value.ToString())
+                If nodo.Attributes.GetNamedItem("key").Value = "ComprobanteRetenColor2" Then BottomRightColor.Color = LeerColor(nodo.Attributes.GetNamedItem("value").Value.ToString())
             End If
         Next
     End Sub

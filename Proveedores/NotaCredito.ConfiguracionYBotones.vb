@@ -69,10 +69,10 @@ Partial Public Class NotaCredito
                     End If
                 End If
                 If (node.Attributes.GetNamedItem("key").Value = "NotaCreditoColor1") Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = LeerColor(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If (node.Attributes.GetNamedItem("key").Value = "NotaCreditoColor2") Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = LeerColor(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -408,10 +408,10 @@ Partial Public Class NotaCredito
         'Formato para los totales con Decimales
         Me.TxtMoneda1.TxtMonedaDecimales = Principal.CANDECIMALESIMPORTE
         Me.TxtMoneda2.TxtMonedaDecimales = Principal.CANDECIMALESIMPORTE
-        Me.TxtMoneda3.TxtMonedaDecimales = Principal.CANDECIMALESCANTIDAD
+        Me.TxtMoneda3.TxtMonedaDecimales = Principal.CANDECIMALESIMPORTE
         Me.TxtMoneda6.TxtMonedaDecimales = Principal.CANDECIMALESIMPORTE
         Me.TxtMoneda7.TxtMonedaDecimales = Principal.CANDECIMALESIMPORTE
-        Me.TxtMoneda3.TxtMonedaDecimales = Principal.CANDECIMALESIMPORTE
+        Me.TxtMoneda9.TxtMonedaDecimales = Principal.CANDECIMALESIMPORTE
         Me.TxtMoneda8.TxtMonedaDecimales = Principal.CANDECIMALESIMPORTE
         Me.TxtMoneda21.TxtMonedaDecimales = Principal.CANDECIMALESIMPORTE
         Me.TxtMoneda16.TxtMonedaDecimales = Principal.CANDECIMALESIMPORTE

@@ -82,11 +82,11 @@ Public Class ORDENPAGOPORFECHA
 
                 End If
                 If y.Attributes.GetNamedItem("key").Value = "ORDENPAGOPORFECHAColor1" Then
-                    ' Colours are stored by name and rebuilt with Color.FromName.
-                    Me.TopLeftColor.Color = Color.FromName(y.Attributes.GetNamedItem("value").Value.ToString)
+                    ' Colours are stored by name and rebuilt with LeerColor.
+                    Me.TopLeftColor.Color = LeerColor(y.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If y.Attributes.GetNamedItem("key").Value = "ORDENPAGOPORFECHAColor2" Then
-                    Me.BottomRightColor.Color = Color.FromName(y.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = LeerColor(y.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -195,6 +195,7 @@ Public Class ORDENPAGOPORFECHA
     ''' </summary>
     Private Sub MonedaPredeterminada()
         'Carga la moneda predeterminada
+        Dim fallo As Boolean = False
         Try
             Dim rs As New DataSet
             rs = sentfuncion.Predeterminado("CODMONEDA", "NUMMONEDA", "DESMONEDA", "MONEDA", EmpCodigo, "PRIORIDAD")
@@ -206,11 +207,13 @@ Public Class ORDENPAGOPORFECHA
 
             TextBox7.DataBindings.Add(New Binding("Tag", rs, "Table.CODMONEDA"))
             MonedaCotizacion()
-        Catch
+        Catch ex As Exception
+            fallo = True
+            Mensaje(ex.Message)
         Finally
-            ' Any failure is swallowed, so an empty TextBox7 is the only signal that no default
-            ' currency was found.
-            If TextBox7.Text = "" Then
+            ' A failure is shown as it is, so an empty TextBox7 after a lookup that ran means that no
+            ' default currency was found.
+            If Not fallo AndAlso TextBox7.Text = "" Then
                 Mensaje("No existe una moneda predeterminada, por favor ingrese una")
             End If
         End Try
@@ -592,8 +595,8 @@ Public Class ORDENPAGOPORFECHA
     End Sub
 
     ''' <summary>
-    ''' A valid range currency also reloads the rate, and that rate is still the one for TextBox7's
-    ''' currency.
+    ''' A valid range currency also fills in the rate when none has been entered, and that rate is
+    ''' still the one for TextBox7's currency.
     ''' </summary>
     Private Sub TextBox12_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox12.Validated
         If TextBox12.Text.Trim.Length > 0 Then
@@ -602,7 +605,7 @@ Public Class ORDENPAGOPORFECHA
                 Mensaje("Moneda no esta definida")
             Else
                 Label21.Text = sentfuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "NUMMONEDA", TextBox12.Text, EmpCodigo)
-                MonedaCotizacion()
+                If TxtMoneda1.Text.Trim.Length = 0 Then MonedaCotizacion()
             End If
         Else
             Label21.Text = ""
@@ -617,7 +620,7 @@ Public Class ORDENPAGOPORFECHA
                 Mensaje("Moneda no esta definida")
             Else
                 Label23.Text = sentfuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "NUMMONEDA", TextBox13.Text, EmpCodigo)
-                MonedaCotizacion()
+                If TxtMoneda1.Text.Trim.Length = 0 Then MonedaCotizacion()
             End If
         Else
             Label23.Text = ""

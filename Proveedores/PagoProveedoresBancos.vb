@@ -106,10 +106,10 @@ Public Class PagoProveedoresBancos
                     End If
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = "RangoResumenFacturasColor1" Then
-                    Me.TopLeftColor.Color = Color.FromName(CType((nodo.Attributes.GetNamedItem("value").Value.ToString), String))
+                    Me.TopLeftColor.Color = LeerColor(CType((nodo.Attributes.GetNamedItem("value").Value.ToString), String))
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = "RangoResumenFacturasColor2" Then
-                    Me.BottomRightColor.Color = Color.FromName(CType((nodo.Attributes.GetNamedItem("value").Value.ToString), String))
+                    Me.BottomRightColor.Color = LeerColor(CType((nodo.Attributes.GetNamedItem("value").Value.ToString), String))
                 End If
             End If
         Next
@@ -509,7 +509,7 @@ Public Class PagoProveedoresBancos
                 Return False
             End If
         End If
-        If Fecha1.FechaCadena = "" Or Fecha1.FechaCadena < Date.Now.ToString("dd-MM-yyyy") Then
+        If Fecha1.FechaCadena = "" OrElse Fecha1.FechaDate < Date.Today Then
             Dim txtCampo As TextBox
             Mensaje("Ingrese Fecha valida, Favor Verifique....")
             txtCampo = TextBox5

@@ -68,13 +68,13 @@ Partial Public Class PlanillaMenu_hasta_29112021_EB_bkp
                         Me.WindowState = FormWindowState.Normal
                     End If
                 End If
-                ' Keys Name & "Color1" and Name & "Color2" hold the gradient colour names, read
-                ' with Color.FromName.
+                ' Keys Name & "Color1" and Name & "Color2" hold the gradient colour names, or the
+                ' ARGB hex value for a colour without a name.
                 If unNodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    Me.TopLeftColor.Color = Color.FromName(unNodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = LeerColor(unNodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If unNodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = Color.FromName(unNodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = LeerColor(unNodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
 

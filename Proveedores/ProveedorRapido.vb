@@ -74,10 +74,10 @@ Public Class ProveedorRapido
         For Each myNode In xmlDoc("configuration")("Usuario")
             If myNode.Name = "add" Then
                 If myNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = Color.FromName(myNode.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = LeerColor(myNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If myNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = Color.FromName(myNode.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = LeerColor(myNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

@@ -129,7 +129,7 @@ Partial Public Class Raltetix
                     des = sentFuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "NUMMONEDA", TextBox50.Text, Principal.EmpCodigo)
                     TextBox25.Text = des
                     MonedaCotizacion()
-                    If TxtMoneda5.Text > 0 Then
+                    If TxtMoneda5.Text.Length > 0 AndAlso TxtMoneda5.Text > 0 Then
                         SaldoRecibo()
                     End If
 
@@ -157,8 +157,12 @@ Partial Public Class Raltetix
             TxtMoneda5.TextoSQL(TxtMoneda5.Text)
             TxtMoneda6.TextoSQL(TxtMoneda6.Text)
         Catch
+            TxtMoneda5.DataBindings.Clear()
+            TxtMoneda6.DataBindings.Clear()
+            TxtMoneda5.Text = ""
+            TxtMoneda6.Text = ""
         Finally
-            ' Any error in the lookup is swallowed above, so this empty check also reports
+            ' A failed lookup empties the rate boxes above, so this empty check also reports
             ' failures as a missing rate.
             If TxtMoneda5.Text.Length = 0 Or TxtMoneda6.Text.Length = 0 Then
                 Mensaje("No existe una cotización cargada para la fecha " + Me.TextBox9.Text + " , por favor ingrese una")
@@ -188,9 +192,13 @@ Partial Public Class Raltetix
         If KeyAscii = 0 Then e.Handled = True
     End Sub
 
+    Private LineaFPAceptada As Boolean
+
     Private Sub AceptaFP()
         AgregarFP()
-        AgregarNuevaFP()
+        If LineaFPAceptada Then
+            AgregarNuevaFP()
+        End If
     End Sub
 
     ''' <summary>
@@ -198,6 +206,7 @@ Partial Public Class Raltetix
     ''' one that fails focuses its field and ends the routine before the grid is rebuilt.
     ''' </summary>
     Sub AgregarFP()
+        LineaFPAceptada = False
         Dim FP, IM As Decimal
         FP = Valor(TxtMoneda4.Text)
         IM = Valor(TxtMoneda5.Text)
@@ -236,6 +245,7 @@ Partial Public Class Raltetix
         MakeStyleFormaPago()
         ' myDataSet is an Object, so this table access is resolved late.
         dgformas.DataSource = myDataSet.tables("detFormaPago")
+        LineaFPAceptada = True
     End Sub
     Sub AgregarNuevaFP()
         limpiarFP()

@@ -94,11 +94,11 @@ Public Class RangoDocumentosPendientes
                     End If
                 End If
                 If myNodes.Attributes.GetNamedItem("key").Value = "RangoDocumentosPendientesColor1" Then
-                    ' Colours are stored by name and rebuilt with Color.FromName.
-                    TopLeftColor.Color = Color.FromName(myNodes.Attributes.GetNamedItem("value").Value.ToString)
+                    ' Colours are stored by name and rebuilt with LeerColor.
+                    TopLeftColor.Color = LeerColor(myNodes.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If myNodes.Attributes.GetNamedItem("key").Value = "RangoDocumentosPendientesColor2" Then
-                    BottomRightColor.Color = Color.FromName(myNodes.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = LeerColor(myNodes.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -163,7 +163,7 @@ Public Class RangoDocumentosPendientes
         CheckBox2.Text = "Una página por Proveedor"
         ' One selected row at a time. ArmarCondicion reads SelectedIndex, not the check marks.
         CheckedListBox1.SelectionMode = SelectionMode.One
-        CheckedListBox1.BackColor = Color.FromName(Color1)
+        CheckedListBox1.BackColor = LeerColor(Color1)
         CheckedListBox1.Items.Clear()
         CheckedListBox1.Items.Add("Emision", True)
         CheckedListBox1.Items.Add("Vencimiento", False)
@@ -208,10 +208,11 @@ Public Class RangoDocumentosPendientes
     End Sub
     ''' <summary>
     ''' Binds TextBox7 (Text = NUMMONEDA, Tag = CODMONEDA) and Label15 to the first row returned as
-    ''' the default currency. Lookup errors are swallowed, and the empty-field check warns the user
-    ''' instead.
+    ''' the default currency. A lookup error is shown, and otherwise the empty-field check warns the
+    ''' user when no currency was loaded.
     ''' </summary>
     Private Sub MonedaPredeterminada()
+        Dim fallo As Boolean = False
         Try
             Dim ds As New DataSet
             ds = sentfuncion.Predeterminado("CODMONEDA", "NUMMONEDA", "DESMONEDA", "MONEDA", EmpCodigo, "PRIORIDAD")
@@ -223,10 +224,11 @@ Public Class RangoDocumentosPendientes
             TextBox7.DataBindings.Add(New Binding("Text", ds, "Table.NUMMONEDA"))
             TextBox7.DataBindings.Add(New Binding("Tag", ds, "Table.CODMONEDA"))
             MonedaCotizacion()
-        Catch
-
+        Catch ex As Exception
+            fallo = True
+            Mensaje(ex.Message)
         Finally
-            If TextBox7.Text = "" Then
+            If Not fallo AndAlso TextBox7.Text = "" Then
                 Mensaje("No existe una moneda predeterminada, por favor ingrese una")
             End If
         End Try
@@ -623,9 +625,9 @@ Public Class RangoDocumentosPendientes
                 Mensaje("Moneda no esta definida")
             Else
                 Label21.Text = sentfuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "NUMMONEDA", TextBox12.Text, EmpCodigo)
-                ' The rate refreshed is for TextBox7.Tag, the report currency, not for the one
-                ' entered here.
-                MonedaCotizacion()
+                ' The rate filled in, when none has been entered, is for TextBox7.Tag, the report
+                ' currency, not for the one entered here.
+                If TxtMoneda1.Text.Trim.Length = 0 Then MonedaCotizacion()
             End If
         Else
             Label21.Text = ""
@@ -638,7 +640,7 @@ Public Class RangoDocumentosPendientes
                 Mensaje("Moneda no esta definida")
             Else
                 Label23.Text = sentfuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "NUMMONEDA", TextBox13.Text, EmpCodigo)
-                MonedaCotizacion()
+                If TxtMoneda1.Text.Trim.Length = 0 Then MonedaCotizacion()
             End If
         Else
             Label23.Text = ""

@@ -23,8 +23,8 @@ Public Class RangoPagoProveedor
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         ' Closing saves Color1 and Color2, and this handler is the only place they are set.
         Me.Refresh()
-        ' For a known colour, Color.Name gives its name, which is the form Color.FromName reads
-        ' back in Configuraciones.
+        ' Color.Name gives a known colour's name or a custom colour's hex ARGB, which LeerColor
+        ' reads back in Configuraciones.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub
@@ -74,10 +74,10 @@ Public Class RangoPagoProveedor
                     End If
                 End If
                 If dc.Attributes.GetNamedItem("key").Value = "RangoPagoFechaColor1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(dc.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = LeerColor(dc.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If dc.Attributes.GetNamedItem("key").Value = "RangoPagoFechaColor2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(dc.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = LeerColor(dc.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -704,6 +704,7 @@ Public Class RangoPagoProveedor
         End If
     End Sub
     Private Sub MonedaPredeterminada()
+        Dim fallo As Boolean = False
         Try
             Dim dsPredetreminado = New DataSet
             dsPredetreminado = sentFuncion.Predeterminado("CODMONEDA", "NUMMONEDA", "DESMONEDA", "MONEDA", EmpCodigo, "PRIORIDAD")
@@ -715,11 +716,13 @@ Public Class RangoPagoProveedor
             TextBox5.DataBindings.Add(New Binding("Text", dsPredetreminado, "Table.NUMMONEDA"))
             TextBox5.DataBindings.Add(New Binding("Tag", dsPredetreminado, "Table.CODMONEDA"))
             MonedaCotizacion()
-        Catch
+        Catch ex As Exception
+            fallo = True
+            MsgBox("Error" & vbCrLf & ex.Message)
         Finally
-            ' This runs even when the lookup failed, so an empty TextBox5 here means no default
-            ' currency was bound.
-            If TextBox5.Text = "" Then
+            ' This runs even when the lookup failed. A failure is shown above, so an empty
+            ' TextBox5 here means no default currency was bound.
+            If Not fallo AndAlso TextBox5.Text = "" Then
                 Mensaje("No existe una moneda predeterminada, por favor ingrese una", Nothing)
             End If
         End Try

@@ -119,10 +119,10 @@ Partial Public Class SupplierPaymentForm
                     End If
                 End If
                 If Ele.Attributes.GetNamedItem("key").Value = "RangoResumenFacturasColor1" Then
-                    Me.TopLeftColor.Color = Color.FromName(Ele.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = LeerColor(Ele.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If Ele.Attributes.GetNamedItem("key").Value = "RangoResumenFacturasColor2" Then
-                    Me.BottomRightColor.Color = Color.FromName(Ele.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = LeerColor(Ele.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -464,9 +464,8 @@ Partial Public Class SupplierPaymentForm
 				SeleccionaTexto(TextBox5)
 				Return False
 			Else
-                ' The payment date must not be empty. It is compared as text with today's date in
-                ' dd-MM-yyyy form.
-                If Fecha1.FechaCadena = "" Or Fecha1.FechaCadena < DateTime.Now.ToString("dd-MM-yyyy") Then
+                ' The payment date must not be empty. It is compared as a date with today's date.
+                If Fecha1.FechaCadena = "" OrElse Fecha1.FechaDate < DateTime.Today Then
                     Mensaje("Ingrese Fecha valida, Favor Verifique....", Nothing)
                     SeleccionaTexto(TextBox5)
                     Return False

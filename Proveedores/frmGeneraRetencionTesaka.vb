@@ -25,7 +25,7 @@ Public Class frmGeneraRetencionTesaka
         ' Repaints so the gradient uses the colour just picked.
         Me.Refresh()
         ' Names are kept for the closing handler to write back, so Configuraciones can restore
-        ' them with Color.FromName.
+        ' them with LeerColor.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub
@@ -84,13 +84,12 @@ Public Class frmGeneraRetencionTesaka
                 End If
 
                 If nodo.Attributes.GetNamedItem("key").Value = "RangoRetencionesColor1" Then
-                    ' Colours are stored by name. Color.FromName gives a zero-ARGB colour for a
-                    ' name it does not know.
-                    Me.TopLeftColor.Color = Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    ' Colours are stored by name, or by hex ARGB for a custom colour.
+                    Me.TopLeftColor.Color = LeerColor(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
                 If nodo.Attributes.GetNamedItem("key").Value = "RangoRetencionesColor2" Then
-                    Me.BottomRightColor.Color = Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = LeerColor(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If
@@ -586,6 +585,7 @@ Public Class frmGeneraRetencionTesaka
     End Function
 
     Private Sub MonedaPredeterminada()
+        Dim fallo As Boolean = False
         Try
             Dim ds As New DataSet
             ds = sentFuncion.Predeterminado("CODMONEDA", "NUMMONEDA", "DESMONEDA", "MONEDA", EmpCodigo, "PRIORIDAD")
@@ -597,10 +597,13 @@ Public Class frmGeneraRetencionTesaka
             TextBox7.DataBindings.Add(New Binding("Text", ds, "Table.NUMMONEDA"))
             TextBox7.DataBindings.Add(New Binding("Tag", ds, "Table.CODMONEDA"))
             MonedaCotizacion()
-        Catch
+        Catch ex As Exception
+            fallo = True
+            Mensaje(ex.Message)
         Finally
-            ' Also runs after an exception, so a failed lookup shows the same prompt.
-            If TextBox7.Text = "" Then
+            ' Also runs after an exception, which is shown above, so the prompt is only for a lookup
+            ' that found no default currency.
+            If Not fallo AndAlso TextBox7.Text = "" Then
                 Mensaje("No existe una moneda predeterminada, por favor ingrese una")
             End If
         End Try
@@ -623,7 +626,7 @@ Public Class frmGeneraRetencionTesaka
         Catch ex As Exception
         Finally
             If TxtMoneda1.Text.Length = 0 Then
-                Mensaje("No existe una cotización cargada para la fecha " & TextBox4.Text & " , por favor ingrese una")
+                Mensaje("No existe una cotización cargada para la fecha " & funFecha() & " , por favor ingrese una")
             End If
         End Try
 
@@ -660,7 +663,7 @@ Public Class frmGeneraRetencionTesaka
         End If
 
         If Not TextBox3.Text.Trim.Length = 0 And Not TextBox4.Text.Trim.Length = 0 Then
-            If TextBox3.Text.Trim > TextBox4.Text.Trim Then
+            If TextBox3.Text.Trim.PadLeft(10, "0"c) > TextBox4.Text.Trim.PadLeft(10, "0"c) Then
                 Mensaje("El Hasta no puede ser menor al desde. Favor Verifique....")
                 SeleccionaTexto(TextBox4)
                 Return False

@@ -98,6 +98,30 @@ Public Class GeneracionTesakaTests
     End Sub
 
     <Fact>
+    Public Sub Generacion_masiva_Tesaka_acepta_un_rango_de_proveedores_de_numeros_de_distinto_largo()
+        Proveedor(961)
+        Proveedor(9604)
+        Retencion(9604, Compra(9604, "0010010009604", "10/05/2016"), "0010960000004", "15/05/2016")
+        Using mdi As New MDIProveedores
+            mdi.Show()
+            Assert.Empty(Dialogos(Sub() Clic(mdi.GeneracionMasivaTesakaToolStripMenuItem)))
+            Dim frm = Assert.IsType(Of frmGeneraRetencionTesaka)(Assert.Single(mdi.MdiChildren))
+            frm.Fecha1.Text = "01/05/2016"
+            frm.Fecha2.Text = "31/05/2016"
+            ' 961 comes before 9604, as the list of suppliers orders them, though "961" > "9604" as text.
+            Escribir(frm.TextBox3, "961")
+            Escribir(frm.TextBox4, "9604")
+            Dim antes As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form)())
+            Assert.Empty(Dialogos(Sub() Clic(frm.cmdMostrar)))
+            Dim ver As VerInformes = Application.OpenForms.OfType(Of VerInformes)().SingleOrDefault(Function(f) Not antes.Contains(f))
+            Assert.NotNull(ver)
+            Dim filas = CType(ver.MyCrystalReportViewer1.Controls.OfType(Of DataGridView)().Single().DataSource, DataTable)
+            ver.Close()
+            Assert.Equal("0010960000004 9604", String.Join(",", filas.Rows.Cast(Of DataRow).Select(Function(r) r("NUMRETEN").ToString & " " & r("NUMPROVEEDOR").ToString)))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Generar_retenciones_por_proveedor_genera_las_de_las_facturas_marcadas()
         Proveedor(9602)
         Dim factura As Integer = Compra(9602, "0010010009602", Today.AddDays(-10).ToString("dd/MM/yyyy"))
@@ -139,6 +163,23 @@ Public Class GeneracionTesakaTests
     End Sub
 
     <Fact>
+    Public Sub Generar_retenciones_por_proveedor_lista_una_vez_la_factura_con_dos_ordenes_de_pago()
+        Proveedor(9605)
+        Dim factura As Integer = Compra(9605, "0010010009605", Today.AddDays(-10).ToString("dd/MM/yyyy"))
+        Ejecutar("INSERT INTO ORDENPAGO (CODCOMPRA, CODEMPRESA, CODPROVEEDOR, NROORDEN, IMPORTE, SALDO) VALUES (" & factura & ", 1, 9605, 96051, 50000, 0)")
+        Ejecutar("INSERT INTO ORDENPAGO (CODCOMPRA, CODEMPRESA, CODPROVEEDOR, NROORDEN, IMPORTE, SALDO) VALUES (" & factura & ", 1, 9605, 96052, 60000, 0)")
+        Using mdi As New MDIProveedores
+            mdi.Show()
+            Assert.Empty(Dialogos(Sub() GetType(MDIProveedores).GetMethod("GenerarMasivaDeRetencionesToolStripMenuItem_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(mdi, {Nothing, EventArgs.Empty})))
+            Dim frm = Assert.IsType(Of frmGeneracionRetenciones)(Assert.Single(mdi.MdiChildren))
+            Escribir(frm.TextBox17, "RET")
+            Escribir(frm.txtProveedor, "9605")
+            ' One line for the invoice, however many payment orders it has: each line gives a voucher.
+            Assert.Equal("Total registros: 1", frm.lblTotalRegistros.Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Importar_de_Tesaka_da_a_las_retenciones_su_numero()
         Proveedor(9603)
         Dim codigo As Integer = Retencion(9603, Compra(9603, "0010010009603", "10/04/2018"), "0010960000003", "20/04/2018")
@@ -155,6 +196,24 @@ Public Class GeneracionTesakaTests
             Dim retencion As DataRow = Filas("SELECT NUMRETEN, TESAKA FROM PAGORETENCION WHERE CODRETEN = " & codigo)(0)
             Assert.Equal("0010010004567", retencion("NUMRETEN").ToString.Trim)
             Assert.Equal(1, CInt(retencion("TESAKA")))
+        End Using
+        File.Delete(archivo)
+    End Sub
+
+    <Fact>
+    Public Sub Importar_de_Tesaka_ignora_la_fila_sin_fecha_y_sigue_con_las_demas()
+        Proveedor(9606)
+        Dim codigo As Integer = Retencion(9606, Compra(9606, "0010010009606", "10/06/2018"), "0010960000006", "20/06/2018")
+        Dim archivo As String = Path.Combine(Path.GetTempPath(), "tesaka9606.csv")
+        File.WriteAllLines(archivo, {"Retenciones emitidas", "Estado;Numero;Tipo;Nombre;RUC;DV;Fecha;Factura",
+                                     "Confirmado;001-001-0004570;IVA;TESAKA 9606;80099606;5;;001-001-0009606",
+                                     "Confirmado;001-001-0004571;IVA;TESAKA 9606;80099606;5;20/06/2018;001-001-0009606"})
+        Using frm As New frmImportarExcelTesaka
+            Dialogos(Sub() frm.Show())
+            frm.txtUbicacion.Text = archivo
+            Assert.Empty(Dialogos(Sub() Clic(frm.btnAceptar)))
+            Assert.Equal("Actualizados: 1" & vbCrLf & "Ignorados: 1", frm.WinPopup1.WinPopupMensaje)
+            Assert.Equal("0010010004571", Filas("SELECT NUMRETEN FROM PAGORETENCION WHERE CODRETEN = " & codigo)(0)(0).ToString.Trim)
         End Using
         File.Delete(archivo)
     End Sub

@@ -71,6 +71,41 @@ Public Class PlanillaTests
     End Sub
 
     <Fact>
+    Public Sub Desmarcar_comprobantes_resta_del_saldo_de_una_compra_al_contado_su_planilla_y_su_devolucion()
+        ' A cash purchase of 100.000 with 30.000 already on a sheet and 20.000 returned still owes 50.000.
+        Dim proveedor As Integer = CInt(Valor("SELECT ISNULL(MAX(CODPROVEEDOR), 0) + 1 FROM PROVEEDOR"))
+        Ejecutar("INSERT INTO PROVEEDOR (CODPROVEEDOR, CODEMPRESA, CODUSUARIO, NUMPROVEEDOR, NOMBRE, APELLIDO, RUC, CODIDENTIFICACION, MARCARETENCION) " &
+                 "VALUES (" & proveedor & ", 1, 1, '" & proveedor & "', 'PROVEEDOR', 'AL CONTADO', '8000" & proveedor & "-1', 11, 0)")
+        Dim compra As Integer = CInt(Valor("SELECT ISNULL(MAX(CODCOMPRA), 0) + 1 FROM COMPRAS"))
+        Ejecutar("INSERT INTO COMPRAS (CODCOMPRA, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODCOMPROBANTE, CODMONEDA, NUMCOMPRA, FECHACOMPRA, COTIZACION1, COTIZACION2, MODALIDADPAGO, TOTALCOMPRA, TOTALGRAVADA, TOTALIVA, TOTALEXENTA) " &
+                 "VALUES (" & compra & ", 1, 1, " & proveedor & ", 1, 1, '" & Factura(proveedor) & "', '05/02/2025', 1, 1, 0, 100000, 90909, 9091, 0)")
+        Ejecutar("INSERT INTO COMPRASDETALLE (CODCOMPRA, CODPRODUCTO, CANTIDADCOMPRA, COSTOBRUTO, IVA) VALUES (" & compra & ", 0, 1, 100000, 10)")
+        Ejecutar("INSERT INTO ORDENPAGO (NROORDEN, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODMONEDA, IMPORTE, COTIZACION1, COTIZACION2, ESTADO, CODCOMPRA) " &
+                 "SELECT ISNULL(MAX(NROORDEN), 0) + 1, 1, 1, " & proveedor & ", 1, 100000, 1, 1, 1, " & compra & " FROM ORDENPAGO")
+        Dim hoja As Integer = CInt(Valor("SELECT ISNULL(MAX(CODPLANILLA), 0) + 1 FROM PLANILLA"))
+        Ejecutar("INSERT INTO PLANILLA (CODPLANILLA, CODCOMPROBANTE, CODEMPRESA, CODMONEDA, CODSUCURSAL, COTIZACION1, COTIZACION2) VALUES (" & hoja & ", 6, 1, 1, 1, 1, 1)")
+        Ejecutar("INSERT INTO PLANILLADETALLE (CODPLANILLADET, CODPLANILLA, CODCOMPRA, NUMEROCUOTA, IMPORTE, IMPORTERETENCION, SALDO, CODPROVEEDOR) " &
+                 "SELECT ISNULL(MAX(CODPLANILLADET), 0) + 1, " & hoja & ", " & compra & ", 0, 30000, 0, 30000, " & proveedor & " FROM PLANILLADETALLE")
+        Ejecutar("INSERT INTO DEVOLUCIONCOMPRA (CODCOMPRA, CODEMPRESA, CODPROVEEDOR, TOTALDEVOLUCION, TOTALEXENTA, TOTALGRAVADA, TOTALIVA) VALUES (" & compra & ", 1, " & proveedor & ", 20000, 0, 18182, 1818)")
+        Try
+            Using pantalla As New DesmarcarComprobantes(False)
+                Sin(Dialogos(Sub()
+                                 pantalla.Show()
+                                 Elegir(pantalla.TextBox4, CStr(proveedor))
+                                 pantalla.Fecha5.Text = "31/12/2025"
+                                 Clic(pantalla.cmdVerificar)
+                             End Sub))
+                Dim filas As DataRowCollection = CType(pantalla.DataGrid1.DataSource, DataTable).Rows
+                Assert.Equal(1, filas.Count)
+                Assert.Equal("50.000", filas(0)("Saldo Factura"))
+            End Using
+        Finally
+            Ejecutar("DELETE FROM PLANILLADETALLE WHERE CODPLANILLA = " & hoja)
+            Ejecutar("DELETE FROM PLANILLA WHERE CODPLANILLA = " & hoja)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub InsertarNuevo_guarda_la_gravada_de_la_retencion_de_IVA_escrita_con_puntos_de_miles()
         Dim proveedor As Integer
         Dim compra As Long = Proveedor_con_factura(proveedor, "55.000", "55.000", retencionIva:=True)
@@ -91,6 +126,28 @@ Public Class PlanillaTests
         Assert.NotEqual(0L, codigo)
         Assert.Equal(100000D, CDec(Valor("SELECT GRAVADAMR FROM PAGORETENFACTURA WHERE CODCOMPRA = " & compra & " AND CUOTA = 1")))
         Assert.Equal(100000D, CDec(Valor("SELECT GRAVADAMR FROM PAGORETENFACTURA WHERE CODCOMPRA = " & compra & " AND CUOTA = 2")))
+    End Sub
+
+    <Fact>
+    Public Sub Insertar_guarda_la_retencion_de_renta_que_sigue_a_una_de_IVA_del_mismo_proveedor()
+        Dim proveedor As Integer
+        Dim compra As Long = Proveedor_con_factura(proveedor, "55.000", "55.000", retencionIva:=True)
+        Dim detalles As New DataTable
+        For Each columna As String In {"Codcompra", "Nro. Cuota", "Nro. Proveedor", "Fecha de Compra", "Saldo Factura", "Retencion", "Importe Pago", "Porcentaje",
+                                       "VALORIVA", "MONTO", "GRAVADA", "EXENTA", "BASE", "IMPORTECOMPRA", "IMPORTEIVA"}
+            detalles.Columns.Add(columna, GetType(String))
+        Next
+        detalles.Rows.Add(CStr(compra), "1", CStr(proveedor), "05/02/2025", "55.000", "3.000", "52.000", "30",
+                          "3.000", "55.000", "100.000", "0", "50.000", "110.000", "10.000")
+        ' The second instalment, an income withholding (no VAT rate), goes on the voucher the first opened.
+        detalles.Rows.Add(CStr(compra), "2", CStr(proveedor), "05/02/2025", "55.000", "1.000", "54.000", "0",
+                          "0", "55.000", "100.000", "0", "50.000", "110.000", "10.000")
+        Dim codigo As Long
+        Sin(Dialogos(Sub() codigo = New Global.SentPlanilla.SentPlanilla().Insertar(1, 1, 1, 6, "", "05/06/2025", "1", "1", "110.000", "4.000", "106.000", 1, Maquina,
+                                                                                     detalles, 0, 12345678, 0, 0, 0, 0)))
+        Assert.NotEqual(0L, codigo)
+        Assert.Equal(2, CInt(Valor("SELECT COUNT(*) FROM PLANILLADETALLE WHERE CODPLANILLA = " & codigo)))
+        Assert.Equal(1000D, CDec(Valor("SELECT TOTALMR FROM PAGORETENFACTURA WHERE CODCOMPRA = " & compra & " AND CUOTA = 2")))
     End Sub
 
     <Fact>
@@ -278,6 +335,19 @@ Public Class PlanillaTests
     End Sub
 
     <Fact>
+    Public Sub La_planilla_hasta_de_mas_cifras_que_la_desde_se_acepta()
+        Using pantalla As New GenerarDocumentoPlanillaPago
+            Sin(Dialogos(Sub()
+                             pantalla.Show()
+                             Elegir(pantalla.txtDesdePlanilla, "9")
+                             Elegir(pantalla.txtHastaPlanilla, "10")
+                         End Sub))
+            Assert.Equal("10", pantalla.txtHastaPlanilla.Text)
+            Assert.NotEqual("El hasta no puede ser menor al desde", pantalla.WinPopup1.WinPopupMensaje)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Consulta_de_planilla_muestra_la_planilla_y_graba_sus_cheques()
         Dim proveedor As Integer
         Dim compra As Long = Proveedor_con_factura(proveedor, "55.000", "55.000")
@@ -371,6 +441,27 @@ Public Class PlanillaTests
             Assert.Equal("Registro guardado correctamente", pantalla.WinPopup1.WinPopupMensaje)
         End Using
         Assert.Equal(55000D, CDec(Valor("SELECT IMPORTE FROM PLANILLAFORMAPAGO WHERE CODPLANILLA = " & codigo & " AND CODTIPOPAGO = 1 AND NUMCAJA = 1 AND CODTIPOEGRESO = 1")))
+    End Sub
+
+    <Fact>
+    Public Sub Aceptar_una_forma_de_pago_sin_cotizacion_la_pide()
+        Dim proveedor As Integer
+        Dim compra As Long = Proveedor_con_factura(proveedor, "55.000", "55.000")
+        Planilla_tecleada(CStr(proveedor), compra, 1)
+        Using pantalla As New PlanillaFormaPagoFinal
+            Sin(Dialogos(Sub()
+                             pantalla.Show()
+                             Clic(pantalla.cmdUltimo)
+                             Clic(pantalla.cmdModificar)
+                             Elegir(pantalla.TextBox38, CStr(proveedor))
+                             Elegir(pantalla.TextBox5, "CHE")
+                             pantalla.TxtMoneda32.Text = "55.000"
+                             ' No rate for the day: the box stays empty.
+                             pantalla.TxtMoneda36.Text = ""
+                             Clic(pantalla.cmdAceptaFormaPago)
+                         End Sub))
+            Assert.Equal("Ingrese una cotizacion", pantalla.WinPopup1.WinPopupMensaje)
+        End Using
     End Sub
 
     <Fact>
