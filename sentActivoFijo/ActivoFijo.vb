@@ -128,11 +128,6 @@ Public Class ActivoFijo
             Throw
         End Try
 
-        ' Now is turned into text with es-PY and parsed back with es-PY. strFecha then holds the
-        ' current culture's text of that date.
-        b = Date.Parse(Now.ToString(formato), formato)
-        strFecha = b
-
         ' This name must match the one passed to Rollback below. Rollback with a name that matches
         ' no transaction or savepoint fails instead of undoing the insert.
         myTrans = cnn.BeginTransaction(IsolationLevel.ReadCommitted, "ActivoFijoInsertar")
@@ -323,9 +318,6 @@ Public Class ActivoFijo
         Dim cm As New BD.ABD
         cnn = cm.Abrir
         Dim cmd As SqlCommand = cnn.CreateCommand
-
-        b = Date.Parse(Now.ToString(formato), formato)
-        strFecha = b
 
         myTrans = cnn.BeginTransaction(IsolationLevel.ReadCommitted, "ActivoFijoModificar")
         cmd.Connection = cnn
